@@ -1,0 +1,54 @@
+Partial Class FormOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabControlOptions As System.Windows.Forms.TabControl
+    Friend WithEvents TabDisplay As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBoxPerformance As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxCursor As System.Windows.Forms.GroupBox
+    Friend WithEvents TabSelection As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBoxGripSize As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxGrips As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxPickBoxSize As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxSelectionModes As System.Windows.Forms.GroupBox
+    Friend WithEvents TabExport As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBoxConvertorPath As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxFileSave As System.Windows.Forms.GroupBox
+    Friend WithEvents ButtonOptionOK As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents TextBoxFileConverterPath As System.Windows.Forms.TextBox
+    Friend WithEvents LabelDwgToDxfConvertor As System.Windows.Forms.Label
+    Friend WithEvents TextBoxCrosshairSize As System.Windows.Forms.TextBox
+    Friend WithEvents LabelSegmentsperCurve As System.Windows.Forms.Label
+    Friend WithEvents TextBoxSegmentsPerCurve As System.Windows.Forms.TextBox
+    Friend WithEvents LabelAppearanceThreshold As System.Windows.Forms.Label
+    Friend WithEvents TextBoxAppearanceThreshold As System.Windows.Forms.TextBox
+    Friend WithEvents TrackBarPickboxSize As System.Windows.Forms.TrackBar
+    Friend WithEvents CheckBoxUnselectEntities As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxSelectOnlyCurrentLayer As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckSelectUseShiftSelection As System.Windows.Forms.CheckBox
+    Friend WithEvents TrackBarGripSize As System.Windows.Forms.TrackBar
+    Friend WithEvents CheckBoxEnableGrips As System.Windows.Forms.CheckBox
+    Friend WithEvents ButtonOptionCancel As System.Windows.Forms.Button
+    Friend WithEvents TabProfiles As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonReset As System.Windows.Forms.Button
+    Friend WithEvents ButtonDelete As System.Windows.Forms.Button
+    Friend WithEvents ButtonRename As System.Windows.Forms.Button
+    Friend WithEvents ButtonAdd As System.Windows.Forms.Button
+    Friend WithEvents ButtonSetCurrent As System.Windows.Forms.Button
+    Friend WithEvents ListProfileNames As System.Windows.Forms.ListBox
+    Friend WithEvents GroupBoxWindow As System.Windows.Forms.GroupBox
+    Friend WithEvents DisplayComboColorScheme As System.Windows.Forms.Label
+    Friend WithEvents ComboColorScheme As System.Windows.Forms.ComboBox
+    Friend WithEvents TabDrafting As System.Windows.Forms.TabPage
+    Friend WithEvents LabelColor1 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor1 As System.Windows.Forms.ComboBox
+    Friend WithEvents DisplayContext As System.Windows.Forms.Label
+    Friend WithEvents TrackBarCrossHair As System.Windows.Forms.TrackBar
+    Friend WithEvents GroupBoxDisplayResolution As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBoxSegmentsPolylineCurve As System.Windows.Forms.TextBox
+    Friend WithEvents LabelSegmentPolyline As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckLayoutDispPaperBackground As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckLayoutDispPrintableArea As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckLayoutDispTab As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class FormOptions
+    Inherits System.Windows.Forms.Form
+End Class

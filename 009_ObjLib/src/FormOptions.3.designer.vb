@@ -1,0 +1,49 @@
+Partial Class FormOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PictureSnapAperture As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBoxSnapBoxSize As System.Windows.Forms.GroupBox
+    Friend WithEvents PictureSnapBoxPrev As System.Windows.Forms.PictureBox
+    Friend WithEvents TrackBarSnapBoxSize As System.Windows.Forms.TrackBar
+    Friend WithEvents PictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox10 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox9 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox12 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox11 As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelPath As System.Windows.Forms.Label
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents TextBoxFileSafetyBackupPath As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBoxGripColor As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelGripBorderColor As System.Windows.Forms.Label
+    Friend WithEvents ComboGripBorder As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelGripHoverColor As System.Windows.Forms.Label
+    Friend WithEvents ComboGripHover As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelSelectedGripColor As System.Windows.Forms.Label
+    Friend WithEvents ComboGripUnselect As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelUnselectedGripColor As System.Windows.Forms.Label
+    Friend WithEvents ComboGripSelection As System.Windows.Forms.ComboBox
+    Friend WithEvents ListBoxContext As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor10 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor10 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor9 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor9 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor8 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor8 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor7 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor7 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor6 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor6 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor5 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor5 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor4 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor4 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor3 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor3 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor2 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor2 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelColor11 As System.Windows.Forms.Label
+    Friend WithEvents ComboColor11 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelCurrentProfileLabel As System.Windows.Forms.Label
+    Friend WithEvents LabelCurrentProfile As System.Windows.Forms.Label
+    Friend WithEvents CheckSelectAfterCommand As System.Windows.Forms.CheckBox
+End Class
