@@ -18,18 +18,6 @@ Partial Public Class SaveFileClass0
     Private ExtraList As Collection
     Private kesilecekGlobalEntityleristek As Entity
 
-    ''' <summary>
-    ''' Accepts -1 up to the file size in bytes. A prefix is used as an array upper bound, so -1
-    ''' gives an empty array and n gives n + 1 elements. A corrupt prefix such as 5000 in a
-    ''' 1000-byte file throws here, before any array is allocated.
-    ''' </summary>
-    Private Shared Function BoundedLength(ByVal Fileno As Integer, ByVal value As Integer) As Integer
-        If value < -1 OrElse value > LOF(Fileno) Then
-            Throw New System.IO.InvalidDataException("Length value exceeds the size of the drawing file.")
-        End If
-        Return value
-    End Function
-
 #Region "FileLoad_eski"
     ''' <summary>
     ''' Reads one text record. An int32 length prefix for the text bytes comes first, then the
