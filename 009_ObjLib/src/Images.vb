@@ -481,6 +481,39 @@ Inherits Entity
 
     End Sub
     ''' <summary>
+    ''' Draws the image at _origin turned by _Rotation: names ending in s.c1259 call the tile list
+    ''' that regen compiles under ID; other images are one polygon over Points, textured as blocks
+    ''' draw their images, and untextured in ColorDrawing, as Move draws it.
+    ''' </summary>
+    Public Overrides Sub drawalt()
+        Gl.glPushMatrix()
+        Gl.glTranslated(_origin.X, _origin.Y, 0)
+        Gl.glRotated(_Rotation, 0, 0, 1)
+        If Right(ImageName, 4).ToLower = s.c1259 AndAlso ColorDrawing = False Then
+            Gl.glCallList(ID)
+        Else
+            Dim textured As Boolean = ColorDrawing = False AndAlso _ImageName IsNot Nothing AndAlso ActiveDoc1.s.ImageExists(_ImageName)
+            If textured Then
+                Dim tmpImg As InstalledImageStructure = CType(ActiveDoc1.s.GetImagesFromStruct(_ImageName), InstalledImageStructure)
+                If tmpImg.MapImage = True Then Gl.glColor4f(1.0, 1.0, 1.0, mapcoloralpha)
+                Gl.glEnable(Gl.GL_ALPHA_TEST)
+                Gl.glEnable(Gl.GL_TEXTURE_2D)
+                Gl.glBindTexture(Gl.GL_TEXTURE_2D, tmpImg.ID)
+            End If
+            Gl.glBegin(Gl.GL_POLYGON)
+            For i As Integer = 0 To Points.Count - 1
+                Gl.glTexCoord2f(TextCoordinate(i).X * _ImageScaleX, TextCoordinate(i).Y * _ImageScaley)
+                Gl.glVertex3f(Points(i).X, Points(i).Y, 0)
+            Next
+            Gl.glEnd()
+            If textured Then
+                Gl.glDisable(Gl.GL_TEXTURE_2D)
+                Gl.glDisable(Gl.GL_ALPHA_TEST)
+            End If
+        End If
+        Gl.glPopMatrix()
+    End Sub
+    ''' <summary>
     ''' The order is color index, layer, then three AtaNull slots. SetProperties reads the same
     ''' positions and skips AtaNull entries.
     ''' </summary>
