@@ -228,7 +228,7 @@ Partial Public Class FormOptions
         CheckDispAutoTrackInfo.Checked = (GlobalSettings.Drafting_Autotrack_DispAutoTrackInfo <> 0)
     End Sub
 
-    Private Sub cmbBrowseBtn_Click_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmbBrowseBtn_Click_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbBrowseBtn.Click
         Dim objOpenFileDialog As OpenFileDialog
 
         Application.UseWaitCursor = True
@@ -263,7 +263,7 @@ Partial Public Class FormOptions
     ''' _OptionStr, makes it the active profile and rewrites the profile file. The form closes only
     ''' if every step succeeds.
     ''' </summary>
-    Private Sub OKButton_Click_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OKButton_Click_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonOK.Click
 
         ' Any exception below ends the save at that point; the form stays open and no message is
         ' shown. Registry values written before the failure stay written, and the profile file may
@@ -343,7 +343,7 @@ Partial Public Class FormOptions
                 TimerSave.Enabled = False
                 ' RemoveHandler is harmless when the handler is not attached, so this branch can
                 ' run on every save.
-                RemoveHandler TimerSave.Tick, AddressOf SAutosaveFile
+                RemoveHandler TimerSave.Tick, AddressOf SaveFileAutomaticly
             End If
 
             If Me.CheckSaveEvery30Minute.Checked = True Then
@@ -438,7 +438,7 @@ Partial Public Class FormOptions
         End Try
     End Sub
 
-    Private Sub CancelButton_Click_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CancelButton_Click_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonCancel.Click
         Me.Close()
     End Sub
 
@@ -498,7 +498,7 @@ exitloop:
 
 
     End Sub
-    Private Sub ComboColorThemeSelect_Draw(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub ComboColorThemeSelect_Draw(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles ComboColorThemeSelect.DrawItem
 
 
         ComboColorDrawItem(ComboColorThemeSelect, eventArgs)
@@ -612,57 +612,57 @@ exitloop:
             _ColorCollection.Add(ColorString, ColorString)
         End If
     End Sub
-    Private Sub CmbSlctAreaColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbSlctAreaColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbSlctAreaColor.DrawItem
 
         ComboColorDrawItem(ComboColorThemeSelect, eventArgs)
 
     End Sub
-    Private Sub CmbGripOptGripColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripOptGripColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripOptGripColor.DrawItem
 
         ComboColorDrawItem(CmbGripOptGripColor, eventArgs)
 
     End Sub
-    Private Sub CmbGripLineColor_Draw(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripLineColor_Draw(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripLineColor.DrawItem
 
         ComboColorDrawItem(CmbGripLineColor, eventArgs)
 
     End Sub
-    Private Sub CmbGripOptGripHighlight_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripOptGripHighlight_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripOptGripHighlight.DrawItem
 
         ComboColorDrawItem(CmbGripOptGripHighlight, eventArgs)
 
     End Sub
-    Private Sub CmbGripOptTips_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripOptTips_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripOptTips.DrawItem
 
         ComboColorDrawItem(CmbGripOptTips, eventArgs)
 
     End Sub
-    Private Sub CmbGripOptTipsBG_Draw(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripOptTipsBG_Draw(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripOptTipsBG.DrawItem
 
         ComboColorDrawItem(CmbGripOptTipsBG, eventArgs)
 
     End Sub
-    Private Sub CmbColorOption1_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbColorOption1_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbColorOption1.DrawItem
 
         ComboColorDrawItem(CmbColorOption1, eventArgs)
 
     End Sub
-    Private Sub CmbColorOption2_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbColorOption2_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbColorOption2.DrawItem
 
         ComboColorDrawItem(CmbColorOption2, eventArgs)
 
     End Sub
-    Private Sub CmbColorOption3_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbColorOption3_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbColorOption3.DrawItem
 
         ComboColorDrawItem(CmbColorOption3, eventArgs)
 
     End Sub
-    Private Sub CmbColorOption4_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbColorOption4_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbColorOption4.DrawItem
 
         ComboColorDrawItem(CmbColorOption4, eventArgs)
 
     End Sub
-    Private Sub CmbColorOption5_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbColorOption5_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbColorOption5.DrawItem
 
         ComboColorDrawItem(CmbColorOption5, eventArgs)
 
@@ -673,26 +673,26 @@ exitloop:
     ''' The crosshair size reaches _OptionStr only here; the OK handler does not read this scroll
     ''' bar.
     ''' </summary>
-    Private Sub ScrollBarCrossSize_Scroll(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ScrollBarCrossSize_Scroll(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ScrollBarCrossSize.Scroll
 
         TextDspCrossSize.Text = ScrollBarCrossSize.Value
 
         _OptionStr.Window_Cursor_CrosshairSize = ScrollBarCrossSize.Value
 
     End Sub
-    Private Sub CmbGripOptSelectControl1_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripOptSelectControl1_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripOptSelectControl1.DrawItem
         ComboColorDrawItem(CmbGripOptSelectControl1, eventArgs)
 
     End Sub
-    Private Sub CmbGripOptSelectControl2_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripOptSelectControl2_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripOptSelectControl2.DrawItem
         ComboColorDrawItem(CmbGripOptSelectControl2, eventArgs)
 
     End Sub
-    Private Sub CmbGrip_ON_Sel_Gp_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGrip_ON_Sel_Gp_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGrip_ON_Sel_Gp.DrawItem
         ComboColorDrawItem(CmbGrip_ON_Sel_Gp, eventArgs)
 
     End Sub
-    Private Sub CmbGrip_ON_HowerColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGrip_ON_HowerColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGrip_ON_HowerColor.DrawItem
         ComboColorDrawItem(CmbGrip_ON_HowerColor, eventArgs)
 
     End Sub
@@ -700,7 +700,7 @@ exitloop:
     ''' Only the tab named TabConf(8) refreshes these combos. Each call refills only its own combo,
     ''' so a custom colour added by a later call is not listed in combos filled before it.
     ''' </summary>
-    Private Sub CmbGripOptSelectionCondition_SelectionChangeCommitted(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CmbGripOptSelectionCondition_SelectionChangeCommitted(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmbGripOptSelectionCondition.SelectionChangeCommitted
         Dim selectedTab As String = Grip_Sel_Tab_control.SelectedTab.Name
         If selectedTab = TabConf(8) Then
             ComboColorUpdate(CmbSlctSelectColor, _OptionStr.Selection_Modes_SelectionColor)
@@ -716,22 +716,22 @@ exitloop:
         End If
 
     End Sub
-    Private Sub CmbSlctSelectColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbSlctSelectColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbSlctSelectColor.DrawItem
 
         ComboColorDrawItem(CmbSlctSelectColor, eventArgs)
 
     End Sub
-    Private Sub CmbGripSelectSelectionColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripSelectSelectionColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripSelectSelectionColor.DrawItem
 
         ComboColorDrawItem(CmbGripSelectSelectionColor, eventArgs)
 
     End Sub
-    Private Sub CmbGripSelectCrossingColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub CmbGripSelectCrossingColor_DrawItem(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DrawItemEventArgs) Handles CmbGripSelectCrossingColor.DrawItem
 
         ComboColorDrawItem(CmbGripSelectCrossingColor, eventArgs)
 
     End Sub
-    Private Sub Grip_Sel_Tab_control_Selected(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Grip_Sel_Tab_control_Selected(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Grip_Sel_Tab_control.Selected
 
         listboxContextSelectedChanges(Me.OPGridTopicList.SelectedIndex)
 

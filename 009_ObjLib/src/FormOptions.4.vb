@@ -310,7 +310,7 @@ Partial Public Class FormOptions
     End Sub
 
 
-    Private Sub pic1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic1.SelectedIndexChanged
         If IgnoreChanges = False Then
             ' Every combo entry must be a ListViewItem, or CType raises an InvalidCastException.
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic1.Items.Item(Me.pic1.SelectedIndex), System.Windows.Forms.ListViewItem)
@@ -319,7 +319,7 @@ Partial Public Class FormOptions
 
         End If
     End Sub
-    Private Sub pic2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic2.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic2.Items.Item(Me.pic2.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic2.SelectedIndex)
@@ -327,7 +327,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic3_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic3.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic3.Items.Item(Me.pic3.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic3.SelectedIndex)
@@ -335,7 +335,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic4_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic4_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic4.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic4.Items.Item(Me.pic4.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic4.SelectedIndex)
@@ -343,7 +343,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic5_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic5.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic5.Items.Item(Me.pic5.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic5.SelectedIndex)
@@ -351,7 +351,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic6_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic6_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic6.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic6.Items.Item(Me.pic6.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic6.SelectedIndex)
@@ -359,7 +359,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic7_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic7_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic7.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic7.Items.Item(Me.pic7.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic7.SelectedIndex)
@@ -367,7 +367,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic8_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic8_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic8.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic8.Items.Item(Me.pic8.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic8.SelectedIndex)
@@ -375,7 +375,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic9_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic9_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic9.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic9.Items.Item(Me.pic9.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic9.SelectedIndex)
@@ -383,7 +383,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic10_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic10_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic10.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic10.Items.Item(Me.pic10.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic10.SelectedIndex)
@@ -391,7 +391,7 @@ Partial Public Class FormOptions
         End If
     End Sub
 
-    Private Sub pic11_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub pic11_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pic11.SelectedIndexChanged
         If IgnoreChanges = False Then
             Dim selItem As System.Windows.Forms.ListViewItem = CType(Me.pic11.Items.Item(Me.pic11.SelectedIndex), System.Windows.Forms.ListViewItem)
             Dim col As System.Drawing.Color = Me.GetItemColor(selItem, pic11.SelectedIndex)
@@ -539,7 +539,7 @@ Partial Public Class FormOptions
     End Sub
 
 
-    Private Sub UpDown2_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub UpDown2_ValueChanged(sender As Object, e As EventArgs) Handles UpDown2.ValueChanged
         ' Rounds the size down to a multiple of 4: 7 gives 7 - 3 = 4, and 10 gives 8.
         Dim val = UpDown2.Value Mod 4
         newData.Selection_PickboxSize = UpDown2.Value - val
@@ -552,7 +552,7 @@ Partial Public Class FormOptions
         ' Repaints the preview so it shows the new size at once.
         Panel3.Invalidate()
     End Sub
-    Private Sub UpDown4_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub UpDown4_ValueChanged(sender As Object, e As EventArgs) Handles UpDown4.ValueChanged
         ' Same rounding as the pickbox: down to a multiple of 4, with 2 as the floor.
         Dim val = UpDown4.Value Mod 4
         newData.Selection_GripSize = UpDown4.Value - val
@@ -562,7 +562,7 @@ Partial Public Class FormOptions
         Panel5.Invalidate()
     End Sub
 
-    Private Sub UpDown5_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub UpDown5_ValueChanged(sender As Object, e As EventArgs) Handles UpDown5.ValueChanged
         ' Same rounding as the pickbox: down to a multiple of 4, with 2 as the floor.
         Dim val = UpDown5.Value Mod 4
         newData.Drafting_SnapApertureSize = UpDown5.Value - val
@@ -571,7 +571,7 @@ Partial Public Class FormOptions
         End If
         Panel9.Invalidate()
     End Sub
-    Private Sub Panel3_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Load, Me.Closing
+    Private Sub Panel3_Paint(sender As Object, e As PaintEventArgs) Handles Panel3.Paint
         Dim val = newData.Selection_PickboxSize
         ' Centres the square in the panel. A 40-pixel panel with size 8 gives a square from 16 to
         ' 24 on each axis.
@@ -582,7 +582,7 @@ Partial Public Class FormOptions
         e.Graphics.DrawRectangle(New Pen(New SolidBrush(col)), rect)
     End Sub
 
-    Private Sub UpDown6_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub UpDown6_ValueChanged(sender As Object, e As EventArgs) Handles UpDown6.ValueChanged
         ' Same rounding as the pickbox: down to a multiple of 4, with 2 as the floor.
         Dim val = UpDown6.Value Mod 4
         newData.Drafting_SnapBoxSize = UpDown6.Value - val
@@ -591,7 +591,7 @@ Partial Public Class FormOptions
         End If
         Panel12.Invalidate()
     End Sub
-    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub Panel5_Paint(sender As Object, e As PaintEventArgs) Handles Panel5.Paint
         Dim val = newData.Selection_GripSize
         Dim rect = New Rectangle(Panel5.Width / 2 - val / 2, Panel5.Height / 2 - val / 2, val, val)
         ' The grip preview is filled with the unselected-grip colour, scaled back from 0..1 in the
@@ -599,13 +599,13 @@ Partial Public Class FormOptions
         Dim col As System.Drawing.Color = Drawing.Color.FromArgb(newData.Selection_GripUnselectedColor.X * 255, newData.Selection_GripUnselectedColor.Y * 255, newData.Selection_GripUnselectedColor.Z * 255)
         e.Graphics.FillRectangle(New SolidBrush(col), rect)
     End Sub
-    Private Sub Panel6_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub Panel6_Paint(sender As Object, e As PaintEventArgs) Handles Panel6.Paint
         Dim val = newData.Drafting_SnapBoxSize
         Dim rect = New Rectangle(Panel5.Width / 2 - val / 2, Panel5.Height / 2 - val / 2, val, val)
         Dim col As System.Drawing.Color = Drawing.Color.FromArgb(255, 255, 255)
         e.Graphics.DrawRectangle(New Pen(New SolidBrush(col)), rect)
     End Sub
-    Private Sub Panel9_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub Panel9_Paint(sender As Object, e As PaintEventArgs) Handles Panel9.Paint
         Dim val = newData.Drafting_SnapApertureSize
         Dim rect = New Rectangle(Panel5.Width / 2 - val / 2, Panel5.Height / 2 - val / 2, val, val)
         Dim col As System.Drawing.Color = Drawing.Color.FromArgb(255, 255, 255)

@@ -7,7 +7,7 @@ Partial Public Class FormOptions
     Dim cbd As Boolean
     Dim cbe As GlobalSettingsStructure
 
-    Private Sub DropBoxSelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub DropBoxSelectedIndexChanged(sender As Object, e As EventArgs) Handles GlobalSettings_Window.SelectedIndexChanged
 
         ' If the list is empty or a name has no key in the collection, the exception is swallowed.
         ' The remaining steps are skipped without any message.
@@ -20,7 +20,7 @@ Partial Public Class FormOptions
             ' SelectedItem is a String, so Item treats it as a key. An Integer here would be read
             ' as a 1-based position instead.
             Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
-            Me.setting_todialog(cbe)
+            Me.LoadDataToForm(cbe)
             Me.Name_Global_Settings1.Text = cbe.Name
             ' The chosen profile becomes active as soon as it is selected, not only when the
             ' dialog closes.
@@ -73,7 +73,7 @@ Partial Public Class FormOptions
         GlobalSettings_Window.Items.Add(pg.Name)
         GlobalSettings_Window.SelectedItem = GlobalSettings_Window.Items(GlobalSettings_Window.Items.Count - 1)
         Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
-        Me.setting_todialog(cbe)
+        Me.LoadDataToForm(cbe)
     End Sub
     Private Sub Drop_Box1_Rename_Click(sender As Object, e As EventArgs)
         ' The first profile can never be renamed.
@@ -127,7 +127,7 @@ Partial Public Class FormOptions
 
     End Sub
 
-    Private Sub FormOptions_Load(sender As Object, e As MouseEventArgs) Handles MyBase.Load
+    Private Sub FormOptions_LoadGlobalSettings(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' If the list is empty or a name has no key in the collection, the exception is swallowed.
         ' The remaining steps are skipped without any message.
@@ -136,7 +136,7 @@ Partial Public Class FormOptions
                 GlobalSettings_Window.SelectedItem = GlobalSettings_Window.Items(0)
             End If
             Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
-            Me.setting_todialog(cbe)
+            Me.LoadDataToForm(cbe)
             Me.Name_Global_Settings1.Text = cbe.Name
             ActiveGlobalSettings = cbe
         Catch ex As Exception
@@ -182,7 +182,7 @@ Partial Public Class FormOptions
         ' After a delete, the dialog always falls back to the first profile.
         GlobalSettings_Window.SelectedIndex = 0
         Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.Items(0))
-        Me.setting_todialog(cbe)
+        Me.LoadDataToForm(cbe)
         Me.Name_Global_Settings1.Text = cbe.Name
         ActiveGlobalSettings = cbe
     End Sub
@@ -193,91 +193,94 @@ Partial Public Class FormOptions
     ''' </summary>
     Public Sub LanguageSetting()
 
-        cbb_available_dimensionstyle.Text = GetStr(TextKeys.cbb_available_dimensionstyle)
-        cbh_available_multipointlinetype.Text = GetStr(TextKeys.cbh_available_multipointlinetype)
-        button4.Text = GetStr(TextKeys.button4)
-        A2.Text = GetStr(TextKeys.A2)
-        SplitButton8.Text = GetStr(TextKeys.SplitButton8)
-        SplitButton6.Text = GetStr(TextKeys.SplitButton6)
-        Button5.Text = GetStr(TextKeys.Button5)
-        SplitButton4.Text = GetStr(TextKeys.SplitButton4)
-        SplitButton2.Text = GetStr(TextKeys.SplitButton2)
-        Btn_SplitButton1.Text = GetStr(TextKeys.Btn_SplitButton1)
-        Split_Button3_zoom.Text = GetStr(TextKeys.Split_Button3_zoom)
-        SplitButton12.Text = GetStr(TextKeys.SplitButton12)
-        holico5sp.Text = GetStr(TextKeys.holico5sp)
-        SplitButton13.Text = GetStr(TextKeys.SplitButton13)
-        A3.Text = GetStr(TextKeys.A3)
-        SplitButton1.Text = GetStr(TextKeys.SplitButton1)
-        TreeNodeProp.Text = GetStr(TextKeys.TreeNodeProp)
-        SplitButton3.Text = GetStr(TextKeys.SplitButton3)
-        Button8.Text = GetStr(TextKeys.Button8)
-        BooleanSnapSplitButton.Text = GetStr(TextKeys.BooleanSnapSplitButton)
-        ButtonAutoProp.Text = GetStr(TextKeys.ButtonAutoProp)
-        Select_ProjMode.Text = GetStr(TextKeys.Select_ProjMode)
-        PropBuildMode.Text = GetStr(TextKeys.PropBuildMode)
-        Btn_VectorLine_Draw.Text = GetStr(TextKeys.Btn_VectorLine_Draw)
-        UV_btn.Text = GetStr(TextKeys.UV_btn)
-        Btn_XYZ_Draw.Text = GetStr(TextKeys.Btn_XYZ_Draw)
-        btn_XYZ_Locate.Text = GetStr(TextKeys.btn_XYZ_Locate)
-        SplitButton7.Text = GetStr(TextKeys.SplitButton7)
-        SplitButton9.Text = GetStr(TextKeys.SplitButton9)
-        Split_Cut_Group.Text = GetStr(TextKeys.Split_Cut_Group)
-        Btn_Circle_Draw.Text = GetStr(TextKeys.Btn_Circle_Draw)
-        LineFillting.Text = GetStr(TextKeys.LineFillting)
-        IndexerButton.Text = GetStr(TextKeys.IndexerButton)
-        Btn_Polyline_Draw.Text = GetStr(TextKeys.Btn_Polyline_Draw)
-        Button_PtInPolygon.Text = GetStr(TextKeys.Button_PtInPolygon)
-        Btn_Offset.Text = GetStr(TextKeys.Btn_Offset)
-        btn_SelectBuilder.Text = GetStr(TextKeys.btn_SelectBuilder)
-        Split_Button4.Text = GetStr(TextKeys.Split_Button4)
-        ESRIJoin.Text = GetStr(TextKeys.ESRIJoin)
-        ToolButton1.Text = GetStr(TextKeys.ToolButton1)
-        ToolButton2.Text = GetStr(TextKeys.ToolButton2)
-        ToolButton3.Text = GetStr(TextKeys.ToolButton3)
-        ToolButton4.Text = GetStr(TextKeys.ToolButton4)
-        ToolButton5.Text = GetStr(TextKeys.ToolButton5)
-        ToolButton6.Text = GetStr(TextKeys.ToolButton6)
-        ToolButton7.Text = GetStr(TextKeys.ToolButton7)
-        ToolButton8.Text = GetStr(TextKeys.ToolButton8)
-        ToolButton9.Text = GetStr(TextKeys.SplitButton22)
-        SplitButton22.Text = GetStr(TextKeys.SplitButton22)
-        SplitButton23.Text = GetStr(TextKeys.SplitButton23)
-        SplitButton21.Text = GetStr(TextKeys.SplitButton21)
-        SplitButtonGroupReorder.Text = GetStr(TextKeys.SplitButtonGroupReorder)
-        SM_Button4.Text = GetStr(TextKeys.SM_Button4)
-        SplitButtonDesign.Text = GetStr(TextKeys.SplitButtonDesign)
-        btn_AreaSelectDrawCircleSector_ErrorProp.Text = GetStr(TextKeys.btn_AreaSelectDrawCircleSector_ErrorProp)
-        ButtonGroupAddPartProperti.Text = GetStr(TextKeys.ButtonGroupAddPartProperti)
-        ItemTriangulate.Text = GetStr(TextKeys.ItemTriangulate)
-        RowInterpolation.Text = GetStr(TextKeys.RowInterpolation)
-        btn_SnapRadial_Move.Text = GetStr(TextKeys.btn_SnapRadial_Move)
-        SplitButton11.Text = GetStr(TextKeys.SplitButton11)
-        CCreatePerpline.Text = GetStr(TextKeys.CCreatePerpline)
-        RowsectionsegSearch.Text = GetStr(TextKeys.RowsectionsegSearch)
-        btn_Distance_And_Angle_To_Orig.Text = GetStr(TextKeys.btn_Distance_And_Angle_To_Orig)
-        SplitScale.Text = GetStr(TextKeys.SplitScale)
-        MaterialToPoint.Text = GetStr(TextKeys.MaterialToPoint)
-        SplitButtonSetIndex.Text = GetStr(TextKeys.SplitButtonSetIndex)
-        Splitbutton25.Text = GetStr(TextKeys.Splitbutton25)
-        Button_TestSort.Text = GetStr(TextKeys.Button_TestSort)
-        SM_Btn_Overtimization.Text = GetStr(TextKeys.SM_Btn_Overtimization)
-        SM_Btn_OverTimAreaSelect.Text = GetStr(TextKeys.SM_Btn_OverTimAreaSelect)
-        SM_Init.Text = GetStr(TextKeys.SM_Init)
-        SM_ButtonIndexing.Text = GetStr(TextKeys.SM_ButtonIndexing)
-        SM_sub_ButtonAlap.Text = GetStr(TextKeys.SM_sub_ButtonAlap)
-        SM_Btn_GetMod.Text = GetStr(TextKeys.SM_Btn_GetMod)
-        buttonScrewer.Text = GetStr(TextKeys.buttonScrewer)
-        SM_BooleanSubdiveThePoint.Text = GetStr(TextKeys.SM_BooleanSubdiveThePoint)
-        SM_sub_changeWidth.Text = GetStr(TextKeys.SM_sub_changeWidth)
-        SplitButton17.Text = GetStr(TextKeys.SplitButton17)
-        SM_Btn_SectionMirror.Text = GetStr(TextKeys.SM_Btn_SectionMirror)
-        ToolButton10.Text = GetStr(TextKeys.ToolButton10)
-        SM_MultiPoint.Text = GetStr(TextKeys.SM_MultiPoint)
-        SM_ConfirmLevelMenu.Text = GetStr(TextKeys.SM_ConfirmLevelMenu)
-        SM_LandScapeDraw.Text = GetStr(TextKeys.SM_LandScapeDraw)
-        SM_Pen.Text = GetStr(TextKeys.SM_Pen)
-        SM_ForceUnReadPoints.Text = GetStr(TextKeys.SM_ForceUnReadPoints)
+        ' These buttons are the main window's ribbon, so their texts are set there.
+        With ActiveMainform1
+        .cbb_available_dimensionstyle.Text = GetStr(TextKeys.cbb_available_dimensionstyle)
+        .cbh_available_multipointlinetype.Text = GetStr(TextKeys.cbh_available_multipointlinetype)
+        .button4.Text = GetStr(TextKeys.button4)
+        .A2.Text = GetStr(TextKeys.A2)
+        .SplitButton8.Text = GetStr(TextKeys.SplitButton8)
+        .SplitButton6.Text = GetStr(TextKeys.SplitButton6)
+        .Button5.Text = GetStr(TextKeys.Button5)
+        .SplitButton4.Text = GetStr(TextKeys.SplitButton4)
+        .SplitButton2.Text = GetStr(TextKeys.SplitButton2)
+        .Btn_SplitButton1.Text = GetStr(TextKeys.Btn_SplitButton1)
+        .Split_Button3_zoom.Text = GetStr(TextKeys.Split_Button3_zoom)
+        .SplitButton12.Text = GetStr(TextKeys.SplitButton12)
+        .holico5sp.Text = GetStr(TextKeys.holico5sp)
+        .SplitButton13.Text = GetStr(TextKeys.SplitButton13)
+        .A3.Text = GetStr(TextKeys.A3)
+        .SplitButton1.Text = GetStr(TextKeys.SplitButton1)
+        .TreeNodeProp.Text = GetStr(TextKeys.TreeNodeProp)
+        .SplitButton3.Text = GetStr(TextKeys.SplitButton3)
+        .Button8.Text = GetStr(TextKeys.Button8)
+        .BooleanSnapSplitButton.Text = GetStr(TextKeys.BooleanSnapSplitButton)
+        .ButtonAutoProp.Text = GetStr(TextKeys.ButtonAutoProp)
+        .Select_ProjMode.Text = GetStr(TextKeys.Select_ProjMode)
+        .PropBuildMode.Text = GetStr(TextKeys.PropBuildMode)
+        .Btn_VectorLine_Draw.Text = GetStr(TextKeys.Btn_VectorLine_Draw)
+        .UV_btn.Text = GetStr(TextKeys.UV_btn)
+        .Btn_XYZ_Draw.Text = GetStr(TextKeys.Btn_XYZ_Draw)
+        .btn_XYZ_Locate.Text = GetStr(TextKeys.btn_XYZ_Locate)
+        .SplitButton7.Text = GetStr(TextKeys.SplitButton7)
+        .SplitButton9.Text = GetStr(TextKeys.SplitButton9)
+        .Split_Cut_Group.Text = GetStr(TextKeys.Split_Cut_Group)
+        .Btn_Circle_Draw.Text = GetStr(TextKeys.Btn_Circle_Draw)
+        .LineFillting.Text = GetStr(TextKeys.LineFillting)
+        .IndexerButton.Text = GetStr(TextKeys.IndexerButton)
+        .Btn_Polyline_Draw.Text = GetStr(TextKeys.Btn_Polyline_Draw)
+        .Button_PtInPolygon.Text = GetStr(TextKeys.Button_PtInPolygon)
+        .Btn_Offset.Text = GetStr(TextKeys.Btn_Offset)
+        .btn_SelectBuilder.Text = GetStr(TextKeys.btn_SelectBuilder)
+        .Split_Button4.Text = GetStr(TextKeys.Split_Button4)
+        .ESRIJoin.Text = GetStr(TextKeys.ESRIJoin)
+        .ToolButton1.Text = GetStr(TextKeys.ToolButton1)
+        .ToolButton2.Text = GetStr(TextKeys.ToolButton2)
+        .ToolButton3.Text = GetStr(TextKeys.ToolButton3)
+        .ToolButton4.Text = GetStr(TextKeys.ToolButton4)
+        .ToolButton5.Text = GetStr(TextKeys.ToolButton5)
+        .ToolButton6.Text = GetStr(TextKeys.ToolButton6)
+        .ToolButton7.Text = GetStr(TextKeys.ToolButton7)
+        .ToolButton8.Text = GetStr(TextKeys.ToolButton8)
+        .ToolButton9.Text = GetStr(TextKeys.SplitButton22)
+        .SplitButton22.Text = GetStr(TextKeys.SplitButton22)
+        .SplitButton23.Text = GetStr(TextKeys.SplitButton23)
+        .SplitButton21.Text = GetStr(TextKeys.SplitButton21)
+        .SplitButtonGroupReorder.Text = GetStr(TextKeys.SplitButtonGroupReorder)
+        .SM_Button4.Text = GetStr(TextKeys.SM_Button4)
+        .SplitButtonDesign.Text = GetStr(TextKeys.SplitButtonDesign)
+        .btn_AreaSelectDrawCircleSector_ErrorProp.Text = GetStr(TextKeys.btn_AreaSelectDrawCircleSector_ErrorProp)
+        .ButtonGroupAddPartProperti.Text = GetStr(TextKeys.ButtonGroupAddPartProperti)
+        .ItemTriangulate.Text = GetStr(TextKeys.ItemTriangulate)
+        .RowInterpolation.Text = GetStr(TextKeys.RowInterpolation)
+        .btn_SnapRadial_Move.Text = GetStr(TextKeys.btn_SnapRadial_Move)
+        .SplitButton11.Text = GetStr(TextKeys.SplitButton11)
+        .CCreatePerpline.Text = GetStr(TextKeys.CCreatePerpline)
+        .RowsectionsegSearch.Text = GetStr(TextKeys.RowsectionsegSearch)
+        .btn_Distance_And_Angle_To_Orig.Text = GetStr(TextKeys.btn_Distance_And_Angle_To_Orig)
+        .SplitScale.Text = GetStr(TextKeys.SplitScale)
+        .MaterialToPoint.Text = GetStr(TextKeys.MaterialToPoint)
+        .SplitButtonSetIndex.Text = GetStr(TextKeys.SplitButtonSetIndex)
+        .Splitbutton25.Text = GetStr(TextKeys.Splitbutton25)
+        .Button_TestSort.Text = GetStr(TextKeys.Button_TestSort)
+        .SM_Btn_Overtimization.Text = GetStr(TextKeys.SM_Btn_Overtimization)
+        .SM_Btn_OverTimAreaSelect.Text = GetStr(TextKeys.SM_Btn_OverTimAreaSelect)
+        .SM_Init.Text = GetStr(TextKeys.SM_Init)
+        .SM_ButtonIndexing.Text = GetStr(TextKeys.SM_ButtonIndexing)
+        .SM_sub_ButtonAlap.Text = GetStr(TextKeys.SM_sub_ButtonAlap)
+        .SM_Btn_GetMod.Text = GetStr(TextKeys.SM_Btn_GetMod)
+        .buttonScrewer.Text = GetStr(TextKeys.buttonScrewer)
+        .SM_BooleanSubdiveThePoint.Text = GetStr(TextKeys.SM_BooleanSubdiveThePoint)
+        .SM_sub_changeWidth.Text = GetStr(TextKeys.SM_sub_changeWidth)
+        .SplitButton17.Text = GetStr(TextKeys.SplitButton17)
+        .SM_Btn_SectionMirror.Text = GetStr(TextKeys.SM_Btn_SectionMirror)
+        .ToolButton10.Text = GetStr(TextKeys.ToolButton10)
+        .SM_MultiPoint.Text = GetStr(TextKeys.SM_MultiPoint)
+        .SM_ConfirmLevelMenu.Text = GetStr(TextKeys.SM_ConfirmLevelMenu)
+        .SM_LandScapeDraw.Text = GetStr(TextKeys.SM_LandScapeDraw)
+        .SM_Pen.Text = GetStr(TextKeys.SM_Pen)
+        .SM_ForceUnReadPoints.Text = GetStr(TextKeys.SM_ForceUnReadPoints)
+        End With
         Me.Text = GetStr(TextKeys.FormOptionsTitle)
 
 
@@ -305,7 +308,7 @@ Partial Public Class FormOptions
         Return Nothing
     End Function
 
-    Private Sub Combo_Solid_Color_BOrder_SelectIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Color_BOrder_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder.SelectedIndexChanged
 
         If cbd = True Then Exit Sub
 
@@ -330,7 +333,7 @@ Partial Public Class FormOptions
         Me.cbe.Selection_Modes_SelectionColor = co
 
     End Sub
-    Private Sub Combo_Solid_Color_Box_SelectIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Color_Box_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder2.SelectedIndexChanged
         If cbd = True Then Exit Sub
 
 
@@ -350,7 +353,7 @@ Partial Public Class FormOptions
         Me.cbe.Selection_Window_SelectionColor = co
 
     End Sub
-    Private Sub Combo_Solid_Color_Box_CrossingSelectIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Color_Box_CrossingSelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder3.SelectedIndexChanged
         If cbd = True Then Exit Sub
 
 
@@ -370,7 +373,7 @@ Partial Public Class FormOptions
         Me.cbe.Selection_Window_CrossingSelectionColor = co
 
     End Sub
-    Private Sub Combo_Solid_Color_Box_AlphaIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Color_Box_AlphaIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_Box_Alpha.SelectedIndexChanged
 
         If cbd = True Then Exit Sub
 
@@ -379,7 +382,7 @@ Partial Public Class FormOptions
         Me.cbe.Selection_Window_SelectionAreaOpacity = Val(Me.Combo_Solid_Color_Box_Alpha.SelectedItem)
 
     End Sub
-    Private Sub Combo_Solid_Grip_Unselected_SelectIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Grip_Unselected_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Unselected.SelectedIndexChanged
         If cbd = True Then Exit Sub
 
 
@@ -399,7 +402,7 @@ Partial Public Class FormOptions
         Me.cbe.Selection_GripUnselectedColor = co
 
     End Sub
-    Private Sub Combo_Solid_Grip_Selected_SelectIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Grip_Selected_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Selected.SelectedIndexChanged
         If cbd = True Then Exit Sub
 
 
@@ -420,7 +423,7 @@ Partial Public Class FormOptions
 
     End Sub
 
-    Private Sub Combo_Solid_Grip_Hover_SelectIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Grip_Hover_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Hover.SelectedIndexChanged
 
         If cbd = True Then Exit Sub
 
@@ -441,7 +444,7 @@ Partial Public Class FormOptions
         Me.cbe.Selection_GripHoverColor = co
 
     End Sub
-    Private Sub Combo_Solid_Grip_Border_SelectIndexCHanged(sender As Object, e As EventArgs)
+    Private Sub Combo_Solid_Grip_Border_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Border.SelectedIndexChanged
 
         If cbd = True Then Exit Sub
 
@@ -463,7 +466,7 @@ Partial Public Class FormOptions
 
     End Sub
 
-    Private Sub TextBox1_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TextBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles Drive_BlutoothText.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The text is lowercased before matching, so both parts in TextKeys must be lowercase
             ' or they never match.
