@@ -1781,9 +1781,9 @@ Public Class Class1
             BlockManagerForm = New BlocksManager()
         End If
 
-        ' DefineBlocks gets focus only after the modal dialog has closed.
+        ' The block list gets focus only after the modal dialog has closed.
         BlockManagerForm.ShowDialog()
-        BlockManagerForm.DefineBlocks.Focus()
+        BlockManagerForm.ListView1.Focus()
 
     End Sub
     Public Shared Sub ShowInsertForm()
@@ -1993,9 +1993,9 @@ Public Class Class1
                 ActiveDoc1.CurrentHatchPaternType = Hatch1._PatternName
                 ActiveDoc1.CurrentHatchAngle = Hatch1.HatchAngle
                 ActiveDoc1.CurrentHatchScale = Hatch1.HatchScale
-                hatcform.ListBox2.Text = Hatch1._PatternName
-                hatcform.textboxHangle.Text = Hatch1.HatchAngle
-                hatcform.textboxHcspac.Text = Hatch1.HatchScale
+                hatcform.ToolHatchHatchPattern.Text = Hatch1._PatternName
+                hatcform.ToolHatchHatchAngle.Text = Hatch1.HatchAngle
+                hatcform.ToolHatchHatchScale.Text = Hatch1.HatchScale
             End If
         End If
     End Sub
@@ -2019,30 +2019,30 @@ Public Class Class1
     Public Shared Sub FilletTabPageAdd(ByVal MainTab As Object)
         Dim FlTabForm As New FilletTabForm
         If Class1.FilletMultiple Then
-            FlTabForm.FilletMultiple.Checked = True
+            FlTabForm.FilletCheckMultiple.Checked = True
         Else
-            FlTabForm.FilletMultiple.Checked = False
+            FlTabForm.FilletCheckMultiple.Checked = False
         End If
 
-        ' Modes map 0 to FilletMode1, 1 to FilletMode2 and 2 to FilletMode0. Any other value
-        ' leaves the radio buttons as designed.
+        ' Modes map 0 to ButtonTrim, 1 to ButtonNoTrim and 2 to ButtonPolyline. Any other value
+        ' leaves the buttons as designed.
         Select Case Class1.FilletMode
             Case 0
-                FlTabForm.FilletMode1.Checked = True
+                FlTabForm.ButtonTrim.Checked = True
             Case 1
-                FlTabForm.FilletMode2.Checked = True
+                FlTabForm.ButtonNoTrim.Checked = True
             Case 2
-                FlTabForm.FilletMode0.Checked = True
+                FlTabForm.ButtonPolyline.Checked = True
         End Select
         ' The radius is turned into text with the current culture's decimal separator.
-        FlTabForm.FilletRadius.Text = FilletRadius
+        FlTabForm.FilletTextRadius.Text = FilletRadius
         Dim TabPg As TabPage
 
         FlTabForm.LanguageSettings()
         TabPg = FlTabForm.TabFillet
         TabPg.Text = GetStr("FilletText")
 
-        FlTabForm.ToolStrip1.Renderer = ColorClass
+        FlTabForm.ToolStripFillet.Renderer = ColorClass
         Dim gStart As New Bitmap(Screen.PrimaryScreen.Bounds.Width, TabPg.ClientSize.Height, Imaging.PixelFormat.Format32bppArgb)
 
         Dim lgBrush As New Drawing2D.LinearGradientBrush( _
@@ -2076,7 +2076,7 @@ Public Class Class1
         TabPg = BlkEditTabForm.TabBlockEdit
         TabPg.Text = GetStr("Block")
 
-        BlkEditTabForm.ToolStrip1.Renderer = ColorClass
+        BlkEditTabForm.ToolStripBlockEdit.Renderer = ColorClass
         Dim gStart As New Bitmap(Screen.PrimaryScreen.Bounds.Width, TabPg.ClientSize.Height, Imaging.PixelFormat.Format32bppArgb)
         Dim lgBrush As New Drawing2D.LinearGradientBrush( _
         gStart.GetBounds(GraphicsUnit.Pixel), _
@@ -2096,32 +2096,32 @@ Public Class Class1
     Public Shared Sub ChamferTabPageAdd(ByVal MainTab As Object)
         Dim chTabForm As New ChamferTabForm
 
-        ' Uses the same mode mapping as the fillet tab: 0 to ChamferMode1, 1 to ChamferMode2 and 2
-        ' to ChamferMode0.
+        ' Uses the same mode mapping as the fillet tab: 0 to ChamferRadioTrim, 1 to
+        ' ChamferRadioTrimNo and 2 to ChamferRadioPoly.
         Select Case Class1.ChamferMode
             Case 0
-                chTabForm.ChamferMode1.Checked = True
+                chTabForm.ChamferRadioTrim.Checked = True
             Case 1
-                chTabForm.ChamferMode2.Checked = True
+                chTabForm.ChamferRadioTrimNo.Checked = True
             Case 2
-                chTabForm.ChamferMode0.Checked = True
+                chTabForm.ChamferRadioPoly.Checked = True
 
         End Select
-        chTabForm.textLenght1.Text = ChamferLenght1
-        chTabForm.textLenght2.Text = ChamferLenght2
+        chTabForm.ChamferTextRadius.Text = ChamferLenght1
+        chTabForm.ChamferTextRadius2.Text = ChamferLenght2
         If Class1.ChamferMultiple Then
-            chTabForm.ChamferMultiple.Checked = True
+            chTabForm.ChamferCheckMultiple.Checked = True
         Else
-            chTabForm.ChamferMultiple.Checked = False
+            chTabForm.ChamferCheckMultiple.Checked = False
         End If
 
         Dim TabPg As TabPage
 
         chTabForm.LanguageSettings()
-        TabPg = chTabForm.ChamferOptions
+        TabPg = chTabForm.TabChamfer
         TabPg.Text = GetStr("ChamferText")
 
-        chTabForm.ToolStrip1.Renderer = ColorClass
+        chTabForm.ToolStripChamfer.Renderer = ColorClass
         Dim gStart As New Bitmap(Screen.PrimaryScreen.Bounds.Width, TabPg.ClientSize.Height, Imaging.PixelFormat.Format32bppArgb)
 
         Dim lgBrush As New Drawing2D.LinearGradientBrush( _

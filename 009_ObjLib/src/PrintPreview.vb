@@ -98,7 +98,7 @@ Public Class PrintPreview
             PrintDocument1.DefaultPageSettings.PrinterSettings.Copies = 30
         End If
         Dim frmPP As New PreviewForm
-        frmPP.PrintPreviewDialog.Document = PrintDocument1
+        frmPP.PrintPreviewControl1.Document = PrintDocument1
 
         frmPP.WindowState = FormWindowState.Maximized
         frmPP.ShowDialog()
