@@ -282,13 +282,13 @@ Partial Public Class FontImport
                 ' recovered from its Target.
                 Dim gc As GCHandle = GCHandle.FromIntPtr(eb)
                 Dim en As Entity = CType(gc.Target, Entity)
-                If en.Type = Entity.EntityTypeConsts.Text Then
+                If en.Type = EntityType.Text Then
                     Dim tx As TextObj = CType(en, TextObj)
                     tx.TextStyle = FontBuilder.ActiveDocument.TextStyles(tx.TextStyle.Name)
                     en.regen()
                     en.BBoxupdate()
                 End If
-                If en.Type = Entity.EntityTypeConsts.MText Then
+                If en.Type = EntityType.MText Then
                     Dim mt As Mtext = CType(en, Mtext)
                     mt.TextStyle = FontBuilder.ActiveDocument.TextStyles(mt.TextStyle.Name)
                     en.regen()

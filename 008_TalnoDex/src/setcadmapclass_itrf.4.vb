@@ -137,7 +137,7 @@ Partial Public Class setcadmapclass_itrf
                     Dim ent1 As Entity = h.Target
 
                     If ent1.Selected = True Then
-                        If ent1.Type = ObjLib.DxfEntityType.Insert Then
+                        If ent1.Type = ObjLib.EntityType.Insert Then
                             Dim blokinsert1 As BlockInsert = ent1
                             Dim point12 = New Vector((blokinsert1.Origin.X / yatayscale) + kaydirvec.X, (blokinsert1.Origin.Y / dikeyscale) + kaydirvec.Y)
                             If blokinsert1.blok1.Name.Contains("MAPCURRENTPOSITION") Then
@@ -165,7 +165,7 @@ outer:
                     Dim ent1 As Entity = h.Target
 
                     If ent1.Selected = True Then
-                        If ent1.Type = ObjLib.DxfEntityType.Insert Then
+                        If ent1.Type = ObjLib.EntityType.Insert Then
                             Dim blokinsert1 As BlockInsert = ent1
                             If blokinsert1.blok1.Name.Contains("MAPCURRENTPOSITION") = False Then
                                 Dim point12 = New Vector((blokinsert1.Origin.X / yatayscale) + kaydirvec.X, (blokinsert1.Origin.Y / dikeyscale) + kaydirvec.Y)

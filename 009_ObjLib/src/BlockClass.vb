@@ -735,6 +735,11 @@ Public Class EnumDescriptionTypeConverter
         ' A combined flags value formats as "A, B", which names no field. GetField then returns
         ' Nothing, and the catch makes the result "x".
         Try
+            ' A value with several names (LineWeight.W5 and its aliases) takes the description of
+            ' the name that has one, whichever name ToString picks.
+            For Each f As Reflection.FieldInfo In value.GetType().GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
+                If f.GetValue(Nothing).Equals(value) AndAlso f.IsDefined(GetType(DescriptionAttribute), False) Then Return DirectCast(f.GetCustomAttributes(GetType(DescriptionAttribute), False)(0), DescriptionAttribute).Description
+            Next
             Dim descAttributes As DescriptionAttribute() = DirectCast(value.[GetType]().GetField(value.ToString()).GetCustomAttributes(GetType(DescriptionAttribute), False), DescriptionAttribute())
             ' Without a DescriptionAttribute, the field name is used.
             Return If(descAttributes.Length > 0, descAttributes(0).Description, value.ToString())

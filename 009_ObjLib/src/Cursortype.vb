@@ -124,4 +124,6 @@ Public Enum DrawType
     NumaralandirPickPoint = 50002
     EdsCommandOgTekHat = 50003
     EdsCommandBoxTekHat = 50004
+    Z = 0
+    GoruntuAktarma = 98433
 End Enum

@@ -306,7 +306,7 @@ Public Class ImageForm
 
                         ' An image still used by any entity on any page or layer cannot be
                         ' deleted. The first match stops the whole search.
-                        If obj.Type = ObjLib.DocumentObjectType.Images AndAlso CType(obj, Images).ImageName = ComboBoxImages.Text Then
+                        If obj.Type = ObjLib.EntityType.Images AndAlso CType(obj, Images).ImageName = ComboBoxImages.Text Then
                             MsgBox(GetStr(imageFormMsgToDeleteFail))
                             Return
                         End If

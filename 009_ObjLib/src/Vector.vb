@@ -9,7 +9,7 @@ Imports System.Math
     Public Y As Double
     Public Z As Double
 
-    Sub New(ByVal xx As Double, ByVal yy As Double, ByVal zz As Double)
+    Sub New(ByVal xx As Double, ByVal yy As Double, Optional ByVal zz As Double = 0)
         X = xx
         Y = yy
         Z = zz

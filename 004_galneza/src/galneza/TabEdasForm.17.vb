@@ -15,7 +15,7 @@ Partial Public Class tabedasform
                     ' object.
                     Dim tempelement As GCHandle = GCHandle.FromIntPtr(elehandle)
                     Dim templine As ObjLib.Entity = tempelement.Target
-                    If templine.Type = ObjLib.EntityTypes.Polyline AndAlso (templine.TypeAlt = PolyLineTypesAlt.POLYLINE_2D Or templine.TypeAlt = PolyLineTypesAlt.POLYLINE_3D) Then
+                    If templine.Type = ObjLib.EntityType.Polyline AndAlso (templine.TypeAlt = PolyLineTypesAlt.POLYLINE_2D Or templine.TypeAlt = PolyLineTypesAlt.POLYLINE_3D) Then
                         Dim line As ObjLib.PolyLineObj = templine
                         ' Removes the first attribute whose key contains Bitir before the
                         ' attributes are read. Errors are ignored so the line is still collected.
@@ -239,7 +239,7 @@ Partial Public Class tabedasform
                 For Each elehandle In l.CollectionEntities
                     Dim tempelement As GCHandle = GCHandle.FromIntPtr(elehandle)
                     Dim tempblock As ObjLib.Entity = tempelement.Target
-                    If tempblock.Type = ObjLib.EntityTypes.Block AndAlso tempblock.TypeAlt = BlockTypeAlt.BLOCK_INSERT Then
+                    If tempblock.Type = ObjLib.EntityType.Block AndAlso tempblock.TypeAlt = BlockTypeAlt.BLOCK_INSERT Then
                         Dim insb As BlockInsert = tempblock
                         If Not insb.Attributes Is Nothing AndAlso insb.Attributes.ContainsKey(My.Resources.BLOKTAGKAYITISMİ) Then
                             ' Val returns 0 for non-numeric text. A search for id 0 therefore also

@@ -309,7 +309,7 @@ Public Class TaslakForm1
                 If gObject Is Nothing = False Then
 
                     Select Case gObject.Type
-                        Case ObjLib.ObjectType.BLOKEKLE
+                        Case ObjLib.EntityType.BLOKEKLE
                             Dim TrSembol1 As BlockInsert = gObject
                             ' Rebinds the template insert to this instance's block definition
                             ' before cloning, so the copy follows BlokCollection.
@@ -771,7 +771,7 @@ Public Class TaslakForm1
                 If gObject Is Nothing = False Then
 
                     Select Case gObject.Type
-                        Case ObjLib.ObjectType.BLOKEKLE
+                        Case ObjLib.EntityType.BLOKEKLE
                             Dim TrSembol1 As BlockInsert = gObject
                             TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                             Dim YeniTrSembol As New BlockInsert
@@ -1148,7 +1148,7 @@ Public Class TaslakForm1
                 Dim gObject As Entity = MyHande.Target
                 If gObject Is Nothing = False Then
                     Select Case gObject.Type
-                        Case ObjLib.ObjectType.BLOKEKLE
+                        Case ObjLib.EntityType.BLOKEKLE
                             Dim TrSembol1 As BlockInsert = gObject
                             TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                             Dim YeniTrSembol As New BlockInsert
@@ -1251,7 +1251,7 @@ Public Class TaslakForm1
                 Dim gObject As Entity = MyHande.Target
                 If gObject Is Nothing = False Then
                     Select Case gObject.Type
-                        Case ObjLib.ObjectType.BLOKEKLE
+                        Case ObjLib.EntityType.BLOKEKLE
                             Dim TrSembol1 As BlockInsert = gObject
                             TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                             Dim YeniTrSembol As New BlockInsert
@@ -1376,7 +1376,7 @@ Public Class TaslakForm1
                     If gObject Is Nothing = False Then
 
                         Select Case gObject.Type
-                            Case ObjLib.ObjectType.BLOKEKLE
+                            Case ObjLib.EntityType.BLOKEKLE
                                 Dim TrSembol1 As BlockInsert = gObject
                                 TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                                 Dim YeniTrSembol As New BlockInsert
@@ -1513,7 +1513,7 @@ Public Class TaslakForm1
                 Dim gObject As Entity = MyHande.Target
                 If gObject Is Nothing = False Then
                     Select Case gObject.Type
-                        Case ObjLib.ObjectType.BLOKEKLE
+                        Case ObjLib.EntityType.BLOKEKLE
                             Dim TrSembol1 As BlockInsert = gObject
                             TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                             Dim YeniTrSembol As New BlockInsert

@@ -278,9 +278,9 @@ Partial Module ProfileDrawer
                 ' The labels are centred between the left and right edge x. For example, edges at
                 ' 40 and 60 give 50. The name and this label share the same Y; the +1 in x keeps
                 ' them apart.
-                Dim akmakisim As ObjLib.Text = DrawLabel(es.KesisimhatiAdi, (isaretlproleveri(0).X + isaretlproleveri(isaretlproleveri.Count - 1).X) / 2, isaretlproleveri(0).Y - labelMaxYReal - 25, 0.7, 90, baseNamesflayer, col, cta, nameTextstyle)
-                Dim akmakotis As ObjLib.Text = DrawLabel(acta, (isaretlproleveri(0).X + isaretlproleveri(isaretlproleveri.Count - 1).X) / 2 + 1, isaretlproleveri(0).Y - labelMaxYReal - 23 - 2, 0.7, 90, baseNamesflayer, col, cta, nameTextstyle)
-                Dim akmaicomp As ObjLib.Text = DrawLabel(icta, (isaretlproleveri(0).X + isaretlproleveri(isaretlproleveri.Count - 1).X) / 2 + 1, isaretlproleveri(0).Y - labelMaxYReal - 21, 0.7, 90, baseNamesflayer, col, cta, nameTextstyle)
+                Dim akmakisim As ObjLib.TextObj = DrawLabel(es.KesisimhatiAdi, (isaretlproleveri(0).X + isaretlproleveri(isaretlproleveri.Count - 1).X) / 2, isaretlproleveri(0).Y - labelMaxYReal - 25, 0.7, 90, baseNamesflayer, col, cta, nameTextstyle)
+                Dim akmakotis As ObjLib.TextObj = DrawLabel(acta, (isaretlproleveri(0).X + isaretlproleveri(isaretlproleveri.Count - 1).X) / 2 + 1, isaretlproleveri(0).Y - labelMaxYReal - 23 - 2, 0.7, 90, baseNamesflayer, col, cta, nameTextstyle)
+                Dim akmaicomp As ObjLib.TextObj = DrawLabel(icta, (isaretlproleveri(0).X + isaretlproleveri(isaretlproleveri.Count - 1).X) / 2 + 1, isaretlproleveri(0).Y - labelMaxYReal - 21, 0.7, 90, baseNamesflayer, col, cta, nameTextstyle)
 
                 ' 319 is not excluded here, so it gets both the narrow block drawn above and this
                 ' outline with its hatch.
@@ -320,7 +320,7 @@ Partial Module ProfileDrawer
                 End If
                 ' The route name sits centred between the two span ticks, below the span line at
                 ' -110.
-                Dim AkmaGuzergahKesimText As ObjLib.Text = DrawLabel(es.KesisimhatiAdi, ((gmesafe + gmesafe2) / 2 * vsc), -114, 1, 90, baseNamesflayer, col, cta, nameTextstyle)
+                Dim AkmaGuzergahKesimText As ObjLib.TextObj = DrawLabel(es.KesisimhatiAdi, ((gmesafe + gmesafe2) / 2 * vsc), -114, 1, 90, baseNamesflayer, col, cta, nameTextstyle)
                 'gmesafe kesitin baslangıcı gmesafe2 kesitin bitişi
             End If
         Next

@@ -129,7 +129,7 @@ Partial Public Class DirekProperty
                             Dim Entity As ObjLib.Entity = Entity1.Target()
                             Dim TypeNumber As Integer = Entity.Type
 
-                            If TypeNumber = ObjLib.DocumentHost.enumObjectName.objTextObj Then
+                            If TypeNumber = ObjLib.EntityType.objTextObj Then
                                 If Entity.TypeAlt = CInt(ObjLib.DocumentHost.enumTextObjectName.DirekYazisiText) Then
                                     Dim textobj As ObjLib.TextObj = CType(Entity, ObjLib.TextObj)
                                     If CInt(textobj.Uniqid) = secilensembol_bindAttb.DefaultValue Then

@@ -145,13 +145,13 @@ Public Class PlanlamaKlasorForm
                         Dim ent2 As Entity = ganricix.Target
                         ent2.cizilebilir = 0
                         Select Case ent2.Type
-                            Case ObjLib.eEntType.ePolyline
+                            Case ObjLib.EntityType.ePolyline
                                 With CType(ent2, ObjLib.PolyLineObj)
                                     .ShowLabel = etiketgoster
                                     .regen()
                                 End With
 
-                            Case ObjLib.eEntType.eBlockInsert
+                            Case ObjLib.EntityType.eBlockInsert
                                 With CType(ent2, ObjLib.BlockInsert)
                                     .ShowLabel = etiketgoster
                                     .regen()
@@ -562,7 +562,7 @@ Public Class PlanlamaKlasorForm
     Sub addXdata(item As Entity, ProjeAdi As String)
         Try
             Select Case item.Type
-                Case ObjLib.eEntType.ePolyline
+                Case ObjLib.EntityType.ePolyline
                     With CType(item, ObjLib.PolyLineObj)
                         If .Attributes.ContainsKey(Localization.UiStrings.HC) Then
                             .Attributes.Remove(Localization.UiStrings.HC)
@@ -572,7 +572,7 @@ Public Class PlanlamaKlasorForm
                         strunix.DefaultValue = ProjeAdi
                         .AddAttribute(strunix)
                     End With
-                Case ObjLib.eEntType.eBlockInsert
+                Case ObjLib.EntityType.eBlockInsert
                     With CType(item, ObjLib.BlockInsert)
                         If .Attributes.ContainsKey(Localization.UiStrings.HC) Then
                             .Attributes.Remove(Localization.UiStrings.HC)
@@ -593,13 +593,13 @@ Public Class PlanlamaKlasorForm
     Sub ClearXdata(item As Entity)
         Try
             Select Case item.Type
-                Case ObjLib.eEntType.ePolyline
+                Case ObjLib.EntityType.ePolyline
                     With CType(item, ObjLib.PolyLineObj)
                         If .Attributes.ContainsKey(Localization.UiStrings.HC) Then
                             .Attributes.Remove(Localization.UiStrings.HC)
                         End If
                     End With
-                Case ObjLib.eEntType.eBlockInsert
+                Case ObjLib.EntityType.eBlockInsert
                     With CType(item, ObjLib.BlockInsert)
                         If .Attributes.ContainsKey(Localization.UiStrings.HC) Then
                             .Attributes.Remove(Localization.UiStrings.HC)
@@ -1334,7 +1334,7 @@ Public Class PlanlamaKlasorForm
                                 ' end the search; block inserts with the same tag are passed over.
                                 If anaprojeveriyolu.X = 0 Then
                                     Select Case ent.Type
-                                        Case ObjLib.eEntType.ePolyline
+                                        Case ObjLib.EntityType.ePolyline
                                             Dim pl As PolyLineObj
                                             pl = CType(ent, PolyLineObj)
                                             anaprojeveriyolu = pl.Points(0).Location
@@ -1542,7 +1542,7 @@ Public Class PlanlamaKlasorForm
                         Dim ent2 As Entity = ganricix.Target
                         ent2.cizilebilir = 0
                         Select Case ent2.Type
-                            Case ObjLib.eEntType.ePolyline
+                            Case ObjLib.EntityType.ePolyline
                                 If ent2.TypeAlt = 756 Then
                                     Dim p As PolyLineObj
                                     p = CType(ent2, PolyLineObj)
@@ -1628,7 +1628,7 @@ Public Class PlanlamaKlasorForm
 
                                     p.regen()
                                 End If
-                            Case ObjLib.eEntType.eBlockInsert
+                            Case ObjLib.EntityType.eBlockInsert
 
                         End Select
                     Next

@@ -58,7 +58,7 @@ Partial Public Class PlanlamaTab
                     ' Every entity adds to the total count. Only blocks, styled texts, polylines
                     ' and lines feed the per-layer figures; other types are ignored.
                     Select Case ent.Type
-                        Case ObjLib.DocumentHost.ObjectEnum.Blok
+                        Case ObjLib.EntityType.Blok
                             blok_sayi = blok_sayi + 1
                             Dim b As ObjLib.BlockInsert = ent
                             Dim sayac As Integer = 1
@@ -72,7 +72,7 @@ Partial Public Class PlanlamaTab
                             Else
                                 blok_isimleri.Add(b.blok1.Name, sayac)
                             End If
-                        Case ObjLib.DocumentHost.ObjectEnum.Text
+                        Case ObjLib.EntityType.Text
                             Dim b As ObjLib.TextObj = ent
                             ' Only texts in this one style are counted. The prefix keeps their
                             ' keys apart from block names in the same dictionary.
@@ -89,10 +89,10 @@ Partial Public Class PlanlamaTab
                                     blok_isimleri.Add(Localization.UiStrings.bVl() & b.textStr, sayac)
                                 End If
                             End If
-                        Case ObjLib.DocumentHost.ObjectEnum.Polyline
+                        Case ObjLib.EntityType.Polyline
                             Dim b As ObjLib.PolyLineObj = ent
                             uzunluk += b.Lenght
-                        Case ObjLib.DocumentHost.ObjectEnum.Line
+                        Case ObjLib.EntityType.Line
                             Dim b As ObjLib.Line = ent
                             uzunluk += b.Lenght
                     End Select
@@ -167,7 +167,7 @@ Partial Public Class PlanlamaTab
                     Dim gch As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(ent1)
                     Dim ent As ObjLib.Entity = gch.Target
                     Select Case ent.Type
-                        Case ObjLib.DocumentHost.ObjectEnum.Polyline
+                        Case ObjLib.EntityType.Polyline
                             If ent.TypeAlt = ObjLib.DocumentHost.ObjectEnumAlt.Arazi Then
                                 ' Both attributes are added only when the first is missing. Each
                                 ' update below is guarded on its own, so an entity holding only
@@ -213,7 +213,7 @@ Partial Public Class PlanlamaTab
                     Dim gch As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(ent1)
                     Dim ent As ObjLib.Entity = gch.Target
                     Select Case ent.Type
-                        Case ObjLib.DocumentHost.ObjectEnum.Blok
+                        Case ObjLib.EntityType.Blok
                             If ent.TypeAlt = ObjLib.DocumentHost.ObjectEnumAlt.Sembol Then
                                 If ent.Attributes.ContainsKey(Localization.UiStrings.bfo()) = False Then
                                     EntityExporter.AddAttributeToEntity(Localization.UiStrings.bfo(), Localization.UiStrings.bEz(), ent)
@@ -291,7 +291,7 @@ Partial Public Class PlanlamaTab
                     Dim ent As ObjLib.Entity = gch.Target
                     If ent.Selected Then
                         Select Case ent.Type
-                            Case ObjLib.DocumentHost.ObjectEnum.Point
+                            Case ObjLib.EntityType.Point
                                 Dim b As ObjLib.PointEnt = ent
                                 list_zet_give.Add(b)
                                 ' For a document in EPSG 4326, the query position comes from

@@ -47,19 +47,19 @@ Partial Public Class PlanlamaTab
                     ' here and never freed, so the entity stays owned by the layer.
                     Dim Handle1 As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(adrs)
                     Dim Ent1 As ObjLib.Entity = Handle1.Target
-                    If Ent1.Type = ObjLib.Entity.ObjectTypeEnum.PNT2 Then
+                    If Ent1.Type = ObjLib.EntityType.PNT2 Then
                         If Ent1.Selected Then
                             Dim pnt1 As PointEnt = Ent1
                             MapPointsSelected.Add(pnt1)
                         End If
 
-                    ElseIf Ent1.Type = ObjLib.Entity.ObjectTypeEnum.POLYLINE Then
+                    ElseIf Ent1.Type = ObjLib.EntityType.POLYLINE Then
                         ' Only the first polyline of type MultiLineString found on a visible,
                         ' unfrozen layer is reused as the route line. Any later ones are left
                         ' untouched.
                         If PolylineObj Is Nothing Then
-                            If Ent1.TypeAlt = ObjLib.Entity.ObjectType2.MultiLineString Or
-                                Ent1.TypeAlt = ObjLib.Entity.ObjectType2.MultiLineString Then
+                            If Ent1.TypeAlt = ObjLib.EntityType.MultiLineString Or
+                                Ent1.TypeAlt = ObjLib.EntityType.MultiLineString Then
                                 PolylineObj = Ent1
                             End If
                         End If
@@ -115,8 +115,8 @@ Partial Public Class PlanlamaTab
         If PolylineObj Is Nothing Then
             PolylineObj = (New ObjLib.PolyLineObj)
             Dim entid As Int32 = GetGlID()
-            PolylineObj = New ObjLib.PolyLineObj(ObjLib.Entity.ObjectTypeEnum.POLYLINE, entid, pntss.ToArray(), False, ActiveDoc1.ActLayout.LayersCollection.AddToLayers(dil.getString(2002)), New AciColor(CType(256, Int16)), False, ActiveDoc1.DefaultLineType(1), ObjLib.LineWeight.Weight080)
-            PolylineObj.TypeAlt = ObjLib.Entity.ObjectType2.MultiLineString
+            PolylineObj = New ObjLib.PolyLineObj(ObjLib.EntityType.POLYLINE, entid, pntss.ToArray(), False, ActiveDoc1.ActLayout.LayersCollection.AddToLayers(dil.getString(2002)), New AciColor(CType(256, Int16)), False, ActiveDoc1.DefaultLineType(1), ObjLib.LineWeight.Weight080)
+            PolylineObj.TypeAlt = ObjLib.EntityType.MultiLineString
         Else
             PolylineObj.Points = pntss.ToArray
         End If

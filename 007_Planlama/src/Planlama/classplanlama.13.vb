@@ -46,7 +46,7 @@ Namespace Planlama
                                         Select Case Ent.Type
                                             Case ObjLib.EntityType.PLine
                                                 Select Case Ent.TypeAlt
-                                                    Case ObjLib.EntityTypeAlt.Poly3dObj
+                                                    Case ObjLib.EntityType.Poly3dObj
 
                                                         'ist Ent gleich
                                                         Dim pline2 As ObjLib.PolyLineObj = Ent
@@ -126,7 +126,7 @@ Namespace Planlama
                                         Select Case Ent.Type
                                             Case ObjLib.EntityType.PLine
                                                 Select Case Ent.TypeAlt
-                                                    Case ObjLib.EntityTypeAlt.Poly3dObj
+                                                    Case ObjLib.EntityType.Poly3dObj
                                                         'ist Ent gleich
                                                         Dim pline2 As ObjLib.PolyLineObj = Ent
                                                         ' This branch tests only the same-direction endpoint
@@ -174,7 +174,7 @@ Namespace Planlama
                             Select Case Ent.Type
                                 Case ObjLib.EntityType.TextMText
                                     Select Case Ent.TypeAlt
-                                        Case ObjLib.EntityTypeAlt.strokeLabelObj
+                                        Case ObjLib.EntityType.strokeLabelObj
                                             Dim tex As ObjLib.TextObj = Ent
                                             If CInt(tex.Uniqid) = texuniqid Then
                                                 ' Only Transform and dispose labels lose their text.

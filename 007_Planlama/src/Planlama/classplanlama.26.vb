@@ -22,8 +22,8 @@ Partial Public Class classplanlama
                             Dim ent1 = CType(gcHandle2000.Target, Entity)
 
                             Select Case ent1.Type
-                                Case ObjLib.ObjectTypeEnum.LWPolyline
-                                    If ent1.TypeAlt = ObjLib.ObjectTypeEnumAlt.Elektrikhattİletken Then
+                                Case ObjLib.EntityType.LWPolyline
+                                    If ent1.TypeAlt = ObjLib.EntityType.Elektrikhattİletken Then
                                         Dim polyiletken = CType(ent1, PolyLineObj)
 
                                         'İletken layerinin ismine göre gerilim yazısı düzeltiliyor..
@@ -83,8 +83,8 @@ Partial Public Class classplanlama
                             Dim ent1 = CType(gcHandle2000.Target, Entity)
 
                             Select Case ent1.Type
-                                Case ObjLib.ObjectTypeEnum.Insert
-                                    If ent1.TypeAlt = ObjLib.ObjectTypeEnumAlt.direk Then
+                                Case ObjLib.EntityType.Insert
+                                    If ent1.TypeAlt = ObjLib.EntityType.direk Then
                                         Dim diko = CType(ent1, BlockInsert)
                                         If diko.blok1 Is Nothing Then
                                             diko.blok1 = DocumentHost.ActiveDoc1.GetBlock(diko.BlockName)
@@ -171,8 +171,8 @@ Partial Public Class classplanlama
                             Dim ent1 = CType(gcHandle2000.Target, Entity)
 
                             Select Case ent1.Type
-                                Case ObjLib.ObjectTypeEnum.Insert
-                                    If ent1.TypeAlt = ObjLib.ObjectTypeEnumAlt.direk Or ent1.TypeAlt = ObjLib.ObjectTypeEnumAlt.direk_grubu2 Then
+                                Case ObjLib.EntityType.Insert
+                                    If ent1.TypeAlt = ObjLib.EntityType.direk Or ent1.TypeAlt = ObjLib.EntityType.direk_grubu2 Then
                                         Dim direkgrubu = CType(ent1, BlockInsert)
 
                                         If direkgrubu.Scalex <> direkgrubu.ScaleY Then
@@ -210,8 +210,8 @@ Partial Public Class classplanlama
                     Dim ent1 = CType(gcHandle2000.Target, Entity)
 
                     Select Case ent1.Type
-                        Case ObjLib.ObjectTypeEnum.LWPolyline
-                            If ent1.TypeAlt = ObjLib.ObjectTypeEnumAlt.Elektrikhattİletken Then
+                        Case ObjLib.EntityType.LWPolyline
+                            If ent1.TypeAlt = ObjLib.EntityType.Elektrikhattİletken Then
                                 Dim ilet1 = CType(ent1, PolyLineObj)
 
                                 ' Any length below 0.01, zero included, marks the conductor for
@@ -368,8 +368,8 @@ Partial Public Class classplanlama
                     Dim ent1 = CType(gcHandle2000.Target, Entity)
 
                     Select Case ent1.Type
-                        Case ObjLib.ObjectTypeEnum.LWPolyline
-                            If ent1.TypeAlt = ObjLib.ObjectTypeEnumAlt.Elektrikhattİletken Then
+                        Case ObjLib.EntityType.LWPolyline
+                            If ent1.TypeAlt = ObjLib.EntityType.Elektrikhattİletken Then
                                 Dim poly1 = CType(ent1, PolyLineObj)
 
                                 ' A conductor counts as attached when its first or last vertex
@@ -378,7 +378,7 @@ Partial Public Class classplanlama
                                 ' pole is updated twice.
                                 If Math.Abs(poly1.Points(0).Location.X - diregin_bagli_iletken_noktasi.X) < 0.01 Then
                                     If Math.Abs(poly1.Points(0).Location.Y - diregin_bagli_iletken_noktasi.Y) < 0.01 Then
-                                        If poly1.TypeAlt = ObjLib.ObjectTypeEnumAlt.Elektrikhattİletken Then
+                                        If poly1.TypeAlt = ObjLib.EntityType.Elektrikhattİletken Then
                                             If DocumentHost.ActiveMainform1.DXFcizim Is Nothing = False Then
                                                 DocumentHost.ActiveMainform1.DXFcizim.cet_hatt_guncelle(poly1)
                                             End If
@@ -387,7 +387,7 @@ Partial Public Class classplanlama
                                 End If
                                 If Math.Abs(poly1.Points(poly1.Points.Count - 1).Location.X - diregin_bagli_iletken_noktasi.X) < 0.01 Then
                                     If Math.Abs(poly1.Points(poly1.Points.Count - 1).Location.Y - diregin_bagli_iletken_noktasi.Y) < 0.01 Then
-                                        If poly1.TypeAlt = ObjLib.ObjectTypeEnumAlt.Elektrikhattİletken Then
+                                        If poly1.TypeAlt = ObjLib.EntityType.Elektrikhattİletken Then
                                             If DocumentHost.ActiveMainform1.DXFcizim Is Nothing = False Then
                                                 DocumentHost.ActiveMainform1.DXFcizim.cet_hatt_guncelle(poly1)
                                             End If

@@ -21,7 +21,7 @@ Partial Public Class classplanlama
                         Dim nsnesne As Entity = ihandle.Target
 
                         Select Case nsnesne.Type
-                            Case ObjLib.ObjectType.BlockInsert
+                            Case ObjLib.EntityType.BlockInsert
                                 Dim nblockinsert As ObjLib.BlockInsert = nsnesne
 
                                 If Not nblockinsert.blok1 Is Nothing Then

@@ -22,7 +22,7 @@ Partial Module AngleDimensionTools
                     For Each ptr As IntPtr In tLayer.CollectionEntities
                         Dim gch = CType(Runtime.InteropServices.GCHandle.FromIntPtr(ptr), Runtime.InteropServices.GCHandle)
                         Dim ent = CType(gch.Target, ObjLib.Entity)
-                        If ent.TypeAlt = ObjLib.EntTypes.Insert Then
+                        If ent.TypeAlt = ObjLib.EntityType.Insert Then
                             Dim tBlock As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                             Dim imalatYeri As String = tBlock.Attributes(AttributeImalatAlan).DefaultValue
                             If imalatYeri = SEPETYERLESIM_DIKEY OrElse imalatYeri = SEPETYERLESIM_YATAYSAG OrElse imalatYeri = SEPETYERLESIM_YATAYSOL OrElse imalatYeri = SEPETYERLESIM_DIGER Then

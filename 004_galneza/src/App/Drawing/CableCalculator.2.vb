@@ -16,7 +16,7 @@ Partial Module CableCalculator
                 For Each CurentEntity As IntPtr In CurentLayer.CollectionEntities
                     Dim EntHandle As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(CurentEntity)
                     Dim Ent As ObjLib.Entity = EntHandle.Target
-                    If Ent.Type = ObjLib.TypeOfEntity.BlockInsert Then
+                    If Ent.Type = ObjLib.EntityType.BlockInsert Then
                         If Ent.ID = g Then
                             Dim bl1 As ObjLib.BlockInsert = Ent
                             If bl1.Attributes.ContainsKey(Ol.cableName) Then
@@ -48,7 +48,7 @@ Partial Module CableCalculator
                     For Each CurentEntity As IntPtr In CurentLayer.CollectionEntities
                         Dim EntHandle As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(CurentEntity)
                         Dim Ent As ObjLib.Entity = EntHandle.Target
-                        If Ent.Type = ObjLib.TypeOfEntity.BlockInsert Then
+                        If Ent.Type = ObjLib.EntityType.BlockInsert Then
                             Dim bl1 As ObjLib.BlockInsert = Ent
                             If bl1.Attributes IsNot Nothing Then
                                 If bl1.Attributes.ContainsKey(Ol.cableName) Then
@@ -75,7 +75,7 @@ Partial Module CableCalculator
                     For Each CurentEntity As IntPtr In CurentLayer.CollectionEntities
                         Dim EntHandle As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(CurentEntity)
                         Dim Ent As ObjLib.Entity = EntHandle.Target
-                        If Ent.Type = ObjLib.TypeOfEntity.BlockInsert Then
+                        If Ent.Type = ObjLib.EntityType.BlockInsert Then
                             Dim bl1 As ObjLib.BlockInsert = Ent
                             If bl1.Attributes IsNot Nothing Then
                                 If bl1.Attributes.ContainsKey(Ol.cableName) Then

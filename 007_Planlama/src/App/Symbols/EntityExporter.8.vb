@@ -10,7 +10,7 @@ Partial Module EntityExporter
         ' never run on Nothing.
         If block.Attributes Is Nothing Then block.Attributes = New Dictionary(Of String, ObjLib.AttributeStructureShort)
         Select Case block.TypeAlt
-            Case ObjLib.ObjectType.DingilCihazBlok 'Din. cihaz blok
+            Case ObjLib.EntityType.DingilCihazBlok 'Din. cihaz blok
                 ' Every add in this branch is guarded by ContainsKey, so values already on the
                 ' block are kept and a second call adds nothing.
                 If block.Attributes.ContainsKey(Localization.UiStrings.ir) = False Then AddAttributeToEntity(Localization.UiStrings.ir, Localization.UiStrings.hi, block)
@@ -25,7 +25,7 @@ Partial Module EntityExporter
                 If block.Attributes.ContainsKey(Localization.UiStrings.bfN) = False Then AddAttributeToEntity(Localization.UiStrings.bfN, Localization.UiStrings.Bx, block)
                 If block.Attributes.ContainsKey(Localization.UiStrings.He) = False Then AddAttributeToEntity(Localization.UiStrings.He, Localization.UiStrings.Bx, block)
                 If block.Attributes.ContainsKey(Localization.UiStrings.bfn) = False Then AddAttributeToEntity(Localization.UiStrings.bfn, Localization.UiStrings.Bx, block)
-            Case ObjLib.ObjectType.Paket_KutuBlok, ObjLib.ObjectType.Panel_DagitimBlok, ObjLib.ObjectType.Trafo_MerkoBlok 'Paket kutu blok , Trafo Merkez blok
+            Case ObjLib.EntityType.Paket_KutuBlok, ObjLib.EntityType.Panel_DagitimBlok, ObjLib.EntityType.Trafo_MerkoBlok 'Paket kutu blok , Trafo Merkez blok
                 If block.Attributes.ContainsKey(Localization.UiStrings.ir) = False Then AddAttributeToEntity(Localization.UiStrings.ir, Localization.UiStrings.hi, block)
                 If block.Attributes.ContainsKey(Localization.UiStrings.aLL) = False Then AddAttributeToEntity(Localization.UiStrings.aLL, Localization.UiStrings.Bx, block)
                 If block.Attributes.ContainsKey(Localization.UiStrings.aLl) = False Then AddAttributeToEntity(Localization.UiStrings.aLl, Localization.UiStrings.Bx, block)
@@ -37,7 +37,7 @@ Partial Module EntityExporter
                 If block.Attributes.ContainsKey(Localization.UiStrings.aLM) = False Then
                     ' Panel_DagitimBlok has no case here, so this method gives it no aLM entry.
                     Select Case block.TypeAlt
-                        Case ObjLib.ObjectType.Paket_KutuBlok 'Paket kutu blok
+                        Case ObjLib.EntityType.Paket_KutuBlok 'Paket kutu blok
                             Dim kofreguc As Double = 0
                             ' FixsHeight picks the default power; for example, 4 gives 600 and 7
                             ' gives 2000. Values with no case, such as 2 or 3, leave 0.
@@ -66,7 +66,7 @@ Partial Module EntityExporter
                                     kofreguc = 2500
                             End Select
                             AddAttributeToEntity(Localization.UiStrings.aLM, kofreguc, block)
-                        Case ObjLib.ObjectType.Trafo_MerkoBlok 'Trafo Merkez blok
+                        Case ObjLib.EntityType.Trafo_MerkoBlok 'Trafo Merkez blok
                             Dim kofreguc As Double = 0
                             Dim kofreguctipi As String = Localization.UiStrings.aLA
                             Dim birimgoster As Integer = 1
@@ -109,7 +109,7 @@ Partial Module EntityExporter
             Case Else
                 ' Only panel blocks get attributes in this branch; any other type is left
                 ' unchanged.
-                If block.TypeAlt = ObjLib.ObjectType.Pano_Blok Then
+                If block.TypeAlt = ObjLib.EntityType.Pano_Blok Then
                     Dim p As String = block.blok1.Name
                     ' p starts as the block name and is narrowed to a kind marker further down.
                     If (p.Contains(Localization.UiStrings.mv) AndAlso block.Attributes.ContainsKey(Localization.UiStrings.ir) = False) Then AddAttributeToEntity(Localization.UiStrings.ir, Localization.UiStrings.eu, block)

@@ -21,8 +21,8 @@ Partial Module EntityExporter
                         Dim gch As GCHandle = GCHandle.FromIntPtr(entptr)
                         Dim ent As Entity = CType(gch.Target, Entity)
                         Select Case ent.Type
-                            Case Types.EntType.INSERT
-                                If CType(ent, ObjLib.BlockInsert).TypeAlt = ObjLib.InsertTypeAlt.Direk Then
+                            Case EntityType.INSERT
+                                If CType(ent, ObjLib.BlockInsert).TypeAlt = ObjLib.EntityType.Direk Then
                                     direksayisi += 1
                                 End If
                         End Select
