@@ -54,3 +54,39 @@ End Enum
 Public Enum Nokta_sembol_tipi
     None
 End Enum
+
+Public Enum SondajTipi
+    NORMAL = 0
+    SK = 1
+    SM = 2
+    SO = 3
+    SN = 4
+    KOORDİNAT = 5
+End Enum
+
+Public Enum DynamicBlockScaleMode
+    ActiveSize = 0
+    InsertionEngage = 1
+    InsertionEngage2 = 2
+    StandartScale = 3
+    TextEngage = 4
+    TextHeight = 5
+    ZeroSize = 6
+    ZeroSize2 = 7
+End Enum
+
+Public Enum LeaderTypeAlternatives
+    Normal = 0
+    coordvertical = 1
+    coordverticalpdms = 2
+    DIMVERTICAL = 3
+    dimhorizontal = 4
+End Enum
+
+Public Enum ZeminSvgTip
+    start = -100
+    some = -101
+    pick = -102
+    cross = -103
+    finishcircle = -104
+End Enum
