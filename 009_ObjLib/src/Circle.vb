@@ -20,7 +20,7 @@ Public Class Circle
     ''' The Type argument is stored as TypeAlt, and Type itself is always Circles. A new circle
     ''' starts unfilled, without a border, opaque, and with fill index 256.
     ''' </summary>
-    Sub New(ByVal Type As Int32, ByVal ID As Int32, ByVal Center As Vector, ByVal radius1 As Double, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
+    Sub New(ByVal Type As Int32, ByVal ID As Int32, ByVal Center As Vector, ByVal radius1 As Double, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, Optional ByVal lineweight1 As LineWeight = LineWeight.ByLayer)
 
         _Fillcolor = New AciColor
         Me.Type = ObjectTypes.Circles

@@ -58,7 +58,7 @@ Inherits Entity
                     ByVal ImageName1 As String, _
                     ByVal colors As AciColor, _
                     ByVal CizgiTip As CizgiTipi, _
-                    ByVal lineweight1 As LineWeight)
+                    Optional ByVal lineweight1 As LineWeight = LineWeight.ByLayer)
 
         Me.Points = points
         Type = 40

@@ -12,7 +12,7 @@ Public Class Line
     Public Sub New()
 
     End Sub
-    Public Sub New(ByVal StartPt As Vector, ByVal EndPt As Vector, Tp As Integer, ID As Integer, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
+    Public Sub New(ByVal StartPt As Vector, ByVal EndPt As Vector, Tp As Integer, ID As Integer, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, Optional ByVal lineweight1 As LineWeight = LineWeight.ByLayer)
         Me.StartPt = StartPt
         Me.EndPt = EndPt
         ' Type is always 1 for lines, and the given Tp goes into TypeAlt.

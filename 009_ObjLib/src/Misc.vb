@@ -131,7 +131,7 @@ Public Class Layers
     ''' </summary>
     ''' <remarks></remarks>
     Public Description As String
-    Public Sub New(Name1 As String, color1 As AciColor, isfrozen1 As Boolean, isLocked1 As Boolean, isVisible1 As Boolean, LineType1 As CizgiTipi, Lineweight1 As LineWeight, Plot1 As Boolean)
+    Public Sub New(Name1 As String, color1 As AciColor, isfrozen1 As Boolean, isLocked1 As Boolean, isVisible1 As Boolean, LineType1 As CizgiTipi, Optional Lineweight1 As LineWeight = LineWeight.Default1, Optional Plot1 As Boolean = True)
         Name = Name1
         color = color1
         isFrozen = isfrozen1

@@ -32,7 +32,7 @@ Partial Public Class PolyLineObj
     End Sub
 
     Sub New(ByVal Type As Integer, ByVal ID As Integer, ByVal Points() As PolylineVertex, ByVal Closed As Boolean, ByVal LayerName As Layers, ByVal colors As AciColor,
- ByVal PolygonMode As Boolean, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
+ ByVal PolygonMode As Boolean, ByVal CizgiTip As CizgiTipi, Optional ByVal lineweight1 As LineWeight = LineWeight.ByLayer)
         ' Type is set to 3 for every polyline, and the object registers itself with AddEntity
         ' while it is being constructed.
         Me.Type = 3
