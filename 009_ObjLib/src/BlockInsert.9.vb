@@ -2,6 +2,7 @@ Imports Tao.OpenGl.Gl
 Imports System.Drawing.Design
 Imports System.ComponentModel
 Imports System.Math
+Imports dCapSymbol = ObjLib.ama
 
 
 Partial Public Class BlockInsert

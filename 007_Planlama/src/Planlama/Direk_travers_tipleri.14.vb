@@ -27,7 +27,7 @@ Partial Public Class Direk_travers_tipleri
         ' Each record is ';'-separated. Field 0 is tested against hc, hD, hd, hE and he to keep
         ' only the matching conductors. Field 5 is the angle, and it is read only for records that
         ' match.
-        For Each de In classplanlama.diregebagli_iletken_aci_ve_cerleri
+        For Each de As String In classplanlama.diregebagli_iletken_aci_ve_cerleri
             Dim deA = de.Split(";")
             If deA(0).Contains(hc) Or deA(0).Contains(hD) Or deA(0).Contains(hd) Or deA(0).Contains(hE) Or deA(0).Contains(he) Then
                 diregebagli_iletken_aci_ve_cerleri_og.Add(de)
@@ -105,7 +105,7 @@ Partial Public Class Direk_travers_tipleri
 
                 ' Each branch-line match adds an end crossarm and one insulator. The count carries
                 ' on from the main-line loop but is not tested here.
-                For Each b In classplanlama.Bransmaniletkenler
+                For Each b As String In classplanlama.Bransmaniletkenler
                     For Each d In diregebagli_iletken_aci_ve_cerleri_og
                         Dim ba = b.Split(";")
                         Dim da = d.Split(";")
@@ -352,7 +352,7 @@ Partial Public Class Direk_travers_tipleri
                     If durdurucuisareti Then Exit For
                 Next
 
-                For Each b In classplanlama.Bransmaniletkenler
+                For Each b As String In classplanlama.Bransmaniletkenler
                     For Each d In diregebagli_iletken_aci_ve_cerleri_og
                         Dim ba = b.Split(";")
                         Dim da = d.Split(";")

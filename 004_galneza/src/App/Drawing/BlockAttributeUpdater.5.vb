@@ -139,7 +139,7 @@ Partial Module BlockAttributeUpdater
                 yeni_tip.segments = New Collection
                 LineTypeForm.CizgiTipiStringSegmentEkle(yardimci_cizgi_deseni, 0.3, yeni_tip.segments)
                 For Each seg As CizgiTipiSegType In yeni_tip.segments
-                    yeni_tip.Lenght += Abs(seg.length)
+                    yeni_tip.Lenght += Math.Abs(seg.length)
                 Next
                 yeni_tip.id = ActiveDocumentHost.ActiveDoc1.LineTypes.Count + 1
                 ActiveDocumentHost.ActiveDoc1.LineTypes.Add(yeni_tip, yardimci_cizgi)
@@ -158,7 +158,7 @@ Partial Module BlockAttributeUpdater
                 islem_tipi.segments = New Collection
                 LineTypeForm.CizgiTipiStringSegmentEkle(islem_cizgisi_deseni, 0.1, islem_tipi.segments)
                 For Each seg As CizgiTipiSegType In islem_tipi.segments
-                    islem_tipi.Lenght += Abs(seg.length)
+                    islem_tipi.Lenght += Math.Abs(seg.length)
                 Next
                 islem_tipi.id = ActiveDocumentHost.ActiveDoc1.LineTypes.Count + 1
                 ActiveDocumentHost.ActiveDoc1.LineTypes.Add(islem_tipi, islem_cizgisi)
@@ -343,7 +343,7 @@ Partial Module BlockAttributeUpdater
 
             ' The half circle spans 90 to 270 degrees, the left half. Its 2.16 radius matches the
             ' 4.32-long bar at 298 to 300, which closes it.
-            CreateArc(katman, cizgi_tipi__, resim, p_6, 2.16, PI / 2, 3 * PI / 2)
+            CreateArc(katman, cizgi_tipi__, resim, p_6, 2.16, Math.PI / 2, 3 * Math.PI / 2)
 
             p_5 = p_7 + New Vector(-2.16, -2.16)
             p_6 = p_7 + New Vector(-4.32, -2.16)
@@ -376,12 +376,12 @@ Partial Module BlockAttributeUpdater
 
             ' Both strokes have endpoints on the 1.1 circle at 45 degrees, forming an X inside the
             ' ring.
-            p_1 = ring_noktasi + 1.1 * New Vector(Cos(-PI / 4), Sin(-PI / 4))
-            p_2 = ring_noktasi + 1.1 * New Vector(Cos(3 * PI / 4), Sin(3 * PI / 4))
+            p_1 = ring_noktasi + 1.1 * New Vector(Cos(-Math.PI / 4), Sin(-Math.PI / 4))
+            p_2 = ring_noktasi + 1.1 * New Vector(Cos(3 * Math.PI / 4), Sin(3 * Math.PI / 4))
             CreateLine(katman, cizgi_tipi__, resim, p_1, p_2)
 
-            p_1 = ring_noktasi + 1.1 * New Vector(Cos(-PI / 4), -Sin(-PI / 4))
-            p_2 = ring_noktasi + 1.1 * New Vector(Cos(3 * PI / 4), -Sin(3 * PI / 4))
+            p_1 = ring_noktasi + 1.1 * New Vector(Cos(-Math.PI / 4), -Sin(-Math.PI / 4))
+            p_2 = ring_noktasi + 1.1 * New Vector(Cos(3 * Math.PI / 4), -Sin(3 * Math.PI / 4))
             CreateLine(katman, cizgi_tipi__, resim, p_1, p_2)
 
             yazi_noktasi = ring_noktasi + New Vector(-12.54, 4)

@@ -1,0 +1,30 @@
+' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key.
+Namespace App.Drawing
+    Public NotInheritable Class atn
+        Public Shared ReadOnly Property AltıBoru As String = "AltıBoru"
+        Public Shared ReadOnly Property AyrimDelimeter As String = "AyrimDelimeter"
+        Public Shared ReadOnly Property BesBoru As String = "BesBoru"
+        Public Shared ReadOnly Property ChangedPointChar As String = "ChangedPointChar"
+        Public Shared ReadOnly Property DefaultBoyKesit As String = "DefaultBoyKesit"
+        Public Shared ReadOnly Property DefaultEnKesit As String = "DefaultEnKesit"
+        Public Shared ReadOnly Property direk As String = "direk"
+        Public Shared ReadOnly Property direkhatetiketi As String = "direkhatetiketi"
+        Public Shared ReadOnly Property DivCaper As String = "DivCaper"
+        Public Shared ReadOnly Property DokuzBoru As String = "DokuzBoru"
+        Public Shared ReadOnly Property DortBoru As String = "DortBoru"
+        Public Shared ReadOnly Property enerjilidirekhatetiketi As String = "enerjilidirekhatetiketi"
+        Public Shared ReadOnly Property HatTipiEtiketJumaText As String = "HatTipiEtiketJumaText"
+        Public Shared ReadOnly Property IkiBoru As String = "IkiBoru"
+        Public Shared ReadOnly Property OnBesBoru As String = "OnBesBoru"
+        Public Shared ReadOnly Property OnBirBoru As String = "OnBirBoru"
+        Public Shared ReadOnly Property OnBoru As String = "OnBoru"
+        Public Shared ReadOnly Property OnDortBoru As String = "OnDortBoru"
+        Public Shared ReadOnly Property OneBoru As String = "OneBoru"
+        Public Shared ReadOnly Property OnIkiBoru As String = "OnIkiBoru"
+        Public Shared ReadOnly Property OnUcBoru As String = "OnUcBoru"
+        Public Shared ReadOnly Property PointChar As String = "PointChar"
+        Public Shared ReadOnly Property SekizBoru As String = "SekizBoru"
+        Public Shared ReadOnly Property UcBoru As String = "UcBoru"
+        Public Shared ReadOnly Property YediBoru As String = "YediBoru"
+    End Class
+End Namespace

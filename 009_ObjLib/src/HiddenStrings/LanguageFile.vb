@@ -1,0 +1,21 @@
+' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key.
+Public NotInheritable Class LanguageFile
+    Public Shared ReadOnly Property ActionString As String = "ActionString"
+    Public Shared ReadOnly Property AdjustDisplayScale As String = "AdjustDisplayScale"
+    Public Shared ReadOnly Property Apply As String = "Apply"
+    Public Shared ReadOnly Property Cancel As String = "Cancel"
+    Public Shared ReadOnly Property CurrentLineWeight As String = "CurrentLineWeight"
+    Public Shared ReadOnly Property DefaultLWT As String = "DefaultLWT"
+    Public Shared ReadOnly Property DefaultLWTValue As String = "DefaultLWTValue"
+    Public Shared ReadOnly Property DefaultStr As String = "DefaultStr"
+    Public Shared ReadOnly Property DisplayLineWeight As String = "DisplayLineWeight"
+    Public Shared ReadOnly Property Inches As String = "Inches"
+    Public Shared ReadOnly Property lineweight As String = "lineweight"
+    Public Shared ReadOnly Property LineWeightsByBlock As String = "LineWeightsByBlock"
+    Public Shared ReadOnly Property LineWeightsByLayer As String = "LineWeightsByLayer"
+    Public Shared ReadOnly Property LineWeightsDefault As String = "LineWeightsDefault"
+    Public Shared ReadOnly Property LineweightSettings As String = "LineweightSettings"
+    Public Shared ReadOnly Property LineWeightsStr As String = "LineWeightsStr"
+    Public Shared ReadOnly Property Milimeter As String = "Milimeter"
+    Public Shared ReadOnly Property Units As String = "Units"
+End Class

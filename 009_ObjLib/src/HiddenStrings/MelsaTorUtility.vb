@@ -1,0 +1,33 @@
+' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key.
+Public NotInheritable Class MelsaTorUtility
+    Public NotInheritable Class SelA
+        Public Shared ReadOnly Property AEXExcelExportBlockName As String = "AEXExcelExportBlockName"
+        Public Shared ReadOnly Property AEXExcelExportBlockPatternType As String = "AEXExcelExportBlockPatternType"
+        Public Shared ReadOnly Property AEXExcelExportBlockPatternTypeRanzaAyrı As String = "AEXExcelExportBlockPatternTypeRanzaAyrı"
+        Public Shared ReadOnly Property AEXExcelExportBlockPatternTypeRanzaBirlikte As String = "AEXExcelExportBlockPatternTypeRanzaBirlikte"
+        Public Shared ReadOnly Property AEXExcelPatternCatıBlokIsmi As String = "AEXExcelPatternCatıBlokIsmi"
+        Public Shared ReadOnly Property AEXExcelPatternCatıMontajBlokIsmi As String = "AEXExcelPatternCatıMontajBlokIsmi"
+        Public Shared ReadOnly Property AEXExcelPatternDetay As String = "AEXExcelPatternDetay"
+        Public Shared ReadOnly Property AEXExcelPatternSagBlokIsmi As String = "AEXExcelPatternSagBlokIsmi"
+        Public Shared ReadOnly Property AEXExcelPatternSagBlokIsmiDemontaj As String = "AEXExcelPatternSagBlokIsmiDemontaj"
+        Public Shared ReadOnly Property AEXExcelPatternSagBlokIsmiDemontajIPE As String = "AEXExcelPatternSagBlokIsmiDemontajIPE"
+        Public Shared ReadOnly Property AEXExcelPatternSolBlokIsmi As String = "AEXExcelPatternSolBlokIsmi"
+        Public Shared ReadOnly Property AEXExcelPatternYanBoguBlokIsmi As String = "AEXExcelPatternYanBoguBlokIsmi"
+        Public Shared ReadOnly Property AEXExcelPlanHesaplaTipi As String = "AEXExcelPlanHesaplaTipi"
+        Public Shared ReadOnly Property AEXMontaj As String = "AEXMontaj"
+        Public Shared ReadOnly Property DrawAttachedIDStr As String = "DrawAttachedIDStr"
+        Public Shared ReadOnly Property DrawDeleteStr As String = "DrawDeleteStr"
+        Public Shared ReadOnly Property DrawDrStr As String = "DrawDrStr"
+        Public Shared ReadOnly Property DrawRemoveStr As String = "DrawRemoveStr"
+        Public Shared ReadOnly Property ProfilePresetA As String = "ProfilePresetA"
+        Public Shared ReadOnly Property ProfilePresetC As String = "ProfilePresetC"
+        Public Shared ReadOnly Property ProfilePresetInP As String = "ProfilePresetInP"
+        Public Shared ReadOnly Property ProfilePresetU As String = "ProfilePresetU"
+        Public Shared ReadOnly Property ProfilePresetZ As String = "ProfilePresetZ"
+        Public Shared ReadOnly Property StrDemonajdanMontaj As String = "StrDemonajdanMontaj"
+        Public Shared ReadOnly Property StrIPE_Boyu As String = "StrIPE_Boyu"
+        Public Shared ReadOnly Property StrMevcut As String = "StrMevcut"
+        Public Shared ReadOnly Property StrMontaj As String = "StrMontaj"
+        Public Shared ReadOnly Property StrSpace As String = "StrSpace"
+    End Class
+End Class

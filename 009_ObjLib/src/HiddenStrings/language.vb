@@ -1,0 +1,42 @@
+' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key.
+Public NotInheritable Class language
+    Public Shared ReadOnly Property bolge_no As String = "bolge_no"
+    Public Shared ReadOnly Property bolge_sinifina_kadar_yuklenecek As String = "bolge_sinifina_kadar_yuklenecek"
+    Public Shared ReadOnly Property direk_no As String = "direk_no"
+    Public Shared ReadOnly Property elektrik_alan_siddeti As String = "elektrik_alan_siddeti"
+    Public Shared ReadOnly Property evet_istiyor_musunuz As String = "evet_istiyor_musunuz"
+    Public Shared ReadOnly Property kalite_kontrol As String = "kalite_kontrol"
+    Public Shared ReadOnly Property onayla As String = "onayla"
+    Public Shared ReadOnly Property ortalama_saha_siddeti_kv_m As String = "ortalama_saha_siddeti_kv_m"
+    Public Shared ReadOnly Property profil_sorunlari As String = "profil_sorunlari"
+    Public Shared ReadOnly Property profil_ytetmedi_hic_bir_sorun_tespit_edilmedi As String = "profil_ytetmedi_hic_bir_sorun_tespit_edilmedi"
+    Public Shared ReadOnly Property proje_burada_gosteriliyor As String = "proje_burada_gosteriliyor"
+    Public Shared ReadOnly Property satir_sonu_savlar As String = "satir_sonu_savlar"
+    Public Shared ReadOnly Property SettingsColor_ActiveText As String = "SettingsColor_ActiveText"
+    Public Shared ReadOnly Property SettingsColor_ActiveTextBackground As String = "SettingsColor_ActiveTextBackground"
+    Public Shared ReadOnly Property SettingsColor_AutoTrackVector As String = "SettingsColor_AutoTrackVector"
+    Public Shared ReadOnly Property SettingsColor_background As String = "SettingsColor_background"
+    Public Shared ReadOnly Property SettingsColor_CommandOptionBackground As String = "SettingsColor_CommandOptionBackground"
+    Public Shared ReadOnly Property SettingsColor_CommandOptionHighlight As String = "SettingsColor_CommandOptionHighlight"
+    Public Shared ReadOnly Property SettingsColor_CommandOptionKeyword As String = "SettingsColor_CommandOptionKeyword"
+    Public Shared ReadOnly Property SettingsColor_crosshair As String = "SettingsColor_crosshair"
+    Public Shared ReadOnly Property SettingsColor_DraftingTooltip As String = "SettingsColor_DraftingTooltip"
+    Public Shared ReadOnly Property SettingsColor_DraftingTooltipBackground As String = "SettingsColor_DraftingTooltipBackground"
+    Public Shared ReadOnly Property SettingsColor_DynamicDimLines As String = "SettingsColor_DynamicDimLines"
+    Public Shared ReadOnly Property SettingsColor_GridAxisLine As String = "SettingsColor_GridAxisLine"
+    Public Shared ReadOnly Property SettingsColor_GridMajorLine As String = "SettingsColor_GridMajorLine"
+    Public Shared ReadOnly Property SettingsColor_GridMinorLine As String = "SettingsColor_GridMinorLine"
+    Public Shared ReadOnly Property SettingsColor_Historybackground As String = "SettingsColor_Historybackground"
+    Public Shared ReadOnly Property SettingsColor_HistoryText As String = "SettingsColor_HistoryText"
+    Public Shared ReadOnly Property SettingsColor_Paperbackground As String = "SettingsColor_Paperbackground"
+    Public Shared ReadOnly Property SettingsColor_SnapMarker As String = "SettingsColor_SnapMarker"
+    Public Shared ReadOnly Property SettingsColor_TemporaryInfoBackground As String = "SettingsColor_TemporaryInfoBackground"
+    Public Shared ReadOnly Property SettingsColor_TemporaryInfoText As String = "SettingsColor_TemporaryInfoText"
+    Public Shared ReadOnly Property statik_hesap_bilgileri As String = "statik_hesap_bilgileri"
+    Public NotInheritable Class Items
+        Public Shared ReadOnly Property cError As String = "cError"
+    End Class
+    Public NotInheritable Class Mesaj
+        Public Shared ReadOnly Property hataolustu As String = "hataolustu"
+    End Class
+End Class
