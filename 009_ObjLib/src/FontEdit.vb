@@ -182,4 +182,14 @@ Public Class FontEdit
         SaveSetting(vbDcmdProjectName, "2566", "2567", FontEditHeight.Text)
         SaveSetting(vbDcmdProjectName, "2566", "2568", FontEditRotation.Text)
     End Sub
+#Region "Sabitler"
+    ' The decimal comma typed in the boxes is turned into the dot that the conversion to Double reads.
+    Private Const vbDcmdComma As String = ","
+    Private Const vbDcmdNokta As String = "."
+    ' Placeholders: each holds its own name.
+    Private Const vbDcmdYazitipiST As String = "vbDcmdYazitipiST"
+    Private Const vbDcmdpusulaST As String = "vbDcmdpusulaST"
+    Private Const vbDcmdProjectName As String = "vbDcmdProjectName"
+    Private Const vbDcmdCmdModeIcinOk As String = "vbDcmdCmdModeIcinOk"
+#End Region
 End Class

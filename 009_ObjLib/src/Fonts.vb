@@ -65,7 +65,7 @@ Imports Tao.OpenGl
             gl.glBegin(gl.GL_LINES)
             If ObliqAngle = 0.0 Then
                 For i = 0 To Contours(1).SegmentPtler.Count - 1
-                    gl.glVertex2f(Contours(1).SegmentPtler.Item(i).X * fontSize + asx, Contours(1).SegmentPtler.Item(i).Y * fontSize + asy)
+                    gl.glVertex2f(Contours(1).SegmentPtler(i).X * fontSize + asx, Contours(1).SegmentPtler(i).Y * fontSize + asy)
                 Next
             Else
                 ' ObliqAngle is in radians. Each point moves right by its scaled height times tan.
@@ -73,7 +73,7 @@ Imports Tao.OpenGl
                 ' shifts x by about 2.03.
                 Dim tang As Double = Math.Tan(ObliqAngle)
                 For i = 0 To Contours(1).SegmentPtler.Count - 1
-                    gl.glVertex2f(Contours(1).SegmentPtler.Item(i).X * fontSize + asx + Contours(1).SegmentPtler.Item(i).Y * fontSize * tang, Contours(1).SegmentPtler.Item(i).Y * fontSize + asy)
+                    gl.glVertex2f(Contours(1).SegmentPtler(i).X * fontSize + asx + Contours(1).SegmentPtler(i).Y * fontSize * tang, Contours(1).SegmentPtler(i).Y * fontSize + asy)
                 Next
             End If
             gl.glEnd()
@@ -83,9 +83,9 @@ Imports Tao.OpenGl
             If ObliqAngle = 0 Then
                 gl.glBegin(gl.GL_TRIANGLES)
                 For i = 0 To triangles.Count - 1
-                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler.Item(triangles(i).P1)
-                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler.Item(triangles(i).P2)
-                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler.Item(triangles(i).P3)
+                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler(triangles(i).P1)
+                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler(triangles(i).P2)
+                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler(triangles(i).P3)
                     gl.glVertex2f(pt1.X * fontSize + asx, pt1.Y * fontSize + asy)
                     gl.glVertex2f(pt2.X * fontSize + asx, pt2.Y * fontSize + asy)
                     gl.glVertex2f(pt3.X * fontSize + asx, pt3.Y * fontSize + asy)
@@ -95,9 +95,9 @@ Imports Tao.OpenGl
                 Dim tang As Double = Math.Tan(ObliqAngle)
                 gl.glBegin(gl.GL_TRIANGLES)
                 For i = 0 To triangles.Count - 1
-                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler.Item(triangles(i).P1)
-                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler.Item(triangles(i).P2)
-                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler.Item(triangles(i).P3)
+                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler(triangles(i).P1)
+                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler(triangles(i).P2)
+                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler(triangles(i).P3)
                     gl.glVertex2f(pt1.X * fontSize + asx + pt1.Y * fontSize * tang, pt1.Y * fontSize + asy)
                     gl.glVertex2f(pt2.X * fontSize + asx + pt2.Y * fontSize * tang, pt2.Y * fontSize + asy)
                     gl.glVertex2f(pt3.X * fontSize + asx + pt3.Y * fontSize * tang, pt3.Y * fontSize + asy)
@@ -123,10 +123,10 @@ Imports Tao.OpenGl
                 ' Steps by 2 over endpoint pairs. Stopping at Count - 2 keeps i + 1 in range when
                 ' the count is odd.
                 For i = 0 To Contours(1).SegmentPtler.Count - 2 Step 2
-                    x1 = (Contours(1).SegmentPtler.Item(i).X * fontSize + asx) * scale1.X
-                    y1 = (Contours(1).SegmentPtler.Item(i).Y * fontSize + asy) * scale1.Y
-                    x3 = (Contours(1).SegmentPtler.Item(i + 1).X * fontSize + asx) * scale1.X
-                    y3 = (Contours(1).SegmentPtler.Item(i + 1).Y * fontSize + asy) * scale1.Y
+                    x1 = (Contours(1).SegmentPtler(i).X * fontSize + asx) * scale1.X
+                    y1 = (Contours(1).SegmentPtler(i).Y * fontSize + asy) * scale1.Y
+                    x3 = (Contours(1).SegmentPtler(i + 1).X * fontSize + asx) * scale1.X
+                    y3 = (Contours(1).SegmentPtler(i + 1).Y * fontSize + asy) * scale1.Y
 
                     gr.DrawLine(pen1, New System.Drawing.PointF(x1, -y1), New System.Drawing.PointF(x3, -y3))
                 Next
@@ -134,10 +134,10 @@ Imports Tao.OpenGl
                 Dim tang As Double = Math.Tan(ObliqAngle)
                 Dim x1, y1, x3, y3 As Double
                 For i = 0 To Contours(1).SegmentPtler.Count - 2 Step 2
-                    x1 = (Contours(1).SegmentPtler.Item(i).X * fontSize + asx + Contours(1).SegmentPtler.Item(i).Y * fontSize * tang) * scale1.X
-                    y1 = (Contours(1).SegmentPtler.Item(i).Y * fontSize + asy) * scale1.Y
-                    x3 = (Contours(1).SegmentPtler.Item(i + 1).X * fontSize + asx + Contours(1).SegmentPtler.Item(i + 1).Y * fontSize * tang) * scale1.X
-                    y3 = (Contours(1).SegmentPtler.Item(i + 1).Y * fontSize + asy) * scale1.Y
+                    x1 = (Contours(1).SegmentPtler(i).X * fontSize + asx + Contours(1).SegmentPtler(i).Y * fontSize * tang) * scale1.X
+                    y1 = (Contours(1).SegmentPtler(i).Y * fontSize + asy) * scale1.Y
+                    x3 = (Contours(1).SegmentPtler(i + 1).X * fontSize + asx + Contours(1).SegmentPtler(i + 1).Y * fontSize * tang) * scale1.X
+                    y3 = (Contours(1).SegmentPtler(i + 1).Y * fontSize + asy) * scale1.Y
                     gr.DrawLine(pen1, New System.Drawing.PointF(x1, -y1), New System.Drawing.PointF(x3, -y3))
                 Next
             End If
@@ -146,9 +146,9 @@ Imports Tao.OpenGl
         If triangles.Count > 1 Then
             If ObliqAngle = 0.0 Then
                 For i = 0 To triangles.Count - 1
-                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler.Item(triangles(i).P1)
-                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler.Item(triangles(i).P2)
-                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler.Item(triangles(i).P3)
+                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler(triangles(i).P1)
+                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler(triangles(i).P2)
+                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler(triangles(i).P3)
                     Dim tri(2) As System.Drawing.PointF
                     ' Pan is subtracted after scaling, so panpt is in page units, not glyph units.
                     tri(0) = New System.Drawing.PointF((pt1.X * fontSize + asx) * scale1.X - panpt.X, ((pt1.Y * fontSize + asy) * scale1.Y - panpt.Y) * -1)
@@ -160,9 +160,9 @@ Imports Tao.OpenGl
             Else
                 Dim tang As Double = Math.Tan(ObliqAngle)
                 For i = 0 To triangles.Count - 1
-                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler.Item(triangles(i).P1)
-                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler.Item(triangles(i).P2)
-                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler.Item(triangles(i).P3)
+                    pt1 = Contours(triangles(i).P1_Obj).SegmentPtler(triangles(i).P1)
+                    pt2 = Contours(triangles(i).P2_Obj).SegmentPtler(triangles(i).P2)
+                    pt3 = Contours(triangles(i).P3_Obj).SegmentPtler(triangles(i).P3)
                     Dim tri(2) As System.Drawing.PointF
                     tri(0) = New System.Drawing.PointF(((pt1.X * fontSize + asx + pt1.Y * fontSize * tang) * scale1.X - panpt.X), ((pt1.Y * fontSize + asy) * scale1.Y - panpt.Y) * -1)
                     tri(1) = New System.Drawing.PointF(((pt2.X * fontSize + asx + pt2.Y * fontSize * tang) * scale1.X - panpt.X), ((pt2.Y * fontSize + asy) * scale1.Y - panpt.Y) * -1)
@@ -179,7 +179,7 @@ Imports Tao.OpenGl
             gl.glBegin(gl.GL_LINE_LOOP)
             For i = 0 To Contours(k).SegmentPtler.Count - 1
                 ' Z is added unscaled, so depth does not change with fontSize.
-                gl.glVertex3f(Contours(k).SegmentPtler.Item(i).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(i).Y * fc + Me.y, Contours(k).SegmentPtler.Item(i).Z + Me.z)
+                gl.glVertex3f(Contours(k).SegmentPtler(i).X * fc + Me.x + x2, Contours(k).SegmentPtler(i).Y * fc + Me.y, Contours(k).SegmentPtler(i).Z + Me.z)
             Next
             gl.glEnd()
         Next
@@ -196,9 +196,9 @@ Imports Tao.OpenGl
             gl.glBegin(gl.GL_TRIANGLES)
             Dim pt1, pt2, pt3 As Vector
             For i = 1 To triangles.Count - 1
-                pt1 = Contours(triangles(i).P1_Obj).SegmentPtler.Item(triangles(i).P1)
-                pt2 = Contours(triangles(i).P2_Obj).SegmentPtler.Item(triangles(i).P2)
-                pt3 = Contours(triangles(i).P3_Obj).SegmentPtler.Item(triangles(i).P3)
+                pt1 = Contours(triangles(i).P1_Obj).SegmentPtler(triangles(i).P1)
+                pt2 = Contours(triangles(i).P2_Obj).SegmentPtler(triangles(i).P2)
+                pt3 = Contours(triangles(i).P3_Obj).SegmentPtler(triangles(i).P3)
                 gl.glVertex2f(pt1.X * fontSize + x2, pt1.Y * fontSize + y2)
                 gl.glVertex2f(pt2.X * fontSize + x2, pt2.Y * fontSize + y2)
                 gl.glVertex2f(pt3.X * fontSize + x2, pt3.Y * fontSize + y2)
@@ -217,10 +217,10 @@ Imports Tao.OpenGl
                     gl.glBegin(gl.GL_POLYGON)
                     ' Each wall is a quad: top of point i, bottom of point i, bottom of the next
                     ' point, top of the next point.
-                    gl.glVertex3f(Contours(k).SegmentPtler.Item(i).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(i).Z + Me.z + Me.Font3DHight)
-                    gl.glVertex3f(Contours(k).SegmentPtler.Item(i).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(i).Z + Me.z)
-                    gl.glVertex3f(Contours(k).SegmentPtler.Item(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(next1).Z + Me.z)
-                    gl.glVertex3f(Contours(k).SegmentPtler.Item(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(next1).Z + Me.z + Me.Font3DHight)
+                    gl.glVertex3f(Contours(k).SegmentPtler(i).X * fc + Me.x + x2, Contours(k).SegmentPtler(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(i).Z + Me.z + Me.Font3DHight)
+                    gl.glVertex3f(Contours(k).SegmentPtler(i).X * fc + Me.x + x2, Contours(k).SegmentPtler(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(i).Z + Me.z)
+                    gl.glVertex3f(Contours(k).SegmentPtler(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(next1).Z + Me.z)
+                    gl.glVertex3f(Contours(k).SegmentPtler(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(next1).Z + Me.z + Me.Font3DHight)
                     gl.glEnd()
                 Next
             Next
@@ -239,10 +239,10 @@ Imports Tao.OpenGl
                             next1 = 0
                         End If
                         gl.glBegin(gl.GL_POLYGON)
-                        gl.glVertex3f(Contours(k).SegmentPtler.Item(i).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(i).Z + Me.z + Me.Font3DHight)
-                        gl.glVertex3f(Contours(k).SegmentPtler.Item(i).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(i).Z + Me.z)
-                        gl.glVertex3f(Contours(k).SegmentPtler.Item(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(next1).Z + Me.z)
-                        gl.glVertex3f(Contours(k).SegmentPtler.Item(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler.Item(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler.Item(next1).Z + Me.z + Me.Font3DHight)
+                        gl.glVertex3f(Contours(k).SegmentPtler(i).X * fc + Me.x + x2, Contours(k).SegmentPtler(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(i).Z + Me.z + Me.Font3DHight)
+                        gl.glVertex3f(Contours(k).SegmentPtler(i).X * fc + Me.x + x2, Contours(k).SegmentPtler(i).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(i).Z + Me.z)
+                        gl.glVertex3f(Contours(k).SegmentPtler(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(next1).Z + Me.z)
+                        gl.glVertex3f(Contours(k).SegmentPtler(next1).X * fc + Me.x + x2, Contours(k).SegmentPtler(next1).Y * fc + Me.y + +y2, Contours(k).SegmentPtler(next1).Z + Me.z + Me.Font3DHight)
                         gl.glEnd()
                     Next
                 Next
@@ -266,12 +266,12 @@ Imports Tao.OpenGl
         BBox2.Y = -100000000000.0
         For k = 1 To Contours.Count - 1
             For j = 0 To Contours(k).SegmentPtler.Count - 1
-                If Contours(k).SegmentPtler.Item(j).X < BBox1.X Then BBox1.X = Contours(k).SegmentPtler.Item(j).X
-                If Contours(k).SegmentPtler.Item(j).Y < BBox1.Y Then BBox1.Y = Contours(k).SegmentPtler.Item(j).Y
+                If Contours(k).SegmentPtler(j).X < BBox1.X Then BBox1.X = Contours(k).SegmentPtler(j).X
+                If Contours(k).SegmentPtler(j).Y < BBox1.Y Then BBox1.Y = Contours(k).SegmentPtler(j).Y
             Next
             For j = 0 To Contours(k).SegmentPtler.Count - 1
-                If Contours(k).SegmentPtler.Item(j).X > BBox2.X Then BBox2.X = Contours(k).SegmentPtler.Item(j).X
-                If Contours(k).SegmentPtler.Item(j).Y > BBox2.Y Then BBox2.Y = Contours(k).SegmentPtler.Item(j).Y
+                If Contours(k).SegmentPtler(j).X > BBox2.X Then BBox2.X = Contours(k).SegmentPtler(j).X
+                If Contours(k).SegmentPtler(j).Y > BBox2.Y Then BBox2.Y = Contours(k).SegmentPtler(j).Y
             Next
         Next
         asx = Math.Abs(BBox1.X - BBox2.X)

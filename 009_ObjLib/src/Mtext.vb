@@ -73,7 +73,7 @@ Public Class Mtext
         ' so it must come after they are assigned.
         Me.RegenTextData()
 
-        ColoredEntitiesAdd(Me)
+        Helpers.RegisterEntity(Me)
 
     End Sub
     Public Overrides Sub Draw()
@@ -1301,7 +1301,7 @@ ExitProc1:
         harfwidth = 0.0
         ' The click is turned into the entity's unrotated frame so it can be compared with line
         ' widths.
-        value0 = KarTransformation(p1 - Me.Origin, New Vector(0.0, 0.0, 1.0), -Me.Rotation * Math.PI / 180.0)
+        value0 = Helpers.RotatePoint(p1 - Me.Origin, New Vector(0.0, 0.0, 1.0), -Me.Rotation * Math.PI / 180.0)
 
         cx = 0.0
         Dim str() As String = Me.UnformattedText.Split(CChar(Chr(13)))
@@ -1409,16 +1409,16 @@ ExitProc1:
                 ' no = 0 always puts the chosen beam(s) at 0. beamm 1 sets BeamPos, 2 sets
                 ' BeamPos2, 3 sets both. The return is always BeamPos.
                 If no = 0 Then
-                    p2 = KarTransformation(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
-                    Dim p3 As Vector = KarTransformation(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    p2 = Helpers.RotatePoint(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    Dim p3 As Vector = Helpers.RotatePoint(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
                     If beamm = 1 Then Me.BeamPos = 0
                     If beamm = 2 Then Me.BeamPos2 = 0
                     If beamm = 3 Then Me.BeamPos = 0 : BeamPos2 = 0
 
                     Return Me.BeamPos
                 ElseIf CurrenChar = no Then
-                    p2 = KarTransformation(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
-                    Dim p3 As Vector = KarTransformation(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    p2 = Helpers.RotatePoint(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    Dim p3 As Vector = Helpers.RotatePoint(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
                     If beamm = 1 Then Me.BeamPos = CurrenChar
                     If beamm = 2 Then Me.BeamPos2 = CurrenChar
                     If beamm = 3 Then Me.BeamPos = CurrenChar : BeamPos2 = CurrenChar
@@ -1466,7 +1466,7 @@ ExitProc1:
                 Next i
                 Dim dpt5 As Vector
                 ' The drag is turned into the entity's frame so corner edits follow the text axes.
-                dpt5 = KarTransformation(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
+                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     ' Each corner grip moves its own point fully and its two neighbours along one
                     ' axis only, keeping the box rectangular.
@@ -1515,7 +1515,7 @@ ExitProc1:
                 gripindex1 = GripNo - 4
                 gripindex2 = GripNo - 3
                 If GripNo = 8 Then gripindex2 = 1
-                dpt5 = KarTransformation(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
+                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     ' Axis and sign are paired so that the product moves the edge by the drag's
                     ' component along that axis.
@@ -1574,7 +1574,7 @@ ExitProc1:
                     dummypoints(i) = textobj0.Points(i)
                 Next i
                 Dim dpt5 As Vector
-                dpt5 = KarTransformation(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
+                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     Case 1
                         dummypoints(0) += New Vector(dpt5.X, dpt5.Y, 0.0)
@@ -1612,7 +1612,7 @@ ExitProc1:
                 gripindex1 = GripNo - 4
                 gripindex2 = GripNo - 3
                 If GripNo = 8 Then gripindex2 = 1
-                dpt5 = KarTransformation(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
+                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     Case 5
                         genislikeksen = New Vector(0, -1, 0)
@@ -1640,7 +1640,7 @@ ExitProc1:
         ' Aci is in radians while Angle.Z is in degrees. Origin and Angle are put back after the
         ' preview.
         Dim dp As Vector = Me.Origin - p1
-        Dim pts As Vector = KarTransformation(dp, EksenPt2, Aci) + p1
+        Dim pts As Vector = Helpers.RotatePoint(dp, EksenPt2, Aci) + p1
         Dim origin0 As New Vector(Me.Origin.X, Me.Origin.Y, Me.Origin.Z)
         Me.Origin = pts
         Dim angle0 As Vector = New Vector(Me.Angle.X, Me.Angle.Y, Me.Angle.Z)
@@ -1652,7 +1652,7 @@ ExitProc1:
     Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim tempvektor As New Vector(1, 0, 0)
         Dim dp As Vector = Me.Origin - p1
-        Dim pts As Vector = KarTransformation(dp, EksenPt2, Aci) + p1
+        Dim pts As Vector = Helpers.RotatePoint(dp, EksenPt2, Aci) + p1
         ' BBoxupdate runs before regen so the display list is built from the new Points.
         Me.Origin = pts
         Me.Angle.Z += Aci * 180.0 / Math.PI
@@ -1705,7 +1705,7 @@ ExitProc1:
 
         translatevektor = New Vector(1, 0, 0)
         translatevektor2 = (kesisimnoktasi1 - kesisimnoktasi).norm
-        rot1 = AngleBetween(translatevektor, translatevektor2)
+        rot1 = GetAngle(translatevektor, translatevektor2)
         Me.Angle.Z = rot1 - Me.Angle.Z
         Me.Origin = kesisimnoktasi
         ' Only one full turn is removed, so angles below -720 or above 720 stay outside this
@@ -1764,7 +1764,7 @@ ExitProc1:
 
         Dim translatevektor As New Vector(1, 0, 0)
         Dim translatevektor2 As Vector = (p00 - kesisimnoktasi).norm
-        Dim rot1 As Double = AngleBetween(translatevektor, translatevektor2)
+        Dim rot1 As Double = GetAngle(translatevektor, translatevektor2)
         Me.Angle.Z = rot1 - Me.Angle.Z
         Me.Origin = kesisimnoktasi
         If Math.Abs(Me.Angle.Z) > 360.0 Then
@@ -1937,5 +1937,93 @@ ExitProc1:
             Me.Layer = CStr(Prop(1))
         End If
     End Sub
+#End Region
+#Region "Sabitler"
+    ' Values that the code beside them fixes: CHR_SPACE is the empty start of every text built up
+    ' here and the no-text test; REPLACE_STRING14 is the word separator that Split(" ") removes and
+    ' the wrap loop puts back; REPLACE_CHR2 is the paragraph mark that Split(Chr(13)) removes and
+    ' each line gets back; FONT_MARK_STRING starts the codes that fontayristir splits on backslash;
+    ' FONT_ENDING_CHR ends the codes that fontayristir splits on ';'.
+    Private Const CHR_SPACE As String = ""
+    Private Const REPLACE_STRING14 As String = " "
+    Private Const REPLACE_CHR2 As String = vbCr
+    Private Const FONT_MARK_STRING As String = "\"
+    Private Const FONT_ENDING_CHR As String = ";"
+    Private Const DECIMAL_SEPERATOR_DOT As String = "."
+    Private Const DECIMAL_SEPERATOR_COMMA As String = ","
+    ' The rest are placeholders: each holds its own name.
+    Private Const RTF_FORMAT_STRING As String = "RTF_FORMAT_STRING"
+    Private Const RTF_FORMAT_STRING1 As String = "RTF_FORMAT_STRING1"
+    Private Const RTF_FORMAT_STRING2 As String = "RTF_FORMAT_STRING2"
+    Private Const REPLACE_STRING As String = "REPLACE_STRING"
+    Private Const REPLACE_STRING1 As String = "REPLACE_STRING1"
+    Private Const REPLACE_STRING2 As String = "REPLACE_STRING2"
+    Private Const REPLACE_STRING3 As String = "REPLACE_STRING3"
+    Private Const REPLACE_STRING5 As String = "REPLACE_STRING5"
+    Private Const REPLACE_STRING7 As String = "REPLACE_STRING7"
+    Private Const REPLACE_STRING9 As String = "REPLACE_STRING9"
+    Private Const REPLACE_STRING10 As String = "REPLACE_STRING10"
+    Private Const REPLACE_STRING11 As String = "REPLACE_STRING11"
+    Private Const REPLACE_STRING12 As String = "REPLACE_STRING12"
+    Private Const REPLACE_STRING13 As String = "REPLACE_STRING13"
+    Private Const REPLACE_STRING16 As String = "REPLACE_STRING16"
+    Private Const REPLACE_CODE_1 As String = "REPLACE_CODE_1"
+    Private Const REPLACE_CODE_2 As String = "REPLACE_CODE_2"
+    Private Const REPLACE_CODE_3 As String = "REPLACE_CODE_3"
+    Private Const REPLACE_CODE_4 As String = "REPLACE_CODE_4"
+    Private Const REPLACE_CODE_5 As String = "REPLACE_CODE_5"
+    Private Const REPLACE_CODE_6 As String = "REPLACE_CODE_6"
+    Private Const REPLACE_CHR0 As String = "REPLACE_CHR0"
+    Private Const REPLACE_CHR1 As String = "REPLACE_CHR1"
+    Private Const REPLACE_CHR3 As String = "REPLACE_CHR3"
+    Private Const REPLACE_CHR7 As String = "REPLACE_CHR7"
+    Private Const REPLACE_CHR8 As String = "REPLACE_CHR8"
+    Private Const REPLACE_CHR9 As String = "REPLACE_CHR9"
+    Private Const FONT_MARK_STRING2 As String = "FONT_MARK_STRING2"
+    Private Const FONT_iSTYLE_SELECTOR As String = "FONT_iSTYLE_SELECTOR"
+    Private Const FONT_CHR As String = "FONT_CHR"
+    Private Const LONG_CODE_MARK_STRING As String = "LONG_CODE_MARK_STRING"
+    Private Const FONT_NO_ECONOMIC As String = "FONT_NO_ECONOMIC"
+    Private Const FONT_BOLD_STYLE As String = "FONT_BOLD_STYLE"
+    Private Const FONT_COMMAND_A As String = "FONT_COMMAND_A"
+    Private Const FONT_COMMAND_C As String = "FONT_COMMAND_C"
+    Private Const FONT_COMMAND_COLOR As String = "FONT_COMMAND_COLOR"
+    Private Const FONT_COMMAND_D As String = "FONT_COMMAND_D"
+    Private Const FONT_COMMAND_D1 As String = "FONT_COMMAND_D1"
+    Private Const FONT_COMMAND_E As String = "FONT_COMMAND_E"
+    Private Const FONT_COMMAND_F As String = "FONT_COMMAND_F"
+    Private Const FONT_COMMAND_F1 As String = "FONT_COMMAND_F1"
+    Private Const FONT_COMMAND_H As String = "FONT_COMMAND_H"
+    Private Const FONT_COMMAND_HEIGHT As String = "FONT_COMMAND_HEIGHT"
+    Private Const FONT_COMMAND_HEIGHT_END As String = "FONT_COMMAND_HEIGHT_END"
+    Private Const FONT_COMMAND_K As String = "FONT_COMMAND_K"
+    Private Const FONT_COMMAND_STRIKE As String = "FONT_COMMAND_STRIKE"
+    Private Const FONT_COMMANDswitch_A As String = "FONT_COMMANDswitch_A"
+    Private Const FONT_COMMANDswitch_B As String = "FONT_COMMANDswitch_B"
+    Private Const FONT_COMMANDswitch_C As String = "FONT_COMMANDswitch_C"
+    Private Const FONT_COMMANDswitch_D As String = "FONT_COMMANDswitch_D"
+    Private Const FONT_COMMANDswitch_D1 As String = "FONT_COMMANDswitch_D1"
+    Private Const FONT_COMMANDswitch_E As String = "FONT_COMMANDswitch_E"
+    Private Const FONT_COMMANDswitch_E1 As String = "FONT_COMMANDswitch_E1"
+    Private Const FONT_COMMANDswitch_F As String = "FONT_COMMANDswitch_F"
+    Private Const FONT_COMMANDswitch_G As String = "FONT_COMMANDswitch_G"
+    Private Const FONT_COMMANDswitch_G1 As String = "FONT_COMMANDswitch_G1"
+    Private Const FONT_COMMANDswitch_H As String = "FONT_COMMANDswitch_H"
+    Private Const FONT_COMMANDswitch_H1 As String = "FONT_COMMANDswitch_H1"
+    Private Const FONT_COMMANDswitch_I As String = "FONT_COMMANDswitch_I"
+    Private Const FONT_COMMANDswitch_J As String = "FONT_COMMANDswitch_J"
+    Private Const FONT_COMMANDswitch_J1 As String = "FONT_COMMANDswitch_J1"
+    Private Const FONT_COMMANDswitch_K As String = "FONT_COMMANDswitch_K"
+    Private Const FONT_SEPERATOR_CHR As String = "FONT_SEPERATOR_CHR"
+    Private Const FONT_SEPERATOR_CHR2 As String = "FONT_SEPERATOR_CHR2"
+    Private Const FONT_SEPERATOR_CHR3 As String = "FONT_SEPERATOR_CHR3"
+    Private Const FONT_SEPERATOR_CHR4 As String = "FONT_SEPERATOR_CHR4"
+    Private Const FONT_ACTIVE_CHR As String = "FONT_ACTIVE_CHR"
+    Private Const FONT_UKRF_STRING As String = "FONT_UKRF_STRING"
+    Private Const FONT_UKRF_STRING2 As String = "FONT_UKRF_STRING2"
+    Private Const FONT_UZUNKTXTN As String = "FONT_UZUNKTXTN"
+    Private Const FONT_UZUNKTXTNOP As String = "FONT_UZUNKTXTNOP"
+    Private Const C1 As String = "C1"
+    Private Const newLayerName As String = "newLayerName"
 #End Region
 End Class

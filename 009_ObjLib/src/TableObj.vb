@@ -558,4 +558,21 @@ Public Class TableObj
         If Prop(1).ToString <> FindLanguage() Then Layer = Prop(1)
 
     End Sub
+#Region "Sabitler"
+    ' Placeholders: each holds its own name.
+    Private Const DefaultFontName As String = "DefaultFontName"
+    Private Const DefaultText As String = "DefaultText"
+    Private Shared Function CellKeySeparator() As String
+        Return "CellKeySeparator"
+    End Function
+    Private Shared Function ExeScale() As String
+        Return "ExeScale"
+    End Function
+    Private Shared Function ExeFont() As String
+        Return "ExeFont"
+    End Function
+    Private Shared Function FindLanguage() As String
+        Return "FindLanguage"
+    End Function
+#End Region
 End Class

@@ -1041,7 +1041,7 @@ Public Class TextObj : Inherits Entity
 
         p1 = New Vector(1, 0, 0)
         p2 = (np2 - np).norm
-        Dim nangle As Double = Helpers.AngleBetween(p1, p2)
+        Dim nangle As Double = GetAngle(p1, p2)
 
         Angle.Z = nangle - Angle.Z
         Origin = np
@@ -1100,7 +1100,7 @@ Public Class TextObj : Inherits Entity
 
         p1 = New Vector(1, 0, 0)
         p2 = (np2 - np).norm
-        Dim nangle As Double = Helpers.AngleBetween(p1, p2)
+        Dim nangle As Double = GetAngle(p1, p2)
 
         Angle.Z = nangle - Angle.Z
         Origin = np

@@ -685,4 +685,10 @@ Public Class YeniFontimportClass
         Next
         Return False
     End Function
+    ''' <summary>
+    ''' Placement mode handed to a new glyph (Fonts.TypeAlt).
+    ''' </summary>
+    Private Enum InsertMode
+        Normal = 0
+    End Enum
 End Class

@@ -1,0 +1,11 @@
+Partial Public Class TextStylesInfo
+    ''' <summary>
+    ''' Key in FontCollections of the font drawn when a style's own font is not loaded: "DefaultFont"
+    ''' when it is there, otherwise "FallbackFont", the same choice SaveFileClass0 makes when it reads
+    ''' text styles.
+    ''' </summary>
+    Public Shared Function getdefaultfont() As String
+        If FontCollections.Contains("DefaultFont") Then Return "DefaultFont"
+        Return "FallbackFont"
+    End Function
+End Class
