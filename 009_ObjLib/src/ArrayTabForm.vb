@@ -285,6 +285,76 @@ Public Class ArrayTabForm
         Arrayform = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Builds the array the preview shows: every selected entity is cloned, each clone gets its
+    ''' own GL list and handle and goes on the original's layer. Rectangular copies are moved by the
+    ''' row offset along X and the column offset along Y, skipping the (0,0) cell of the originals.
+    ''' Polar copies are turned about PolarCenterPoint in steps of the fill angle divided by the
+    ''' number of items; a copy a whole turn round would lie on the originals and is not made.
+    ''' </summary>
+    Private Sub ArrayBitir()
+        If ActiveDoc1 Is Nothing Then Exit Sub
+        Dim secilenler As New List(Of Entity)
+        For Each ObjID As IntPtr In ActiveDoc1.ObjIDs.ToArray
+            Dim ent As Entity = GCHandle.FromIntPtr(ObjID).Target
+            If ent.Selected Then secilenler.Add(ent)
+        Next
+        Select Case Me.ArrayMode
+            Case 0
+                For j = 0 To Me.Rectangular_Row_count - 1
+                    For i = 0 To Me.Rectangular_col_count - 1
+                        If Not (j = 0 And i = 0) Then
+                            For Each ent As Entity In secilenler
+                                Dim kopya As Entity = KopyaEkle(ent)
+                                kopya.MoveEnd(Me.Rectangular_Row_offset * j, Me.Rectangular_Col_offset * i, 0)
+                                kopya.regen()
+                                kopya.BBoxupdate()
+                            Next
+                        End If
+                    Next
+                Next
+            Case 1
+                Dim toplamaci As Double = Me.PolarAngtoFill * Math.PI / 180
+                If toplamaci <= 0 Then toplamaci = 2 * Math.PI
+                Dim adim As Double = toplamaci / Me.PolarNumberofItems
+                For k = 1 To Me.PolarNumberofItems
+                    If Math.Abs(k * adim - 2 * Math.PI) < 0.000001 Then Exit For
+                    For Each ent As Entity In secilenler
+                        Dim kopya As Entity = KopyaEkle(ent)
+                        kopya.RotateEnd(Me.PolarCenterPoint, New Vector(0, 0, 1), k * adim)
+                        kopya.regen()
+                        kopya.BBoxupdate()
+                    Next
+                Next
+        End Select
+        For Each ent As Entity In secilenler
+            ent.Selected = False
+        Next
+        ActiveDoc1.redraw()
+        ActiveDoc1.draw()
+    End Sub
+
+    ''' <summary>
+    ''' Clones the entity onto its layer with a new GL list and handle, and returns the clone for
+    ''' the caller to move and regenerate.
+    ''' </summary>
+    Private Function KopyaEkle(ByVal ent As Entity) As Entity
+        Dim kopya As Entity = Nothing
+        ent.Clone(kopya)
+        kopya.ID = GetGlID()
+        kopya.Selected = False
+        kopya.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(kopya))
+        kopya._Layer.CollectionEntities.Add(kopya.Handle)
+        Return kopya
+    End Function
+
+    ''' <summary>
+    ''' Placeholder for the hidden numbered string table: returns the number as its key.
+    ''' </summary>
+    Private Shared Function Txt(ByVal n As Integer) As String
+        Return CStr(n)
+    End Function
+
     Private Sub ArrayToolStripButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArrayToolStripButtonCancel.Click
         arrayclosebutton()
     End Sub

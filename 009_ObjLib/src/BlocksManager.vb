@@ -2,6 +2,29 @@ Imports Tao.OpenGl
 Imports DotNetCoords
 Imports System.Math
 Public Class BlocksManager
+    Private Shared Function imported() As String
+        Return "imported"
+    End Function
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const BlockAttributeNameString As String = "BlockAttributeNameString"
+    Private Const BlocksDeleted As String = "BlocksDeleted"
+    Private Const WarningDeleteBlock As String = "WarningDeleteBlock"
+    Private Const MessageTitleString As String = "MessageTitleString"
+    Private Const ErrorDeleteBlock As String = "ErrorDeleteBlock"
+    Private Const commandascii As String = "commandascii"
+    Private Const BlocksSaveSuccessful As String = "BlocksSaveSuccessful"
+    Private Const BlockCountString As String = "BlockCountString"
+    Private Const CustomString As String = "CustomString"
+    Private Const BlockScript As String = "BlockScript"
+    Private Const BlockListBlockList As String = "BlockListBlockList"
+    Private Const Delete As String = "Delete"
+    Private Const SelectOK As String = "SelectOK"
+    Private Const AttributeEditFormClose As String = "AttributeEditFormClose"
+    Private Const BlockName As String = "BlockName"
+    Private Const DIMENSIONSTYLE As String = "DIMENSIONSTYLE"
+    Private Const DIMENSIONStyleString As String = "DIMENSIONStyleString"
+    Private Const TextStyleString As String = "TextStyleString"
+    Private Const TEXTSTYLE As String = "TEXTSTYLE"
     Private SimpleOpenGlControl1Ready As Boolean = False
     ''' <summary>
     ''' BlockAttributeNameString marks "no block selected". Paint and ButtonEdit_Click do nothing

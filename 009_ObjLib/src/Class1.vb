@@ -126,6 +126,17 @@ Public Class Class1
     Public Shared culture As System.Globalization.CultureInfo
     Public Shared ColorDictionaryCustom As New Microsoft.VisualBasic.Collection
     ''' <summary>
+    ''' Line types of the active document, set by DegerAta; the .lin readers append to it.
+    ''' </summary>
+    Public Shared CizgiTipleri() As CizgiTipi = New CizgiTipi() {}
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const MainformFontName As String = "MainformFontName"
+    Private Const ApplicationName As String = "ApplicationName"
+    Private Const MainforminitialName As String = "MainforminitialName"
+    Public Const DoubleCadGeneralString As String = "DoubleCadGeneralString"
+    Public Const AngleDefaultText As String = "AngleDefaultText"
+    Public Const sepToRef As String = "sepToRef"
+    ''' <summary>
     ''' Shared initialisers run once, before Class1 is first used. FontFamily throws
     ''' ArgumentException if MainformFontName is not installed, and the whole type then fails to
     ''' initialise.
@@ -1750,7 +1761,7 @@ Public Class Class1
         If Not BlockDefinitionForm.Visible Then
             BlockDefinitionForm = New BlockDefinition()
         End If
-        BlockDefinitionForm.BlockName.Enabled = True
+        BlockDefinitionForm.ComboBlockName.Enabled = True
         BlockDefinitionForm.Text = "Blockdefinition"
 
         ' ShowDialog blocks until the dialog closes.
@@ -1766,8 +1777,8 @@ Public Class Class1
             BlockDefinitionForm = New BlockDefinition()
         End If
         BlockDefinitionForm.Text = "Blockedit"
-        BlockDefinitionForm.BlockName.Text = BlkName
-        BlockDefinitionForm.BlockName.Enabled = False
+        BlockDefinitionForm.ComboBlockName.Text = BlkName
+        BlockDefinitionForm.ComboBlockName.Enabled = False
 
         BlockDefinitionForm.ShowDialog()
 
@@ -3165,7 +3176,7 @@ ileriat:
 
                     Dim relativpickpoint = (New Vector(ItmHach.x, ItmHach.y, 0)) * Hultiplier
                     If accumlate <> 0 Then
-                        relativpickpoint = RotateAround(relativpickpoint, New Vector(0, 0, 1), accumlate)
+                        relativpickpoint = relativpickpoint.RotateAbout(New Vector(0, 0, 1), accumlate)
                     End If
                     relativpickpoint += gyeni
                     fulllenght = ItmHach.dashes.Length
@@ -3387,7 +3398,7 @@ ileriat:
                 Gl.glDrawBuffer(Gl.GL_BACK)
                 Gl.glLoadIdentity()
                 Gl.glClear(Gl.GL_COLOR_BUFFER_BIT Or Gl.GL_DEPTH_BUFFER_BIT)
-                Block_Translation(bk)
+                Global.Rendering.BlockRenderer.drawBlock(bk)
                 Gl.glFlush()
 
                 GlControl1.SwapBuffers()
