@@ -57,7 +57,8 @@ Public Class AttributeForm
             ' enables it.
             ButtonNew.Enabled = False
             If BlockInsertSelected.Attributes IsNot Nothing Then
-                For Each attributedefault1 As Entity In BlockInsertSelected.blok1.Objects
+                For Each attributePtr As IntPtr In BlockInsertSelected.blok1.Objects
+                    Dim attributedefault1 As Entity = Runtime.InteropServices.GCHandle.FromIntPtr(attributePtr).Target
                     Select Case attributedefault1.Type
                         Case ObjectType.Text
                             Dim textEnt As TextObj = attributedefault1
@@ -184,7 +185,8 @@ Public Class AttributeForm
         If BlockInsertSelected.Attributes IsNot Nothing Then
             Dim prompt As String
 
-            For Each attributedefault1 As Entity In BlockInsertSelected.blok1.Objects
+            For Each attributePtr As IntPtr In BlockInsertSelected.blok1.Objects
+                Dim attributedefault1 As Entity = Runtime.InteropServices.GCHandle.FromIntPtr(attributePtr).Target
                 Select Case attributedefault1.Type
                     Case ObjectType.Text
                         Dim textEnt As TextObj = attributedefault1

@@ -1,6 +1,12 @@
 Imports System.Windows.Forms
 
 Public Class BlockCathegoryform
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const blkonbir As String = "blkonbir"
+    Private Const blkekle As String = "blkekle"
+    Private Const blkSil As String = "blkSil"
+    Private Const blkyenicategory As String = "blkyenicategory"
+    Private Const blkCathegoryelle As String = "blkCathegoryelle"
 
     Private Sub ButtonAdd_Click(sender As Object, e As EventArgs) Handles ButtonAdd.Click
         If TextBox1.Text <> "" Then

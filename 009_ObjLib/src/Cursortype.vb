@@ -42,6 +42,7 @@ Public Enum DrawType
     Ellipse = 133
     Image = 140
     BlockPickPoint = 200
+    Block = 201
     ''' <summary>
     ''' Multiline and Mline are both 300, so either name gives the same command.
     ''' </summary>

@@ -290,4 +290,7 @@ Public Enum EntityType
     eBlockInsert = Insert
     Poly3dObj = 874
     strokeLabelObj = 875
+    Bosatt = 876
+    Sempolbosatt = 877
+    OSM = 878
 End Enum

@@ -147,7 +147,8 @@ Public Class FormDesignCenter
         Gl.glLineWidth(1)
         Gl.glPushMatrix()
 
-        For Each ActualObject As EnLib.Entity In Mainblok.Objects
+        For Each ObjPtr As IntPtr In Mainblok.Objects
+            Dim ActualObject As Entity = Runtime.InteropServices.GCHandle.FromIntPtr(ObjPtr).Target
             ' Color index 256 means the entity takes its layer's color.
             If ActualObject._Color.Index = 256 Then
                 Gl.glColor3f(ActualObject._Layer.color.gl_r, ActualObject._Layer.color.gl_g, ActualObject._Layer.color.gl_b)
@@ -163,7 +164,7 @@ Public Class FormDesignCenter
                 End If
             End If
             Select Case ActualObject.Type
-                Case EnLib.EnumObjectType.OBJ_TEXT
+                Case EntityType.Text
                     Dim GetText As TextObj = ActualObject
                     ' Attribute texts, those with an AttributeName, are not drawn in the
                     ' thumbnail.
@@ -173,13 +174,13 @@ Public Class FormDesignCenter
 
                     End If
 
-                Case EnLib.EnumObjectType.OBJ_BLOCK
+                Case EntityType.Insert
                     Dim GetText As BlockInsert = ActualObject
                     Gl.glPushMatrix()
                     GetText.drawalt()
 
                     Gl.glPopMatrix()
-                Case EnLib.EnumObjectType.OBJ_IMAGE
+                Case EntityType.Image
                     Dim imagefill As Images = ActualObject
                     Gl.glPushMatrix()
                     Gl.glTranslated(imagefill._origin.X, imagefill._origin.Y, 0)
@@ -201,9 +202,9 @@ Public Class FormDesignCenter
                             ' Texture coordinates are scaled by the image scale. Points and
                             ' TextCoordinate are read by the same index, so they must have the
                             ' same count.
-                            Gl.glTexCoord2f((imagefill.TextCoordinate.Item(ptstep)).X * imagefill.ImageScaleX, (imagefill.TextCoordinate.Item(ptstep)).Y * imagefill.ImageScaley)
+                            Gl.glTexCoord2f((imagefill.TextCoordinate(ptstep)).X * imagefill.ImageScaleX, (imagefill.TextCoordinate(ptstep)).Y * imagefill.ImageScaley)
 
-                            Gl.glVertex3f(imagefill.Points.Item(ptstep).X, imagefill.Points.Item(ptstep).Y, 0)
+                            Gl.glVertex3f(imagefill.Points(ptstep).X, imagefill.Points(ptstep).Y, 0)
 
                         Next
                         Gl.glEnd()

@@ -9,6 +9,43 @@ Imports System.Timers
 
 Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
+    ' GetItemColor splits the custom "R,G,B" colour strings on commas.
+    Private Const ColorDelimeter As String = ","
+    ' A file-dialog filter needs "description|pattern"; the description is not in the repository.
+    Private Const txtETMEXE As String = "txtETMEXE|*.*"
+    ''' <summary>
+    ''' Placeholder for the hidden table of tab names: returns the number as its key.
+    ''' </summary>
+    Private Shared Function TabConf(ByVal n As Integer) As String
+        Return CStr(n)
+    End Function
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const conLayerColorRed As String = "conLayerColorRed"
+    Private Const conLayerColorYellow As String = "conLayerColorYellow"
+    Private Const conLayerColorGreen As String = "conLayerColorGreen"
+    Private Const conLayerColorCyan As String = "conLayerColorCyan"
+    Private Const conLayerColorBlue As String = "conLayerColorBlue"
+    Private Const conLayerColorMagenta As String = "conLayerColorMagenta"
+    Private Const conLayerColorWhite As String = "conLayerColorWhite"
+    Private Const conLayerColorGray As String = "conLayerColorGray"
+    Private Const conLayerColorLtGray As String = "conLayerColorLtGray"
+    Private Const conLayerColorBlack As String = "conLayerColorBlack"
+    Private Const conLayerColorByBlock As String = "conLayerColorByBlock"
+    Private Const conLayerColorByLayer As String = "conLayerColorByLayer"
+    Private Const conLayerColorFromDialog As String = "conLayerColorFromDialog"
+    Private Const strETDrawingStgCvr As String = "strETDrawingStgCvr"
+    Private Const strETMEXE As String = "strETMEXE"
+    Private Const AppName As String = "AppName"
+    Private Const objectArxapp As String = "objectArxapp"
+    Private Const EtdrawingNode As String = "EtdrawingNode"
+    Private Const EtdrawingPath As String = "EtdrawingPath"
+    Private Const defaultEtdrawingPath As String = "defaultEtdrawingPath"
+    Private Const strwrongPname As String = "strwrongPname"
+    Private Const strwrongETMEXE As String = "strwrongETMEXE"
+    Private Const ProgramSetiingName As String = "ProgramSetiingName"
+    Private Const ProgramOnSavedAfterFileLoaded As String = "ProgramOnSavedAfterFileLoaded"
+    Private Const dataUserProfileListName As String = "dataUserProfileListName"
+    Private Const dataUserTemporarilySaveed As String = "dataUserTemporarilySaveed"
 
     ''' <summary>
     ''' True while this form changes its own controls, so those changes are not taken as user

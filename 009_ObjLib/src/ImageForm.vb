@@ -1,4 +1,23 @@
 Public Class ImageForm
+    ' A file-dialog filter needs "description|pattern"; the description is not in the repository.
+    Private Const imageDialogFilter As String = "imageDialogFilter|*.*"
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const imageFormMsgNameExists As String = "imageFormMsgNameExists"
+    Private Const tipimage As String = "tipimage"
+    Private Const imageFormMsgToDelete As String = "imageFormMsgToDelete"
+    Private Const imageFormMsgToDeleteFail As String = "imageFormMsgToDeleteFail"
+    Private Const imageFormText As String = "imageFormText"
+    Private Const imageFormLabelName As String = "imageFormLabelName"
+    Private Const imageFormButtonNew As String = "imageFormButtonNew"
+    Private Const imageFormButtonDelete As String = "imageFormButtonDelete"
+    Private Const imageFormGroupBoxInsert As String = "imageFormGroupBoxInsert"
+    Private Const imageFormCheckBoxInsertPt As String = "imageFormCheckBoxInsertPt"
+    Private Const imageFormGroupBoxScale As String = "imageFormGroupBoxScale"
+    Private Const imageFormCheckBoxScale As String = "imageFormCheckBoxScale"
+    Private Const imageFormButtonOK As String = "imageFormButtonOK"
+    Private Const imageFormButtonCancel As String = "imageFormButtonCancel"
+    Private Const imageFormGroupBoxRatio As String = "imageFormGroupBoxRatio"
+    Private Const imageFormCheckBoxRatio As String = "imageFormCheckBoxRatio"
 
     Private Sub ImageForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

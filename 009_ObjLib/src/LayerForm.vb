@@ -8,6 +8,14 @@ Imports System.Runtime.InteropServices
 ''' or lost on Cancel.
 ''' </summary>
 Public Class LayerForm
+    ' The empty text: the rename box and the search box are cleared to it, a blank name is refused
+    ' against it, and the owner-drawn combo items hold it.
+    Private Const BYBLAYER As String = ""
+    Private Const ContinuosText As String = "CONTINUOUS"
+    ' Position and size at the last close, used when the form is opened again.
+    Private Shared formlocationX, formlocationY, formWidth, formHeight As Integer
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const BYBLACK As String = "BYBLACK"
 
     Dim mouse_dokunuyor As Vector = New Vector
     Public SatirTiklamaSay As Integer = 0

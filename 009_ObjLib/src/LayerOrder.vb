@@ -1,5 +1,7 @@
 Imports System.Drawing.Drawing2D
 Public Class LayerOrder
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const SystemFont As String = "SystemFont"
 
     Private Sub LayerOrder_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ListBox1.Items.Clear()

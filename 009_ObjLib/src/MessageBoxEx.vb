@@ -2,6 +2,9 @@ Imports ObjLib.ObjLang.ObjLng
 
 
 Public Class MessageBoxEx
+    Private Const defQuestionMark As String = "?"
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const grCondapsQuest As String = "grCondapsQuest"
 
     Public Sub New()
 

@@ -1,4 +1,10 @@
 Public Class MultiLineForm
+    ' The empty text: blank names are refused against it and the owner-drawn colour items hold it.
+    Private Const TrueColorIndex As String = ""
+    Private Const SLnLineByBlock As String = "BYBLOCK"
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const SLnLineNone As String = "SLnLineNone"
+    Private Const DefaultLayerName As String = "DefaultLayerName"
     ''' <summary>
     ''' While False, ComboBox1_SelectedIndexChanged writes nothing back. Getitem clears it while
     ''' loading a style's justification into ComboBox1.

@@ -1,6 +1,8 @@
 Option Explicit On
 
 Public Class PointStylesForm
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const prg_Name As String = "prg_Name"
     Private pointRect As New Collection
     Dim TestRectangleIdx1 As Integer = 0
     Dim SelectedPointIdx As Integer = 0

@@ -2,6 +2,16 @@
 ''' Edits the polygon settings kept on Class1, then starts the drawing command.
 ''' </summary>
 Public Class PolygonForm
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const before As String = "before"
+    Private Const sCenterPoint As String = "sCenterPoint"
+    Private Const szOnScreen As String = "szOnScreen"
+    Private Const ValueRadius As String = "ValueRadius"
+    Private Const ValueAngle As String = "ValueAngle"
+    Private Const sRadius As String = "sRadius"
+    Private Const sRotation As String = "sRotation"
+    Private Const sPolyLineForm As String = "sPolyLineForm"
+    Private Const InsertLeader As String = "InsertLeader"
 
     ' This sets the last location of the form. This allows the form to initially spawn at screen center but then have it spawn where it was last positioned.
     Public LastPosition As System.Drawing.Point

@@ -15,7 +15,7 @@ Public Class RegisterForm
             deaktive_et()
         Else
             Dim kz As String = xH() & cmbProduct.Text & xh() & xI() & TextMail.Text & xi() & txtGUID.Text & xJ() & txtPC.Text & xj() & _
-            Year(Now) & nJ() & Month(Now) & nJ() & Day(Now)
+            Year(Now) & nJ() & Month(Now) & nJ() & DateAndTime.Day(Now)
             Dim webResult As String = GetWebResponse(kz)
             If webResult.Length >= 36 Then
                 Dim regStr1 As String = Trim(Replace(webResult, xK(), BH()))

@@ -10,6 +10,9 @@ Namespace Controls
 ''' </summary>
 Public Class Vs2010TabControl
     Inherits TabControl
+    ' Text constants whose value is not in the repository hold their own name.
+    Private Const USERS_UC As String = "USERS_UC"
+    Private Const FREE_SPACE As String = "FREE_SPACE"
     Dim _ItemHeight As Integer
 
     ''' <summary>
