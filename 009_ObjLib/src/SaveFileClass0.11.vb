@@ -31,7 +31,7 @@ Partial Public Class SaveFileClass0
 		' with Ver1Line for this kind of object.
 		FilePut(Fileno, objeVersion1, -1)
 		' Profile elements always come last in a record, straight after the structure.
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 
@@ -58,7 +58,7 @@ Partial Public Class SaveFileClass0
 		' tells them apart in the file.
 		FilePut(Fileno, 41I) '*********  START ONJECT SPECIFIER *******
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 	Public Sub save_entities_ConsRay(ByVal objee1 As Entity, ByVal ownerid As Integer, ByVal Fileno As Integer) 'line 
@@ -83,7 +83,7 @@ Partial Public Class SaveFileClass0
 		' Code 42 is the only thing that marks this Ver1Line record as a ConstLine.
 		FilePut(Fileno, 42I) '*********  START ONJECT SPECIFIER *******
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 	Public Sub save_entities_point(ByVal objee1 As Entity, ByVal ownerid As Integer, ByVal Fileno As Integer)
@@ -119,7 +119,7 @@ Partial Public Class SaveFileClass0
 		' change here needs the same change where the file is read.
 		FilePut(Fileno, txt_uzunlugu, -1) 'must increaase each obje
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 	Public Sub save_entities_Text(ByVal objee1 As Entity, ByVal ownerid As Integer, ByVal Fileno As Integer) 'Text 
@@ -177,7 +177,7 @@ Partial Public Class SaveFileClass0
 		FilePut(Fileno, 7777I)
 		FilePut(Fileno, txt_uzunlugu, -1)
 		FilePut(Fileno, objeVersion2, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion2 = Nothing
 
 	End Sub
@@ -235,7 +235,7 @@ Partial Public Class SaveFileClass0
 		FilePut(Fileno, 8I) '*********  START ONJECT SPECIFIER *******
 		FilePut(Fileno, txt_uzunlugu, -1)
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 
 	End Sub
@@ -279,7 +279,7 @@ Partial Public Class SaveFileClass0
 		FilePut(Fileno, 3307I)
 		FilePut(Fileno, txt_uzunlugu, -1)
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 	Public Sub save_entities_Leader(ByVal objee1 As Entity, ByVal ownerid As Integer, ByVal Fileno As Integer) 'LEADER
@@ -314,7 +314,7 @@ Partial Public Class SaveFileClass0
 		FilePut(Fileno, 18I) '*********  START ONJECT SPECIFIER *******
 		FilePut(Fileno, txt_uzunlugu, -1)
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 
@@ -352,7 +352,7 @@ Partial Public Class SaveFileClass0
 		End With
 		FilePut(Fileno, 14I)
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 	Public Sub save_entities_Multiline(ByVal objee1 As Entity, ByVal ownerid As Integer, ByVal Fileno As Integer) 'multiline
@@ -388,7 +388,7 @@ Partial Public Class SaveFileClass0
 		objeVersion1.mlStyle = B(mycizgi.mlStyle.Name).id
 		FilePut(Fileno, 13I)
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 	Public Sub save_entities_Circle(ByVal objee1 As Entity, ByVal ownerid As Integer, ByVal Fileno As Integer) 'Circle
@@ -423,7 +423,7 @@ Partial Public Class SaveFileClass0
 		' Code 4404 must stay paired with the Ver1Circle2 layout.
 		FilePut(Fileno, 4404I)
 		FilePut(Fileno, objeVersion1, -1)
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 	Public Sub save_entities_Image(ByVal objee1 As Entity, ByVal ownerid As Integer, ByVal Fileno As Integer) 'Image
@@ -473,7 +473,7 @@ Partial Public Class SaveFileClass0
 			objeVersion2 = Nothing
 		Next
 		' Profile elements come after all contours, so they stay last in the record here too.
-		save_entity_profile_Elements(mycizgi, Fileno)
+		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
 

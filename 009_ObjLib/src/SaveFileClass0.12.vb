@@ -48,9 +48,9 @@ Partial Public Class SaveFileClass0
 
                     FilePut(Fileno, l1)
 
-                    ' save_basic writes after the record, so the reader must take its data in the
+                    ' SaveEntityAttributes writes after the record, so the reader must take its data in the
                     ' same order.
-                    save_basic(Objje, Fileno)
+                    SaveEntityAttributes(Objje, Fileno)
 
 
                 Catch ex As Exception
@@ -133,7 +133,7 @@ Partial Public Class SaveFileClass0
         FilePut(Fileno, CInt(190))
         FilePut(Fileno, count)
         FilePut(Fileno, l2)
-        save_basic(objdim, Fileno)
+        SaveEntityAttributes(objdim, Fileno)
         l2 = Nothing
     End Sub
 
@@ -167,7 +167,7 @@ Partial Public Class SaveFileClass0
         l4.Border = objehatch._border
         If objehatch.HatchImage Then l4.ImageHatch = True Else l4.ImageHatch = False
         ' Layout is tag 101, a fixed zero Integer, the pattern-name upper bound, the record, the
-        ' segment count with its segments, the region count with its regions, and then save_basic.
+        ' segment count with its segments, the region count with its regions, and then SaveEntityAttributes.
         FilePut(Fileno, CInt(101))
         FilePut(Fileno, CInt(0))
 
@@ -222,7 +222,7 @@ Partial Public Class SaveFileClass0
                 FilePut(Fileno, reg1.SegmentPtler(i))
             Next
             FilePut(Fileno, reg1.ChildRegions.Count)
-            For c = 1 To reg1.ChildRegions.Count
+            For c As Integer = 1 To reg1.ChildRegions.Count
                 Dim reg2 As reginfo = reg1.ChildRegions(c)
                 FilePut(Fileno, CInt(10000))
                 FilePut(Fileno, reg2.RegionArea)
@@ -233,7 +233,7 @@ Partial Public Class SaveFileClass0
                 Next
             Next
         Next
-        save_basic(objehatch, Fileno)
+        SaveEntityAttributes(objehatch, Fileno)
         l4 = Nothing
     End Sub
 
@@ -246,7 +246,7 @@ Partial Public Class SaveFileClass0
         l5.Ratio = Objee2.Ratio
         l5.m_startAngle = Objee2.m_startAngle
         l5.m_endAngle = Objee2.m_endAngle
-        l5.Layer = Objee2._Layer.GlID()
+        l5.Layer = Objee2._Layer.GlID
         l5.LineType = Objee2.MyLineType.id
         With l5.Color
             .R = Objee2._Color.R
@@ -274,7 +274,7 @@ Partial Public Class SaveFileClass0
         FilePut(Fileno, CInt(45))
 
         FilePut(Fileno, l5)
-        save_basic(Objee2, Fileno)
+        SaveEntityAttributes(Objee2, Fileno)
         l5 = Nothing
     End Sub
     Public Sub save_entities_Arc(ByVal objee1 As Entity, ownerid As Integer, Fileno As Integer)
@@ -312,7 +312,7 @@ Partial Public Class SaveFileClass0
         End With
         FilePut(Fileno, CInt(44))
         FilePut(Fileno, l3)
-        save_basic(Objearc, Fileno)
+        SaveEntityAttributes(Objearc, Fileno)
         l3 = Nothing
     End Sub
 

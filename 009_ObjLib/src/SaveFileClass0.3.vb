@@ -315,7 +315,7 @@ Partial Public Class SaveFileClass0
                             cet.TopluYuk_tarifetipi = CInt(Slbsplitted(1))
                         Case AppStrings.JRenkKey()
                             Dim reskch As String() = Slbsplitted(1).Split("/"c)
-                            cet.jrenk = New TriPhaseCADKern.Vector(CDbl(reskch(0)), CDbl(reskch(1)), CDbl(reskch(2)))
+                            cet.jrenk = New Vector(CDbl(reskch(0)), CDbl(reskch(1)), CDbl(reskch(2)))
                     End Select
                 Next
                 okunanAttribute.DefaultValue = cet

@@ -90,23 +90,23 @@ Partial Public Class SaveFileClass0
 
                             Select Case idx
                                 Case 0
-                                    Class1.ActiveDoc1.Cizgi = Class1._1x1
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.ActiveSize
                                 Case 1
-                                    Class1.ActiveDoc1.Cizgi = Class1._1x2
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.InsertionEngage
                                 Case 2
-                                    Class1.ActiveDoc1.Cizgi = Class1._2x2
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.InsertionEngage2
                                 Case 3
-                                    Class1.ActiveDoc1.Cizgi = Class1.just1
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.StandartScale
                                 Case 4
-                                    Class1.ActiveDoc1.Cizgi = Class1._2x3
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.TextEngage
                                 Case 5
-                                    Class1.ActiveDoc1.Cizgi = Class1._1x3
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.TextHeight
                                 Case 6
-                                    Class1.ActiveDoc1.Cizgi = Class1._3x3
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.ZeroSize
                                 Case 7
-                                    Class1.ActiveDoc1.Cizgi = Class1._1x4
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.ZeroSize2
                                 Case Else
-                                    Class1.ActiveDoc1.Cizgi = Class1._1x1
+                                    Class1.ActiveDoc1.dynamicblockscaleMode = DynamicBlockScaleMode.ActiveSize
                             End Select
                         End If
 

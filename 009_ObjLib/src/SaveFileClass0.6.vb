@@ -38,10 +38,10 @@ Partial Public Class SaveFileClass0
 #Region "Color"
         ' When Tumu is set, the explicit RGB values are used; otherwise the colour is an indexed
         ' colour.
-        If myText.Color.Tumu Then
+        If myText.Color.T Then
             Col = New AciColor(myText.Color.R, myText.Color.G, myText.Color.B)
         Else
-            Col = New AciColor(myText.Color.ColorIndex)
+            Col = New AciColor(myText.Color.i)
         End If
 #End Region
         Dim loclay As Layers = Nothing
@@ -78,10 +78,10 @@ Partial Public Class SaveFileClass0
         Mtx._LineTypeScale = myText.LineTypeScale
         Mtx.kalinlik = myText.kalinlik
         Mtx._Filled = myText.Filled
-        If myText.Fillcolor.Tumu Then
+        If myText.Fillcolor.T Then
             Mtx._Fillcolor = New AciColor(myText.Fillcolor.R, myText.Fillcolor.G, myText.Fillcolor.B)
         Else
-            Mtx._Fillcolor = New AciColor(myText.Fillcolor.ColorIndex)
+            Mtx._Fillcolor = New AciColor(myText.Fillcolor.i)
         End If
         Mtx._Border = myText.Border
         Mtx.Scale = myText.Scale
@@ -117,10 +117,10 @@ Partial Public Class SaveFileClass0
             ReDim myInsert.BlockName(BoundedLength(Fileno, StrLen))
             FileGet(Fileno, myInsert)
 
-            If myInsert.Color.Tumu Then
+            If myInsert.Color.T Then
                 Col = New AciColor(myInsert.Color.R, myInsert.Color.G, myInsert.Color.B)
             Else
-                Col = New AciColor(myInsert.Color.ColorIndex)
+                Col = New AciColor(myInsert.Color.i)
             End If
             Dim loclay As Layers = Nothing
             If Layers.Contains(myInsert.Layer.ToString) = True Then
@@ -200,10 +200,10 @@ Partial Public Class SaveFileClass0
             ReDim myInsert.BlockName(BoundedLength(Fileno, StrLen))
             FileGet(Fileno, myInsert)
 
-            If myInsert.Color.Tumu Then
+            If myInsert.Color.T Then
                 Col = New AciColor(myInsert.Color.R, myInsert.Color.G, myInsert.Color.B)
             Else
-                Col = New AciColor(myInsert.Color.ColorIndex)
+                Col = New AciColor(myInsert.Color.i)
             End If
             Dim loclay As Layers = Nothing
             If Layers.Contains(myInsert.Layer.ToString) = True Then
@@ -253,10 +253,10 @@ Partial Public Class SaveFileClass0
         FileGet(Fileno, myCircle)
 
 #Region "Color"
-        If myCircle.Color.Tumu Then
+        If myCircle.Color.T Then
             Col = New AciColor(myCircle.Color.R, myCircle.Color.G, myCircle.Color.B)
         Else
-            Col = New AciColor(myCircle.Color.ColorIndex)
+            Col = New AciColor(myCircle.Color.i)
         End If
 #End Region
         Dim loclay As Layers = Nothing
@@ -280,10 +280,10 @@ Partial Public Class SaveFileClass0
         Cir._LineTypeScale = myCircle.LineTypeScale
         Cir.kalinlik = myCircle.kalinlik
         Cir._Filled = myCircle.Filled
-        If myCircle.Fillcolor.Tumu Then
+        If myCircle.Fillcolor.T Then
             Cir._Fillcolor = New AciColor(myCircle.Fillcolor.R, myCircle.Fillcolor.G, myCircle.Fillcolor.B)
         Else
-            Cir._Fillcolor = New AciColor(myCircle.Fillcolor.ColorIndex)
+            Cir._Fillcolor = New AciColor(myCircle.Fillcolor.i)
         End If
         Cir._Border = myCircle.Border
         Cir.regen()
@@ -311,10 +311,10 @@ Partial Public Class SaveFileClass0
         FileGet(Fileno, myCircle)
 
 #Region "Color"
-        If myCircle.Color.Tumu Then
+        If myCircle.Color.T Then
             Col = New AciColor(myCircle.Color.R, myCircle.Color.G, myCircle.Color.B)
         Else
-            Col = New AciColor(myCircle.Color.ColorIndex)
+            Col = New AciColor(myCircle.Color.i)
         End If
 #End Region
         Dim loclay As Layers = Nothing
@@ -338,10 +338,10 @@ Partial Public Class SaveFileClass0
         Cir._LineTypeScale = myCircle.LineTypeScale
         Cir.kalinlik = myCircle.kalinlik
         Cir._Filled = myCircle.Filled
-        If myCircle.Fillcolor.Tumu Then
+        If myCircle.Fillcolor.T Then
             Cir._Fillcolor = New AciColor(myCircle.Fillcolor.R, myCircle.Fillcolor.G, myCircle.Fillcolor.B)
         Else
-            Cir._Fillcolor = New AciColor(myCircle.Fillcolor.ColorIndex)
+            Cir._Fillcolor = New AciColor(myCircle.Fillcolor.i)
         End If
         Cir._Border = myCircle.Border
         Cir._alpha = myCircle.alpha
@@ -373,10 +373,10 @@ Partial Public Class SaveFileClass0
         ReDim myImage.TextCoordinate(contourleng)
         FileGet(Fileno, myImage)
 #Region "Color"
-        If myImage.Color.Tumu Then
+        If myImage.Color.T Then
             Col = New AciColor(myImage.Color.R, myImage.Color.G, myImage.Color.B)
         Else
-            Col = New AciColor(myImage.Color.ColorIndex)
+            Col = New AciColor(myImage.Color.i)
         End If
 #End Region
         Dim loclay As Layers = Nothing
@@ -460,10 +460,10 @@ Partial Public Class SaveFileClass0
         ReDim myImage.Points(contourleng)
         ReDim myImage.TextCoordinate(contourleng)
         FileGet(Fileno, myImage)
-        If myImage.Color.Tumu Then
+        If myImage.Color.T Then
             Col = New AciColor(myImage.Color.R, myImage.Color.G, myImage.Color.B)
         Else
-            Col = New AciColor(myImage.Color.ColorIndex)
+            Col = New AciColor(myImage.Color.i)
         End If
         Dim loclay As Layers = Nothing
         If Layers.Contains(myImage.Layer.ToString) = True Then

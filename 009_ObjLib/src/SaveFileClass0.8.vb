@@ -17,8 +17,8 @@ Partial Public Class SaveFileClass0
                 bcolor.R = lay.color.R
                 bcolor.G = lay.color.G
                 bcolor.B = lay.color.B
-                bcolor.Index = lay.color.Index
-                bcolor.UseTrueColor = lay.color.UseTrueColor
+                bcolor.i = lay.color.Index
+                bcolor.T = lay.color.UseTrueColor
 
                 Dim bb As New Ver1Layers
                 bb.color = bcolor
@@ -85,8 +85,8 @@ Partial Public Class SaveFileClass0
                 .Name = System.Text.Encoding.UTF8.GetString(lay.Name).Trim
                 bb.Name = bb.Name.Replace(vbNullChar, "")
 
-                If Not lay.color.UseTrueColor Then
-                    .color = New AciColor(lay.color.Index)
+                If Not lay.color.T Then
+                    .color = New AciColor(lay.color.i)
                 Else
                     .color = New AciColor(lay.color.R, lay.color.G, lay.color.B)
                 End If
@@ -175,8 +175,8 @@ Partial Public Class SaveFileClass0
                         .R = itm.Elements(i).Color.R
                         .G = itm.Elements(i).Color.G
                         .B = itm.Elements(i).Color.B
-                        .Index = itm.Elements(i).Color.Index
-                        .UseTrueColor = itm.Elements(i).Color.UseTrueColor
+                        .i = itm.Elements(i).Color.Index
+                        .T = itm.Elements(i).Color.UseTrueColor
                     End With
                 End With
             Next
@@ -325,8 +325,8 @@ Partial Public Class SaveFileClass0
                 .R = plstyle.DimLineColor.R
                 .G = plstyle.DimLineColor.G
                 .B = plstyle.DimLineColor.B
-                .Index = plstyle.DimLineColor.Index
-                .UseTrueColor = plstyle.DimLineColor.UseTrueColor
+                .i = plstyle.DimLineColor.Index
+                .T = plstyle.DimLineColor.UseTrueColor
             End With
             bcizgiyazma.DimLineLineweight = plstyle.DimLineLineweight
             bcizgiyazma._DimLineKalinlik = plstyle._DimLineKalinlik
@@ -335,8 +335,8 @@ Partial Public Class SaveFileClass0
                 .R = plstyle.ExtLineColor.R
                 .G = plstyle.ExtLineColor.G
                 .B = plstyle.ExtLineColor.B
-                .Index = plstyle.ExtLineColor.Index
-                .UseTrueColor = plstyle.ExtLineColor.UseTrueColor
+                .i = plstyle.ExtLineColor.Index
+                .T = plstyle.ExtLineColor.UseTrueColor
             End With
             bcizgiyazma.ExtLineLineweight = plstyle.ExtLineLineweight
             bcizgiyazma._ExtLineKalinlik = plstyle._ExtLineKalinlik
@@ -353,8 +353,8 @@ Partial Public Class SaveFileClass0
                 .R = plstyle.TextColor.R
                 .G = plstyle.TextColor.G
                 .B = plstyle.TextColor.B
-                .Index = plstyle.TextColor.Index
-                .UseTrueColor = plstyle.TextColor.UseTrueColor
+                .i = plstyle.TextColor.Index
+                .T = plstyle.TextColor.UseTrueColor
             End With
             bcizgiyazma.TextHeight = plstyle.TextHeight
             bcizgiyazma.DIMJUST = plstyle.DIMJUST

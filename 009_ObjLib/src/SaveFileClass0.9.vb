@@ -33,7 +33,7 @@ Partial Public Class SaveFileClass0
             Throw New System.IO.InvalidDataException("Invalid layer count in drawing file.")
         End If
         Dim ActiveSayfaStructure As SayfaStructure
-        For F = 1 To handle
+        For F As Integer = 1 To handle
             Dim namelen As Integer = 0
             Dim desclen As Integer = 0
             FileGet(Fileno, namelen)

@@ -212,7 +212,7 @@ Partial Public Class SaveFileClass1
             ' regcount 0 gives an upper bound of -1, which is an empty array.
             ReDim newRegion.SegmentPtler(CheckedUpperBound(Fileno, regcount - 1))
             Dim yy1 As New Vector
-            For b = 0 To regcount - 1
+            For b As Integer = 0 To regcount - 1
                 FileGet(Fileno, yy1)
                 newRegion.SegmentPtler(b) = yy1
             Next
@@ -232,7 +232,7 @@ Partial Public Class SaveFileClass1
 
                 ReDim newRegionchild.SegmentPtler(CheckedUpperBound(Fileno, regcount - 1))
                 Dim yy2 As New Vector
-                For b = 0 To regcount - 1
+                For b As Integer = 0 To regcount - 1
                     FileGet(Fileno, yy2)
                     newRegionchild.SegmentPtler(b) = yy2
                 Next

@@ -75,7 +75,7 @@ Partial Public Class SaveFileClass1
             FilePut(Fileno, 111905)
             FilePut(Fileno, mystrlen)
             FilePut(Fileno, mytxt)
-            Save_Entity_Base_Common(obje, Fileno)
+            SaveEntExtData1(obje, Fileno)
             mytxt = New Ver2Text3
         End If
     End Sub
@@ -136,7 +136,7 @@ Partial Public Class SaveFileClass1
             FilePut(Fileno, 111906)
             FilePut(Fileno, mystrlen)
             FilePut(Fileno, mytxt)
-            Save_Entity_Base_Common(obje, Fileno)
+            SaveEntExtData1(obje, Fileno)
             mytxt = New Ver2Text3
         End If
     End Sub
@@ -180,7 +180,7 @@ Partial Public Class SaveFileClass1
         FilePut(Fileno, 111907)
         FilePut(Fileno, mycount)
         FilePut(Fileno, mypl5)
-        Save_Entity_Base_Common(newpoly, Fileno)
+        SaveEntExtData1(newpoly, Fileno)
         mypl5 = New Ver1Polyline5
     End Sub
     Public Sub save_entities_Leader(ByVal objee1 As Entity, ownerid As Integer, ByVal Fileno As Integer)
@@ -216,7 +216,7 @@ Partial Public Class SaveFileClass1
         FilePut(Fileno, 111908)
         FilePut(Fileno, mycount)
         FilePut(Fileno, myleader3)
-        Save_Entity_Base_Common(newlead, Fileno)
+        SaveEntExtData1(newlead, Fileno)
         myleader3 = New Ver1Leader3
     End Sub
     Public Sub save_entities_Spline(ByVal objee1 As Entity, ownerid As Integer, ByVal Fileno As Integer)
@@ -254,7 +254,7 @@ Partial Public Class SaveFileClass1
         ' 111907 record is.
         FilePut(Fileno, 111909)
         FilePut(Fileno, mypl5)
-        Save_Entity_Base_Common(newspline, Fileno)
+        SaveEntExtData1(newspline, Fileno)
         mypl5 = New Ver1Polyline5
     End Sub
     Public Sub save_entities_Multiline(ByVal objee1 As Entity, ownerid As Integer, ByVal Fileno As Integer)
@@ -291,7 +291,7 @@ Partial Public Class SaveFileClass1
         myml2.GroupNo = objee1.GroupNo
         FilePut(Fileno, 111910)
         FilePut(Fileno, myml2)
-        Save_Entity_Base_Common(newmline, Fileno)
+        SaveEntExtData1(newmline, Fileno)
         myml2 = New Ver1Multiline2
     End Sub
     Public Sub save_entities_Circle(ByVal objee1 As Entity, ownerid As Integer, ByVal Fileno As Integer)
@@ -327,7 +327,7 @@ Partial Public Class SaveFileClass1
         mycir3.GroupNo = objee1.GroupNo
         FilePut(Fileno, 111911)
         FilePut(Fileno, mycir3)
-        Save_Entity_Base_Common(newcir, Fileno)
+        SaveEntExtData1(newcir, Fileno)
         mycir3 = New Ver1Circle3
     End Sub
     Public Sub save_entities_Image(ByVal objee1 As Entity, ownerid As Integer, ByVal Fileno As Integer)
@@ -375,7 +375,7 @@ Partial Public Class SaveFileClass1
             FilePut(Fileno, mycontour)
             mycontour = New Ver1ContourStruc
         Next
-        Save_Entity_Base_Common(myimages, Fileno)
+        SaveEntExtData1(myimages, Fileno)
         myimage4 = New Ver1Images4
     End Sub
     Public Sub save_entities_insert(ByVal objee1 As Entity, ownerid As Integer, ByVal Fileno As Integer)
@@ -414,7 +414,7 @@ Partial Public Class SaveFileClass1
                 ' labels.
                 FilePut(Fileno, CInt(myinsert4.BlockName.Count) - 1)
                 FilePut(Fileno, myinsert4)
-                Save_Entity_Base_Common(newinsert, Fileno)
+                SaveEntExtData1(newinsert, Fileno)
             Catch ex As Exception
                 MsgBox(Form1.RM.GetString("prmtrlen") + ex.Message)
             End Try

@@ -89,7 +89,7 @@ Partial Public Class SaveFileClass1
         FilePut(Fileno, 111914)
         FilePut(Fileno, UsertextSize)
         FilePut(Fileno, DM)
-        save_xdata(Dimentionentity, Fileno)
+        SaveEntExtData1(Dimentionentity, Fileno)
 		DM = Nothing
     End Sub
     ''' <summary>
@@ -189,7 +189,7 @@ Partial Public Class SaveFileClass1
                 Next
             Next
         Next
-        save_xdata(myHatch, Fileno)
+        SaveEntExtData1(myHatch, Fileno)
         Ver1Hatch = Nothing
     End Sub
     ''' <summary>
@@ -231,7 +231,7 @@ Partial Public Class SaveFileClass1
         Ver1Elipse.GroupNo = objee1.GroupNo
         FilePut(Fileno, 111916)
         FilePut(Fileno, Ver1Elipse)
-        save_xdata(el1, Fileno)
+        SaveEntExtData1(el1, Fileno)
         Ver1Elipse = Nothing
     End Sub
     ''' <summary>
@@ -274,7 +274,7 @@ Partial Public Class SaveFileClass1
         Ver1Arc.GroupNo = objee1.GroupNo
         FilePut(Fileno, 111917)
 		FilePut(Fileno, Ver1Arc)
-        save_xdata(citm, Fileno)
+        SaveEntExtData1(citm, Fileno)
 		Ver1Arc = Nothing
 	End Sub
 	''' <summary>

@@ -312,7 +312,7 @@ Partial Public Class SaveFileClass1
             Else
                 Dim filename As String = System.Windows.Forms.Application.StartupPath
                 Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                Dim stream As New System.IO.FileStream(filename & streamName & fontName & klayd, System.IO.FileMode.Open)
+                Dim stream As New System.IO.FileStream(filename & AppStrings.FontPathPrefix() & fontName & AppStrings.FontFileExtension(), System.IO.FileMode.Open)
                 Dim Canavar As FontConnectionInfo = formatter.Deserialize(stream)
                 stream.Close()
                 Return Canavar

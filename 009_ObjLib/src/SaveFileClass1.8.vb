@@ -48,7 +48,7 @@ Partial Public Class SaveFileClass1
         If dimensionStyles.Contains(dim1.style.ToString) Then
             tempDimStyle = dimensionStyles(dim1.style.ToString)
         Else
-            tempDimStyle = ActiveDoc1.Get_dimensionstyles.Item(Get_activeDimstyle)
+            tempDimStyle = ActiveDoc1.Get_dimensionstyles.Item(ActiveDoc1.Get_activeDimstyle)
         End If
         Select Case dim1.dimensionType
             Case DimensionType.Linear
@@ -226,7 +226,7 @@ Partial Public Class SaveFileClass1
         If dimensionStyles.Contains(dim1.style.ToString) Then
             tempDimStyle = dimensionStyles(dim1.style.ToString)
         Else
-            tempDimStyle = ActiveDoc1.Get_dimensionstyles.Item(Get_activeDimstyle)
+            tempDimStyle = ActiveDoc1.Get_dimensionstyles.Item(ActiveDoc1.Get_activeDimstyle)
         End If
         Select Case dim1.dimensionType
             Case DimensionType.Linear
@@ -377,7 +377,7 @@ Partial Public Class SaveFileClass1
         If dimensionStyles.Contains(dim1.style.ToString) Then
             tempDimStyle = dimensionStyles(dim1.style.ToString)
         Else
-            tempDimStyle = ActiveDoc1.Get_dimensionstyles.Item(Get_activeDimstyle)
+            tempDimStyle = ActiveDoc1.Get_dimensionstyles.Item(ActiveDoc1.Get_activeDimstyle)
         End If
         Select Case dim1.dimensionType
             Case DimensionType.Linear
