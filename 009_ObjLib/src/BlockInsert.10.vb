@@ -72,10 +72,10 @@ Partial Public Class BlockInsert
                     Try
                         Dim ohk As TextObj = ent
                         Dim Memo As Vector = ohk.Origin
-                        ' Texts whose AttributeName equals My.ActiveLanguage.BH are drawn as plain
+                        ' Texts whose AttributeName is the default hmlanguage.BH are drawn as plain
                         ' text with Draw. The rest are drawn only when both this reference's
                         ' Attributes and the document's layouts hold the name.
-                        If ohk.AttributeName <> My.ActiveLanguage.BH Then
+                        If ohk.AttributeName <> hmlanguage.BH Then
                             If Attributes IsNot Nothing Then
                                 If Attributes.ContainsKey(ohk.AttributeName) Then
                                     If ActiveDoc1.layouts IsNot Nothing Then

@@ -482,14 +482,14 @@ Partial Public Class BlockInsert
     End Sub
 
     Public Overrides Sub SetProperties(ByVal Prop As System.Collections.ArrayList)
-        ' Entries equal to ml.Varies leave that property unchanged, so mixed values from a
+        ' Entries equal to "*VARIES*" leave that property unchanged, so mixed values from a
         ' multi-selection are kept. Prop needs at least five entries, none of them Nothing,
         ' because ToString is called on each.
-        If Prop(0).ToString <> ml.Varies Then _Color.Index = CShort(Prop(0))
-        If Prop(1).ToString <> ml.Varies Then Layer = CStr(Prop(1))
-        If Prop(2).ToString <> ml.Varies Then MyLineType = DirectCast(Prop(2), CizgiTipi)
-        If Prop(3).ToString <> ml.Varies Then LinetypeScale = CDbl(Prop(3))
-        If Prop(4).ToString <> ml.Varies Then _LineWeight = CType(CInt(Prop(4)), LineWeight)
+        If Prop(0).ToString <> "*VARIES*" Then _Color.Index = CShort(Prop(0))
+        If Prop(1).ToString <> "*VARIES*" Then Layer = CStr(Prop(1))
+        If Prop(2).ToString <> "*VARIES*" Then MyLineType = DirectCast(Prop(2), CizgiTipi)
+        If Prop(3).ToString <> "*VARIES*" Then LinetypeScale = CDbl(Prop(3))
+        If Prop(4).ToString <> "*VARIES*" Then _LineWeight = CType(CInt(Prop(4)), LineWeight)
     End Sub
 
 End Class

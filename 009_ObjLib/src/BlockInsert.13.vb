@@ -22,7 +22,7 @@ Partial Public Class BlockInsert
 
         ' Only the Direk subtype is handled. Every other subtype leaves the entity unchanged.
         Select Case Me.TypeAlt
-            Case StandartKesitSinifi.Direk
+            Case EntityType.Direk
                 ' Without an EditorMenu there is nothing to look up, so the pole stays as it is.
                 If Not Class1.ActiveMainform1.EditorMenu Is Nothing Then
 

@@ -63,7 +63,7 @@ Partial Public Class BlockInsert
                     Dim hd1 As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(ptrx)
                     Dim entx = DirectCast(hd1.Target, Entity)
                     If entx.Type = ObjectType.BLOCK_INSERT Then
-                        If entx.TypeAlt <> CizimNesneTipi.TopraklamaAcikKutu Then
+                        If entx.TypeAlt <> EntityType.TopraklamaAcikKutu Then
                             Dim cnt As BlockInsert = DirectCast(entx, BlockInsert)
                             Dim dst As Vector = cnt.Origin - origin1
                             If dst.Lenght < 1 Then
@@ -176,7 +176,7 @@ Partial Public Class BlockInsert
         attr.Name = ColumnNames.EntityInfoString
         attr.DefaultValue = InstallEnginApp.String4Lines
         ins.AddAttribute(attr)
-        ins.TypeAlt = CizimNesneTipi.DirekMontaj
+        ins.TypeAlt = EntityType.DirekMontaj
         ins.BBoxupdate()
         ins.regen()
         ' Only the zero member of HesaplaTipi maps the name to the new-work block. Every other
@@ -223,7 +223,7 @@ Partial Public Class BlockInsert
                 If vsSANd = InstallEnginApp.String4Lines Or vsSANd = InstallEnginApp.oncesonracalinackik Then
                     vsSANd = InstallEnginApp.oncesonraygiriplanan
                 End If
-                Dim textsanM As New TextObj(New Vector(0, 0, 0), CizimNesneTipi.DirekMontaj, Class1.GetGlID, ins._Layer, color1,
+                Dim textsanM As New TextObj(New Vector(0, 0, 0), EntityType.DirekMontaj, Class1.GetGlID, ins._Layer, color1,
                                             CType(colrx, CizgiTipi), LineWeight.ByLayer, textstyle, CSng(averYukseklikScale), vsSANd, New Vector(0, 0, 0), False)
                 textsanM.BBoxupdate()
                 ' The label is centred horizontally on the insert origin: a label 12 units wide
@@ -233,7 +233,7 @@ Partial Public Class BlockInsert
                 textsanM.Uniqid = _UniqId
                 textsanM.EtiketTipi = EtiketType.ArmGucu
                 textsanM.textStr = vsSANd & InstallEnginApp.OncesonrayetikettHesapla
-                textsanM.TypeAlt = CizimNesneTipi.DirekMontaj
+                textsanM.TypeAlt = EntityType.DirekMontaj
                 If sembolad.Contains(InstallEnginApp.eskiYapilacaklar) Then
                     textsanM._Color = New AciColor(CShort(30))
                 Else

@@ -36,10 +36,10 @@ Partial Public Class BlockInsert
 
         If Attributes.ContainsKey(dxfatt.ObjOzellikFlag) Then
             Dim secili_aracflag As DirekOzellikFlag = Attributes(dxfatt.ObjOzellikFlag).DefaultValue
-            Dim Toprak_Koruma As Boolean = secili_aracflag.HasFlag(Ortak.Cizim.DirekOzellikFlag.ToprakKoruma)
-            Dim ToprakIsletme As Boolean = secili_aracflag.HasFlag(Ortak.Cizim.DirekOzellikFlag.ToprakIsletme)
-            Dim Parafudr As Boolean = secili_aracflag.HasFlag(Ortak.Cizim.DirekOzellikFlag.Parafudr)
-            Dim Armatur As Boolean = secili_aracflag.HasFlag(Ortak.Cizim.DirekOzellikFlag.Armatur)
+            Dim Toprak_Koruma As Boolean = secili_aracflag.HasFlag(DirekOzellikFlag.ToprakKoruma)
+            Dim ToprakIsletme As Boolean = secili_aracflag.HasFlag(DirekOzellikFlag.ToprakIsletme)
+            Dim Parafudr As Boolean = secili_aracflag.HasFlag(DirekOzellikFlag.Parafudr)
+            Dim Armatur As Boolean = secili_aracflag.HasFlag(DirekOzellikFlag.Armatur)
 
         End If
 
@@ -65,9 +65,9 @@ Partial Public Class BlockInsert
 
 
                             Case AcadObjectType.acDbText
-                                ' Labels are text objects of subtype acpt. Any other text on the
+                                ' Labels are text objects of subtype planlama_text_etiket. Any other text on the
                                 ' layer is never touched.
-                                If entityin.TypeAlt <> AcadMTextType.acpt Then
+                                If entityin.TypeAlt <> EntityType.planlama_text_etiket Then
                                     Continue For
                                 End If
 
@@ -524,7 +524,7 @@ Partial Public Class BlockInsert
 
                                     ' Fixture, socket and panel power labels show Guc_deger as it
                                     ' is, which must exist for these types.
-                                    Case Ortak.Cizim.EtiketType.ArmGucu, Ortak.Cizim.EtiketType.PrizGucu, Ortak.Cizim.EtiketType.PanoGucu
+                                    Case EtiketType.ArmGucu, EtiketType.PrizGucu, EtiketType.PanoGucu
                                         Dim Aksiyon_etiketi As String = Attributes(dxfattdir.Guc_deger).DefaultValue
 
                                         TextEntity.textStr = Aksiyon_etiketi

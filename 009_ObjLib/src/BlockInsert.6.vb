@@ -24,8 +24,8 @@ Partial Public Class BlockInsert
                                 ' A freed handle has no target and is skipped.
                                 If Not acEnt Is Nothing Then
                                     Select Case acEnt.Type
-                                        Case DataType.enity_type.Textobj
-                                            If acEnt.TypeAlt = DataType.ObjectTypes.EtiketNode Then
+                                        Case EntityType.[Text]
+                                            If acEnt.TypeAlt = EntityType.planlama_text_etiket Then
                                                 Dim newtxt As ObjLib.TextObj = CType(acEnt, TextObj)
                                                 Dim metin = newtxt.textStr
                                                 Dim fontsize = CType(newtxt.FontSize, Double)
@@ -50,7 +50,7 @@ Partial Public Class BlockInsert
                                                             End If
                                                             If yaz.Contains(IDmaneger.nameparam) Then
                                                                 Dim idler = yaz.Split(";")
-                                                                For Each id In idler
+                                                                For Each id As String In idler
                                                                     If id.Contains(IDmaneger.x0100mark) Or id.Contains(IDmaneger.x0125mark) Then
                                                                         If yaz.Contains(IDmaneger.unitparam) = True Then
                                                                             Dim unıt = yaz.Split(";")(1)
@@ -213,7 +213,7 @@ Partial Public Class BlockInsert
         Dim xDir = New Vector(1, 0, 0)
         Dim ADFA = Me.Origin - p1
 
-        Me.Origin = Rotation3(ADFA, EksenPt2, Aci) + p1
+        Me.Origin = VectorMath.RotateAboutAxis(ADFA, EksenPt2, Aci) + p1
 
 
         ' A block with negative X scale turns the other way, so the preview angle is subtracted
@@ -255,7 +255,7 @@ Partial Public Class BlockInsert
 
         Dim ADFA = Me.Origin - p1
 
-        Me.Origin = Rotation3(ADFA, EksenPt2, Aci) + p1
+        Me.Origin = VectorMath.RotateAboutAxis(ADFA, EksenPt2, Aci) + p1
 
 
         ' This commits the rotation that Rotate only previewed, then refreshes the bounds and the

@@ -35,7 +35,7 @@ Partial Public Class BlockInsert
         p2 = (nOriginYPluss - nOrigin).norm
         ' This is the angle of the mirrored upward axis against +X. The -90 below turns it back
         ' into the angle of the symbol's X axis.
-        Dim angletan As Double = ArrangeAng(p1, p2)
+        Dim angletan As Double = VectorAngle(p1, p2)
 
         ' Mirror only previews. Placement changes just long enough to draw and is then restored
         ' from these copies, while MirrorEnd keeps the result.
@@ -105,7 +105,7 @@ Partial Public Class BlockInsert
 
         p1 = New Vector(1, 0, 0)
         p2 = (nOriginYPluss - Me.Origin).norm
-        Dim angletan As Double = ArrangeAng(p1, p2)
+        Dim angletan As Double = VectorAngle(p1, p2)
 
         Me.Scale.X *= -1
         If Me.Scale.X < 0.0 Then
@@ -156,6 +156,15 @@ Partial Public Class BlockInsert
 
         End If
 
+    End Sub
+    ''' <summary>
+    ''' Gives a MemberwiseClone copy its own attribute table and point arrays, so changing the
+    ''' copy leaves the source as it was.
+    ''' </summary>
+    Private Shared Sub CopyEntityData(ByVal kaynak As BlockInsert, ByVal hedef As BlockInsert)
+        If kaynak.Attributes IsNot Nothing Then hedef.Attributes = New Dictionary(Of String, AttributeStructureShort)(kaynak.Attributes)
+        If kaynak.GripPoints IsNot Nothing Then hedef.GripPoints = CType(kaynak.GripPoints.Clone, Vector())
+        If kaynak.RealBoundingPts IsNot Nothing Then hedef.RealBoundingPts = CType(kaynak.RealBoundingPts.Clone, Vector())
     End Sub
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
 
@@ -229,7 +238,7 @@ Partial Public Class BlockInsert
                                 edges(i).X *= Scale.X
                                 edges(i).Y *= Scale.Y
 
-                                edges(i) = rotvector3d(edges(i), New Vector(0, 0, 1), teta)
+                                edges(i) = VectorMath.RotateAboutAxis(edges(i), New Vector(0, 0, 1), teta)
 
                                 edges(i) += Origin
 

@@ -10,12 +10,12 @@ Partial Public Class BlockInsert
 
 #Region "Direkler"
     ''' <summary>
-    ''' Draws only in non-color mode and only for direkdetay poles; the angle markings and labels
+    ''' Draws only in non-color mode and only for poles (TypeAlt Direk); the angle markings and labels
     ''' appear only while the pole is selected.
     ''' </summary>
     Public Sub direk_aci_ciz()
         If Class1.ColorDrawing = True Then Exit Sub
-        If Not TypeAlt = ACadObjTypes.direkdetay Then Exit Sub
+        If Not TypeAlt = EntityType.Direk Then Exit Sub
         Dim _Akiscapsymbol As String = dCapSymbol.amq.ahk
         If Attributes.ContainsKey(dCapSymbol.amq.afu) Then
             Dim _txt As String = CStr(Attributes(dCapSymbol.amq.afu).DefaultValue)

@@ -50,7 +50,7 @@ Partial Public Class BlockInsert
         If ActiveDoc1.Blocks.ContainsKey(BlockName) Then
             blok1 = ActiveDoc1.Blocks.Item(BlockName)
         End If
-        SetupEntity(Me)
+        InitEntity(Me)
     End Sub
     ''' <summary>
     ''' Creates the dictionary on first use. Attributes without a name are skipped, and a repeated
@@ -192,7 +192,7 @@ Partial Public Class BlockInsert
             Me.BOundingBox.Y = TempMinVec.Y + Origin.Y
             Me.BOundingBox.Width = TempWidth
             Me.BOundingBox.Height = TempHeight
-            If Me.TypeAlt = EntTypeAlt.EntUserDefTable Then
+            If Me.TypeAlt = EntityType.EntUserDefTable Then
                 Me.BOundingBox.Width = TempWidth
                 Me.BOundingBox.Height = TempHeight
 
@@ -210,10 +210,10 @@ Partial Public Class BlockInsert
         Dim tempPt4 As New Vector(BOundingBox.X, BOundingBox.Y + BOundingBox.Height, 0)
         ' Degrees to radians; 90 gives about 1.5708.
         Dim xerr As Double = Angle.z * Math.PI / 180
-        Pt1 = PointRotate(tempPt1, tmpVec1, xerr)
-        Pt2 = PointRotate(tempPt2, tmpVec1, xerr)
-        Pt3 = PointRotate(tempPt3, tmpVec1, xerr)
-        Pt4 = PointRotate(tempPt4, tmpVec1, xerr)
+        Pt1 = VectorMath.RotateAboutAxis(tempPt1, tmpVec1, xerr)
+        Pt2 = VectorMath.RotateAboutAxis(tempPt2, tmpVec1, xerr)
+        Pt3 = VectorMath.RotateAboutAxis(tempPt3, tmpVec1, xerr)
+        Pt4 = VectorMath.RotateAboutAxis(tempPt4, tmpVec1, xerr)
     End Sub
 
     ''' <summary>

@@ -290,4 +290,7 @@ Public Enum EntityType
     eBlockInsert = Insert
     Poly3dObj = 874
     strokeLabelObj = 875
+    TopraklamaAcikKutu = 876
+    DirekMontaj = 877
+    EntUserDefTable = 878
 End Enum

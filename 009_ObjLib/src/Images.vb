@@ -137,7 +137,7 @@ Inherits Entity
                 Next
                 ' The cursor delta is turned by minus the rotation into the image's local frame,
                 ' so stretched edges follow the cursor on a rotated image.
-                Dim dpt = MoveOrbit(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
+                Dim dpt = VectorMath.RotateAboutAxis(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
                 Select Case GripNo
                   ' Grip 1 shifts all four corners, grip 2 the right edge (corners 1 and 2), grip
                   ' 3 the far corner 2 with its neighbours, and grip 4 the top edge (corners 2 and
@@ -187,7 +187,7 @@ Inherits Entity
                 Dim sindx1 As Integer = GripNo - 4
                 Dim sindx2 As Integer = GripNo - 3 : If GripNo = 8 Then sindx2 = 1
 
-                Dim dpt = MoveOrbit(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
+                Dim dpt = VectorMath.RotateAboutAxis(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
 
                 Select Case GripNo
                     ' Direction and signed amount multiply back to the plain local delta along
@@ -226,7 +226,7 @@ Inherits Entity
         Dim origin As Vector = _origin
         _Rotation += Aci * 180 / Math.PI
         Dim tp As Vector = _origin - p1
-        tp = MoveOrbit(tp, EksenPt2, Aci)
+        tp = VectorMath.RotateAboutAxis(tp, EksenPt2, Aci)
         _origin = tp + p1
         Draw()
 
@@ -239,7 +239,7 @@ Inherits Entity
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         _Rotation += Aci * 180 / Math.PI
         Dim tp As Vector = _origin - p1
-        tp = MoveOrbit(tp, EksenPt2, Aci)
+        tp = VectorMath.RotateAboutAxis(tp, EksenPt2, Aci)
         _origin = tp + p1
         Draw()
         BBoxupdate()
@@ -550,10 +550,10 @@ Inherits Entity
         Dim origin As New Vector(0, 0, 0)
         Dim ekz As New Vector(0, 0, 1)
         Dim aci As Double = _Rotation * Math.PI / 180
-        Pt1 = MoveOrbit(raw1, ekz, aci)
-        Pt2 = MoveOrbit(raw2, ekz, aci)
-        Pt3 = MoveOrbit(raw3, ekz, aci)
-        Pt4 = MoveOrbit(raw4, ekz, aci)
+        Pt1 = VectorMath.RotateAboutAxis(raw1, ekz, aci)
+        Pt2 = VectorMath.RotateAboutAxis(raw2, ekz, aci)
+        Pt3 = VectorMath.RotateAboutAxis(raw3, ekz, aci)
+        Pt4 = VectorMath.RotateAboutAxis(raw4, ekz, aci)
 
         Pt1.X += _origin.X
         Pt1.Y += _origin.Y
@@ -772,12 +772,12 @@ Inherits Entity
 
         Select Case tmpImg.MapProvider
             Case 0
-                sokaklabel = GetSetting(ProductName, GoogleMapsString, LabelString, vbNullString)
-                sokakbaglanti = GetSetting(ProductName, GoogleMapsString, LabelUrlString, LabelUrl)
+                sokaklabel = GetSetting(My.Application.Info.ProductName, GoogleMapsString, LabelString, vbNullString)
+                sokakbaglanti = GetSetting(My.Application.Info.ProductName, GoogleMapsString, LabelUrlString, LabelUrl)
             Case 1
 
-                sokaklabel = GetSetting(ProductName, GoogleMapsString, LabelTypeString, vbNullString)
-                sokakbaglanti = GetSetting(ProductName, GoogleMapsString, UrlString, YahooMapUrl)
+                sokaklabel = GetSetting(My.Application.Info.ProductName, GoogleMapsString, LabelTypeString, vbNullString)
+                sokakbaglanti = GetSetting(My.Application.Info.ProductName, GoogleMapsString, UrlString, YahooMapUrl)
 
                 Select Case tmpImg.MapType
                     Case 0
@@ -789,8 +789,8 @@ Inherits Entity
                 End Select
             Case 2
 
-                sokaklabel = GetSetting(ProductName, GoogleMapsString, VirtualEarthName, vbNullString)
-                sokakbaglanti = GetSetting(ProductName, GoogleMapsString, VeUrl, VeLabelUrl)
+                sokaklabel = GetSetting(My.Application.Info.ProductName, GoogleMapsString, VirtualEarthName, vbNullString)
+                sokakbaglanti = GetSetting(My.Application.Info.ProductName, GoogleMapsString, VeUrl, VeLabelUrl)
 
                 Select Case tmpImg.MapType
                     Case 0
@@ -803,8 +803,8 @@ Inherits Entity
 
             Case 3
 
-                sokaklabel = GetSetting(ProductName, GoogleMapsString, WmsLabelName, vbNullString)
-                sokakbaglanti = GetSetting(ProductName, GoogleMapsString, WmsUrlName, WmsLabelUrl)
+                sokaklabel = GetSetting(My.Application.Info.ProductName, GoogleMapsString, WmsLabelName, vbNullString)
+                sokakbaglanti = GetSetting(My.Application.Info.ProductName, GoogleMapsString, WmsUrlName, WmsLabelUrl)
 
                 Select Case tmpImg.MapType
                     Case 0
@@ -1192,7 +1192,7 @@ Public Property ImageName() As String
         Dim bmp As Bitmap = OpenEcwFile(imageName, nTopX, info.nSizeY - nRightY, nBottomX - 1, info.nSizeY - nLeftY, imageBlockSize, imageBlockSize, aux, info)
         If bmp IsNot Nothing Then
             bmp.RotateFlip(RotateFlipType.RotateNoneFlipY)
-            Globals.LoadTexture(bmp, tno)
+            LoadTexture(bmp, tno)
         End If
     End Sub
 

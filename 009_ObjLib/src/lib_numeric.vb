@@ -110,6 +110,7 @@ Public Enum HesaplaTipi
     Yakinda = 5
     Ilerde = 6
     Diger = 7
+    Siparis = 8
 End Enum
 ''' <summary>
 ''' Assigning this value type copies every field, but the list fields are references, so both copies
