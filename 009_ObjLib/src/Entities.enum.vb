@@ -293,4 +293,7 @@ Public Enum EntityType
     Bosatt = 876
     Sempolbosatt = 877
     OSM = 878
+    TopraklamaAcikKutu = 879
+    DirekMontaj = 880
+    EntUserDefTable = 881
 End Enum
