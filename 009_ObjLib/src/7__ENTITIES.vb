@@ -366,12 +366,11 @@ Public MustInherit Class Entity
     <Category("General")>
     Public Property MyLineweight() As [String]
         Get
-            Return A.MainEditableDrawing.IntToLineWeight(_LineWeight)
+            Return EnumDescriptionTypeConverter.GetEnumDescription(_LineWeight)
         End Get
         Set(value As [String])
-            ' The result is not assigned here; the call receives the entity itself and the string
-            ' value.
-            A.MainEditableDrawing.LineWeightToInt(Me, value)
+            ' The text is a weight's description, as the getter gives it, or its name.
+            _LineWeight = EnumDescriptionTypeConverter.GetEnumValue(GetType(LineWeight), value)
             regen()
         End Set
     End Property
@@ -410,6 +409,20 @@ Public Class LayerColor
     : Inherits ListBox
 
     Private _colorIndex As String
+    ' Row texts and the keys of the colour names.
+    Private Const sByLayer As String = "ByLayer"
+    Private Const sPlot As String = "Plot"
+    Private Const sComma As String = ","
+    Private Const sDefaultColorsInCollection As String = "sDefaultColorsInCollection"
+    Private Const sTuruncu As String = "Turuncu"
+    Private Const sred As String = "red"
+    Private Const syellow As String = "yellow"
+    Private Const sGreen As String = "Green"
+    Private Const sTurkuaz As String = "Turkuaz"
+    Private Const sblue As String = "blue"
+    Private Const sMor As String = "Mor"
+    Private Const swhite As String = "white"
+    Private Const sBlack As String = "Black"
     Private _toEditor As System.Windows.Forms.Design.IWindowsFormsEditorService
 
     Public Sub New(ColorIndex1 As AciColor, editor_service As System.Windows.Forms.Design.IWindowsFormsEditorService)
@@ -525,7 +538,7 @@ Public Class LayerColor
                     Dim b As Int32
                     ' The swatch colour comes from the colour number, not the row. For example,
                     ' row 2 uses colour 1 and row 10 uses colour 9.
-                    A.MainEditableDrawing.IntToRGB(e.Index - 1, r, g, b)
+                    getColor(e.Index - 1, r, g, b)
                     itemColor = Color.FromArgb(r, g, b)
                 ' The case order matters: "Is <= 10" is tested first, so this row matches only
                 ' when MyColors.Count is above 10. With 8 colours, for example, row 8 falls into

@@ -17,12 +17,16 @@ Public Class Arc
     Public _Fillcolor As AciColor
     Public FillColorRGB As Vector
     Public _alpha As Double = 1
+    ' Name of the line type that defers to the layer's, and the marker of a property that differs
+    ' across a multi-selection.
+    Private Const En_son_cizgi_tipi As String = "En_son_cizgi_tipi"
+    Private Const GeneralPropChar As String = "*VARIES*"
     Sub New()
     End Sub
     ''' <summary>
     ''' The Type parameter is kept in TypeAlt, while Type itself is always 44. The fill starts as
     ''' ByLayer (256), unfilled and without a border. The new entity is registered through
-    ''' DrawnEntityAdd.
+    ''' InitEntity.
     ''' </summary>
     Sub New(ByVal Type As Integer, ByVal ID As Integer, ByVal Center As Vector, ByVal _radius1 As Double, ByVal _StartAngle1 As Double, _
             ByVal _EndAngle1 As Double, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
@@ -55,7 +59,7 @@ Public Class Arc
         If _StartAngle = _EndAngle Then
             _EndAngle += _StartAngle + 0.1
         End If
-        DrawnEntityAdd(Me)
+        InitEntity(Me)
     End Sub
 
     Public Overrides Sub regen()
@@ -629,7 +633,7 @@ Public Class Arc
     ''' </summary>
     Public Overrides Sub Rotate(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim newcenter As Vector = Center - p1
-        newcenter = VektorDondur(newcenter, EksenPt2, Aci) + p1
+        newcenter = RotateVectorAxis(newcenter, EksenPt2, Aci) + p1
         Dim startP, midP, endP As New Vector
         Dim MidAngle As Double
         startP.X = Center.X + _Radius * Math.Cos(_StartAngle)
@@ -647,9 +651,9 @@ Public Class Arc
         End If
         endP.X = Center.X + _Radius * Math.Cos(_EndAngle)
         endP.Y = Center.Y + _Radius * Math.Sin(_EndAngle)
-        startP = VektorDondur(startP - p1, EksenPt2, Aci) + p1
-        midP = VektorDondur(midP - p1, EksenPt2, Aci) + p1
-        endP = VektorDondur(endP - p1, EksenPt2, Aci) + p1
+        startP = RotateVectorAxis(startP - p1, EksenPt2, Aci) + p1
+        midP = RotateVectorAxis(midP - p1, EksenPt2, Aci) + p1
+        endP = RotateVectorAxis(endP - p1, EksenPt2, Aci) + p1
 
         Dim newcenter1 As Vector = newcenter
         Dim xvec As Vector = (endP - midP).norm
@@ -689,7 +693,7 @@ Public Class Arc
     ''' </summary>
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim newcenter As Vector = Center - p1
-        newcenter = VektorDondur(newcenter, EksenPt2, Aci) + p1
+        newcenter = RotateVectorAxis(newcenter, EksenPt2, Aci) + p1
 
         Dim startP, midP, endP As New Vector
         Dim MidAngle As Double
@@ -707,9 +711,9 @@ Public Class Arc
         End If
         endP.X = Center.X + _Radius * Math.Cos(_EndAngle)
         endP.Y = Center.Y + _Radius * Math.Sin(_EndAngle)
-        startP = VektorDondur(startP - p1, EksenPt2, Aci) + p1
-        midP = VektorDondur(midP - p1, EksenPt2, Aci) + p1
-        endP = VektorDondur(endP - p1, EksenPt2, Aci) + p1
+        startP = RotateVectorAxis(startP - p1, EksenPt2, Aci) + p1
+        midP = RotateVectorAxis(midP - p1, EksenPt2, Aci) + p1
+        endP = RotateVectorAxis(endP - p1, EksenPt2, Aci) + p1
         Center = newcenter
 
         Dim xvec As Vector = (endP - midP).norm
@@ -955,7 +959,7 @@ Public Class Arc
     ''' </summary>
     Public Overrides Sub LineWeightUpdate()
         Dim lw1 As Integer = CInt(Me._LineWeight)
-        DrawnEntityUpdateLayer(Me, Me._Layer, lw1)
+        UpdateEntityLineWeight(Me, Me._Layer, lw1)
         regen()
     End Sub
     ''' <summary>
@@ -1207,6 +1211,13 @@ Public Class Arc
             BBoxupdate()
         End If
     End Sub
+    ''' <summary>The radius under the name intersection_line_circle reads.</summary>
+    <Browsable(False)>
+    Public ReadOnly Property radius() As Double
+        Get
+            Return _Radius
+        End Get
+    End Property
     <DisplayName("Radius")> _
     <CategoryAttribute("Geometry Size"), _
     DefaultValueAttribute("1.0")> <System.ComponentModel.ReadOnly(False)> _

@@ -12,6 +12,11 @@ Public Class Circle
     Public _Fillcolor As AciColor
     Public FillColorRGB As Vector
     Public _alpha As Double
+    ' Name of the line type that defers to the layer's, the layer a circle without a line type is
+    ' put on, and the marker of a property that differs across a multi-selection.
+    Private Const FMS As String = "FMS"
+    Private Const dp_CurrentLayer As String = "dp_CurrentLayer"
+    Private Const ListBos As String = "*VARIES*"
     Sub New()
         _Fillcolor = New AciColor
     End Sub
@@ -38,8 +43,8 @@ Public Class Circle
         _Fillcolor = New AciColor(256)
         Me._Border = False
         _alpha = 1
-        ' CircleCreate is called last, after every field is set.
-        Call CircleCreate(Me)
+        ' InitEntity is called last, after every field is set.
+        Call InitEntity(Me)
 
 
     End Sub
@@ -276,7 +281,7 @@ Public Class Circle
     End Sub
 
     ''' <summary>
-    ''' Patterned outline: splits the circle into chords and passes each chord to CizSiyrikSegment
+    ''' Patterned outline: splits the circle into chords and passes each chord to DrawLine
     ''' with the line type and the scale.
     ''' </summary>
     Public Sub KesikliDraw(ByVal CizgiTip1 As CizgiTipi)
@@ -325,7 +330,7 @@ Public Class Circle
             sPt.Y = Center.Y + _radius * Math.Sin(alfa)
             Fpt.X = Center.X + _radius * Math.Cos(alfa + da)
             Fpt.Y = Center.Y + _radius * Math.Sin(alfa + da)
-            CizSiyrikSegment(Me, sPt, Fpt, MyLineType, lTscale)
+            DrawLine(Me, sPt, Fpt, MyLineType, lTscale)
 
         Next
 
@@ -435,7 +440,7 @@ Public Class Circle
     ''' </summary>
     Public Overloads Overrides Sub Rotate(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim CircleCenter As Vector = Center - p1
-        Dim rotatedPt As Vector = RotateVect(CircleCenter, EksenPt2, Aci) + p1
+        Dim rotatedPt As Vector = RotateVectorAxis(CircleCenter, EksenPt2, Aci) + p1
         Me.DrawEkranda(rotatedPt)
     End Sub
 
@@ -446,7 +451,7 @@ Public Class Circle
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim eksen As New Vector(1, 0, 0)
         Dim templine As Vector = Center - p1     'daireyiorjinegetir
-        Dim rotatedPt As Vector = RotateVect(templine, EksenPt2, Aci) + p1
+        Dim rotatedPt As Vector = RotateVectorAxis(templine, EksenPt2, Aci) + p1
 
         Center = rotatedPt
         BBoxupdate()
@@ -535,7 +540,7 @@ Public Class Circle
     ''' regen follows so the display list picks up the new line weight.
     ''' </summary>
     Public Overrides Sub LineWeightUpdate()
-        CizgiKalinligiAyarla(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
         Me.regen()
     End Sub
 
@@ -581,7 +586,7 @@ Public Class Circle
             Dim vec2 As Vector
             Dim Gpoints As New List(Of PointF)
             ' With a patterned line, the fill is a polygon through 0..2π plus a repeated end
-            ' point. Its colour comes from GlColorToGDicolor rather than ColorFillDrawing.
+            ' point. Its colour comes from RenkToColorPen rather than ColorFillDrawing.
             If Me._Filled Then
                 For alfa As Double = 0 To 2 * Math.PI Step da   '2*Pi daiairenin local coordinat
                     vec1.X = Center.X + _radius * Math.Cos(alfa)
@@ -596,7 +601,7 @@ Public Class Circle
                 y1 = vec1.Y * scale1.Y - Panpt.Y
                 Gpoints.Add(New PointF(X1, -y1))
                 Dim polPoints() As PointF = Gpoints.ToArray
-                Dim FillColor1 As Drawing.Color = GlColorToGDicolor(_Fillcolor, pen1)
+                Dim FillColor1 As Drawing.Color = RenkToColorPen(_Fillcolor, pen1)
                 If ActiveDoc1.color_scudu Then
                     FillColor1 = Drawing.Color.Black
                 End If
@@ -614,7 +619,7 @@ Public Class Circle
                 vec1.Y = Center.Y + _radius * Math.Sin(alfa)
                 vec2.X = Center.X + _radius * Math.Cos(alfa + da)
                 vec2.Y = Center.Y + _radius * Math.Sin(alfa + da)
-                DrawSegment(vec1, vec2, Me.MyLineType, mylineTipScale, Gr, pen1, Panpt, scale1)
+                DrawLine(vec1, vec2, Me.MyLineType, mylineTipScale, Gr, pen1, Panpt, scale1)
             Next
             ' The loop may stop short of 2π, so a final chord ending exactly at 2π is drawn
             ' separately.
@@ -622,7 +627,7 @@ Public Class Circle
             vec1.Y = Center.Y + _radius * Math.Sin(2 * Math.PI - da)
             vec2.X = Center.X + _radius * Math.Cos(2 * Math.PI)
             vec2.Y = Center.Y + _radius * Math.Sin(2 * Math.PI)
-            DrawSegment(vec1, vec2, Me.MyLineType, mylineTipScale, Gr, pen1, Panpt, scale1)
+            DrawLine(vec1, vec2, Me.MyLineType, mylineTipScale, Gr, pen1, Panpt, scale1)
             Gpoints = Nothing
         End If
     End Sub
@@ -1533,6 +1538,13 @@ Public Class Circle
             ' Z has no offset, and setting it neither regens nor updates the box.
             Me.Center.Z = value
         End Set
+    End Property
+    ''' <summary>The radius under the name intersection_line_circle reads.</summary>
+    <System.ComponentModel.Browsable(False)>
+    Public ReadOnly Property radius() As Double
+        Get
+            Return _radius
+        End Get
     End Property
     <System.ComponentModel.DisplayNameAttribute("Radius")>
     <System.ComponentModel.CategoryAttribute("Geometry Size")>

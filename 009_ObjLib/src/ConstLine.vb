@@ -8,6 +8,11 @@ Public Class ConstLine
     Public OzelRenk As Integer
     Public Select1 As Boolean
     Public select2 As Boolean
+    ' Type of a construction line (XLINE, 42) and of a ray (41), as the file records store them.
+    Private Enum ObjectNames
+        RayLine = EntityType.Ray
+        line = EntityType.XLine
+    End Enum
     Sub New()
 
     End Sub
@@ -19,20 +24,20 @@ Public Class ConstLine
         Me.ID = ID
         Me._Layer = LayerName : Me._Color = colors : Me.MyLineType = CizgiTip : Me._LineTypeScale = Class1.ActiveDoc1.drawing1.LineWeight
         Me._LineWeight = lineweight1
-        ' Every new construction line is registered with CzClass when it is built.
-        CadParser.CzClass.AddConstObject(Me)
+        ' Every new construction line is registered when it is built.
+        InitEntity(Me)
     End Sub
     Public Sub kesiklicizgigenerate()
         Dim lnsc As Double = _LineTypeScale * MyLineType.LineTypeScale
         ' A product of zero falls back to 1 so the pattern keeps a usable length. For example, 2 ×
         ' 0.5 gives 1.
         If lnsc = 0 Then lnsc = 1
-        ' chy and chz are set before every LineType call, here and in drawalt and Print.
-        CadParser.CzClass.chy = 1 : CadParser.CzClass.chz = 0
+        ' chy and chz are set before every DrawLine call, here and in drawalt and Print.
+        chy = 1 : chz = 0
         Dim UV As Vector = (EndPt - StartPt).norm
         ' The dashed span runs 10000 units past both stored points, along the StartPt-to-EndPt
         ' direction.
-        CadParser.CzClass.LineType(Me, StartPt - 10000.0 * UV, EndPt + 10000.0 * UV, Me.MyLineType, lnsc)
+        DrawLine(Me, StartPt - 10000.0 * UV, EndPt + 10000.0 * UV, Me.MyLineType, lnsc)
     End Sub
     Overrides Sub regen()
         ' A missing line type is replaced by LineTypes(1), and the layer is reset to "0" at the
@@ -120,8 +125,8 @@ Public Class ConstLine
         Else
             Dim lnsc As Double = Me.LinetypeScale * lt1.LineTypeScale
             If lnsc = 0 Then lnsc = 1
-            CadParser.CzClass.chy = 1 : CadParser.CzClass.chz = 0
-            CadParser.CzClass.LineType(Me, pt1, pt2, lt1, lnsc)
+            chy = 1 : chz = 0
+            DrawLine(Me, pt1, pt2, lt1, lnsc)
         End If
     End Sub
     ''' <summary>
@@ -197,8 +202,8 @@ Public Class ConstLine
         ' Points are taken relative to p1 and added back after rotating, so p1 is the pivot.
         Dim p2 As Vector = StartPt - p1
         Dim p3 As Vector = EndPt - p1
-        p2 = CadParser.CzClass.Rotate3D(p2, EksenPt2, Aci) + p1
-        p3 = CadParser.CzClass.Rotate3D(p3, EksenPt2, Aci) + p1
+        p2 = RotateVectorAxis(p2, EksenPt2, Aci) + p1
+        p3 = RotateVectorAxis(p3, EksenPt2, Aci) + p1
 
         ' The preview joins only the two rotated points, without the 10000-unit extension.
         GL.glBegin(GL.GL_LINES)
@@ -211,8 +216,8 @@ Public Class ConstLine
 
         Dim p11 As Vector = StartPt - p1
         Dim p22 As Vector = EndPt - p1
-        StartPt = CadParser.CzClass.Rotate3D(p11, EksenPt2, Aci) + p1
-        EndPt = CadParser.CzClass.Rotate3D(p22, EksenPt2, Aci) + p1
+        StartPt = RotateVectorAxis(p11, EksenPt2, Aci) + p1
+        EndPt = RotateVectorAxis(p22, EksenPt2, Aci) + p1
 
         ' The box is refreshed from the new points before regen rebuilds the pattern.
         BBoxupdate()
@@ -309,7 +314,7 @@ Public Class ConstLine
     End Sub
     Overrides Sub LineWeightUpdate()
 
-        CadParser.CzClass.LineWeight(Me, Me._Layer, Me._LineWeight)
+        UpdateEntityLineWeight(Me, Me._Layer, Me._LineWeight)
 
     End Sub
 
@@ -329,8 +334,8 @@ Public Class ConstLine
         Else
             Dim lnsc As Double = _LineTypeScale * Me.MyLineType.LineTypeScale
             If lnsc = 0 Then lnsc = 1
-            CadParser.CzClass.chy = 1 : CadParser.CzClass.chz = 0
-            CadParser.CzClass.LineType(StartPt - 10000.0 * uv1, EndPt + 10000.0 * uv1, Me.MyLineType, lnsc, Gr, pen1, Panpt, scale1)
+            chy = 1 : chz = 0
+            DrawLine(StartPt - 10000.0 * uv1, EndPt + 10000.0 * uv1, Me.MyLineType, lnsc, Gr, pen1, Panpt, scale1)
         End If
 
     End Sub
@@ -451,7 +456,7 @@ Public Class ConstLine
     Public Property Angle() As Double
         Get
             ' This is measured from the +X axis to the line's direction.
-            Return Math.Round(CadParser.CzClass.ang(New Vector(1, 0, 0), (EndPt - StartPt).norm), 4)
+            Return Math.Round(GetAngle(New Vector(1, 0, 0), (EndPt - StartPt).norm), 4)
         End Get
         Set(value As Double)
             Dim l1 As Double = (StartPt - EndPt).Lenght

@@ -265,4 +265,11 @@ Public Class RenkEditor
         e.Graphics.FillRectangle(New SolidBrush(aClr), r)
     End Sub
 
+    ''' <summary>
+    ''' Text number no in the user's language; with no translation table the given text.
+    ''' </summary>
+    Private Shared Function tr(ByVal no As Integer, ByVal metin As String) As String
+        Return metin
+    End Function
+
 End Class

@@ -63,8 +63,8 @@ Public Class DimentionAligned : Inherits Entity
 
         Me.dimensionType = DimensionType.Aligned
         Me.midTextPoint = midtextPoint1
-        ' Every instance passes itself to AddEntity, after all the fields above are set.
-        AddEntity(Me)
+        ' Every instance passes itself to InitEntity, after all the fields above are set.
+        InitEntity(Me)
     End Sub
 
     Public Sub DimDataUpdate()
@@ -76,7 +76,7 @@ Public Class DimentionAligned : Inherits Entity
 
         Me.DimVector = (Me.secondreferencepoint - Me.firstreferencepoint).norm
         Me.YonVec1 = (Me.midTextPoint - (Me.secondreferencepoint + Me.firstreferencepoint) / 2).norm
-        Me.DimAngle = Angle2Vec(New Vector(1, 0, 0), Me.DimVector)
+        Me.DimAngle = GetAngle(New Vector(1, 0, 0), Me.DimVector)
         Me.UzantiPt2 = Me.secondreferencepoint + Me.YonVec1 * offset
         Me.UzantiPt1 = Me.firstreferencepoint + Me.YonVec1 * offset
         DimP1 = Me.UzantiPt1
@@ -129,7 +129,7 @@ Public Class DimentionAligned : Inherits Entity
         ' The cross product with the Z axis gives the in-plane direction along the dimension line,
         ' and TextAngle is measured to it from the X axis.
         normal = Me.YonVec1.crossProduct(Me.YonVec1, New Vector(0, 0, 1))
-        Me.TextAngle = Angle2Vec(New Vector(1, 0, 0), normal)
+        Me.TextAngle = GetAngle(New Vector(1, 0, 0), normal)
 
         Dim power As Double = Me.MyDimStyle.TextStyle.FontSize
         If power = 0.0 Then power = Me.MyDimStyle.TextHeight
@@ -573,19 +573,19 @@ Public Class DimentionAligned : Inherits Entity
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim myvec As Vector
 
-        ' Each stored point is moved relative to p1, passed to Rotator, and moved back. Derived
+        ' Each stored point is moved relative to p1, passed to RotateVectorAxis, and moved back. Derived
         ' points are rebuilt by regen.
         myvec = Me.definitionPoint - p1
-        Me.definitionPoint = Rotator(myvec, EksenPt2, Aci) + p1
+        Me.definitionPoint = RotateVectorAxis(myvec, EksenPt2, Aci) + p1
 
         myvec = Me.firstreferencepoint - p1
-        Me.firstreferencepoint = Rotator(myvec, EksenPt2, Aci) + p1
+        Me.firstreferencepoint = RotateVectorAxis(myvec, EksenPt2, Aci) + p1
 
         myvec = Me.secondreferencepoint - p1
-        Me.secondreferencepoint = Rotator(myvec, EksenPt2, Aci) + p1
+        Me.secondreferencepoint = RotateVectorAxis(myvec, EksenPt2, Aci) + p1
 
         myvec = Me.midTextPoint - p1
-        Me.midTextPoint = Rotator(myvec, EksenPt2, Aci) + p1
+        Me.midTextPoint = RotateVectorAxis(myvec, EksenPt2, Aci) + p1
 
         Me.BBoxupdate()
         Me.regen()
@@ -627,7 +627,7 @@ Public Class DimentionAligned : Inherits Entity
         Return kes_pt + yondeg * dist
     End Function
     Public Overrides Sub LineWeightUpdate()
-        lineweight_update(Me, Me._Layer, Me._LineWeight)
+        UpdateEntityLineWeight(Me, Me._Layer, Me._LineWeight)
 
     End Sub
     Public Overrides Sub Print(ByVal Gr As System.Drawing.Graphics, ByVal pen1 As System.Drawing.Pen, ByVal Panpt As Vector, ByVal scale1 As Vector)

@@ -20,6 +20,11 @@ Public Class DimentionAngular
     Public attachmentPoint As MTextAttachmentPoint
     Public lineSpacingStyle As MTextLineSpacingStyle
     Public userText As String
+    ' userText of a measured (not overridden) value, the text between prefix, value and suffix,
+    ' and the marker of a property that differs across a multi-selection.
+    Private Const AcadStr As String = ""
+    Private Const Ayirici As String = "Ayirici"
+    Private Const ProGridNotAvailableValue As String = "*VARIES*"
     Public DimText As String
     Public DimTextsize As Size
     Public TextAngle As Double
@@ -81,7 +86,7 @@ Public Class DimentionAngular
         ' The arc radius is the distance from the vertex to the picked text point.
         Me.offset = (midtextPoint1 - FirstRefPt).norm2()
 
-        UpdateEntityRecord(Me)
+        InitEntity(Me)
     End Sub
     ''' <summary>
     ''' Recomputes every derived point, the angle value and the label from the four line endpoints,
@@ -107,10 +112,10 @@ Public Class DimentionAngular
         Dim yon4 As Vector = (Me.SecondLineEndPt - Me.firstreferencepoint).norm
 
         ' Ray angles are in degrees, as the later conversions by PI/180 assume.
-        Dim angle1 As Double = GetangleBetween2Vector(New Vector(1, 0), yon1)
-        Dim angle2 As Double = GetangleBetween2Vector(New Vector(1, 0), yon2)
-        Dim angle3 As Double = GetangleBetween2Vector(New Vector(1, 0), yon3)
-        Dim angle4 As Double = GetangleBetween2Vector(New Vector(1, 0), yon4)
+        Dim angle1 As Double = GetAngle(New Vector(1, 0), yon1)
+        Dim angle2 As Double = GetAngle(New Vector(1, 0), yon2)
+        Dim angle3 As Double = GetAngle(New Vector(1, 0), yon3)
+        Dim angle4 As Double = GetAngle(New Vector(1, 0), yon4)
 
         Dim tmpArraAngles As New ArrayList
         Dim tmparraAnglesSorted As New ArrayList
@@ -167,7 +172,7 @@ Public Class DimentionAngular
         Dim YatayYon As Vector = New Vector(1, 0, 0)
         ' Angle of the text point seen from the vertex. The sector that contains it is the one
         ' that gets dimensioned.
-        Dim mdeg As Double = GetangleBetween2Vector(YatayYon, (Me.midTextPoint - Me.firstreferencepoint).norm)
+        Dim mdeg As Double = GetAngle(YatayYon, (Me.midTextPoint - Me.firstreferencepoint).norm)
         For i As Integer = 0 To tmparraAnglesSorted.Count - 2
             Dim out As Double = tmparraAnglesSorted(i)
             Dim uzanti1Pt As Vector = tmparraPts(i)
@@ -212,8 +217,8 @@ Public Class DimentionAngular
         Dim A2f2ext2 As Vector = Me.firstreferencepoint + Me.offset * New Vector(Math.Cos(Out2 + (1 * Math.PI) / 180), Math.Sin(Out2 + (1 * Math.PI) / 180))
         ' Dimp1_text.X and Dimp2_text.X hold arrow rotations in degrees, not coordinates. drawalt
         ' and Print add or subtract 180 from them.
-        Me.Dimp1_text.X = GetangleBetween2Vector(New Vector(1, 0), (A1f1ext2 - Me.DimP1).norm * -1)
-        Me.Dimp2_text.X = GetangleBetween2Vector(New Vector(1, 0), (A2f2ext2 - Me.DimP2).norm * -1)
+        Me.Dimp1_text.X = GetAngle(New Vector(1, 0), (A1f1ext2 - Me.DimP1).norm * -1)
+        Me.Dimp2_text.X = GetAngle(New Vector(1, 0), (A2f2ext2 - Me.DimP2).norm * -1)
 
         t1 = (Me.UzantiPt1 - Me.firstreferencepoint).norm2
         t2 = (Me.UzantiPt2 - Me.firstreferencepoint).norm2
@@ -264,7 +269,7 @@ Public Class DimentionAngular
         ' The cross product with +Z gives the arc tangent at the bisector, so aligned text runs
         ' along the arc.
         YonVec2 = Me.YonVec1.crossProduct(YonVec1, New Vector(0, 0, 1))
-        Me.TextAngle = GetangleBetween2Vector(New Vector(1, 0), YonVec2)
+        Me.TextAngle = GetAngle(New Vector(1, 0), YonVec2)
         Dim fontheight As Double = MyDimStyle.TextStyle.FontSize
         ' A style font size of 0 means the dimension style's TextHeight is used instead.
         If fontheight = 0 Then fontheight = MyDimStyle.TextHeight
@@ -533,32 +538,32 @@ Public Class DimentionAngular
 
     End Sub
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
-        ' Every stored point is turned about p1 by GetPEndPoint. The radius needs no change under
+        ' Every stored point is turned about p1 by RotateVectorAxis. The radius needs no change under
         ' rotation.
         Dim vec0 As Vector
         vec0 = Me.definitionPoint - p1
-        Me.definitionPoint = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.definitionPoint = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
 
         vec0 = Me.FirstLineStrtPt - p1
-        Me.FirstLineStrtPt = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.FirstLineStrtPt = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
 
         vec0 = Me.FirstLineEndPt - p1
-        Me.FirstLineEndPt = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.FirstLineEndPt = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
 
         vec0 = Me.SecondLineStrtPt - p1
-        Me.SecondLineStrtPt = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.SecondLineStrtPt = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
 
         vec0 = Me.SecondLineEndPt - p1
-        Me.SecondLineEndPt = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.SecondLineEndPt = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
 
         vec0 = Me.firstreferencepoint - p1
-        Me.firstreferencepoint = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.firstreferencepoint = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
 
         vec0 = Me.secondreferencepoint - p1
-        Me.secondreferencepoint = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.secondreferencepoint = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
 
         vec0 = Me.midTextPoint - p1
-        Me.midTextPoint = (GetPEndPoint(vec0, EksenPt2, Aci)) + p1
+        Me.midTextPoint = (RotateVectorAxis(vec0, EksenPt2, Aci)) + p1
         BBoxupdate()
         regen()
     End Sub
@@ -609,7 +614,7 @@ Public Class DimentionAngular
     End Function
 
     Public Overrides Sub LineWeightUpdate()
-        UpdateEntityLayerLineweight(Me, Me._Layer, CInt(Me._LineWeight))
+        UpdateEntityLineWeight(Me, Me._Layer, CInt(Me._LineWeight))
     End Sub
     Public Overrides Sub Print(ByVal Gr As Graphics, ByVal pen1 As Pen, ByVal Panpt As Vector, ByVal scale1 As Vector)
         Dim Pt1, Pt2 As Vector

@@ -77,7 +77,7 @@ Public Class DimentionDiameter
         ' definitionPoint is the reflection of SecondRefPt through FirstRefPt, so the two arrow
         ' tips lie a diameter apart. For example, first (0,0) and second (5,0) give (-5,0).
         definitionPoint = FirstRefPt - dir * (FirstRefPt - SecondRefPt).norm2
-        DrawingTools.CreateOBJ(Me)
+        InitEntity(Me)
     End Sub
 
     Public Sub DimDataUpdate()
@@ -88,13 +88,13 @@ Public Class DimentionDiameter
         ' scale. A radius of 5 at scale 1 reads 10.
         Dim distance As Double = (firstreferencepoint - secondreferencepoint).norm2 * 2 * MyDimStyle.DimScaleLinear
         cfs = (secondreferencepoint - firstreferencepoint).norm
-        normalVector = AcadMath.crossProduct(cfs, New Vector(0, 0, 1)).norm
-        DimAngle = DrawingTools.Angle(New Vector(1, 0, 0), cfs)
+        normalVector = cfs.crossProduct(cfs, New Vector(0, 0, 1)).norm
+        DimAngle = GetAngle(New Vector(1, 0, 0), cfs)
         DimText = Math.Round(distance, MyDimStyle.LengthPrecision)
         ' When userText equals dimBH, the measured value is shown with the diameter prefix and the
         ' suffix. Any other text, including an empty one, replaces the number after the prefix.
         If userText = acadstrings.dimBH Then
-            DimText = Math.Round(DrawingTools.distance(firstreferencepoint, secondreferencepoint) * MyDimStyle.DimScaleLinear * 2, MyDimStyle.LengthPrecision)
+            DimText = Math.Round(ortakcizimmodlari.Distance(firstreferencepoint, secondreferencepoint) * MyDimStyle.DimScaleLinear * 2, MyDimStyle.LengthPrecision)
             TextObj.textStr = acadstrings.dimdia & DimText & acadstrings.dimEX & MyDimStyle.suffix
         Else
             TextObj.textStr = acadstrings.dimdia & userText
@@ -421,21 +421,21 @@ Public Class DimentionDiameter
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim pt3 As Vector
         pt3 = definitionPoint - p1
-        definitionPoint = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        definitionPoint = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         pt3 = FirstLineStrtPt - p1
-        FirstLineStrtPt = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        FirstLineStrtPt = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         pt3 = FirstLineEndPt - p1
-        FirstLineEndPt = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        FirstLineEndPt = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         pt3 = SecondLineStrtPt - p1
-        SecondLineStrtPt = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        SecondLineStrtPt = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         pt3 = SecondLineEndPt - p1
-        SecondLineEndPt = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        SecondLineEndPt = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         pt3 = firstreferencepoint - p1
-        firstreferencepoint = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        firstreferencepoint = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         pt3 = secondreferencepoint - p1
-        secondreferencepoint = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        secondreferencepoint = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         pt3 = midTextPoint - p1
-        midTextPoint = DrawingTools.Rotate(pt3, EksenPt2, Aci) + p1
+        midTextPoint = RotateVectorAxis(pt3, EksenPt2, Aci) + p1
         DimDataUpdate()
         BBoxupdate()
         regen()
@@ -479,7 +479,7 @@ Public Class DimentionDiameter
         Return uzt + dir * Distance
     End Function
     Public Overrides Sub LineWeightUpdate()
-        DrawingTools.UpdateLineWeight(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
     End Sub
     Public Overrides Sub Print(ByVal Gr As Drawing.Graphics, ByVal pen1 As Drawing.Pen, ByVal Panpt As Vector, ByVal scale1 As Vector)
         Dim newpen As System.Drawing.Pen = Nothing

@@ -24,6 +24,17 @@ Public Class DimentionLinear
     Public attachmentPoint As MTextAttachmentPoint
     Public lineSpacingStyle As MTextLineSpacingStyle
     Public userText As String
+    ' userText of a measured (not overridden) value, the text between prefix, value and suffix,
+    ' the layer a dimension without a line type is put on, and the marker of a property that
+    ' differs across a multi-selection.
+    Private Const EmptyString As String = ""
+    Private Const Spaces As String = " "
+    Private Const BylayerKatmani As String = "BylayerKatmani"
+    Private Const Multiple As String = "*VARIES*"
+    ' DIMTAD 1: text above the dimension line.
+    Private Enum VerticalJustification
+        Ust = 1
+    End Enum
     Public DimText As String
     Public DimTextsize As Size
     Public TextAngle As Double
@@ -83,7 +94,7 @@ Public Class DimentionLinear
         Me.secondreferencepoint = SecondRefPt
         Me.dimensionType = DimensionType.Linear
         Me.midTextPoint = midtextPoint1
-        AddEntitytoCurrentDrawing(Me)
+        InitEntity(Me)
     End Sub
 
     Public Sub DimDataUpdate()
@@ -234,8 +245,8 @@ Public Class DimentionLinear
         End Select
         ' An empty override shows prefix, value and suffix. Any other override replaces the
         ' measured value entirely.
-        If userText = modGlobal.EmptyString Then
-            TextObj.textStr = MyDimStyle.prefix & modGlobal.Spaces & DimText & modGlobal.Spaces & MyDimStyle.suffix
+        If userText = EmptyString Then
+            TextObj.textStr = MyDimStyle.prefix & Spaces & DimText & Spaces & MyDimStyle.suffix
 
         Else
             TextObj.textStr = userText
@@ -565,7 +576,7 @@ Public Class DimentionLinear
     Public Overrides Sub Move(ByVal dx As Double, ByVal dy As Double, ByVal dz As Double)
         Gl.glPushMatrix()
         Gl.glTranslated(dx, dy, dz)
-        If modGlobal.ColorDrawing = False Then
+        If ColorDrawing = False Then
             drawalt()
         Else
             drawalt()
@@ -575,7 +586,7 @@ Public Class DimentionLinear
 
     Public Overrides Function GetList() As String
 
-        Return modGlobal.EmptyString
+        Return EmptyString
     End Function
 
     Public Overrides Sub MoveEnd(ByVal dx As Double, ByVal dy As Double, ByVal dz As Double)
@@ -686,16 +697,16 @@ Public Class DimentionLinear
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
 
         Dim xz As Vector = (definitionPoint - p1)
-        definitionPoint = RotateVector(xz, EksenPt2, Aci) + p1
+        definitionPoint = RotateVectorAxis(xz, EksenPt2, Aci) + p1
 
         xz = (firstreferencepoint - p1)
-        firstreferencepoint = RotateVector(xz, EksenPt2, Aci) + p1
+        firstreferencepoint = RotateVectorAxis(xz, EksenPt2, Aci) + p1
 
         xz = (secondreferencepoint - p1)
-        secondreferencepoint = RotateVector(xz, EksenPt2, Aci) + p1
+        secondreferencepoint = RotateVectorAxis(xz, EksenPt2, Aci) + p1
 
         xz = (midTextPoint - p1)
-        midTextPoint = RotateVector(xz, EksenPt2, Aci) + p1
+        midTextPoint = RotateVectorAxis(xz, EksenPt2, Aci) + p1
 
         ' BBoxupdate reads the extension-line points, so it must run after DimDataUpdate.
         DimDataUpdate()
@@ -753,7 +764,7 @@ Public Class DimentionLinear
         ' burada diger linetype ozellikleride update ederiz. LineWeight gibi
         ' LineTypeScale
 
-        RetrieveLineWeight(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
 
     End Sub
 
@@ -781,9 +792,9 @@ Public Class DimentionLinear
 
         Select Case MyDimStyle.ExtLineLineweight
             Case LineWeight.BYLAYER, LineWeight.BYBLOCK
-                kalınlık = modGlobal.GetPenWidthPrint(_Layer._LineWeight, pen1)
+                kalınlık = GetPenWidthPrint(_Layer._LineWeight, pen1)
             Case Else
-                kalınlık = modGlobal.GetPenWidthPrint(MyDimStyle.ExtLineLineweight, pen1)
+                kalınlık = GetPenWidthPrint(MyDimStyle.ExtLineLineweight, pen1)
         End Select
 
 
@@ -827,9 +838,9 @@ Public Class DimentionLinear
         End If
         Select Case MyDimStyle.DimLineLineweight
             Case LineWeight.BYLAYER, LineWeight.BYBLOCK
-                kalınlık = modGlobal.GetPenWidthPrint(_Layer._LineWeight, pen1)
+                kalınlık = GetPenWidthPrint(_Layer._LineWeight, pen1)
             Case Else
-                kalınlık = modGlobal.GetPenWidthPrint(MyDimStyle._DimLineKalinlik, pen1)
+                kalınlık = GetPenWidthPrint(MyDimStyle._DimLineKalinlik, pen1)
         End Select
 
         pn = New Pen(Rengi, kalınlık)
@@ -910,9 +921,9 @@ Public Class DimentionLinear
     End Sub
 
     Public Overrides Sub SetProperties(ByVal Prop As ArrayList)
-        If Not Prop(0).ToString = modGlobal.Multiple Then _Color.Index = Prop(0)
-        If Not Prop(1).ToString = modGlobal.Multiple Then Layer = Prop(1)
-        If Not Prop(4).ToString = modGlobal.Multiple Then _LineWeight = Prop(4)
+        If Not Prop(0).ToString = Multiple Then _Color.Index = Prop(0)
+        If Not Prop(1).ToString = Multiple Then Layer = Prop(1)
+        If Not Prop(4).ToString = Multiple Then _LineWeight = Prop(4)
     End Sub
 
 

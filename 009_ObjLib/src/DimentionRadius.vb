@@ -67,7 +67,7 @@ Public Class DimentionRadius
         ' definitionPoint is (0,0) - (1,0)*10 = (-10,0).
         Me.definitionPoint = FirstRefPt - (segmentAngleVector * (FirstRefPt - SecondRefPt).norm2())
 
-        A.h.drawobject(Me)
+        InitEntity(Me)
     End Sub
     Public Sub DimDataUpdate()
         Dim LangeP As Double
@@ -84,14 +84,14 @@ Public Class DimentionRadius
         vecrp = vecrp.crossProduct(vectr2s, New Vector(0, 0, 1)).norm * -1
         ' Degrees from +X of the direction from the text point to the arrow point. glRotatef below
         ' takes this value as degrees.
-        DimAngle = A.h.VectorAngle(New Vector(1, 0, 0), vectr2s)
+        DimAngle = GetAngle(New Vector(1, 0, 0), vectr2s)
 
         ' The value is rounded to LengthPrecision decimals, so 3.14159 at precision 2 shows 3.14.
         DimText = Math.Round(LangeP, MyDimStyle.LengthPrecision)
         ' The measured value plus the style suffix is shown only when userText equals amq.BH. Any
         ' other userText replaces the number. Both forms carry the amq.cf prefix.
         If userText = amq.BH Then
-            DimText = Math.Round(A.h.Distance(firstreferencepoint, secondreferencepoint) * MyDimStyle.DimScaleLinear, MyDimStyle.LengthPrecision)
+            DimText = Math.Round(Distance(firstreferencepoint, secondreferencepoint) * MyDimStyle.DimScaleLinear, MyDimStyle.LengthPrecision)
             TextObj.textStr = amq.cf & DimText & amq.EX & MyDimStyle.suffix
         Else
             TextObj.textStr = amq.cf & userText
@@ -393,22 +393,22 @@ Public Class DimentionRadius
         Dim vctr As Vector
         vctr = definitionPoint - p1
         ' Each point's offset from p1 is turned about EksenPt2 by Aci, then p1 is added back.
-        definitionPoint = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        definitionPoint = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
         vctr = FirstLineStrtPt - p1
-        FirstLineStrtPt = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        FirstLineStrtPt = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
         vctr = FirstLineEndPt - p1
-        FirstLineEndPt = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        FirstLineEndPt = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
 
         vctr = SecondLineStrtPt - p1
-        SecondLineStrtPt = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        SecondLineStrtPt = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
         vctr = SecondLineEndPt - p1
-        SecondLineEndPt = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        SecondLineEndPt = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
         vctr = firstreferencepoint - p1
-        firstreferencepoint = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        firstreferencepoint = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
         vctr = secondreferencepoint - p1
-        secondreferencepoint = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        secondreferencepoint = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
         vctr = midTextPoint - p1
-        midTextPoint = A.h.RotateAroundAxis(vctr, EksenPt2, Aci) + p1
+        midTextPoint = RotateVectorAxis(vctr, EksenPt2, Aci) + p1
         DimDataUpdate()
         BBoxupdate()
         regen()
@@ -465,7 +465,7 @@ Public Class DimentionRadius
 
     End Function
     Public Overrides Sub LineWeightUpdate()
-        A.h.UpdateEntityLineweight(Me, Me._Layer, Me._LineWeight)
+        UpdateEntityLineWeight(Me, Me._Layer, Me._LineWeight)
     End Sub
 
     Public Overrides Sub Print(Gr As Drawing.Graphics, pen1 As Drawing.Pen, Panpt As Vector, scale1 As Vector)

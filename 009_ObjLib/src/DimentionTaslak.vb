@@ -5,6 +5,7 @@ Imports System.Linq
 Imports System.Xml.Serialization
 Imports System.ComponentModel
 Imports PropertyGridEx
+Imports Primitives = ObjLib
 
 ''' <summary>
 ''' A linear dimension measured between two reference points, with text at midTextPoint. Every edit
@@ -79,7 +80,7 @@ Public Class DimentionTaslak
         secondreferencepoint = SecondRefPt
         dimensionType = DimensionType.Linear
         midTextPoint = midtextPoint1
-        Draworder_2string(Me)
+        InitEntity(Me)
     End Sub
 #End Region
 #Region "Dimension Specific"
@@ -419,21 +420,21 @@ Public Class DimentionTaslak
     ''' </summary>
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim vec As Vector = definitionPoint - p1
-        definitionPoint = do_Rotation(vec, EksenPt2, Aci) + p1
+        definitionPoint = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         vec = FirstLineStrtPt - p1
-        FirstLineStrtPt = do_Rotation(vec, EksenPt2, Aci) + p1
+        FirstLineStrtPt = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         vec = FirstLineEndPt - p1
-        FirstLineEndPt = do_Rotation(vec, EksenPt2, Aci) + p1
+        FirstLineEndPt = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         vec = SecondLineStrtPt - p1
-        SecondLineStrtPt = do_Rotation(vec, EksenPt2, Aci) + p1
+        SecondLineStrtPt = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         vec = SecondLineEndPt - p1
-        SecondLineEndPt = do_Rotation(vec, EksenPt2, Aci) + p1
+        SecondLineEndPt = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         vec = firstreferencepoint - p1
-        firstreferencepoint = do_Rotation(vec, EksenPt2, Aci) + p1
+        firstreferencepoint = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         vec = secondreferencepoint - p1
-        secondreferencepoint = do_Rotation(vec, EksenPt2, Aci) + p1
+        secondreferencepoint = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         vec = midTextPoint - p1
-        midTextPoint = do_Rotation(vec, EksenPt2, Aci) + p1
+        midTextPoint = RotateVectorAxis(vec, EksenPt2, Aci) + p1
         DimDataUpdate()
         BBoxupdate()
         regen()
@@ -501,7 +502,7 @@ Public Class DimentionTaslak
     End Function
 
     Public Overrides Sub LineWeightUpdate()
-        UpdateEntLwt(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
 
     End Sub
 

@@ -1,5 +1,6 @@
 Imports System.Math
 Imports Tao.OpenGl
+Imports myCzType = ObjLib.EntityType
 
 Public Class Direk
     Inherits Line
@@ -114,7 +115,7 @@ Public Class Direk
     End Sub
     ''' <summary>
     ''' regen recomputes SablonBoyu after its own BBoxupdate. The second BBoxupdate below is what
-    ''' sizes the box with the new height, and it must run before the octree insert.
+    ''' sizes the box with the new height, before the pole is registered with InitEntity.
     ''' </summary>
     Public Sub New(ByVal ID As Integer,
                    ByVal startPt As Vector,
@@ -146,7 +147,7 @@ Public Class Direk
         Type = myCzType.czDirekKutu
         regen()
         BBoxupdate()
-        GLdraw.AddEntitytoOctree(Me)
+        InitEntity(Me)
     End Sub
     ''' <summary>
     ''' EndPt is rebuilt here from SablonBoyu, so any EndPt set elsewhere is overwritten on every
@@ -423,9 +424,9 @@ Public Class Direk
         If Me._LineTypeScale = 0 Then Me._LineTypeScale = 1.0
         Dim ltscale As Double = LinetypeScale * MyLineType.LineTypeScale
         If ltscale = 0.0 Then ltscale = 1.0
-        GLdraw.chy = 1
-        GLdraw.chz = 0.0
-        GLdraw.Draw(Me, StartPt, EndPt, MyLineType, ltscale)
+        chy = 1
+        chz = 0.0
+        DrawLine(Me, StartPt, EndPt, MyLineType, ltscale)
     End Sub
     ''' <summary>
     ''' Preview only: the translation uses dx alone. Push and pop keep it from affecting later

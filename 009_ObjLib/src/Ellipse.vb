@@ -20,6 +20,12 @@ Public Class Ellipse
     Public _Border As Boolean
     Public _Filled As Boolean
     Public _Fillcolor As New AciColor
+    ' The layer an ellipse without a line type is put on, the line type name that defers to the
+    ' layer's, the LIST text, and the marker of a property that differs across a multi-selection.
+    Private Const CurrentLayerName As String = "CurrentLayerName"
+    Private Const vbByLayer As String = "ByLayer"
+    Private Const GetListTXT As String = "GetListTXT"
+    Private Const Multiple As String = "*VARIES*"
 
     Public vertexler(0) As Vector
     Public Sub New()
@@ -139,7 +145,7 @@ Public Class Ellipse
             chy = 1
             chz = 0.0
             For i As Integer = 0 To vertexler.Length - 2
-                drawPolyline(Me, vertexler(i), vertexler(i + 1), v, uzunluk)
+                DrawLine(Me, vertexler(i), vertexler(i + 1), v, uzunluk)
             Next
         ElseIf _Filled Then
             ' GL_POLYGON joins the last vertex it is sent back to the first.
@@ -194,7 +200,7 @@ Public Class Ellipse
         Dim sinP As Double
         Dim cosP As Double
         ' The angle is taken as degrees and converted to radians for Math.Sin and Math.Cos.
-        Dim Dangle As Double = findAngle_vect(New Vector(1, 0, 0), Dy) * (Math.PI / 180)
+        Dim Dangle As Double = GetAngle(New Vector(1, 0, 0), Dy) * (Math.PI / 180)
         sinD = Math.Sin(Dangle)
         cosD = Math.Cos(Dangle)
 
@@ -304,7 +310,7 @@ Public Class Ellipse
 
         Dim segmentAngle As Double = 2 * Math.PI / segmentsayisi
         For i = 1 To vertexler.Length - 2
-            drawPolyline(Me, vertexler(i), vertexler(i + 1), Me.MyLineType, uzunluk)
+            DrawLine(Me, vertexler(i), vertexler(i + 1), Me.MyLineType, uzunluk)
         Next
     End Sub
 
@@ -387,8 +393,8 @@ Public Class Ellipse
         Dim realmajorPt, realcenter As Vector
         ' The relative major axis is made absolute before rotating about p1, then made relative to
         ' the rotated centre on the line after next.
-        realmajorPt = rotatePt(Me.m_MajorAxisPt + Me.m_center - p1, EksenPt2, Aci) + p1
-        realcenter = rotatePt(Me.m_center - p1, EksenPt2, Aci) + p1
+        realmajorPt = RotateVectorAxis(Me.m_MajorAxisPt + Me.m_center - p1, EksenPt2, Aci) + p1
+        realcenter = RotateVectorAxis(Me.m_center - p1, EksenPt2, Aci) + p1
         realmajorPt -= realcenter
 
 
@@ -405,7 +411,7 @@ Public Class Ellipse
         Dim cosD As Double
         Dim sinP As Double
         Dim cosP As Double
-        Dim Dangle As Double = (findAngle_vect(New Vector(1, 0, 0), Dy) + Aci) * (Math.PI / 180)
+        Dim Dangle As Double = (GetAngle(New Vector(1, 0, 0), Dy) + Aci) * (Math.PI / 180)
         sinD = Math.Sin(Dangle)
         cosD = Math.Cos(Dangle)
 
@@ -438,8 +444,8 @@ Public Class Ellipse
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         ' Order matters here. The major axis is made absolute using the old m_center before the
         ' next line overwrites that field, and it is made relative again afterwards.
-        Me.m_MajorAxisPt = rotatePt(Me.m_MajorAxisPt + Me.m_center - p1, EksenPt2, Aci) + p1
-        Me.m_center = rotatePt(Me.m_center - p1, EksenPt2, Aci) + p1
+        Me.m_MajorAxisPt = RotateVectorAxis(Me.m_MajorAxisPt + Me.m_center - p1, EksenPt2, Aci) + p1
+        Me.m_center = RotateVectorAxis(Me.m_center - p1, EksenPt2, Aci) + p1
 
         m_MajorAxisPt -= m_center
 
@@ -492,7 +498,7 @@ Public Class Ellipse
 
         r1 = realmajorPt.norm2 / 2
         r2 = r1 * Me.Ratio * 2
-        Dangle = findAngle_vect(New Vector(1, 0, 0), Dy) * (Math.PI / 180)
+        Dangle = GetAngle(New Vector(1, 0, 0), Dy) * (Math.PI / 180)
         sinD = Math.Sin(Dangle)
         cosD = Math.Cos(Dangle)
 
@@ -614,7 +620,7 @@ Public Class Ellipse
     End Sub
 
     Public Overrides Sub LineWeightUpdate()
-        lineweightGenerate(Me, Me._Layer, Me._LineWeight)
+        UpdateEntityLineWeight(Me, Me._Layer, Me._LineWeight)
         regen()
     End Sub
 
@@ -640,7 +646,7 @@ Public Class Ellipse
             If Not Me._Filled Then
                 Gr.DrawLines(pen1, pointF)
             Else
-                Dim renk As Color = AciColorToColor(_Fillcolor, pen1)
+                Dim renk As Color = RenkToColorPen(_Fillcolor, pen1)
                 Gr.FillPolygon(New System.Drawing.SolidBrush(renk), pointF)
             End If
 
@@ -653,11 +659,11 @@ Public Class Ellipse
             chy = 1
             chz = 0.0
             For i As Integer = 1 To vertexler.Count - 2
-                drawPolyline(Me.vertexler(i), Me.vertexler(i + 1), Me.MyLineType, uzunluk, Gr, pen1, Panpt, scale1)
+                DrawLine(Me.vertexler(i), Me.vertexler(i + 1), Me.MyLineType, uzunluk, Gr, pen1, Panpt, scale1)
             Next
 
             If Me._Closed Then
-                drawPolyline(Me.vertexler(Me.vertexler.Count - 1), Me.vertexler(1), Me.MyLineType, uzunluk, Gr, pen1, Panpt, scale1)
+                DrawLine(Me.vertexler(Me.vertexler.Count - 1), Me.vertexler(1), Me.MyLineType, uzunluk, Gr, pen1, Panpt, scale1)
             End If
 
         End If

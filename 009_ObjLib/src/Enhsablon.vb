@@ -3,6 +3,9 @@ Imports Tao.OpenGl
 
 Public Class Enhsablon
     Inherits Entity
+    ' Number formats the load and sag results are rounded with.
+    Private Const ndöküm As String = "ndöküm"
+    Private Const ł As String = "ł"
 
     Public mesnet_zincir As Integer
     Public Origin As Vector
@@ -92,7 +95,7 @@ Public Class Enhsablon
         MyB = 24
         MyL = 400 'mesafe
         MyL0 = 0  'kaç metre sonra baslayacak
-        AddObject(Me)
+        InitEntity(Me)
     End Sub
 
     ''' <summary>

@@ -290,4 +290,14 @@ Public Enum EntityType
     eBlockInsert = Insert
     Poly3dObj = 874
     strokeLabelObj = 875
+    Circles = Circle
+    Dimentions = DimentionLinear
+    czDirekKutu = ENH_Direk
+    sondizi = 876
+    sondizi_alt = 877
+    talvegcizgisi = 878
+    SondajDrillSymbol = 879
+    clipRegionExport = 880
+    YOLTeCL = 881
+    YOLTeHD = 882
 End Enum

@@ -65,7 +65,7 @@ Public Class Hatch
         ' Regions is still empty here, so RegenTriangulate returns at once; triangles appear only
         ' after regions are built from Segments.
         RegenTriangulate()
-        ogrEntityEkle(Me)
+        InitEntity(Me)
     End Sub
 
     ''' <summary>
@@ -406,7 +406,7 @@ Public Class Hatch
                     cirkl1.Center = seg.Obje.Centerget
                     cirkl1._radius = seg.Obje._Radius
 
-                    If intersect3D(cizgNok_Start, cizgNok_end, cirkl1, deger1, IntersPt) Then
+                    If intersection_line_circle(cizgNok_Start, cizgNok_end, cirkl1, deger1, IntersPt) Then
                         If IntersectionBoundControl(cizgNok_Start, cizgNok_end, deger1 + New Vector(-1, -1, 0), deger1 + New Vector(1, 1, 0), deger1) Then
                             If ERarr.Contains(deger1) = False Then ERarr.Add(deger1)
                         End If
@@ -420,7 +420,7 @@ Public Class Hatch
                     ay2._Radius = seg.Obje._Radius
                     ay2._StartAngle = seg.Obje._StartAngle
                     ay2._EndAngle = seg.Obje._EndAngle
-                    If intersect3D(cizgNok_Start, cizgNok_end, ay2, deger1, IntersPt) Then
+                    If intersection_line_circle(cizgNok_Start, cizgNok_end, ay2, deger1, IntersPt) Then
                         Dim ai1 = ay2._StartAngle
                         Dim ai2 = ay2._EndAngle
                         ' The arc sweep is made increasing: an end angle below the start gets 2π
@@ -546,7 +546,7 @@ Public Class Hatch
                 Case EntityType.Circle
                     cirkl1.Center = Seg.Obje.Centerget
                     cirkl1._radius = Seg.Obje._Radius
-                    If intersect3D(cizgNok_Start, cizgNok_end, cirkl1, deger1, IntersPt) Then
+                    If intersection_line_circle(cizgNok_Start, cizgNok_end, cirkl1, deger1, IntersPt) Then
                         If IntersectionBoundControl(cizgNok_Start, cizgNok_end, deger1 + New Vector(-1, -1, 0), deger1 + New Vector(1, 1, 0), deger1) Then
                             If ERarr.Contains(deger1) = False Then ERarr.Add(deger1)
                         End If
@@ -559,7 +559,7 @@ Public Class Hatch
                     ay2._Radius = Seg.Obje._Radius
                     ay2._StartAngle = Seg.Obje._StartAngle
                     ay2._EndAngle = Seg.Obje._EndAngle
-                    If intersect3D(cizgNok_Start, cizgNok_end, ay2, deger1, IntersPt) Then
+                    If intersection_line_circle(cizgNok_Start, cizgNok_end, ay2, deger1, IntersPt) Then
                         Dim ai1 = ay2._StartAngle
                         Dim ai2 = ay2._EndAngle
                         If ai1 > ai2 Then ai2 = ai2 + 2 * Math.PI
@@ -702,7 +702,7 @@ Public Class Hatch
                     cirkl1._radius = seg.Obje._Radius
 
                     Dim newpt1, newpt2 As New Vector
-                    If intersect3D(cizgNok_Start, cizgNok_end, cirkl1, newpt1, newpt2) = True Then
+                    If intersection_line_circle(cizgNok_Start, cizgNok_end, cirkl1, newpt1, newpt2) = True Then
                         ' Circle hits are checked with a ±0.1 box; the arcs below use ±1.
                         If IntersectionBoundControl(cizgNok_Start, cizgNok_end, newpt1 + New Vector(-0.1, -0.1, 0), newpt1 + New Vector(0.1, 0.1, 0), newpt1) = True Then
                             Out = newpt1
@@ -720,7 +720,7 @@ Public Class Hatch
                     ay2._EndAngle = seg.Obje._EndAngle
                     Dim outpt1 As New Vector
                     Dim outpt2 As New Vector
-                    If intersect3D(cizgNok_Start, cizgNok_end, ay2, outpt1, outpt2) = True Then
+                    If intersection_line_circle(cizgNok_Start, cizgNok_end, ay2, outpt1, outpt2) = True Then
                         Dim a1 = ay2._StartAngle
                         Dim a2 = ay2._EndAngle
                         If a1 > a2 Then a2 = a2 + 2 * Math.PI
@@ -1209,7 +1209,7 @@ Public Class Hatch
         Dim origin1 = Origin
         Dim vector1 = Origin - p1
 
-        vector1 = RotateVector(vector1, EksenPt2, Aci)
+        vector1 = RotateVectorAxis(vector1, EksenPt2, Aci)
         vector1 = vector1 + p1
         Origin = vector1
         'move segments
@@ -1229,7 +1229,7 @@ Public Class Hatch
 
 
                 vector1 = vector2 + origin1 - p1
-                vector1 = RotateVector(vector1, EksenPt2, Aci)
+                vector1 = RotateVectorAxis(vector1, EksenPt2, Aci)
                 vector1 = vector1 + p1 - Origin
                 newpts.Add(vector1)
             Next
@@ -1519,7 +1519,7 @@ Public Class Hatch
 
 
                         If Not ang2 = 0 Then
-                            zero = RotateVector(zero, New Vector(0, 0, 1), ang2)
+                            zero = RotateVectorAxis(zero, New Vector(0, 0, 1), ang2)
 
 
                         End If
@@ -1658,7 +1658,7 @@ Public Class Hatch
     End Sub
 
     Public Overrides Sub LineWeightUpdate()
-        ChildLineWeightUpdate(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
 
     End Sub
 
@@ -2120,7 +2120,7 @@ Public Class Hatch
 
                     'end of hatch scale
                     If Not ang2 = 0 Then
-                        zero = RotateVector(zero, New Vector(0, 0, 1), ang2)
+                        zero = RotateVectorAxis(zero, New Vector(0, 0, 1), ang2)
 
                     End If
                     zero = zero + OffsetObject
@@ -2276,7 +2276,7 @@ Public Class Hatch
 
             'end of hatch scale
             If Not ang2 = 0 Then
-                zero = RotateVector(zero, New Vector(0, 0, 1), ang2)
+                zero = RotateVectorAxis(zero, New Vector(0, 0, 1), ang2)
 
             End If
             zero = zero + OffsetObject

@@ -22,6 +22,8 @@ Public Class Leader : Inherits Entity
     Public style As String
 
     Public DimAngle As Double
+    ' Marker of a property that differs across a multi-selection.
+    Private Const JokerString As String = "*VARIES*"
     Public DimVector As Vector
     Public YonVec1 As Vector
 
@@ -55,7 +57,7 @@ Public Class Leader : Inherits Entity
         DimText = TextStr1
 
 
-        LisesteEkle(Me)
+        InitEntity(Me)
     End Sub
     Public Overrides Sub Draw()
         ' ID 0 means there is no display list, so the leader is drawn immediately. Otherwise the
@@ -144,13 +146,13 @@ Public Class Leader : Inherits Entity
                 ' to system b, and its first two results replace X and Y.
                 Dim psrc() As Double = {Xcoord + ActiveDoc1.Cv.adK.aJL.eH, Ycoord + ActiveDoc1.Cv.adK.aJL.MK}
                 Dim pdst(0) As Double
-                Dim newcoordarr() As Double = ConvertCoord(ActiveDoc1.GZh, b, psrc, pdst)
+                Dim newcoordarr() As Double = coord_ozel.ConvertCoord(ActiveDoc1.GZh, b, psrc, pdst)
                 Xcoord = newcoordarr(0)
                 Ycoord = newcoordarr(1)
 
                 Dim Dimlenght = (vertexler(1) - vertexler(2)).Lenght
                 Dim Yon = (vertexler(2) - vertexler(1)).norm
-                Dim Rotation As Double = acialariBul2(New Vector(1, 0, 0), Yon)
+                Dim Rotation As Double = GetAngle(New Vector(1, 0, 0), Yon)
                 Dim OrijinDik As Vector
                 OrijinDik = Yon.crossProduct(Yon, New Vector(0, 0, 1))
 
@@ -232,7 +234,7 @@ Public Class Leader : Inherits Entity
                 Gl.glPopMatrix()
                 Dim Dimlenght = (vertexler(1) - vertexler(2)).Lenght
                 Dim Yon = (vertexler(2) - vertexler(1)).norm
-                Dim Rotation As Double = acialariBul2(New Vector(1, 0, 0), Yon)
+                Dim Rotation As Double = GetAngle(New Vector(1, 0, 0), Yon)
                 Dim OrijinDik As Vector
                 OrijinDik = Yon.crossProduct(Yon, New Vector(0, 0, 1))
 
@@ -526,13 +528,13 @@ Public Class Leader : Inherits Entity
 
     End Sub
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
-        ' Each point is taken relative to p1, turned by A_rotator about EksenPt2 by Aci, then
+        ' Each point is taken relative to p1, turned by RotateVectorAxis about EksenPt2 by Aci, then
         ' shifted back.
         For n = 0 To points.Count - 1
             Dim n1 As New Vector
 
             n1 = points(n).Location - p1
-            n1 = A_rotator(n1, EksenPt2, Aci) + p1
+            n1 = RotateVectorAxis(n1, EksenPt2, Aci) + p1
             points(n).Location = n1
             n1 = New Vector
         Next
@@ -580,7 +582,7 @@ Public Class Leader : Inherits Entity
 
     End Sub
     Public Overrides Sub LineWeightUpdate()
-        LineWeightChange(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
     End Sub
     Public Overrides Sub Mirror(ByVal p1 As Vector, ByVal p2 As Vector)
 
@@ -817,7 +819,7 @@ Public Class Leader : Inherits Entity
         ' DimVector points from points(1) to points(0), so the two must differ. DimAngle feeds
         ' glRotatef in degrees.
         DimVector = (points(0).Location - points(1).Location).norm
-        DimAngle = acialariBul(New Vector(1, 0, 0), DimVector)
+        DimAngle = GetAngle(New Vector(1, 0, 0), DimVector)
 
         TextObj.textStr = DimText
 
@@ -852,7 +854,7 @@ Public Class Leader : Inherits Entity
         ' TextOffset * DimScaleOverall across it. A width of 4 moves it 2 units back.
         TextObj.Origin = points(points.Count - 1).Location - YonVec1 * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - YonVec1x * DimTextsize.Width / 2
 
-        TextAngle = acialariBul(New Vector(1, 0, 0), YonVec1x)
+        TextAngle = GetAngle(New Vector(1, 0, 0), YonVec1x)
         TextObj.Angle.Z = TextAngle
         TextObj.BBoxupdate()
 

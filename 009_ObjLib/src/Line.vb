@@ -9,6 +9,12 @@ Public Class Line
     Public Select1 As Boolean
     Public select2 As Boolean
     Dim A As Vector
+    ' GetList texts, and the marker of a property that differs across a multi-selection.
+    Private Const nesne As String = "nesne"
+    Private Const layerS As String = "layerS"
+    Private Const virgul As String = ","
+    Private Const derece As String = "°"
+    Private Const jenaryokS As String = "*VARIES*"
     Public Sub New()
 
     End Sub
@@ -25,8 +31,8 @@ Public Class Line
         Me._LineTypeScale = 1
         Me._LineWeight = lineweight1
 
-        ' The vertex array is built only after all fields are set, because it reads this entity.
-        h.LineVertexArray(Me)
+        ' The entity is registered only after all fields are set, because registration reads them.
+        InitEntity(Me)
     End Sub
 
     Public Sub glBasla()
@@ -104,11 +110,11 @@ Public Class Line
         If LinetypeScale = 0 Then LinetypeScale = 1
         Dim LTS = LinetypeScale * CizgiTip.LineTypeScale
         If LTS = 0 Then LTS = 1
-        ' Every dashed draw path in this class sets ElementHead to 1 and ElementAngle to 0 on h
+        ' Every dashed draw path in this class sets chy to 1 and chz to 0
         ' before calling DrawLine.
-        h.ElementHead = 1
-        h.ElementAngle = 0
-        h.DrawLine(Me, StartPt, EndPt, CizgiTip, LTS)
+        chy = 1
+        chz = 0
+        DrawLine(Me, StartPt, EndPt, CizgiTip, LTS)
 
 
     End Sub
@@ -227,7 +233,7 @@ Public Class Line
          &
          "Length: " & (EndPt - StartPt).Lenght() & virgul _
          &
-         "Angle: " & h.GetAngle(New Vector(1, 0, 0), (EndPt - StartPt).norm()) & derece
+         "Angle: " & GetAngle(New Vector(1, 0, 0), (EndPt - StartPt).norm()) & derece
         Return _list
     End Function
 
@@ -258,8 +264,8 @@ Public Class Line
     Public Overrides Sub Rotate(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim p11 As Vector = StartPt - p1
         Dim p22 As Vector = EndPt - p1
-        p11 = h.Rotate(p11, EksenPt2, Aci) + p1
-        p22 = h.Rotate(p22, EksenPt2, Aci) + p1
+        p11 = RotateVectorAxis(p11, EksenPt2, Aci) + p1
+        p22 = RotateVectorAxis(p22, EksenPt2, Aci) + p1
         Gl.glBegin(Gl.GL_LINES)
         Gl.glVertex3f(p11.X, p11.Y, 0)
         Gl.glVertex3f(p22.X, p22.Y, 0)
@@ -269,8 +275,8 @@ Public Class Line
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim p11 As Vector = StartPt - p1
         Dim p22 As Vector = EndPt - p1
-        StartPt = h.Rotate(p11, EksenPt2, Aci) + p1
-        EndPt = h.Rotate(p22, EksenPt2, Aci) + p1
+        StartPt = RotateVectorAxis(p11, EksenPt2, Aci) + p1
+        EndPt = RotateVectorAxis(p22, EksenPt2, Aci) + p1
         BBoxupdate()
         regen()
     End Sub
@@ -400,15 +406,15 @@ Public Class Line
 
     Public Overrides Sub LineWeightUpdate()
         ' This path uses MyLineType directly, without the layer fallback in drawalt.
-        h.LineVertexArray(Me, _Layer, CInt(_LineWeight))
+        UpdateEntityLineWeight(Me, _Layer, CInt(_LineWeight))
 
         If MyLineType.segments.Count > 0 Then
 
             Dim LTS = _LineTypeScale * MyLineType.LineTypeScale
             If LTS = 0 Then LTS = 1
-            h.ElementHead = 1
-            h.ElementAngle = 0
-            h.DrawLine(Me, StartPt, EndPt, MyLineType, LTS)
+            chy = 1
+            chz = 0
+            DrawLine(Me, StartPt, EndPt, MyLineType, LTS)
 
         End If
     End Sub
@@ -430,9 +436,9 @@ Public Class Line
 
         Dim LTS = _LineTypeScale * MyLineType.LineTypeScale
         If LTS = 0 Then LTS = 1
-        h.ElementHead = 1
-        h.ElementAngle = 0
-        h.DrawLine(StartPt, EndPt, MyLineType, LTS, Gr, pen1, Panpt, scale1)
+        chy = 1
+        chz = 0
+        DrawLine(StartPt, EndPt, MyLineType, LTS, Gr, pen1, Panpt, scale1)
 
 
     End Sub
@@ -658,7 +664,7 @@ Public Class Line
     <System.ComponentModel.ReadOnly(False)>
     Public Property Angle As Double
         Get
-            Return Math.Round(h.GetAngle(New Vector(1, 0, 0), (EndPt - StartPt).norm()), 4)
+            Return Math.Round(GetAngle(New Vector(1, 0, 0), (EndPt - StartPt).norm()), 4)
         End Get
         Set(value As Double)
             Dim curLenght As Double = (EndPt - StartPt).Lenght()

@@ -51,7 +51,7 @@ Public Class MultiLine
         Me.MyLineType = CizgiTip
         ' Constructing a multiline with this overload also registers it. The parameterless one
         ' does neither and leaves mlStyle empty.
-        ortakcizimmodlari.Addentitytoblock(Me)
+        InitEntity(Me)
 
     End Sub
     Public Sub kesiklicizgigenerate()
@@ -200,8 +200,8 @@ Public Class MultiLine
                     Dim Vstart As New Vector(1, 0)
                     Dim Vcurrent As New Vector
                     Vcurrent = (k1 - Merkez).norm
-                    ' AngleBetween gives degrees, converted here to radians for Cos and Sin.
-                    Dim start_angle As Double = ortakcizimmodlari.AngleBetween(Vstart, Vcurrent) * Math.PI / 180
+                    ' GetAngle gives degrees, converted here to radians for Cos and Sin.
+                    Dim start_angle As Double = GetAngle(Vstart, Vcurrent) * Math.PI / 180
                     Dim end_angle As Double = start_angle + Math.PI
                     For i As Double = start_angle To end_angle Step segmentssayisi
                         Dim pt11 As Vector = Merkez + New Vector(R1 * Math.Cos(i), R1 * Math.Sin(i)) + kaydirmaT
@@ -234,7 +234,7 @@ Public Class MultiLine
                     Dim Vstart As New Vector(1, 0)
                     Dim Vcurrent As New Vector
                     Vcurrent = (k1 - Merkez).norm
-                    Dim start_angle As Double = ortakcizimmodlari.AngleBetween(Vstart, Vcurrent) * Math.PI / 180
+                    Dim start_angle As Double = GetAngle(Vstart, Vcurrent) * Math.PI / 180
                     Dim end_angle As Double = start_angle + Math.PI
                     ' The end cap sweeps the opposite half of the circle, from start + π to start
                     ' + 2π. The third point is built on the same side of k1→k2 as at the start,
@@ -276,7 +276,7 @@ Public Class MultiLine
             PA(i) = New Vector(Me.Points(i).Location.X, Me.Points(i).Location.Y, Me.Points(i).Location.Z)
         Next
         If Me._closed Then PA(Me.Points.Count) = New Vector(Me.Points(0).Location.X, Me.Points(0).Location.Y, Me.Points(0).Location.Z)
-        Dim PL As Vector() = SplineModulu.SplineVerticesAl(PA, segmentsayisi)
+        Dim PL As Vector() = Global.A.Geometry.CubicSplineCurve(PA, segmentsayisi)
         For i As Integer = 0 To PL.Count - 2
             Gl.glVertex3f(PL(i).X, PL(i).Y, 0.0F)
             Gl.glVertex3f(PL(i + 1).X, PL(i + 1).Y, 0.0F)
@@ -922,7 +922,7 @@ Public Class MultiLine
                         Dim Vstart As New Vector(1, 0)
                         Dim Vcurrent As New Vector
                         Vcurrent = (k1 - Merkez).norm
-                        Dim start_angle As Double = ortakcizimmodlari.AngleBetween(Vstart, Vcurrent) * Math.PI / 180
+                        Dim start_angle As Double = GetAngle(Vstart, Vcurrent) * Math.PI / 180
                         ' One step short of the half turn, because each chord reaches i + step.
                         Dim end_angle As Double = start_angle + Math.PI - segmentssayisi
                         For i As Double = start_angle To end_angle Step segmentssayisi
@@ -959,7 +959,7 @@ Public Class MultiLine
                         Dim Vstart As New Vector(1, 0)
                         Dim Vcurrent As New Vector
                         Vcurrent = (k1 - Merkez).norm
-                        Dim start_angle As Double = ortakcizimmodlari.AngleBetween(Vstart, Vcurrent) * Math.PI / 180
+                        Dim start_angle As Double = GetAngle(Vstart, Vcurrent) * Math.PI / 180
                         Dim end_angle As Double = start_angle + Math.PI
                         For i As Double = start_angle + Math.PI To end_angle + Math.PI Step segmentssayisi
                             Dim pt11 As Vector = Merkez + New Vector(R1 * Math.Cos(i), R1 * Math.Sin(i)) + kaydirmaT

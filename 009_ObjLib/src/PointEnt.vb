@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.Drawing
 Imports Tao.OpenGl
+Imports Tipler = ObjLib.EntityType
 
 Public Class PointEnt
     Inherits Entity
@@ -17,6 +18,8 @@ Public Class PointEnt
     ''' "_" means no label. Both drawalt and GetList treat it that way.
     ''' </summary>
     Public label As String = "_"
+    ' Marker of a property that is not set or differs across a multi-selection.
+    Private Const prop_notset As String = "*VARIES*"
     Public kaynak_epsg As Integer
     Public hedef_epsg As Integer
 
@@ -38,7 +41,7 @@ Public Class PointEnt
         _LineWeight = lineweight1
 
 
-        Is_Idler.Entity_ist_guncelle(Me)
+        InitEntity(Me)
     End Sub
 
     Public Overrides Sub BBoxupdate()
@@ -185,7 +188,7 @@ Public Class PointEnt
             If label <> "_" Then
                 Dim trext As TextObj
 
-                trext = TextObj
+                trext = Class1.TextObj
                 Dim yaziYuksekligi As Object = ActiveDoc1.Doc.YaziStili.Aktif.Yukseklik
                 trext.textStr = label
                 trext.FontSize = 0.3
@@ -361,7 +364,7 @@ Public Class PointEnt
         ' RotateEnd applies the change.
         Dim pnext As New Vector(_x - p1.X, _y - p1.Y, Me.Z - p1.Z)
 
-        pnext = Is_Idler.Rotate(pnext, EksenPt2, Aci)
+        pnext = RotateVectorAxis(pnext, EksenPt2, Aci)
         pnext = pnext + p1
 
         Gl.glPointSize(1)
@@ -374,7 +377,7 @@ Public Class PointEnt
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim pnext As New Vector(_x - p1.X, _y - p1.Y, Me.Z - p1.Z)
 
-        pnext = Is_Idler.Rotate(pnext, EksenPt2, Aci)
+        pnext = RotateVectorAxis(pnext, EksenPt2, Aci)
         pnext = pnext + p1
 
         _x = pnext.X
@@ -491,7 +494,7 @@ Public Class PointEnt
 
     Public Overrides Sub LineWeightUpdate()
 
-        Is_Idler.Layer_to_Ent_linewidth_cirak(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
 
 
     End Sub

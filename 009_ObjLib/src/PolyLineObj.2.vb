@@ -3,6 +3,8 @@ Imports Tao.OpenGl
 
 Partial Public Class PolyLineObj
     Inherits Entity
+    ' Empty text: no material, no label.
+    Private Const msg22 As String = ""
 
     Public Overrides Sub drawalt()
         Dim i, j, k As Integer
@@ -165,13 +167,13 @@ Partial Public Class PolyLineObj
                 Gl.glVertex2f(xm, ym + 20)
                 Gl.glVertex2f(xm + 171, ym + 20)
                 Gl.glEnd()
-                DrawTextVertex(msg("dl0014"), 2, 0, (New Vector(xm + 65, ym + 13, 0)))
-                DrawTextVertex(msg("ke0001"), 2, 0, (New Vector(xm + 2, ym + 3, 0)))
-                DrawTextVertex(msg("pm0001"), 2, 0, (New Vector(xm + 35, ym + 3, 0)))
-                DrawTextVertex(msg("dl0015"), 2, 0, (New Vector(xm + 94, ym + 3, 0)))
-                DrawTextVertex(msg("dl0016"), 1.5, 0, (New Vector(xm + 142, ym + 3, 0)))
-                DrawTextVertex(msg("bm0005"), 1.5, 0, (New Vector(xm + 151, ym + 3, 0)))
-                DrawTextVertex(msg("dl0017"), 1.5, 0, (New Vector(xm + 161, ym + 3, 0)))
+                drawText1(msg("dl0014"), 2, 0, (New Vector(xm + 65, ym + 13, 0)))
+                drawText1(msg("ke0001"), 2, 0, (New Vector(xm + 2, ym + 3, 0)))
+                drawText1(msg("pm0001"), 2, 0, (New Vector(xm + 35, ym + 3, 0)))
+                drawText1(msg("dl0015"), 2, 0, (New Vector(xm + 94, ym + 3, 0)))
+                drawText1(msg("dl0016"), 1.5, 0, (New Vector(xm + 142, ym + 3, 0)))
+                drawText1(msg("bm0005"), 1.5, 0, (New Vector(xm + 151, ym + 3, 0)))
+                drawText1(msg("dl0017"), 1.5, 0, (New Vector(xm + 161, ym + 3, 0)))
                 For i = 0 To txtArr.Count - 1
                     Dim sarr() As String = txtArr(i).Split(vbTab)
 
@@ -179,9 +181,9 @@ Partial Public Class PolyLineObj
                     Gl.glVertex2f(xm, ym - CDbl((i + 1) * 5))
                     Gl.glVertex2f(xm + 171, ym - CDbl((i + 1) * 5))
                     Gl.glEnd()
-                    DrawTextVertex(sarr(0), 2, 0, New Vector(xm + 1, ym - ((i + 1) * 5) + 1, 0))
-                    DrawTextVertex(sarr(1), 2, 0, New Vector(xm + 9, ym - ((i + 1) * 5) + 1, 0))
-                    DrawTextVertex(sarr(2), 1, 0, New Vector(xm + 77, ym - ((i + 1) * 5) + 1, 0))
+                    drawText1(sarr(0), 2, 0, New Vector(xm + 1, ym - ((i + 1) * 5) + 1, 0))
+                    drawText1(sarr(1), 2, 0, New Vector(xm + 9, ym - ((i + 1) * 5) + 1, 0))
+                    drawText1(sarr(2), 1, 0, New Vector(xm + 77, ym - ((i + 1) * 5) + 1, 0))
                     If sarr(3).Trim = msg22 Then
                         sarr(3) = msg("dl0018")
                     End If
@@ -193,11 +195,11 @@ Partial Public Class PolyLineObj
                     Select Case CInt(sarr(4))
                          'msMontaj, ilerde, mevcut
                         Case HesaplaTipi.MalzemeMontaj
-                            DrawTextVertex(msplt, 2, 0, (New Vector(xm + 144, ym - ((i + 1) * 5) + 1, 0)))
+                            drawText1(msplt, 2, 0, (New Vector(xm + 144, ym - ((i + 1) * 5) + 1, 0)))
                         Case HesaplaTipi.Ilerde
-                            DrawTextVertex(msplt, 2, 0, (New Vector(xm + 153, ym - ((i + 1) * 5) + 1, 0)))
+                            drawText1(msplt, 2, 0, (New Vector(xm + 153, ym - ((i + 1) * 5) + 1, 0)))
                         Case HesaplaTipi.Mevcut
-                            DrawTextVertex(msplt, 2, 0, (New Vector(xm + 163, ym - ((i + 1) * 5) + 1, 0)))
+                            drawText1(msplt, 2, 0, (New Vector(xm + 163, ym - ((i + 1) * 5) + 1, 0)))
                     End Select
                 Next
 
@@ -404,13 +406,13 @@ Partial Public Class PolyLineObj
                         ' unit right of the last point. With fewer than two points, only a total
                         ' of 0 is drawn.
                         For i = 0 To Points.Count - 2
-                            PointsDrawVector(Points(i).Location, Points(i + 1).Location, drawP1, drawP2, lenght, angrad)
+                            olcuEtiketYeriHesapla(Points(i).Location, Points(i + 1).Location, drawP1, drawP2, lenght, angrad)
                             sumangle += angrad
                             Dim str As String
                             str = Math.Round(angrad, 2)
-                            drawtext(str, drawP1, lenght)
+                            glyaziYaz(str, drawP1, lenght)
                         Next
-                        drawtext(msg("dl0023") & Math.Round(sumangle, 2), Points(Points.Count - 1).Location + (New Vector(1, 0, 0)), 0)
+                        glyaziYaz(msg("dl0023") & Math.Round(sumangle, 2), Points(Points.Count - 1).Location + (New Vector(1, 0, 0)), 0)
                     End If
                 End If
             ElseIf TypeAlt = EntityType.Polygon Then
@@ -461,7 +463,7 @@ Partial Public Class PolyLineObj
 
                         Next
 
-                        drawtext(msg("dl0024") & Math.Round(sumangle / 2, 2), centerpl - New Vector(5, 0, 0), 0)
+                        glyaziYaz(msg("dl0024") & Math.Round(sumangle / 2, 2), centerpl - New Vector(5, 0, 0), 0)
                     End If
                 End If
 
@@ -486,7 +488,7 @@ Partial Public Class PolyLineObj
                     textval &= msg("ke0002") & Attributes.Item(msg("TR3020")).DefaultValue
                 End If
 
-                drawtext(textval, centerpl - New Vector(5, 0, 0), 0)
+                glyaziYaz(textval, centerpl - New Vector(5, 0, 0), 0)
 
             ElseIf (TypeAlt >= 300 AndAlso TypeAlt <= 399) AndAlso (TypeAlt > 299 And TypeAlt < 400) Then
 
@@ -550,7 +552,7 @@ Partial Public Class PolyLineObj
 
                         Dim dimAngle As Double = GetAngle(New Vector(1, 0, 0), (Points(1).Location - Points(0).Location).norm())
                         Dim pldr As Vector = (Points(0).Location + (Points(1).Location)) / 2 + New Vector(-4, 0, 0)
-                        drawtext(dvalue, pldr, dimAngle)
+                        glyaziYaz(dvalue, pldr, dimAngle)
 
                     Case Else
                         If TypeAlt >= 299 And TypeAlt <= 400 Then
@@ -563,7 +565,7 @@ Partial Public Class PolyLineObj
                                 Next
                                 pl /= CDbl(Points.Count)
                                 Dim dimtxt As String = dimtype
-                                drawtext(dimtxt, pl, 0)
+                                glyaziYaz(dimtxt, pl, 0)
                             End If
                         End If
                 End Select

@@ -212,7 +212,7 @@ Partial Public Class PolyLineObj
         chy = 1
         chz = 0
         For i = 1 To vertexler.Count - 2
-            KesikliCizgi(Me, vertexler(i).Location, vertexler(i + 1).Location, MyLineType, ltypescale)
+            DrawLine(Me, vertexler(i).Location, vertexler(i + 1).Location, MyLineType, ltypescale)
         Next
 
     End Sub
@@ -436,7 +436,7 @@ Partial Public Class PolyLineObj
                         chy = 1
                         chz = 0
                         For i = 1 To vertexler.Count - 2
-                            KesikliCizgi(Me, vertexler(i).Location, vertexler(i + 1).Location, MyLineType, ltypescale)
+                            DrawLine(Me, vertexler(i).Location, vertexler(i + 1).Location, MyLineType, ltypescale)
                         Next
                     End If
                 End If
@@ -536,7 +536,7 @@ Partial Public Class PolyLineObj
                 Else
                     ' Open end: vnm2 still holds the last segment's direction from the previous
                     ' pass, so the end point is offset square to it and the loop stops.
-                    Dim nm = drehen(vnm2, New Vector(0, 0, 1), Math.PI / 2) 'direction forward vector rotated 90 degree
+                    Dim nm = RotateVectorAxis(vnm2, New Vector(0, 0, 1), Math.PI / 2) 'direction forward vector rotated 90 degree
                     Dim p As Vector = p2 + nm * radius
                     If j = 1 Then
                         KanalNoktaListesi1.Add(p)
@@ -550,7 +550,7 @@ Partial Public Class PolyLineObj
                 vnm2 = (p3 - p2).norm
                 ' Open start: offset square to the first segment's direction.
                 If i = 0 And Not _Closed Then
-                    Dim nm = drehen(vnm2, New Vector(0, 0, 1), Math.PI / 2) 'direction forward vector rotated 90 degree
+                    Dim nm = RotateVectorAxis(vnm2, New Vector(0, 0, 1), Math.PI / 2) 'direction forward vector rotated 90 degree
                     Dim p As Vector = p2 + nm * radius
                     If j = 1 Then
                         KanalNoktaListesi1.Add(p)
@@ -572,7 +572,7 @@ Partial Public Class PolyLineObj
                     Dim crossprodukt = crossProduct(vnm1, New Vector(0, 0, 0), vnm2)
 
                     If crossprodukt.Z < 0 Then alpha = 2 * Math.PI - alpha
-                    Dim ss = drehen(vnm2, New Vector(0, 0, 1), Math.PI / 2)
+                    Dim ss = RotateVectorAxis(vnm2, New Vector(0, 0, 1), Math.PI / 2)
 
                     ' The last term slides the offset point along the next segment by
                     ' radius/tan(alpha), to where the offset lines of both segments meet. At a

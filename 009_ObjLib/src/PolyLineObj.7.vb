@@ -9,7 +9,7 @@ Partial Public Class PolyLineObj
     Inherits Entity
 #Region "-------------------LineWeight"
     Public Overrides Sub LineWeightUpdate()
-        AddBBOX(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
     End Sub
 
 #End Region
@@ -250,9 +250,9 @@ Partial Public Class PolyLineObj
             chz = 0
             ' Each pass draws the segment from i to i+1. The closing segment is added separately.
             For i As Integer = 1 To vertexler.Count - 2
-                LineType_Draw(vertexler(i).Location, vertexler(i + 1).Location, MyLineType, ltsc, Gr, pen1, Panpt, scale1)
+                DrawLine(vertexler(i).Location, vertexler(i + 1).Location, MyLineType, ltsc, Gr, pen1, Panpt, scale1)
             Next
-            If Closed Then LineType_Draw(vertexler(vertexler.Count - 1).Location, vertexler(1).Location, MyLineType, ltsc, Gr, pen1, Panpt, scale1)
+            If Closed Then DrawLine(vertexler(vertexler.Count - 1).Location, vertexler(1).Location, MyLineType, ltsc, Gr, pen1, Panpt, scale1)
         End If
     End Sub
     ''' <summary>
@@ -357,6 +357,43 @@ Partial Public Class PolyLineObj
     End Function
 
 #End Region
+    <Browsable(False)>
+    Public Property Closed As Boolean
+        Get
+            Return _Closed
+        End Get
+        Set(ByVal value As Boolean)
+            _Closed = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property ShowLabel As Boolean
+        Get
+            Return _showlabel
+        End Get
+        Set(ByVal value As Boolean)
+            _showlabel = value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Length in the XY plane along vertexler (arcs by their segments), with the closing edge of
+    ''' a closed polyline. It is also kept in _Lenght.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property Lenght As Double
+        Get
+            If vertexler Is Nothing Then regenVertex()
+            Dim toplam As Double = 0
+            For i As Integer = 1 To vertexler.Count - 2
+                toplam += New Vector(vertexler(i + 1).Location.X - vertexler(i).Location.X, vertexler(i + 1).Location.Y - vertexler(i).Location.Y).Lenght
+            Next
+            If _Closed AndAlso vertexler.Count > 2 Then
+                toplam += New Vector(vertexler(1).Location.X - vertexler(vertexler.Count - 1).Location.X, vertexler(1).Location.Y - vertexler(vertexler.Count - 1).Location.Y).Lenght
+            End If
+            _Lenght = toplam
+            Return toplam
+        End Get
+    End Property
     <DisplayName("Filled"),
    Category("General Polygon"),
    DefaultValue("1.0"),
@@ -426,6 +463,15 @@ Partial Public Class PolyLineObj
             regen()
         End Set
     End Property
+    ''' <summary>
+    ''' Number format and culture of the area text.
+    ''' </summary>
+    Private NotInheritable Class Rm
+        Public NotInheritable Class gscg
+            Public Const NumFormat As String = "NumFormat"
+            Public Const NumberSeperator As String = "NumberSeperator"
+        End Class
+    End Class
     <DisplayName("Area"),
   Category("Geometry Size"),
   DefaultValue("1.0"),

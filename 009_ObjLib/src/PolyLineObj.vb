@@ -33,7 +33,7 @@ Partial Public Class PolyLineObj
 
     Sub New(ByVal Type As Integer, ByVal ID As Integer, ByVal Points() As PolylineVertex, ByVal Closed As Boolean, ByVal LayerName As Layers, ByVal colors As AciColor,
  ByVal PolygonMode As Boolean, ByVal CizgiTip As CizgiTipi, Optional ByVal lineweight1 As LineWeight = LineWeight.ByLayer)
-        ' Type is set to 3 for every polyline, and the object registers itself with AddEntity
+        ' Type is set to 3 for every polyline, and the object registers itself with InitEntity
         ' while it is being constructed.
         Me.Type = 3
         Me.ID = ID
@@ -48,7 +48,7 @@ Partial Public Class PolyLineObj
         _Fillcolor = New AciColor(256)
         _Border = False
         _alpha = 1
-        AddEntity(Me)
+        InitEntity(Me)
     End Sub
 
     ''' <summary>

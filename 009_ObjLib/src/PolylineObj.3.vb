@@ -4,6 +4,7 @@ Imports ObjLib.ObjRenkTablosu
 Imports Tao.OpenGl.Gl
 Imports System.Windows.Forms
 Imports ObjLib.PropertyGridOzellik
+Imports obHidtype = ObjLib.EntityType
 Imports System.ComponentModel
 Imports System.Drawing
 Imports DotNetCoords
@@ -80,12 +81,12 @@ Partial Public Class PolyLineObj
         ' A zero scale product is treated as 1 so the dash pattern keeps a usable length.
         If linegen = 0 Then linegen = 1
         ' Pattern state is reset so each polyline starts its line type at the first segment.
-        LineTypeRenderer.SegmentNo = 1
-        LineTypeRenderer.PatternOffset = 0
+        chy = 1
+        chz = 0
         ' Each pass draws one segment between neighbours; a closed shape already ends with its
         ' first point, so the closing segment is included.
         For i As Integer = 1 To vertexler.Count - 2
-            LineTypeRenderer.Draw(Me, vertexler(i).Location, vertexler(i + 1).Location, ltype, linegen)
+            DrawLine(Me, vertexler(i).Location, vertexler(i + 1).Location, ltype, linegen)
         Next
     End Sub
 
@@ -199,6 +200,27 @@ Partial Public Class PolyLineObj
         lenght = uzunluk
         Return hNormal
     End Function
+
+    ''' <summary>
+    ''' Direction of the polyline from its first to its last point, that direction's angle in
+    ''' degrees turned by 180 when it would read upside down (rot is then -1, else 1), and the
+    ''' length (Lenght).
+    ''' </summary>
+    Public Sub GetUzunlukAci(ByRef yon As Vector, ByRef aci As Double, ByRef rot As Integer, ByRef uzunluk As Double)
+        yon = (Points(Points.Count - 1).Location - Points(0).Location).norm
+        aci = GetAngle(New Vector(1, 0, 0), yon)
+        rot = 1
+        If aci > 90 And aci < 270 Then aci += 180 : rot = -1
+        uzunluk = Lenght
+    End Sub
+
+    ''' <summary>
+    ''' regen's step for a polyline that is part of a dimension: its colour, fill and attributes
+    ''' stay as the dimension set them, only the box follows the new vertices.
+    ''' </summary>
+    Private Sub DIM1()
+        BBoxupdate()
+    End Sub
 
     Public Sub Drawaltfilled()
         TriangleDraw()

@@ -27,20 +27,20 @@ Public Class RayLine
         Me.MyLineType = CizgiTip
         Me._LineTypeScale = 1
         Me._LineWeight = lineweight1
-        ogllcizgi(Me)
+        InitEntity(Me)
     End Sub
 
     Sub kesiklicizgigenerate()
         Dim ztp As Double = _LineTypeScale * MyLineType.LineTypeScale
-        ' If either scale factor is zero, the product falls back to 1 so ogllcizgipl never gets a
+        ' If either scale factor is zero, the product falls back to 1 so DrawLine never gets a
         ' zero scale.
         If ztp = 0 Then ztp = 1
-        oLS = 1
-        oLSz = 0
+        chy = 1
+        chz = 0
         Dim vs As Vector = (EndPt - StartPt).norm
         ' The patterned far end lies 10000 units past EndPt. Draw and drawalt instead stop 10000
         ' units from StartPt.
-        ogllcizgipl(Me, StartPt, EndPt + 10000 * vs, MyLineType, ztp)
+        DrawLine(Me, StartPt, EndPt + 10000 * vs, MyLineType, ztp)
     End Sub
 
 
@@ -118,9 +118,9 @@ Public Class RayLine
         Else
             Dim ztp As Double = LinetypeScale * MyLineType.LineTypeScale
             If ztp = 0 Then ztp = 1
-            oLS = 1
-            oLSz = 0
-            ogllcizgipl(Me, newp1, newp2, MyLineType, ztp)
+            chy = 1
+            chz = 0
+            DrawLine(Me, newp1, newp2, MyLineType, ztp)
         End If
     End Sub
 
@@ -198,10 +198,10 @@ Public Class RayLine
     Public Overrides Sub Rotate(p1 As Vector, EksenPt2 As Vector, Aci As Double)
         Dim VecStartPt As Vector = StartPt - p1
         Dim VecEndPt As Vector = EndPt - p1
-        VecStartPt = ObjLib.rotate3dAA(VecStartPt, EksenPt2, Aci) + p1
+        VecStartPt = RotateVectorAxis(VecStartPt, EksenPt2, Aci) + p1
         ' The rotated EndPt is used only to get the new direction. Nothing is stored until
         ' RotateEnd.
-        Dim vs As Vector = (ObjLib.rotate3dAA(VecEndPt, EksenPt2, Aci) + p1 - VecStartPt).norm
+        Dim vs As Vector = (RotateVectorAxis(VecEndPt, EksenPt2, Aci) + p1 - VecStartPt).norm
         Gl.glBegin(Gl.GL_LINES)
         Gl.glVertex3d(VecStartPt.x, VecStartPt.y, 0)
         Gl.glVertex3d(VecStartPt.x + 10000 * vs.x, VecStartPt.y + 10000 * vs.y, 0)
@@ -211,8 +211,8 @@ Public Class RayLine
     Public Overrides Sub RotateEnd(p1 As Vector, EksenPt2 As Vector, Aci As Double)
         Dim VecStartPt As Vector = StartPt - p1
         Dim VecEndPt As Vector = EndPt - p1
-        StartPt = ObjLib.rotate3dAA(VecStartPt, EksenPt2, Aci) + p1
-        EndPt = ObjLib.rotate3dAA(VecEndPt, EksenPt2, Aci) + p1
+        StartPt = RotateVectorAxis(VecStartPt, EksenPt2, Aci) + p1
+        EndPt = RotateVectorAxis(VecEndPt, EksenPt2, Aci) + p1
         BBoxupdate()
     End Sub
 
@@ -315,7 +315,7 @@ Public Class RayLine
     Public Overrides Sub EkrandaCizim(PolyPoints() As PolylineVertex, newMousePt As Vector)
     End Sub
     Public Overrides Sub LineWeightUpdate()
-        ogllcizgi(Me, _Layer, CInt(_LineWeight))
+        UpdateEntityLineWeight(Me, _Layer, CInt(_LineWeight))
     End Sub
 #Region "Regens"
 
@@ -348,9 +348,9 @@ Public Class RayLine
         Else
             Dim ztp As Double = _LineTypeScale * MyLineType.LineTypeScale
             If ztp = 0 Then ztp = 1
-            oLS = 1
-            oLSz = 0
-            ogllcizgipl(StartPt, EndPt + 10000 * VekBirim, MyLineType, ztp, Gr, pen1, Panpt, scale1)
+            chy = 1
+            chz = 0
+            DrawLine(StartPt, EndPt + 10000 * VekBirim, MyLineType, ztp, Gr, pen1, Panpt, scale1)
         End If
     End Sub
 #End Region
@@ -486,9 +486,9 @@ Public Class RayLine
         Get
             Dim Vektor1 As Vector = New Vector(1.0, 0.0, 0.0)
             Dim Vektor2 As Vector = EndPt - StartPt
-            ' The getter returns the rotate2d result rounded to 4 places, so reading Angle and
+            ' The getter returns the angle in radians rounded to 4 places, so reading Angle and
             ' writing it back need not give the same direction.
-            Dim angle1 As Double = rotate2d(Vektor1, Vektor2.norm) 'In radian
+            Dim angle1 As Double = GetAngle(Vektor1, Vektor2.norm) * Math.PI / 180 'In radian
             Dim r As Double = Math.Round(angle1, 4)
             Return r
         End Get

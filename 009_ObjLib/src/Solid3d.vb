@@ -7,6 +7,8 @@ Imports System.ComponentModel
 Public Class Solid3d
     Inherits ObjLib.Entity
 #Region "Properties"
+    ' Marker of a property that is not set or differs across a multi-selection.
+    Private Const lPro As String = "*VARIES*"
     Public pt() As Double
     Public n() As Double
     Public tri() As Integer
@@ -94,7 +96,7 @@ Public Class Solid3d
         MyLineType = ActiveDoc1.dwL.gro("Continuous")
         _LineTypeScale = 1
         _LineWeight = lineweight1
-        ObjectAdd(Me)
+        InitEntity(Me)
         ReDim matrix(15)
         matrix(0) = 1.0# : matrix(1) = 0.0# : matrix(2) = 0.0# : matrix(3) = 0.0#
         matrix(4) = 0.0# : matrix(5) = 1.0# : matrix(6) = 0.0# : matrix(7) = 0.0#
@@ -496,7 +498,7 @@ Public Class Solid3d
     Public Overrides Sub EkrandaCizim(PolyPoints() As PolylineVertex, newMousePt As Vector) 'yeni kopya obje burdan çizilir.
     End Sub
     Public Overrides Sub LineWeightUpdate()
-        fLineWeightUpdate(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
     End Sub
     Public Overrides Sub GetProperties(ByRef Prop As ArrayList)
         Dim nprop As New ArrayList

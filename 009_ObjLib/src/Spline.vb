@@ -9,6 +9,11 @@ Public Class Spline
     Public _Fillcolor As New AciColor
     Public Points() As PolylineVertex
     Dim A As Double
+    ' The line type name that defers to the layer's, the LIST text, and the marker of a property
+    ' that differs across a multi-selection.
+    Private Const propBylayer As String = "ByLayer"
+    Private Const Spline_getlist As String = "Spline_getlist"
+    Private Const [Property] As String = "*VARIES*"
     Public Polygon As Boolean
     ''' <summary>
     ''' Before the first regenVertex this holds one element, so the segment loops (0 To Count-2)
@@ -41,7 +46,7 @@ Public Class Spline
         _Fillcolor = New AciColor(256)
 
         ' This runs last, after every field it may read has been set.
-        EntityDraw.Draw(Me)
+        InitEntity(Me)
     End Sub
     Public Overrides Sub BBoxupdate()
 
@@ -113,11 +118,11 @@ Public Class Spline
             If lscale = 0 Then
                 lscale = 1
             End If
-            EntityDraw.chy = 1
-            EntityDraw.chz = 0
+            chy = 1
+            chz = 0
 
             For i As Integer = 0 To vertexler.Count - 2
-                EntityDraw.Draw(Me, vertexler(i), vertexler(i + 1), cizgitipi, lscale)
+                DrawLine(Me, vertexler(i), vertexler(i + 1), cizgitipi, lscale)
             Next
         Else
             If Me._Filled = True Then
@@ -198,14 +203,14 @@ Public Class Spline
         ' Any other TypeAlt leaves vertexler as it was.
         Select Case TypeAlt
             Case 0
-                vertexler = SplineCurve.hrs(vertexData, segn)
+                vertexler = Global.A.Geometry.CubicSplineCurve(vertexData, segn)
             Case 1
                 Dim ssay As Integer = vertexData.Count
                 ' The count passed to the font path is capped at 4. For example, 7 points pass 4
                 ' and 3 points pass 3.
                 If ssay > 4 Then ssay = 4
 
-                vertexler = SplineCurve.hrs(vertexData, ssay, segn)
+                vertexler = Global.A.Geometry.BSplineCurve(vertexData, ssay, segn)
 
         End Select
 
@@ -241,7 +246,7 @@ Public Class Spline
 
         If Ssay > 4 Then Ssay = 4
 
-        Return SplineCurve.hrs(PicPt, Ssay, SegmentSayisi)
+        Return Global.A.Geometry.BSplineCurve(PicPt, Ssay, SegmentSayisi)
 
     End Function
     Public Sub kesiklicizgigenerate()
@@ -259,7 +264,7 @@ Public Class Spline
             vertexData(Points.Count) = New Vector(Points(0).Location.X, Points(0).Location.Y, Points(0).Location.Z)
         End If
 
-        Dim vertexler2() As Vector = SplineCurve.hrs(vertexData, Class1.segmentsayisi)
+        Dim vertexler2() As Vector = Global.A.Geometry.CubicSplineCurve(vertexData, Class1.segmentsayisi)
 
         If _Filled = True Then
             Gl.glBegin(Gl.GL_POLYGON)
@@ -275,12 +280,12 @@ Public Class Spline
             If lscale = 0 Then
                 lscale = 1
             End If
-            EntityDraw.chy = 1
-            EntityDraw.chz = 0
+            chy = 1
+            chz = 0
 
 
             For i As Integer = 1 To vertexler.Count - 2
-                EntityDraw.Draw(Me, vertexler(i), vertexler(i + 1), cizgitipi, lscale)
+                DrawLine(Me, vertexler(i), vertexler(i + 1), cizgitipi, lscale)
             Next
 
         End If
@@ -366,7 +371,7 @@ Public Class Spline
 
             PVector = vertexler(i)
             PVector -= p1
-            PVector = EntityDraw.VectorialRotation(PVector, EksenPt2, Aci)
+            PVector = RotateVectorAxis(PVector, EksenPt2, Aci)
             PVector += p1
 
             Gl.glVertex3f(PVector.X, PVector.Y, PVector.Z)
@@ -383,7 +388,7 @@ Public Class Spline
             PVector = New Vector
             PVector = Points(i).Location
             PVector -= p1
-            PVector = EntityDraw.VectorialRotation(PVector, EksenPt2, Aci)
+            PVector = RotateVectorAxis(PVector, EksenPt2, Aci)
             PVector += p1
             Points(i).Location = PVector
 
@@ -533,7 +538,7 @@ Public Class Spline
         End If
     End Sub
     Public Overrides Sub LineWeightUpdate()
-        EntityDraw.Draw(Me, _Layer, _LineWeight)
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
         regen()
     End Sub
     Public Overrides Sub Print(Gr As Graphics, pen1 As Pen, Panpt As Vector, scale1 As Vector)
@@ -556,10 +561,10 @@ Public Class Spline
             If lscale = 0 Then
                 lscale = 1
             End If
-            EntityDraw.chy = 1
-            EntityDraw.chz = 0
+            chy = 1
+            chz = 0
             For i As Integer = 1 To vertexler.Count - 2
-                EntityDraw.Draw(vertexler(i), vertexler(i + 1), MyLineType, lscale, Gr, pen1, Panpt, scale1)
+                DrawLine(vertexler(i), vertexler(i + 1), MyLineType, lscale, Gr, pen1, Panpt, scale1)
             Next
         End If
 

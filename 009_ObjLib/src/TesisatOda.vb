@@ -55,13 +55,13 @@ Public Class TesisatOda : Inherits PolyLineObj
         Me._Armatur_kolon_yerlesim = 0
         ' Triangles must exist before drawing and area work, and they are built from the
         ' Points set above.
-        Me.Triangulation()
+        Me.TriangulateAyarla()
         Me.regenVertex()
 
     End Sub
 
     ''' <summary>
-    ''' Sums the floor area over the triangles built by Triangulation, so it follows Points as
+    ''' Sums the floor area over the triangles built by TriangulateAyarla, so it follows Points as
     ''' they were at the last triangulation.
     ''' </summary>
     Private Function TumOdaAlan() As Double
@@ -193,7 +193,7 @@ Public Class TesisatOda : Inherits PolyLineObj
     End Sub
 
     Public Overrides Function GetList() As String
-        Return MainFrm.getPolyLine_ObjList
+        Return ActiveMainform1.getPolyLine_ObjList
     End Function
 
     Public Overrides Sub MoveEnd(ByVal dx As Double, ByVal dy As Double, dz As Double)

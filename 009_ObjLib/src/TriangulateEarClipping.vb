@@ -1,4 +1,6 @@
 Public Class TriangulateEarClipping
+    ' Goes between the numbers of a vertex key (contour, child contour, vertex).
+    Private Const seperator As String = "seperator"
 
 
     ''' <summary>

@@ -71,22 +71,31 @@ Public Class AciColor
         End Get
     End Property
 
-    Public ReadOnly Property gl_r As Single
+    Public Property gl_r As Single
         Get
             Return R / 255.0F
         End Get
+        Set(value As Single)
+            R = CByte(value * 255)
+        End Set
     End Property
 
-    Public ReadOnly Property gl_g As Single
+    Public Property gl_g As Single
         Get
             Return G / 255.0F
         End Get
+        Set(value As Single)
+            G = CByte(value * 255)
+        End Set
     End Property
 
-    Public ReadOnly Property gl_b As Single
+    Public Property gl_b As Single
         Get
             Return B / 255.0F
         End Get
+        Set(value As Single)
+            B = CByte(value * 255)
+        End Set
     End Property
 
     Public Shared Function FromCadIndex(index As Short) As AciColor
