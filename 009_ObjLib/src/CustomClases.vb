@@ -157,6 +157,8 @@ Public Class DuvarStyle
     Public LineWeight As Double
 End Class
 Public Class CizgiTipi
+    ''' <summary>The pattern entry that stands for a dot (Val gives 0 for it, so it is told apart from a zero-length dash).</summary>
+    Public Const Point As String = "."
     Public name As String
     Public description As String
     Public LineTypeScale As Double
@@ -264,5 +266,12 @@ Public Class RenkEditor
         Dim r As New Rectangle(1, e.Bounds.Top + 1, e.Bounds.Width - 1, e.Bounds.Height - 1)
         e.Graphics.FillRectangle(New SolidBrush(aClr), r)
     End Sub
+
+    ''' <summary>
+    ''' Text number no in the user's language; with no translation table the given text.
+    ''' </summary>
+    Private Shared Function tr(ByVal no As Integer, ByVal metin As String) As String
+        Return metin
+    End Function
 
 End Class

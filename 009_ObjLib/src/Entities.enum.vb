@@ -296,4 +296,14 @@ Public Enum EntityType
     TopraklamaAcikKutu = 879
     DirekMontaj = 880
     EntUserDefTable = 881
+    Circles = Circle
+    Dimentions = DimentionLinear
+    czDirekKutu = ENH_Direk
+    sondizi = 882
+    sondizi_alt = 883
+    talvegcizgisi = 884
+    SondajDrillSymbol = 885
+    clipRegionExport = 886
+    YOLTeCL = 887
+    YOLTeHD = 888
 End Enum

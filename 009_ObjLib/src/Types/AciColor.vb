@@ -76,7 +76,7 @@ Public Class AciColor
             Return R / 255.0F
         End Get
         Set(value As Single)
-            R = CByte(Math.Max(0, Math.Min(1, value)) * 255)
+            R = CByte(value * 255)
         End Set
     End Property
 
@@ -85,7 +85,7 @@ Public Class AciColor
             Return G / 255.0F
         End Get
         Set(value As Single)
-            G = CByte(Math.Max(0, Math.Min(1, value)) * 255)
+            G = CByte(value * 255)
         End Set
     End Property
 
@@ -94,7 +94,7 @@ Public Class AciColor
             Return B / 255.0F
         End Get
         Set(value As Single)
-            B = CByte(Math.Max(0, Math.Min(1, value)) * 255)
+            B = CByte(value * 255)
         End Set
     End Property
 
