@@ -7,6 +7,7 @@ Imports Glyphs
 Namespace FontImport
 Partial Public Class FontImport
     Dim sFontName As String
+    Const Deyis As String = "Deyis"
     Dim styleSayisi As Integer
 
     Public privateFonts As PrivateFontCollection = New PrivateFontCollection
@@ -275,7 +276,7 @@ Partial Public Class FontImport
         ' only when the caption equals this applied text.
         ButtonCancel.Text = Class1.GetStr(LString.FontImport_ButtonApply_Text)
         TextStyleDegisiklikYap(SelectedStyleBeforeCangeText)
-        Dim docLayers As Dictionary(Of String, Layers) = Class1.ActiveDoc1.layers.values
+        Dim docLayers As Dictionary(Of String, Layers) = Class1.ActiveDoc1.layers
         For Each layer As Layers In docLayers.Values
             For Each eb As IntPtr In layer.CollectionEntities
                 ' Each entry in CollectionEntities is a GCHandle pointer, and the entity is
@@ -743,7 +744,7 @@ Partial Public Class FontImport
         If SelectedStyleBeforeCangeText.isBackward Then
             CheckBoxBackwards.Checked = True
         End If
-        If SelectedStyleBeforeCangeText.isUpsideDown() Then
+        If SelectedStyleBeforeCangeText.isUpsideDown Then
             CheckBoxUpside.Checked = True
 
         End If
