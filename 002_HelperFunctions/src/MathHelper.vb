@@ -1690,8 +1690,8 @@ When3:
         Dim t As Single
         Dim myEpsilon As Single
         myEpsilon = 0.000001F
-        edge1 = (v2 - v1).norm
-        edge2 = (v3 - v1).norm
+        edge1 = v2 - v1
+        edge2 = v3 - v1
 
         pvec = Direction.crossProduct(Direction, edge2)
 
@@ -1734,9 +1734,9 @@ When3:
 
         ' Out is written only when t exceeds myEpsilon; otherwise it keeps the caller's value.
         If t > myEpsilon Then
-            Out.X = Origin.X - t * Direction.X
-            Out.Y = Origin.Y - t * Direction.Y
-            Out.Z = Origin.Z - t * Direction.Z
+            Out.X = Origin.X + t * Direction.X
+            Out.Y = Origin.Y + t * Direction.Y
+            Out.Z = Origin.Z + t * Direction.Z
             IntersecRayPlane_new = True
         Else
             IntersecRayPlane_new = False
