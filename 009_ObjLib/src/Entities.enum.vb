@@ -306,4 +306,6 @@ Public Enum EntityType
     clipRegionExport = 886
     YOLTeCL = 887
     YOLTeHD = 888
+    ' A closed polyline marking a slope (TypeAlt); DxfSave2007 writes it filled with a slope label.
+    SlopeMarking = 889
 End Enum

@@ -6,7 +6,7 @@ Imports System.Text
 ''' All parser state lives in module-level fields shared by every caller. Only one file can be read
 ''' at a time, and no reader may run before opendxfBlocks has set up the stream and the collections.
 ''' </summary>
-Module ReadBlockList
+Public Module ReadBlockList
 
 #Region "Variables"
     ''' <summary>
@@ -2516,6 +2516,7 @@ Module ReadBlockList
     Public Enum AttributeFlag
         Visible = 0         ' If set attribute is visible (retired in newer DXF versions - use invisible field instead)
         Hidden = 1          ' If set attribute is invisible
+        Invisible = Hidden
         Constant = 2        ' If set this is a constant attribute
         Verify = 4          ' If set verification is required on input of this attribute
         Predefined = 8      ' If set the attribute is predefined

@@ -55,6 +55,17 @@ Public Class TextObj : Inherits Entity
 
     Private CachedWidth As Double
 
+    ''' <summary>
+    ''' Text alignments by their DXF numbers: vertical (the MText attachment point) and horizontal
+    ''' (group 72).
+    ''' </summary>
+    Public Enum ALTY
+        MT_MIDDLE_LEFT = 4
+    End Enum
+    Public Enum ALTX
+        LEFT = 0
+    End Enum
+
     Public Sub New()
 
     End Sub

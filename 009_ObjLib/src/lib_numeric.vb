@@ -111,6 +111,10 @@ Public Enum HesaplaTipi
     Ilerde = 6
     Diger = 7
     Siparis = 8
+    ' Window, door and shutter (joinery) calculation types, by the layer the part lies on.
+    HesaplaTipiAluminyum = 9
+    HesaplaTipiKapı = 10
+    HesaplaTipiPanjur = 11
 End Enum
 ''' <summary>
 ''' Assigning this value type copies every field, but the list fields are references, so both copies

@@ -21,9 +21,9 @@ Partial Public Class DxfMain
     Public Function opendxf_stream(ByVal readerSystem As IO.StreamReader, ByVal myMainForm1 As Object, ByVal MyActivedoc1 As Object, ByVal ToolStripKoordinat1 As Object, ByRef ToplamEnt As Integer, ByVal mapConvert1 As Boolean, ByVal KaynakEpsg1 As Integer, ByVal HedefEpgs1 As Integer)
         ' Set before any section is read, so each reader sees this file's transform choice and
         ' EPSG codes.
-        CoordinateTransform.ApplyTransform = mapConvert1
-        CoordinateTransform.SourceEpsg = KaynakEpsg1
-        CoordinateTransform.TargetEpsg = HedefEpgs1
+        CoordinateTransform.IsCustomProjection = mapConvert1
+        CoordinateTransform.FromSrid = KaynakEpsg1
+        CoordinateTransform.ToSrid = HedefEpgs1
 
         GroupNumber = ObjLib.DocumentHost.DefaultGroupNo
         ' GetSetting returns True when no stored value exists.
@@ -31,7 +31,7 @@ Partial Public Class DxfMain
 
         ' The target reference system is taken from the active main form only when reprojection is
         ' on.
-        If CoordinateTransform.ApplyTransform = True Then CoordinateTransform.ActiveMainForm = ObjLib.DocumentHost.ActiveMainform1.GetTargetCRS
+        If CoordinateTransform.IsCustomProjection = True Then CoordinateTransform.ScaleSource = ObjLib.DocumentHost.ActiveMainform1.GetTargetCRS
         _mainForm = myMainForm1
         Document = MyActivedoc1
         ' The three default line types are added only to a document that has none. Their ids 1 to

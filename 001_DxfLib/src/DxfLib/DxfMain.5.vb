@@ -146,7 +146,7 @@ Partial Public Class DxfMain
                 Dim textureid = GetTextureID()
                 newInstalledImage.ID = textureid
                 ActiveDoc1.InstalledImages.Add(newInstalledImage, newInstalledImage.imageName)
-                ImageForm.LoadTexture(imagetexture, textureid)
+                ObjLib.ImageForm.LoadTexture(imagetexture, textureid)
                 activeImage = newInstalledImage.imageName
                 imagetexture = Nothing
                 newInstalledImage = Nothing
@@ -158,7 +158,7 @@ Partial Public Class DxfMain
 
             imagetexture = ActiveDoc1.InstalledImages.Get(imageName).image
             Dim FileImage = imagetexture
-            ImageForm.LoadTexture(FileImage, ActiveDoc1.InstalledImages.Get(imageName).ID)
+            ObjLib.ImageForm.LoadTexture(FileImage, ActiveDoc1.InstalledImages.Get(imageName).ID)
             activeImage = imageName
             imagetexture = Nothing
         End If

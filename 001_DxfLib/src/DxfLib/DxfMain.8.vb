@@ -159,7 +159,7 @@ Partial Public Class DxfMain
             iis3.ID = nextTexID
 
             CallByName(CallByName(DocumentHost.ActiveDoc1, StringTable.GetString161(), CallType.Get), StringTable.GetString13(), CallType.Method, iis3, iis3.imageName)
-            ImageForm.LoadTexture(bmp, nextTexID)
+            ObjLib.ImageForm.LoadTexture(bmp, nextTexID)
             DocumentHost.activeImage = iis3.imageName
             bmp = Nothing
         End If

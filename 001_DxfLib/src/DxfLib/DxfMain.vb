@@ -35,6 +35,25 @@ Partial Public Class DxfMain
     Private _entityIndex As Integer = 0
     Private _currentSection As String = ""
     Private CurrentHatch As Hatch
+    ' DXF section names, markers and default line type names.
+    Private Const strEOF As String = "EOF"
+    Private Const strSection As String = "SECTION"
+    Private Const strHeader As String = "HEADER"
+    Private Const strClasses As String = "CLASSES"
+    Private Const strTables As String = "TABLES"
+    Private Const strBlocks As String = "BLOCKS"
+    Private Const strEntities As String = "ENTITIES"
+    Private Const strObjects As String = "OBJECTS"
+    Private Const strBylayer As String = "BYLAYER"
+    Private Const strByBlock As String = "BYBLOCK"
+    Private Const strContinuous As String = "CONTINUOUS"
+    Private Const strLayout As String = "LAYOUT"
+    ' The $DWGCODEPAGE value of files written as UTF-8.
+    Private Const strWin1252 As String = "ANSI_1252"
+    Private Const TextStyleNameStandart As String = "Standard"
+    Private Const Katmanlayer As String = "Katmanlayer"
+    Private Const SelectedLayerName As String = "SelectedLayerName"
+    Private Const AppName As String = "AppName"
 
     ''' <summary>
     ''' Loads the file into the given document and returns it. ToplamEnt receives the entity count.
@@ -42,14 +61,14 @@ Partial Public Class DxfMain
     ''' loaded.
     ''' </summary>
     Public Function opendxf(ByVal FileName As String, ByVal myMainForm1 As Object, ByVal MyActivedoc1 As Object, ByVal ToolStripKoordinat1 As Object, ByRef ToplamEnt As Integer, ByVal mapConvert1 As Boolean, ByVal KaynakEpsg1 As Integer, ByVal HedefEpgs1 As Integer) As Object
-        CoordinateTransform.ApplyTransform = mapConvert1
-        CoordinateTransform.SourceEpsg = KaynakEpsg1
-        CoordinateTransform.TargetEpsg = HedefEpgs1
+        CoordinateTransform.IsCustomProjection = mapConvert1
+        CoordinateTransform.FromSrid = KaynakEpsg1
+        CoordinateTransform.ToSrid = HedefEpgs1
         GroupNumber = DefaultGroupNo
         _isSettingEnabled = GetSetting(AppName, "BuyuleCizimAyarlari", "BlyVarsayilanKullan", True)
 
-        If CoordinateTransform.ApplyTransform Then
-            CoordinateTransform.ActiveMainForm = ActiveMainform1.getmainform
+        If CoordinateTransform.IsCustomProjection Then
+            CoordinateTransform.ScaleSource = ActiveMainform1.getmainform
         End If
         _mainForm = myMainForm1
         Document = MyActivedoc1

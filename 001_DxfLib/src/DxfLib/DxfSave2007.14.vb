@@ -8,7 +8,30 @@ Partial Public Class DxfSave2007
         Return _chunkSize.ToString(App.Text.StringTable.GetString168())
     End Function
 
+    ''' <summary>
+    ''' Saves the document as a DXF file: the sections in DXF order, each written by its section
+    ''' writer, then the end-of-file marker. secimdikkatealinsin1 writes the selected entities only
+    ''' (_isVisible); mapConvert1 reprojects the points from KaynakEpsg1 to HedefEpgs1, as opendxf
+    ''' does when reading.
+    ''' </summary>
     Public Sub dxfSaveModule(ByVal FileName As String, ByVal myMainForm1 As Object, ByVal MyActivedoc1 As Object, ByVal ToolStripKoordinat1 As Object, ByRef ToplamEnt As Integer, ByVal mapConvert1 As Boolean, ByVal KaynakEpsg1 As Integer, ByVal HedefEpgs1 As Integer, ByVal secimdikkatealinsin1 As Boolean)
+        AppHelpers.CoordinateTransform.IsCustomProjection = mapConvert1
+        AppHelpers.CoordinateTransform.FromSrid = KaynakEpsg1
+        AppHelpers.CoordinateTransform.ToSrid = HedefEpgs1
+        If AppHelpers.CoordinateTransform.IsCustomProjection Then AppHelpers.CoordinateTransform.ScaleSource = ObjLib.DocumentHost.ActiveMainform1.getmainform
+        _document = MyActivedoc1
+        _isVisible = secimdikkatealinsin1
+        ' A 2007 DXF file is UTF-8 text.
+        Using file As New System.IO.StreamWriter(FileName, False, New System.Text.UTF8Encoding(False))
+            DxfSaveHeader(file)
+            dxfsaveClasses(file)
+            dxfsaveTables(file)
+            dxfsaveBlocks(file)
+            dxfsaveEntities(file)
+            dxfsaveobjects(file)
+            dxfsaveTHUMBNAILIMAGE(file)
+            dxfEof(file)
+        End Using
     End Sub
 
     ''' <summary>

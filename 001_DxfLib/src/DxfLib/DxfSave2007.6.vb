@@ -114,7 +114,7 @@ Partial Public Class DxfSave2007
                         Dim DerefhndEnt As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(andH)
                         Dim ent11 As ObjLib.Entity = DerefhndEnt.Target
                         Select Case ent11.Type
-                            Case SupportedEntityTypes.BlockReference
+                            Case EntityType.Insert
                                 Dim ins As ObjLib.BlockInsert = ent11
                                 ' A block counts only when its bounding box lies inside the frame,
                                 ' its block's FixsHeight exceeds 80900 and it has an OZL
@@ -301,14 +301,14 @@ Partial Public Class DxfSave2007
             Dim poly0 As ObjLib.PolyLineObj = Ent1
             ' Ticks need at least two vertices to define the end segments.
             If poly0.Points.Count > 1 Then
-                Dim v As Vector = poly0.Points.Item(1).Location - poly0.Points.Item(0).Location
+                Dim v As Vector = poly0.Points(1).Location - poly0.Points(0).Location
                 Dim sp0 As Vector = v.norm
-                v = poly0.Points.Item(poly0.Points.Count - 1).Location - poly0.Points.Item(poly0.Points.Count - 2).Location
+                v = poly0.Points(poly0.Points.Count - 1).Location - poly0.Points(poly0.Points.Count - 2).Location
                 Dim sp1 As Vector = v.norm
                 Dim spk0 As Vector = sp0.crossProduct(sp0, New Vector(0, 0, 1))
                 Dim spk1 As Vector = sp0.crossProduct(sp1, New Vector(0, 0, 1))
-                Dim sp00 As Vector = poly0.Points.Item(0).Location
-                Dim sp01 As Vector = poly0.Points.Item(poly0.Points.Count - 1).Location
+                Dim sp00 As Vector = poly0.Points(0).Location
+                Dim sp01 As Vector = poly0.Points(poly0.Points.Count - 1).Location
 
                 Dim lines As New ObjLib.Line
                 lines._Layer = poly._Layer

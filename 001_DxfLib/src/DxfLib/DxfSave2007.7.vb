@@ -12,7 +12,7 @@ Partial Public Class DxfSave2007
     ''' path and produce a text label plus an outline.
     ''' </summary>
     Sub filledpoly(file As System.IO.StreamWriter, Ent1 As Entity, poly1 As PolyLineObj)
-        If poly1.TypeAlt = Entity.AlternativeTypeINT.SlopeMarking Then
+        If poly1.TypeAlt = EntityType.SlopeMarking Then
             Dim centroid As New Vector
             With poly1
                 For i As Integer = 0 To .Points.Count - 1
@@ -32,7 +32,7 @@ Partial Public Class DxfSave2007
                 Dim textstyle As TextStylesInfo = CallByName(CallByName(ActiveDoc1, StringTable.GetString24(), CallType.Get), StringTable.GetString19(), CallType.Get, StringTable.GetString49())
                 ' The text is anchored at the centroid with left alignment, so the label begins at
                 ' the centroid instead of being centered on it.
-                Dim tt As New TextObj(centroid, TextObj.ALTY.MT_MIDDLE_LEFT, TextObj.ALTX.LEFT, poly1._Layer, poly1._Color, poly1.MyLineType, poly1._LineWeight, textstyle, 10, slopestr, New Vector(0, 0, 0), False)
+                Dim tt As New ObjLib.TextObj(centroid, ObjLib.TextObj.ALTY.MT_MIDDLE_LEFT, ObjLib.TextObj.ALTX.LEFT, poly1._Layer, poly1._Color, poly1.MyLineType, poly1._LineWeight, textstyle, 10, slopestr, New Vector(0, 0, 0), False)
                 dxfsaveEntities_TEXT(file, tt)
                 ' This changes poly1 itself, so the polyline is written as an unfilled outline
                 ' with full alpha. The object keeps these values after the export.
