@@ -2,7 +2,6 @@ Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
 Imports System.Runtime.InteropServices
 Imports System.Text
-Imports System.Windows
 Imports System.Math
 Imports System.Net.NetworkInformation
 
@@ -346,7 +345,7 @@ Partial Public Class setcadmapclass
                 For Each eptr In lay1.CollectionEntities
                     Dim obj1 As Entity = GCHandle.FromIntPtr(eptr).Target
 
-                    If obj1.Selected = True And obj1.Type = Enums.SplineType.Block Then
+                    If obj1.Selected = True And obj1.Type = EntityType.Block Then
                         Dim bi = CType(obj1, BlockInsert)
                         ' Block origins are mapped back by dividing by the axis scale, adding the
                         ' shared shift and dividing by 100000000; for example, origin X 0 with
@@ -375,7 +374,7 @@ c8:
                 For Each eptr In lay1.CollectionEntities
                     Dim obj1 As Entity = GCHandle.FromIntPtr(eptr).Target
 
-                    If obj1.Selected = True And obj1.Type = Enums.SplineType.Block Then
+                    If obj1.Selected = True And obj1.Type = EntityType.Block Then
                         Dim bi = CType(obj1, BlockInsert)
                         If Not bi.blok1.name.contains("skyuass_nw") Then
                             Dim x = (bi.origin.X / yatayscale + kaydirvec.x) / 100000000

@@ -4,7 +4,6 @@ Imports DotNetCoords
 
 Partial Public Class setcadmapclass_itrf
 
-    Private Const HalfTurnDegrees As Double = 180
 
     Public Function MapScale(ByVal latitude As Double, ByVal levelOfDetail As Integer, ByVal screenDpi As Integer) As Double
         ' 0.0254 is metres per inch. The result is a scale denominator when the resolution is

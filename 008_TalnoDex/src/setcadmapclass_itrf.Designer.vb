@@ -20,7 +20,6 @@ Partial Public Class setcadmapclass_itrf
 
     Private Const MaxMercatorLatitude As Double = 85.05112878
     Private Const MinLongitude As Double = -180
-    Private Const HalfTurnDegrees As Double = 180.0
     Shared TileCorners As New Dictionary(Of String, Vector())
     Public Shared MapProviderClassCollection As New Collection
     Public Shared MapElevationClassCollection As New Collection
