@@ -149,12 +149,12 @@ Namespace Drafting
 
             ' The profile toolbar buttons are enabled only on this path, where at least one route
             ' exists.
-            EnhProfil.EnhProfil.ENHTabForm.ToolStripBtnNew.Enabled = True
+            EnhProfil.EnhProfil.ENHTabForm.ToolStripYenile.Enabled = True
             EnhProfil.EnhProfil.ENHTabForm.ToolStripComboTipProje.Enabled = True
-            EnhProfil.EnhProfil.ENHTabForm.ToolStripBtnOpen.Enabled = True
-            EnhProfil.EnhProfil.ENHTabForm.ToolStripBtnDraw.Enabled = True
-            EnhProfil.EnhProfil.ENHTabForm.ToolStripBtnExport.Enabled = True
-            EnhProfil.EnhProfil.ENHTabForm.ToolStripBtnSettings.Enabled = True
+            EnhProfil.EnhProfil.ENHTabForm.ToolStripGotur.Enabled = True
+            EnhProfil.EnhProfil.ENHTabForm.ToolStripSil.Enabled = True
+            EnhProfil.EnhProfil.ENHTabForm.ToolStripExport.Enabled = True
+            EnhProfil.EnhProfil.ENHTabForm.ToolStripSettings.Enabled = True
             CallByName(AppSession.ActiveDoc1, TextResources.DocumentRegenName(), CallType.Method, False)
             CallByName(AppSession.ActiveDoc1, TextResources.DocumentUpdateName(), CallType.Method)
             CallByName(AppSession.ActiveDoc1, TextResources.DocumentRepaintName(), CallType.Method)

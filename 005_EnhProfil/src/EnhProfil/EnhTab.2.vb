@@ -23,23 +23,45 @@ Partial Public Class EnhTab
     Friend WithEvents ToolStripexport As ToolStripButton
     Friend WithEvents ToolStripLabel10 As ToolStripLabel
     Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
-    Friend WithEvents ToolStripButton2 As ToolStripDropDownButton
+    Friend WithEvents ToolStripDropDownButton2 As ToolStripDropDownButton
     Friend WithEvents TnToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents AkrToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripButton3 As ToolStripButton
-    Friend WithEvents ToolStripMenuItem1 As ToolStripSeparator
-    Friend WithEvents DirekDağıtımListesiToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorMenu1 As ToolStripSeparator
+    Friend WithEvents DirekDagitimListesiToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents SehimCetveliToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents AgawHesabıToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AgawHesabiToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripLabel11 As ToolStripLabel
     Friend WithEvents DirekKoordinatListesiToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
-    Friend WithEvents AmaxDfdsHesaplarıToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AmaxDfdsHesaplariToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripButton1 As ToolStripButton
     Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
-    Friend WithEvents ToolStripButton4 As ToolStripDropDownButton
-    Friend WithEvents OtomatikDirekYerleştirToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripDropDownButton4 As ToolStripDropDownButton
+    Friend WithEvents OtomatikDirekYerlestirToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripLabel12 As ToolStripLabel
+
+    ''' <summary>
+    ''' The buttons the commands switch on and off, as InitializeComponent builds them.
+    ''' </summary>
+    Friend Function GetRefreshButton() As ToolStripButton
+        Return ToolStripYenile
+    End Function
+    Friend Function GetDirectFetchButton() As ToolStripButton
+        Return ToolStripButtonDirekAl
+    End Function
+    Friend Function GetToolStripSil() As ToolStripButton
+        Return ToolStripSil
+    End Function
+    Friend Function GetToolStripGotur() As ToolStripButton
+        Return ToolStripGotur
+    End Function
+    Friend Function GetToolStripExport() As ToolStripButton
+        Return ToolStripExport
+    End Function
+    Friend Function GetToolStripSettings() As ToolStripButton
+        Return ToolStripSettings
+    End Function
 
     ''' <summary>
     ''' Fills the four ByRef arguments with the drawing's current layer settings for a newly added
