@@ -54,5 +54,20 @@ Public Enum EnhTipProje
     Raven_Demir_2_devre_zincir = 20
     <Description("3x477 1 Devre Beton zincir İzolatör")>
     Hawk_Beton_1_devre_zincir = 21
+    TipProje_34_5_3AWG_Mesnet_1devre_demir = 22
+    nötr = 23
+    tek_yön = 24
+    Aldatjant_KısaKola_Bakıyorsa = 25
+    MBoru = 26
+    MBoru_Takviye = 27
+    LBoru_MBoru = 28
+    LBoru_MBoru_Takviye = 29
+    Bom = 30
+    Bom_Takviye = 31
+    MesnetdaAG = 32
+    IstasyonAG = 33
+    SigortalıPanoAG = 34
+    PanoAG = 35
+    AydinlatmaAG = 36
 
 End Enum

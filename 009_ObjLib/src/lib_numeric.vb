@@ -111,6 +111,11 @@ Public Enum HesaplaTipi
     Ilerde = 6
     Diger = 7
     Siparis = 8
+    ENH = 9
+    Yoket = 10
+    zayif = 11
+    YeniTesis = 12
+    guclucs = 13
 End Enum
 ''' <summary>
 ''' Assigning this value type copies every field, but the list fields are references, so both copies

@@ -306,8 +306,8 @@ endr3:
         ComputeAngle = System.Math.Acos(P1.dot_product(P1.norm(), P2.norm())) * 180 / Math.PI
         ' For a negative Y the result is mirrored to 360 minus it, giving a full 0 to 360 range.
         ' For example, (0,-1,0) gives 90 and becomes 270.
-        If P2.Y < 0.0# And P2.X() <= 0.0# Then ComputeAngle = 360 - ComputeAngle
-        If P2.Y < 0.0# And P2.X() > 0.0# Then ComputeAngle = 360 - ComputeAngle
+        If P2.Y < 0.0# And P2.X <= 0.0# Then ComputeAngle = 360 - ComputeAngle
+        If P2.Y < 0.0# And P2.X > 0.0# Then ComputeAngle = 360 - ComputeAngle
     End Function
 
     ''' <summary>

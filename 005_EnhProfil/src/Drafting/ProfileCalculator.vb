@@ -116,7 +116,7 @@ Module ProfileCalculator
         For Each t24sak In Alternatifenhu24
             balt = balt + t24sak + Environment.NewLine
         Next
-        B.ClipboardHelper.Clipboard.SetText(balt)
+        My.Computer.Clipboard.SetText(balt)
         Alternatifenhu24 = Nothing
 
         ' The second block uses IEs, and only the kA24 span closest to delta05.
@@ -169,7 +169,7 @@ Module ProfileCalculator
         For Each t24sak In Alternatifenhu_24
             balt_24 = balt_24 + t24sak + Environment.NewLine
         Next
-        B.ClipboardHelper.Clipboard.SetText(balt_24)
+        My.Computer.Clipboard.SetText(balt_24)
         Alternatifenhu_24 = Nothing
 
     End Sub

@@ -30,17 +30,17 @@ Partial Module ProfileDrawer
 
         Dim firstVertex = New PolylineVertex()
         ' Z is forced to 0 so the arrowhead lies flat in the drawing plane.
-        firstVertex.[Or] = New Vector(tipPoint.X, tipPoint.Y, 0)
+        firstVertex.Location = New Vector(tipPoint.X, tipPoint.Y, 0)
 
         vertices.Add(firstVertex)
 
         Dim secondVertex = New PolylineVertex()
-        secondVertex.[Or] = New Vector(leftPoint.X, leftPoint.Y, 0)
+        secondVertex.Location = New Vector(leftPoint.X, leftPoint.Y, 0)
 
         vertices.Add(secondVertex)
 
         Dim thirdVertex = New PolylineVertex()
-        thirdVertex.[Or] = New Vector(rightPoint.X, rightPoint.Y, 0)
+        thirdVertex.Location = New Vector(rightPoint.X, rightPoint.Y, 0)
 
         vertices.Add(thirdVertex)
 
@@ -58,62 +58,62 @@ Partial Module ProfileDrawer
     Private Sub DrawTickMarks(ByVal origin As Vector, ByVal width As Double, ByVal depth As Double, ByVal height As Double, ByVal layer As ObjLib.Layers, ByVal lineColor As ObjLib.AciColor, ByVal lineType As ObjLib.CizgiTipi)
         'Profil çiz
         Dim vertices As New List(Of PolylineVertex)
-        ' Declared As Object, so the .[Or] assignments bind late and need Option Strict Off.
+        ' Declared As Object, so the .Location assignments bind late and need Option Strict Off.
         Dim tmpvtx As Object = New PolylineVertex
-        tmpvtx.[Or] = New Vector(0, 0, 0) + origin
+        tmpvtx.Location = New Vector(0, 0, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(1, 0, 0) + origin
+        tmpvtx.Location = New Vector(1, 0, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
         ' Rows sit at fixed fractions of height, symmetric about origin.X. For height 60 they fall
         ' at 12, 20, 30, 50 and 60.
-        tmpvtx.[Or] = New Vector(1, height / 5, 0) + origin
+        tmpvtx.Location = New Vector(1, height / 5, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(5, height / 5, 0) + origin
+        tmpvtx.Location = New Vector(5, height / 5, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(3, height / 3, 0) + origin
+        tmpvtx.Location = New Vector(3, height / 3, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(4, height / 3, 0) + origin
+        tmpvtx.Location = New Vector(4, height / 3, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(2, height / 2, 0) + origin
+        tmpvtx.Location = New Vector(2, height / 2, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(3, height / 2, 0) + origin
+        tmpvtx.Location = New Vector(3, height / 2, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(1, height / 1.2, 0) + origin
+        tmpvtx.Location = New Vector(1, height / 1.2, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(0, height, 0) + origin
+        tmpvtx.Location = New Vector(0, height, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-1, height / 1.2, 0) + origin
+        tmpvtx.Location = New Vector(-1, height / 1.2, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-3, height / 2, 0) + origin
+        tmpvtx.Location = New Vector(-3, height / 2, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-2, height / 2, 0) + origin
+        tmpvtx.Location = New Vector(-2, height / 2, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-4, height / 3, 0) + origin
+        tmpvtx.Location = New Vector(-4, height / 3, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-3, height / 3, 0) + origin
+        tmpvtx.Location = New Vector(-3, height / 3, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-5, height / 5, 0) + origin
+        tmpvtx.Location = New Vector(-5, height / 5, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-1, height / 5, 0) + origin
+        tmpvtx.Location = New Vector(-1, height / 5, 0) + origin
         vertices.Add(tmpvtx)
         tmpvtx = New PolylineVertex
-        tmpvtx.[Or] = New Vector(-1, 0, 0) + origin
+        tmpvtx.Location = New Vector(-1, 0, 0) + origin
         vertices.Add(tmpvtx)
 
         Dim pl As New PolyLineObj(0, AppSession.GetGlID, vertices.ToArray, False, layer, New AciColor(7), False, lineType, -1)
@@ -125,7 +125,7 @@ Partial Module ProfileDrawer
         CreateHatchFromPolyline(pl, layer, New AciColor(0.0F, 1.0F, 0.0F), lineType)
 
     End Sub
-    Private Sub DrawLabel(ByVal text As String, ByVal x As Double, ByVal y As Double, ByVal textHeight As Double, ByVal rotation As Double, ByVal layer As ObjLib.Layers, ByVal textColor As ObjLib.AciColor, ByVal lineType As ObjLib.CizgiTipi, ByVal textStyle As TextStylesInfo)
+    Private Function DrawLabel(ByVal text As String, ByVal x As Double, ByVal y As Double, ByVal textHeight As Double, ByVal rotation As Double, ByVal layer As ObjLib.Layers, ByVal textColor As ObjLib.AciColor, ByVal lineType As ObjLib.CizgiTipi, ByVal textStyle As TextStylesInfo) As TextObj
         Dim vctr As Vector
         Dim tybu As Double = textHeight
         ' The rotation travels in the Z component of this vector.
@@ -138,7 +138,8 @@ Partial Module ProfileDrawer
 
         tx2.regen()
         tx2.BBoxupdate()
-    End Sub
+        Return tx2
+    End Function
     Private Sub DrawScaledLabel(ByVal text As String, ByVal x As Double, ByVal y As Double, ByVal textHeight As Double, ByVal rotation As Double, ByVal scaleX As Double, ByVal layer As ObjLib.Layers, ByVal textColor As ObjLib.AciColor, ByVal lineType As ObjLib.CizgiTipi, ByVal textStyle As TextStylesInfo)
         Dim rotationVector As Vector
         rotationVector.Z = rotation

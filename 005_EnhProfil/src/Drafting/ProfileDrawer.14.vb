@@ -21,7 +21,7 @@ Partial Module ProfileDrawer
             ' supports; all other supports are handled as type 4. Only the local copy changes.
             If TipProje = 5 Then
                 Select Case dirk.Direktasiyicitip
-                    Case mesnetdirektipi, mesnetdirALtyapitip
+                    Case direktasimatip.mesnetdirektipi, direktasimatip.mesnetdirALtyapitip
                     Case Else
                         TipProje = 4
                 End Select
@@ -42,9 +42,9 @@ Partial Module ProfileDrawer
             End Select
             Select Case dirk.Direktasiyicitip
                 ' This support type exits with no change to any slot or to gerilimindex.
-                Case mesnetdirtasitip
+                Case direktasimatip.mesnetdirtasitip
                     Exit Sub
-                Case mesnetdirektipi, mesnetdirALtyapitip
+                Case direktasimatip.mesnetdirektipi, direktasimatip.mesnetdirALtyapitip
                     dirk.izolatorTipi_sol = ProjectText.TextResources.dK()
                     dirk.izolatorTipi_sag = ProjectText.TextResources.dK()
 
@@ -72,7 +72,7 @@ Partial Module ProfileDrawer
                                 Exit Sub 'bilinmeyen gerilim yg
                             End If
                     End Select
-                Case mesnetdirenhtip, mesnetdirHesaptip, direkDidimtip
+                Case direktasimatip.mesnetdirenhtip, direktasimatip.mesnetdirHesaptip, direktasimatip.direkDidimtip
                     ' VB identifiers are case-insensitive, so Gd() and GD() name the same member.
                     ' With Option Compare Text, the = and <> comparisons ignore case. And
                     ' evaluates every operand.
@@ -114,7 +114,7 @@ Partial Module ProfileDrawer
                     End If
                     gerilimindex = izolatormesnetgergitip.MesnetTek
                     Exit Sub
-                Case mesnetdirSekonderTip
+                Case direktasimatip.mesnetdirSekonderTip
                     If dirk.izolatorTipi_sol = ProjectText.TextResources.dK() And dirk.izolatorTipi_sag = ProjectText.TextResources.dK() And Not dirk.izolatorTipi_orta = ProjectText.TextResources.Gd() Then
                         dirk.izolatorTipi_orta = ProjectText.TextResources.dK()
                         Select Case TipProje
@@ -157,7 +157,7 @@ Partial Module ProfileDrawer
                     gerilimindex = izolatormesnetgergitip.MesnetTek
                     Exit Sub
 
-                Case mesnetdirTrafoTEKtip
+                Case direktasimatip.mesnetdirTrafoTEKtip
                     ' The right slot is never set here. Only the left slot and the middle slot are
                     ' assigned.
                     If dirk.izolatorTipi_orta <> ProjectText.TextResources.Gd() Then

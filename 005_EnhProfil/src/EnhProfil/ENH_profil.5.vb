@@ -6,6 +6,12 @@ Namespace EnhProfil
 Partial Public Class ENH_profil
     Inherits ObjLib.Entity
 
+    ' Label markers of the ground points that count as numbered points (placeholders: their text is
+    ' not in the repository).
+    Private Const g_EnhSatir As String = "g_EnhSatir"
+    Private Const g_EnhIskar As String = "g_EnhIskar"
+    Private Const g_EnhYer As String = "g_EnhYer"
+
     Private Function FindGroundLevelAt(ByVal a As Double) As Double
         Dim LineSt(1) As Vector
         Dim LineEd(1) As Vector

@@ -395,7 +395,7 @@ Partial Public Class ENH_profil
                 Dim ent As Entity = gch.Target
                 Dim aa As Integer = ent.Type
                 Select Case aa
-                    Case ObjLib.Type.Direk
+                    Case ObjLib.EntityType.ENH_Direk
                         ent.BBoxupdate()
                 End Select
             Next
@@ -487,7 +487,7 @@ Partial Public Class ENH_profil
                 Dim gch As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(handle)
                 Dim ent As Entity = gch.Target
                 If ent Is Nothing Then Continue For
-                If ent.Type <> ObjLib.Type.Direk Then Continue For
+                If ent.Type <> ObjLib.EntityType.ENH_Direk Then Continue For
                 Dim k As Direk = ent
                 k.kullanildi = 0
                 direklist.Add(k)

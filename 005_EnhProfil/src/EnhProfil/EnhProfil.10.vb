@@ -95,7 +95,7 @@ Partial Public Class EnhProfil
             If uretimtassiz = TextResources.nG Then
                 ' Cable runs add both template lengths to the straight span. For example, 40 + 2.5
                 ' + 3 gives 45.5.
-                polyline.Mesafe = (p0.Location - p1.Location).Lenght + direk0.SablonBoyu + direk1.SablonBoyu
+                polyline.OzelMetre = (p0.Location - p1.Location).Lenght + direk0.SablonBoyu + direk1.SablonBoyu
 
             End If
             polyline.BBoxupdate()

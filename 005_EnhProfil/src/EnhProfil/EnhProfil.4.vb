@@ -339,9 +339,9 @@ Namespace EnhProfil
                             If str3.Contains(TextResources.Direk_Tesis_Durumu) Then
                                 Dim pcc As String = str3.Split("="c)(1).Trim
                                 If pcc = TextResources.MEVCUT Then
-                                    Direk_.Direk_Tesis_Durumu = HesaplaTipi.Mevcut_Direk
+                                    Direk_.Direk_Tesis_Durumu = HesaplaTipi.Mevcut
                                 Else
-                                    Direk_.Direk_Tesis_Durumu = HesaplaTipi.Mevcut_Direk
+                                    Direk_.Direk_Tesis_Durumu = HesaplaTipi.Mevcut
                                 End If
 
 

@@ -304,7 +304,7 @@ Partial Public Class EnhProfil
 
             For Each dr As ObjLib.Direk In CallByName(CallByName(ObjLib.AppSession.ActiveDoc1, ProjectText.TextResources.Dr(), CallType.Get), ProjectText.TextResources.Lh(), CallType.Get)
 
-                Dim n = dr.DirekNo()
+                Dim n = dr.DirekNo
 
 
             Next

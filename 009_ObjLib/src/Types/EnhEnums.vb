@@ -156,6 +156,14 @@ Public Enum direktasimatip
     Yuk_ayirici = 154
     Pano = 155
     GES_Koruma = 156
+    mesnetdirektipi = 157
+    mesnetdirALtyapitip = 158
+    mesnetdirtasitip = 159
+    mesnetdirenhtip = 160
+    mesnetdirHesaptip = 161
+    direkDidimtip = 162
+    mesnetdirSekonderTip = 163
+    mesnetdirTrafoTEKtip = 164
 End Enum
 
 ''' <summary>
