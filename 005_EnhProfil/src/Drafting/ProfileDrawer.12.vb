@@ -351,7 +351,7 @@ Namespace Drafting
                     End If
                 End If
 
-                RefreshMapView(mapView)
+                UpdateRouteMap(mapView)
                 CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get)
             Catch ex As Exception
                 MsgBox(ex.Message)
