@@ -115,6 +115,11 @@ Public Enum HesaplaTipi
     HesaplaTipiAluminyum = 9
     HesaplaTipiKapı = 10
     HesaplaTipiPanjur = 11
+    ENH = 12
+    Yoket = 13
+    zayif = 14
+    YeniTesis = 15
+    guclucs = 16
 End Enum
 ''' <summary>
 ''' Assigning this value type copies every field, but the list fields are references, so both copies
