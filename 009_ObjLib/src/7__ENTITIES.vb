@@ -37,6 +37,19 @@ Public MustInherit Class Entity
     ''' </summary>
     Public TypeAlt As Int32
     ''' <summary>
+    '''     Type and TypeAlt values under the names galneza compares them with.
+    ''' </summary>
+    Public Enum Types
+        PolyLineType = EntityType.PolyLine
+        TextType = EntityType.Text
+        BlockType = EntityType.Insert
+    End Enum
+    Public Enum alTypes
+        EdsHatlariType = EntityType.iletken
+        EdsBlokType = EntityType.planlama_direk
+        EtiketType = EntityType.planlama_text_etiket
+    End Enum
+    ''' <summary>
     '''     Layer of the entity.
     ''' </summary>
     Public _Layer As Layers

@@ -25,6 +25,8 @@ Public Enum EtiketType
     Tr_dyn = 21
     Tr_uk = 22
     Tr_ur = 23
+    Isik = 24
+    TrafoSehpa = 25
 
 End Enum
 
@@ -308,4 +310,8 @@ Public Enum EntityType
     YOLTeHD = 888
     ' A closed polyline marking a slope (TypeAlt); DxfSave2007 writes it filled with a slope label.
     SlopeMarking = 889
+    MVertex = 890
+    MultiText = 891
+    GRID = 892
+    IzgaraCizgisi = 893
 End Enum

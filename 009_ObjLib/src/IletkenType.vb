@@ -66,4 +66,14 @@ Public Enum IletkenType
     ag_al_yeralti = 55
     og_cu_yeralti = 56
     og_al_yeralti = 57
+    ' The nine conductors of galneza's impedance tables (cross-section, GMR, diameter)
+    Essential_1X25 = 58
+    Steel_Aluminyum_Kablo = 59
+    Yalıtımli_Ethylen_Propilen_Kablosu = 60
+    Yalıtımlı_Kablo = 61
+    Izole_KisaPlastikIletken = 62
+    Izole_EthylenPropylenIletken = 63
+    BasicALproip = 64
+    bakir50 = 65
+    bakir95 = 66
 End Enum

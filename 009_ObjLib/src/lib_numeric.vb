@@ -120,6 +120,33 @@ Public Enum HesaplaTipi
     zayif = 14
     YeniTesis = 15
     guclucs = 16
+    ' Values the galneza part stores and compares (facility status, quantity kind, numbering and display modes)
+    TumTipler = 17
+    Planlanan = 18
+    Tesise_Eklenen = 19
+    Tesis = 20
+    Mevcutlarla_Cakisanlar = 21
+    Mevcutlari_Tesis_Caktiranlar = 22
+    Tesisten_Cikarilanlar = 23
+    IZ_KullaniciGir = 24
+    Sayfa = 25
+    cadastre = 26
+    pencere = 27
+    Enerjili = 28
+    Gercek = 29
+    Gallenk = 30
+    Uzunluk = 31
+    Alan = 32
+    Adet = 33
+    Normal = 34
+    Normal_Hesapla = 35
+    Y = 36
+    D = 37
+    Yok = 38
+    Cift = 39
+    Buyultme = 40
+    Kisalatma = 41
+    Happer = 42
 End Enum
 ''' <summary>
 ''' Assigning this value type copies every field, but the list fields are references, so both copies
