@@ -303,7 +303,7 @@ Partial Public Class tabedasform
                     End If
                 Next
                 ' The resize runs once, after all panels have been restored.
-                ObjLib.ActiveDocumentHost.panellerResize(OwnerForm.GetTabEds())
+                ObjLib.ActiveDocumentHost.panellerResize(OwnerForm.EdsTabPage)
             Else
                 For Each k As Control In Me.HostTab.Controls
                     If k.GetType = GetType(CustomPanel) Then

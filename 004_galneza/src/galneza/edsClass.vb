@@ -235,7 +235,7 @@ Public Class edsClass
         PanelEdsSettings.initialSize(tabedasformNew.ToolStripSetting, 0, 97, AttributeKeys.Lp(), AttributeKeys.LQ(), ImageResources.J())
         PanelEdsMetraj.initialSize(tabedasformNew.ToolStripEdsMetraj, 0, 97, AttributeKeys.Lq(), AttributeKeys.LR(), ImageResources.J())
         PanelEdsDraw.initialSize(tabedasformNew.ToolStripDraw, 0, 97, AttributeKeys.Lr(), AttributeKeys.DY(), ImageResources.J())
-        Dim page As TabPage = tabedasformNew.GetTabEds
+        Dim page As TabPage = tabedasformNew.EdsTabPage
         page.Controls.Clear()
         With page.Controls
             .Add(PanelEdsSettings)

@@ -48,5 +48,6 @@ Partial Class tabedasform
     Friend WithEvents SingleLineSchemeMenuItem As ToolStripMenuItem
     Friend WithEvents SeparatorMenuNine As ToolStripSeparator
     Friend WithEvents ButtonOne As ToolStripButton
+    Friend WithEvents LabelDurum As ToolStripLabel
 End Class
 End Namespace

@@ -17,8 +17,8 @@ Partial Public Class tabedasform
         Dim settingsForm As New FormAyarlar
         settingsForm.ShowDialog()
 
-        GetButton9.Enabled = True
-        GetButton10.Enabled = True
+        ButtonNine.Enabled = True
+        ButtonTen.Enabled = True
         ' The take-off toolbar stays disabled unless a distribution layer has entities and a new
         ' installation is being checked.
         ToolStripEdsMetraj.Enabled = False
@@ -38,12 +38,12 @@ Partial Public Class tabedasform
 
         ' A populated distribution layer switches an existing-installation check to the
         ' new-installation state, so the next test also enables take-off then.
-        If found = True AndAlso GetCheckStatusButton.Text = "Mevcut Tesis Kontrol Ediliyor" Then
-            GetCheckStatusButton.Text = "Yeni Tesis Kontrol Ediliyor"
+        If found = True AndAlso CheckFacilityStatusButton.Text = "Mevcut Tesis Kontrol Ediliyor" Then
+            CheckFacilityStatusButton.Text = "Yeni Tesis Kontrol Ediliyor"
         End If
-        If found = True And GetCheckStatusButton.Text = "Yeni Tesis Kontrol Ediliyor" Then
-            GetButton9.Enabled = True
-            GetButton10.Enabled = True
+        If found = True And CheckFacilityStatusButton.Text = "Yeni Tesis Kontrol Ediliyor" Then
+            ButtonNine.Enabled = True
+            ButtonTen.Enabled = True
             ToolStripEdsMetraj.Enabled = True
 
         End If

@@ -112,8 +112,8 @@ Partial Public Class tabedasform
     End Sub
     Private Sub OnTabMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If e.Button = MouseButtons.Right Then
-            ' The menu is built for the tab from GetTabEds, not for the sender.
-            Call tabContextMenu(GetTabEds(), e)
+            ' The menu is built for the tab from EdsTabPage, not for the sender.
+            Call tabContextMenu(EdsTabPage, e)
         End If
     End Sub
 
@@ -165,7 +165,8 @@ Partial Public Class tabedasform
             ctxmenutab.Items.Add(nSTMII)
 
             ' A new menu and handler are created on every right click.
-            AddHandler ctxmenutab.ItemClicked, AddressOf Me.ContextMenuıtemsClick2
+            Dim closure As New ContextMenuClosure(Nothing) With {.HostTab = Tab1, .OwnerForm = Me}
+            AddHandler ctxmenutab.ItemClicked, AddressOf closure.OnToolStripItemClicked
             ctxmenutab.Show(Me, Tab1.PointToScreen(New Point(e.X - Me.Left, e.Y - Me.Top)))
             FormListesi = Nothing
             ctxmenutab = Nothing
@@ -195,9 +196,9 @@ Partial Public Class tabedasform
         ' Buttons are enabled only after the dialog closes with at least one load profile; nothing
         ' here disables them when the count is zero.
         If edsClass.TrafoYukProfili.Count > 0 Then
-            GetSolveButton().Enabled = True
-            GetLoadFlowButton().Enabled = True
-            GetLossButton().Enabled = True
+            SolveButton.Enabled = True
+            LoadFlowButton.Enabled = True
+            LossButton.Enabled = True
         End If
     End Sub
 

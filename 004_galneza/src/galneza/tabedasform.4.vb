@@ -330,8 +330,8 @@ Partial Public Class tabedasform
     Private Sub UpdateButtonStates(am As Object, an As EventArgs)
 
         ' Disabled first so they stay off unless the checks below pass.
-        GetButton9().Enabled = False
-        GetButton10().Enabled = False
+        ButtonNine.Enabled = False
+        ButtonTen.Enabled = False
         ToolStripEdsMetraj.Enabled = False
 
 
@@ -347,19 +347,19 @@ Partial Public Class tabedasform
 
         ' The status text compared here is the one set at the end of the previous call, so a
         ' change of UL reaches the buttons only one call later.
-        If edsvar = True And GetCheckStatusButton().Text = TB_IslemType Then
-            GetButton9().Enabled = True
-            GetButton10().Enabled = True
-            GetErrorButton().Enabled = True
+        If edsvar = True And CheckFacilityStatusButton.Text = TB_IslemType Then
+            ButtonNine.Enabled = True
+            ButtonTen.Enabled = True
+            ErrorButton.Enabled = True
             ToolStripEdsMetraj.Enabled = True
         End If
 
         If ObjLib.ActiveDocumentHost.ActiveMainform1.UL = 0 Then
 
-            GetCheckStatusButton().Text = ED_IslemType
+            CheckFacilityStatusButton.Text = ED_IslemType
         Else
 
-            GetCheckStatusButton().Text = TB_IslemType
+            CheckFacilityStatusButton.Text = TB_IslemType
         End If
 
     End Sub

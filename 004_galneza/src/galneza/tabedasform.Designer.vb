@@ -8,87 +8,88 @@ Partial Class tabedasform
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(tabedasform))
-        Me.SetTabControl(New System.Windows.Forms.TabControl())
-        Me.SetTabEds(New System.Windows.Forms.TabPage())
+        Me.MainTabControl = New System.Windows.Forms.TabControl()
+        Me.EdsTabPage = New System.Windows.Forms.TabPage()
         Me.ToolStripEdsMetraj = New System.Windows.Forms.ToolStrip()
-        Me.SetButton16(New System.Windows.Forms.ToolStripButton())
-        Me.SetButton17(New System.Windows.Forms.ToolStripButton())
-        Me.SetButton22(New System.Windows.Forms.ToolStripButton())
-        Me.SetSeparator11(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetButton23(New System.Windows.Forms.ToolStripButton())
+        Me.ButtonSixteen = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonSeventeen = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonTwentyTwo = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorEleven = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonTwentyThree = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripCalc = New System.Windows.Forms.ToolStrip()
-        Me.SetDataButton(New System.Windows.Forms.ToolStripButton())
-        Me.SetSolveButton(New System.Windows.Forms.ToolStripButton())
-        Me.SetLoadFlowButton(New System.Windows.Forms.ToolStripButton())
-        Me.SetLossButton(New System.Windows.Forms.ToolStripButton())
-        Me.SetSeparator4(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetButton7(New System.Windows.Forms.ToolStripButton())
+        Me.DataButton = New System.Windows.Forms.ToolStripButton()
+        Me.SolveButton = New System.Windows.Forms.ToolStripButton()
+        Me.LoadFlowButton = New System.Windows.Forms.ToolStripButton()
+        Me.LossButton = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorFour = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonSeven = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSetting = New System.Windows.Forms.ToolStrip()
-        Me.SetCheckStatusButton(New System.Windows.Forms.ToolStripButton())
-        Me.SetSeparator2(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetButton9(New System.Windows.Forms.ToolStripButton())
-        Me.SetButton10(New System.Windows.Forms.ToolStripButton())
-        Me.SetErrorButton(New System.Windows.Forms.ToolStripButton())
-        Me.SetSeparator7(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetToolbarButton1(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarButton6(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarButton11(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarSeparator3(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetToolbarButton12(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarButton13(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarButton14(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarSeparator5(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetToolbarDropDownButton18(New System.Windows.Forms.ToolStripDropDownButton())
-        Me.SetClickedPointItrf96Menu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetClickedPointWgs84Menu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetToolbarDropDownButton1(New System.Windows.Forms.ToolStripDropDownButton())
-        Me.SetToolbarMenuItem12(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetToolbarMenuItem11(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetToolbarSeparator10(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetButton8(New System.Windows.Forms.ToolStripButton())
+        Me.CheckFacilityStatusButton = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorTwo = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonNine = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonTen = New System.Windows.Forms.ToolStripButton()
+        Me.ErrorButton = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonOne = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonSix = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonEleven = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorThree = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonTwelve = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonThirteen = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonFourteen = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorFive = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonEighteenDropDown = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.ClickedPointItrf96Menu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ClickedPointWgs84Menu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripDropDownButton1 = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.MenuItemTwelve = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MenuItemEleven = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorTen = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonEight = New System.Windows.Forms.ToolStripButton()
+        Me.LabelDurum = New System.Windows.Forms.ToolStripLabel()
         Me.ToolStripDraw = New System.Windows.Forms.ToolStrip()
-        Me.SetButton2(New System.Windows.Forms.ToolStripButton())
-        Me.SetButton3(New System.Windows.Forms.ToolStripButton())
-        Me.SetButton5(New System.Windows.Forms.ToolStripButton())
-        Me.SetSeparator6(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetDropDownButton(New System.Windows.Forms.ToolStripDropDownButton())
-        Me.SetRadialNumberingMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetVoltageDropMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetSelectedPointVoltageDropMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetMenuSeparator6(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetTrafoPowerMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetToolbarMenuSeparator4(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetSingleLineSchemeMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetBoxSingleLineDiagramMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetMenuSeparator9(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetLvVoltageDropMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetMenuSeparator1(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetShortCircuitCalcMenu1(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetShortCircuitCalcMenu2(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetShortCircuitCalcExcelMenu1(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetMenuSeparator7(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetExistingPoleTraverseListMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetNewPoleTraverseListMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetLightingPoleListMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetChannelListMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetMenuSeparator2(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetRadialCoordinateListMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetCurrentCoordinateSystemMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetWgs84Menu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetElevationPointsMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetCoordinatePointsMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetLeaderCoordinatePointsItrfMenu(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetMenuSeparator3(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetVectorDiagramMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetMenuSeparator5(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetRadialTypesUpdateMenuItem(New System.Windows.Forms.ToolStripMenuItem())
-        Me.SetSeparator1(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetToolbarButton15(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarSeparator8(New System.Windows.Forms.ToolStripSeparator())
-        Me.SetColorizeButton(New System.Windows.Forms.ToolStripButton())
-        Me.SetToolbarSeparator9(New System.Windows.Forms.ToolStripSeparator())
-        Me.GetTabControl().SuspendLayout()
-        Me.GetTabEds().SuspendLayout()
+        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonThree = New System.Windows.Forms.ToolStripButton()
+        Me.ButtonFive = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorSix = New System.Windows.Forms.ToolStripSeparator()
+        Me.FourthDropDownButton = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.DirectNumberingMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VoltageDropMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeçilenNoktaGerilimDüşümüHesabıToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorMenuSix = New System.Windows.Forms.ToolStripSeparator()
+        Me.TransformerPowerMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorFour2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.SingleLineSchemeMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.BoxSingleLineDiagramMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorMenuNine = New System.Windows.Forms.ToolStripSeparator()
+        Me.OgVoltageDropMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorMenuOne = New System.Windows.Forms.ToolStripSeparator()
+        Me.ShortCircuitCalcMenu1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ShortCircuitCalcMenu2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ShortCircuitCalcExcelMenu1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorMenuSeven = New System.Windows.Forms.ToolStripSeparator()
+        Me.ExistingPoleTraverseListMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.NewPoleTraverseListMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.LightingPoleListMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ChannelListMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorMenuTwo = New System.Windows.Forms.ToolStripSeparator()
+        Me.DirectCoordinateListMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CoordinateSystemMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.Wgs84Menu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ElevationPointsMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CoordinatePointsMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.LeaderCoordinatePointsItrfMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorMenuThree = New System.Windows.Forms.ToolStripSeparator()
+        Me.VectorDiagramMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorMenuFive = New System.Windows.Forms.ToolStripSeparator()
+        Me.UpdateDirectTypesMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SeparatorOne = New System.Windows.Forms.ToolStripSeparator()
+        Me.ButtonFifteen = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorEight = New System.Windows.Forms.ToolStripSeparator()
+        Me.ColorizeButton = New System.Windows.Forms.ToolStripButton()
+        Me.SeparatorNine = New System.Windows.Forms.ToolStripSeparator()
+        Me.MainTabControl.SuspendLayout()
+        Me.EdsTabPage.SuspendLayout()
         Me.ToolStripEdsMetraj.SuspendLayout()
         Me.ToolStripCalc.SuspendLayout()
         Me.ToolStripSetting.SuspendLayout()
@@ -97,33 +98,33 @@ Partial Class tabedasform
         '
         'TabControl1
         '
-        Me.GetTabControl().Controls.Add(Me.GetTabEds())
-        Me.GetTabControl().Location = New System.Drawing.Point(12, 12)
-        Me.GetTabControl().Name = "TabControl1"
-        Me.GetTabControl().SelectedIndex = 0
-        Me.GetTabControl().Size = New System.Drawing.Size(1135, 182)
-        Me.GetTabControl().TabIndex = 0
+        Me.MainTabControl.Controls.Add(Me.EdsTabPage)
+        Me.MainTabControl.Location = New System.Drawing.Point(12, 12)
+        Me.MainTabControl.Name = "TabControl1"
+        Me.MainTabControl.SelectedIndex = 0
+        Me.MainTabControl.Size = New System.Drawing.Size(1135, 182)
+        Me.MainTabControl.TabIndex = 0
         '
         'TabPage1
         '
-        Me.GetTabEds().BackColor = System.Drawing.Color.Silver
-        Me.GetTabEds().Controls.Add(Me.ToolStripEdsMetraj)
-        Me.GetTabEds().Controls.Add(Me.ToolStripCalc)
-        Me.GetTabEds().Controls.Add(Me.ToolStripSetting)
-        Me.GetTabEds().Controls.Add(Me.ToolStripDraw)
-        Me.GetTabEds().Location = New System.Drawing.Point(4, 22)
-        Me.GetTabEds().Name = "TabPage1"
-        Me.GetTabEds().Padding = New System.Windows.Forms.Padding(3)
-        Me.GetTabEds().Size = New System.Drawing.Size(1127, 156)
-        Me.GetTabEds().TabIndex = 1
-        Me.GetTabEds().Text = "Harita Cizimi"
+        Me.EdsTabPage.BackColor = System.Drawing.Color.Silver
+        Me.EdsTabPage.Controls.Add(Me.ToolStripEdsMetraj)
+        Me.EdsTabPage.Controls.Add(Me.ToolStripCalc)
+        Me.EdsTabPage.Controls.Add(Me.ToolStripSetting)
+        Me.EdsTabPage.Controls.Add(Me.ToolStripDraw)
+        Me.EdsTabPage.Location = New System.Drawing.Point(4, 22)
+        Me.EdsTabPage.Name = "TabPage1"
+        Me.EdsTabPage.Padding = New System.Windows.Forms.Padding(3)
+        Me.EdsTabPage.Size = New System.Drawing.Size(1127, 156)
+        Me.EdsTabPage.TabIndex = 1
+        Me.EdsTabPage.Text = "Harita Cizimi"
         '
         'ToolStripEdsMetraj
         '
         Me.ToolStripEdsMetraj.AutoSize = False
         Me.ToolStripEdsMetraj.Dock = System.Windows.Forms.DockStyle.None
         Me.ToolStripEdsMetraj.Enabled = False
-        Me.ToolStripEdsMetraj.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetButton16(), Me.GetButton17(), Me.GetButton22(), Me.GetSeparator11(), Me.GetButton23()})
+        Me.ToolStripEdsMetraj.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ButtonSixteen, Me.ButtonSeventeen, Me.ButtonTwentyTwo, Me.SeparatorEleven, Me.ButtonTwentyThree})
         Me.ToolStripEdsMetraj.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.ToolStripEdsMetraj.Location = New System.Drawing.Point(546, 46)
         Me.ToolStripEdsMetraj.Name = "ToolStripEdsMetraj"
@@ -133,67 +134,67 @@ Partial Class tabedasform
         '
         'ToolStripTextBox1
         '
-        Me.GetButton16().AutoSize = False
-        Me.GetButton16().Image = CType(resources.GetObject("ToolStripTextBox1.Image"), System.Drawing.Image)
-        Me.GetButton16().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton16().Margin = New System.Windows.Forms.Padding(-79, 24, 0, 2)
-        Me.GetButton16().Name = "ToolStripTextBox1"
-        Me.GetButton16().Size = New System.Drawing.Size(79, 20)
-        Me.GetButton16().Text = "Kmden:"
+        Me.ButtonSixteen.AutoSize = False
+        Me.ButtonSixteen.Image = CType(resources.GetObject("ToolStripTextBox1.Image"), System.Drawing.Image)
+        Me.ButtonSixteen.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonSixteen.Margin = New System.Windows.Forms.Padding(-79, 24, 0, 2)
+        Me.ButtonSixteen.Name = "ToolStripTextBox1"
+        Me.ButtonSixteen.Size = New System.Drawing.Size(79, 20)
+        Me.ButtonSixteen.Text = "Kmden:"
         '
         'BtnToFromKilometer
         '
-        Me.GetButton17().AutoSize = False
-        Me.GetButton17().Image = CType(resources.GetObject("BtnToFromKilometer.Image"), System.Drawing.Image)
-        Me.GetButton17().ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetButton17().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton17().Margin = New System.Windows.Forms.Padding(-79, 45, 0, 2)
-        Me.GetButton17().Name = "BtnToFromKilometer"
-        Me.GetButton17().Size = New System.Drawing.Size(79, 20)
-        Me.GetButton17().Text = "ToolStripButton3"
-        Me.GetButton17().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSeventeen.AutoSize = False
+        Me.ButtonSeventeen.Image = CType(resources.GetObject("BtnToFromKilometer.Image"), System.Drawing.Image)
+        Me.ButtonSeventeen.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSeventeen.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonSeventeen.Margin = New System.Windows.Forms.Padding(-79, 45, 0, 2)
+        Me.ButtonSeventeen.Name = "BtnToFromKilometer"
+        Me.ButtonSeventeen.Size = New System.Drawing.Size(79, 20)
+        Me.ButtonSeventeen.Text = "ToolStripButton3"
+        Me.ButtonSeventeen.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'btnPlus
         '
-        Me.GetButton22().AutoSize = False
-        Me.GetButton22().Image = CType(resources.GetObject("btnPlus.Image"), System.Drawing.Image)
-        Me.GetButton22().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton22().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton22().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetButton22().Name = "btnPlus"
-        Me.GetButton22().Size = New System.Drawing.Size(50, 65)
-        Me.GetButton22().Text = "Updt DB"
-        Me.GetButton22().TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.GetButton22().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ButtonTwentyTwo.AutoSize = False
+        Me.ButtonTwentyTwo.Image = CType(resources.GetObject("btnPlus.Image"), System.Drawing.Image)
+        Me.ButtonTwentyTwo.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonTwentyTwo.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonTwentyTwo.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.ButtonTwentyTwo.Name = "btnPlus"
+        Me.ButtonTwentyTwo.Size = New System.Drawing.Size(50, 65)
+        Me.ButtonTwentyTwo.Text = "Updt DB"
+        Me.ButtonTwentyTwo.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ButtonTwentyTwo.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripSeparator29
         '
-        Me.GetSeparator11().AutoSize = False
-        Me.GetSeparator11().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetSeparator11().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetSeparator11().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetSeparator11().Name = "ToolStripSeparator29"
-        Me.GetSeparator11().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorEleven.AutoSize = False
+        Me.SeparatorEleven.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorEleven.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorEleven.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorEleven.Name = "ToolStripSeparator29"
+        Me.SeparatorEleven.Size = New System.Drawing.Size(6, 60)
         '
         'btnKilometer
         '
-        Me.GetButton23().AutoSize = False
-        Me.GetButton23().Image = CType(resources.GetObject("btnKilometer.Image"), System.Drawing.Image)
-        Me.GetButton23().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton23().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton23().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetButton23().Name = "btnKilometer"
-        Me.GetButton23().Size = New System.Drawing.Size(50, 65)
-        Me.GetButton23().Text = "Yesil"
-        Me.GetButton23().TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.GetButton23().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ButtonTwentyThree.AutoSize = False
+        Me.ButtonTwentyThree.Image = CType(resources.GetObject("btnKilometer.Image"), System.Drawing.Image)
+        Me.ButtonTwentyThree.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonTwentyThree.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonTwentyThree.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.ButtonTwentyThree.Name = "btnKilometer"
+        Me.ButtonTwentyThree.Size = New System.Drawing.Size(50, 65)
+        Me.ButtonTwentyThree.Text = "Yesil"
+        Me.ButtonTwentyThree.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ButtonTwentyThree.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripCalc
         '
         Me.ToolStripCalc.AutoSize = False
         Me.ToolStripCalc.Dock = System.Windows.Forms.DockStyle.None
         Me.ToolStripCalc.Enabled = False
-        Me.ToolStripCalc.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetDataButton(), Me.GetSolveButton(), Me.GetLoadFlowButton(), Me.GetLossButton(), Me.GetSeparator4(), Me.GetButton7()})
+        Me.ToolStripCalc.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DataButton, Me.SolveButton, Me.LoadFlowButton, Me.LossButton, Me.SeparatorFour, Me.ButtonSeven})
         Me.ToolStripCalc.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.ToolStripCalc.Location = New System.Drawing.Point(668, 24)
         Me.ToolStripCalc.Name = "ToolStripCalc"
@@ -204,81 +205,81 @@ Partial Class tabedasform
         '
         'btnAdd
         '
-        Me.GetDataButton().AutoSize = False
-        Me.GetDataButton().Image = CType(resources.GetObject("btnAdd.Image"), System.Drawing.Image)
-        Me.GetDataButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetDataButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetDataButton().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetDataButton().Name = "btnAdd"
-        Me.GetDataButton().Size = New System.Drawing.Size(56, 65)
-        Me.GetDataButton().Text = "Ekle"
-        Me.GetDataButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.DataButton.AutoSize = False
+        Me.DataButton.Image = CType(resources.GetObject("btnAdd.Image"), System.Drawing.Image)
+        Me.DataButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.DataButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.DataButton.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.DataButton.Name = "btnAdd"
+        Me.DataButton.Size = New System.Drawing.Size(56, 65)
+        Me.DataButton.Text = "Ekle"
+        Me.DataButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'btnDelete
         '
-        Me.GetSolveButton().AutoSize = False
-        Me.GetSolveButton().Enabled = False
-        Me.GetSolveButton().Image = CType(resources.GetObject("btnDelete.Image"), System.Drawing.Image)
-        Me.GetSolveButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetSolveButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetSolveButton().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetSolveButton().Name = "btnDelete"
-        Me.GetSolveButton().Size = New System.Drawing.Size(56, 65)
-        Me.GetSolveButton().Text = "Sil"
-        Me.GetSolveButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.SolveButton.AutoSize = False
+        Me.SolveButton.Enabled = False
+        Me.SolveButton.Image = CType(resources.GetObject("btnDelete.Image"), System.Drawing.Image)
+        Me.SolveButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.SolveButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.SolveButton.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.SolveButton.Name = "btnDelete"
+        Me.SolveButton.Size = New System.Drawing.Size(56, 65)
+        Me.SolveButton.Text = "Sil"
+        Me.SolveButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'btnJoin
         '
-        Me.GetLoadFlowButton().AutoSize = False
-        Me.GetLoadFlowButton().Enabled = False
-        Me.GetLoadFlowButton().Image = CType(resources.GetObject("btnJoin.Image"), System.Drawing.Image)
-        Me.GetLoadFlowButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetLoadFlowButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetLoadFlowButton().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetLoadFlowButton().Name = "btnJoin"
-        Me.GetLoadFlowButton().Size = New System.Drawing.Size(56, 65)
-        Me.GetLoadFlowButton().Text = "Birlestir"
-        Me.GetLoadFlowButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.LoadFlowButton.AutoSize = False
+        Me.LoadFlowButton.Enabled = False
+        Me.LoadFlowButton.Image = CType(resources.GetObject("btnJoin.Image"), System.Drawing.Image)
+        Me.LoadFlowButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.LoadFlowButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.LoadFlowButton.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.LoadFlowButton.Name = "btnJoin"
+        Me.LoadFlowButton.Size = New System.Drawing.Size(56, 65)
+        Me.LoadFlowButton.Text = "Birlestir"
+        Me.LoadFlowButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'btnDivide
         '
-        Me.GetLossButton().AutoSize = False
-        Me.GetLossButton().Enabled = False
-        Me.GetLossButton().Image = CType(resources.GetObject("btnDivide.Image"), System.Drawing.Image)
-        Me.GetLossButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetLossButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetLossButton().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetLossButton().Name = "btnDivide"
-        Me.GetLossButton().Size = New System.Drawing.Size(56, 65)
-        Me.GetLossButton().Text = "Bol"
-        Me.GetLossButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.LossButton.AutoSize = False
+        Me.LossButton.Enabled = False
+        Me.LossButton.Image = CType(resources.GetObject("btnDivide.Image"), System.Drawing.Image)
+        Me.LossButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.LossButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.LossButton.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.LossButton.Name = "btnDivide"
+        Me.LossButton.Size = New System.Drawing.Size(56, 65)
+        Me.LossButton.Text = "Bol"
+        Me.LossButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripSeparator22
         '
-        Me.GetSeparator4().AutoSize = False
-        Me.GetSeparator4().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetSeparator4().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetSeparator4().Margin = New System.Windows.Forms.Padding(5, 10, 0, 0)
-        Me.GetSeparator4().Name = "ToolStripSeparator22"
-        Me.GetSeparator4().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorFour.AutoSize = False
+        Me.SeparatorFour.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorFour.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorFour.Margin = New System.Windows.Forms.Padding(5, 10, 0, 0)
+        Me.SeparatorFour.Name = "ToolStripSeparator22"
+        Me.SeparatorFour.Size = New System.Drawing.Size(6, 60)
         '
         'btnIntersect
         '
-        Me.GetButton7().AutoSize = False
-        Me.GetButton7().Image = CType(resources.GetObject("btnIntersect.Image"), System.Drawing.Image)
-        Me.GetButton7().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton7().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton7().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetButton7().Name = "btnIntersect"
-        Me.GetButton7().Size = New System.Drawing.Size(56, 65)
-        Me.GetButton7().Text = "Kes"
-        Me.GetButton7().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ButtonSeven.AutoSize = False
+        Me.ButtonSeven.Image = CType(resources.GetObject("btnIntersect.Image"), System.Drawing.Image)
+        Me.ButtonSeven.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonSeven.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonSeven.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.ButtonSeven.Name = "btnIntersect"
+        Me.ButtonSeven.Size = New System.Drawing.Size(56, 65)
+        Me.ButtonSeven.Text = "Kes"
+        Me.ButtonSeven.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripSetting
         '
         Me.ToolStripSetting.AutoSize = False
         Me.ToolStripSetting.Dock = System.Windows.Forms.DockStyle.None
-        Me.ToolStripSetting.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetCheckStatusButton(), Me.GetSeparator2(), Me.GetButton9(), Me.GetButton10(), Me.GetErrorButton(), Me.GetSeparator7(), Me.GetButton1(), Me.GetToolbarButton6(), Me.GetToolbarButton11(), Me.GetToolbarSeparator3(), Me.GetToolbarButton12(), Me.GetToolbarButton13(), Me.GetToolbarButton14(), Me.GetToolbarSeparator5(), Me.GetToolbarDropDownButton18(), Me.GetToolbarDropDownButton1(), Me.GetToolbarSeparator10(), Me.GetButton8()})
+        Me.ToolStripSetting.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CheckFacilityStatusButton, Me.SeparatorTwo, Me.ButtonNine, Me.ButtonTen, Me.ErrorButton, Me.ToolStripSeparator7, Me.ButtonOne, Me.ButtonSix, Me.ButtonEleven, Me.SeparatorThree, Me.ButtonTwelve, Me.ButtonThirteen, Me.ButtonFourteen, Me.SeparatorFive, Me.ButtonEighteenDropDown, Me.ToolStripDropDownButton1, Me.SeparatorTen, Me.ButtonEight, Me.LabelDurum})
         Me.ToolStripSetting.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.ToolStripSetting.Location = New System.Drawing.Point(18, 8)
         Me.ToolStripSetting.Name = "ToolStripSetting"
@@ -288,229 +289,234 @@ Partial Class tabedasform
         '
         'btnSetProjection
         '
-        Me.GetCheckStatusButton().AutoSize = False
-        Me.GetCheckStatusButton().Image = CType(resources.GetObject("btnSetProjection.Image"), System.Drawing.Image)
-        Me.GetCheckStatusButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetCheckStatusButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetCheckStatusButton().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetCheckStatusButton().Name = "btnSetProjection"
-        Me.GetCheckStatusButton().Size = New System.Drawing.Size(60, 65)
-        Me.GetCheckStatusButton().Text = "Proj"
-        Me.GetCheckStatusButton().TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.GetCheckStatusButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.CheckFacilityStatusButton.AutoSize = False
+        Me.CheckFacilityStatusButton.Image = CType(resources.GetObject("btnSetProjection.Image"), System.Drawing.Image)
+        Me.CheckFacilityStatusButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.CheckFacilityStatusButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.CheckFacilityStatusButton.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.CheckFacilityStatusButton.Name = "btnSetProjection"
+        Me.CheckFacilityStatusButton.Size = New System.Drawing.Size(60, 65)
+        Me.CheckFacilityStatusButton.Text = "Proj"
+        Me.CheckFacilityStatusButton.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.CheckFacilityStatusButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripSeparator4
         '
-        Me.GetSeparator2().AutoSize = False
-        Me.GetSeparator2().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetSeparator2().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetSeparator2().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetSeparator2().Name = "ToolStripSeparator4"
-        Me.GetSeparator2().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorTwo.AutoSize = False
+        Me.SeparatorTwo.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorTwo.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorTwo.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorTwo.Name = "ToolStripSeparator4"
+        Me.SeparatorTwo.Size = New System.Drawing.Size(6, 60)
         '
         'btnNewCoordinates
         '
-        Me.GetButton9().Image = CType(resources.GetObject("btnNewCoordinates.Image"), System.Drawing.Image)
-        Me.GetButton9().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton9().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton9().Margin = New System.Windows.Forms.Padding(0, 3, 0, 2)
-        Me.GetButton9().Name = "btnNewCoordinates"
-        Me.GetButton9().Size = New System.Drawing.Size(94, 20)
-        Me.GetButton9().Text = "Transform"
-        Me.GetButton9().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonNine.Image = CType(resources.GetObject("btnNewCoordinates.Image"), System.Drawing.Image)
+        Me.ButtonNine.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonNine.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonNine.Margin = New System.Windows.Forms.Padding(0, 3, 0, 2)
+        Me.ButtonNine.Name = "btnNewCoordinates"
+        Me.ButtonNine.Size = New System.Drawing.Size(94, 20)
+        Me.ButtonNine.Text = "Transform"
+        Me.ButtonNine.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'btnMoveVertices
         '
-        Me.GetButton10().AutoSize = False
-        Me.GetButton10().Image = CType(resources.GetObject("btnMoveVertices.Image"), System.Drawing.Image)
-        Me.GetButton10().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton10().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton10().Margin = New System.Windows.Forms.Padding(-94, 24, 0, 2)
-        Me.GetButton10().Name = "btnMoveVertices"
-        Me.GetButton10().Size = New System.Drawing.Size(94, 20)
-        Me.GetButton10().Text = "Anchor Points"
-        Me.GetButton10().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonTen.AutoSize = False
+        Me.ButtonTen.Image = CType(resources.GetObject("btnMoveVertices.Image"), System.Drawing.Image)
+        Me.ButtonTen.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonTen.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonTen.Margin = New System.Windows.Forms.Padding(-94, 24, 0, 2)
+        Me.ButtonTen.Name = "btnMoveVertices"
+        Me.ButtonTen.Size = New System.Drawing.Size(94, 20)
+        Me.ButtonTen.Text = "Anchor Points"
+        Me.ButtonTen.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'btnGrid
         '
-        Me.GetErrorButton().AutoSize = False
-        Me.GetErrorButton().Image = CType(resources.GetObject("btnGrid.Image"), System.Drawing.Image)
-        Me.GetErrorButton().ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetErrorButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetErrorButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetErrorButton().Margin = New System.Windows.Forms.Padding(-94, 45, 0, 2)
-        Me.GetErrorButton().Name = "btnGrid"
-        Me.GetErrorButton().Size = New System.Drawing.Size(94, 20)
-        Me.GetErrorButton().Text = "Grid"
-        Me.GetErrorButton().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ErrorButton.AutoSize = False
+        Me.ErrorButton.Image = CType(resources.GetObject("btnGrid.Image"), System.Drawing.Image)
+        Me.ErrorButton.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ErrorButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ErrorButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ErrorButton.Margin = New System.Windows.Forms.Padding(-94, 45, 0, 2)
+        Me.ErrorButton.Name = "btnGrid"
+        Me.ErrorButton.Size = New System.Drawing.Size(94, 20)
+        Me.ErrorButton.Text = "Grid"
+        Me.ErrorButton.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'ToolStripSeparator5
         '
-        Me.GetSeparator7().AutoSize = False
-        Me.GetSeparator7().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetSeparator7().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetSeparator7().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetSeparator7().Name = "ToolStripSeparator5"
-        Me.GetSeparator7().Size = New System.Drawing.Size(6, 60)
+        Me.ToolStripSeparator7.AutoSize = False
+        Me.ToolStripSeparator7.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.ToolStripSeparator7.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.ToolStripSeparator7.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.ToolStripSeparator7.Name = "ToolStripSeparator5"
+        Me.ToolStripSeparator7.Size = New System.Drawing.Size(6, 60)
         '
         'btnRotate
         '
-        Me.GetButton1().AutoSize = False
-        Me.GetButton1().Image = CType(resources.GetObject("btnRotate.Image"), System.Drawing.Image)
-        Me.GetButton1().ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetButton1().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton1().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetButton1().Margin = New System.Windows.Forms.Padding(0, 3, 0, 2)
-        Me.GetButton1().Name = "btnRotate"
-        Me.GetButton1().Size = New System.Drawing.Size(100, 20)
-        Me.GetButton1().Text = "Move && Rotate"
-        Me.GetButton1().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonOne.AutoSize = False
+        Me.ButtonOne.Image = CType(resources.GetObject("btnRotate.Image"), System.Drawing.Image)
+        Me.ButtonOne.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonOne.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonOne.ImageTransparentColor = System.Drawing.Color.White
+        Me.ButtonOne.Margin = New System.Windows.Forms.Padding(0, 3, 0, 2)
+        Me.ButtonOne.Name = "btnRotate"
+        Me.ButtonOne.Size = New System.Drawing.Size(100, 20)
+        Me.ButtonOne.Text = "Move && Rotate"
+        Me.ButtonOne.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'btnScale
         '
-        Me.GetToolbarButton6().AutoSize = False
-        Me.GetToolbarButton6().Image = CType(resources.GetObject("btnScale.Image"), System.Drawing.Image)
-        Me.GetToolbarButton6().ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetToolbarButton6().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetToolbarButton6().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetToolbarButton6().Margin = New System.Windows.Forms.Padding(-100, 24, 0, 2)
-        Me.GetToolbarButton6().Name = "btnScale"
-        Me.GetToolbarButton6().Size = New System.Drawing.Size(100, 20)
-        Me.GetToolbarButton6().Text = "Scale"
-        Me.GetToolbarButton6().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSix.AutoSize = False
+        Me.ButtonSix.Image = CType(resources.GetObject("btnScale.Image"), System.Drawing.Image)
+        Me.ButtonSix.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonSix.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonSix.ImageTransparentColor = System.Drawing.Color.White
+        Me.ButtonSix.Margin = New System.Windows.Forms.Padding(-100, 24, 0, 2)
+        Me.ButtonSix.Name = "btnScale"
+        Me.ButtonSix.Size = New System.Drawing.Size(100, 20)
+        Me.ButtonSix.Text = "Scale"
+        Me.ButtonSix.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'ToolStripButton6
         '
-        Me.GetToolbarButton11().AutoSize = False
-        Me.GetToolbarButton11().Image = CType(resources.GetObject("ToolStripButton6.Image"), System.Drawing.Image)
-        Me.GetToolbarButton11().ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetToolbarButton11().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetToolbarButton11().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetToolbarButton11().Margin = New System.Windows.Forms.Padding(-100, 45, 0, 2)
-        Me.GetToolbarButton11().Name = "ToolStripButton6"
-        Me.GetToolbarButton11().Size = New System.Drawing.Size(100, 20)
-        Me.GetToolbarButton11().Text = "Projection"
-        Me.GetToolbarButton11().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonEleven.AutoSize = False
+        Me.ButtonEleven.Image = CType(resources.GetObject("ToolStripButton6.Image"), System.Drawing.Image)
+        Me.ButtonEleven.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonEleven.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonEleven.ImageTransparentColor = System.Drawing.Color.White
+        Me.ButtonEleven.Margin = New System.Windows.Forms.Padding(-100, 45, 0, 2)
+        Me.ButtonEleven.Name = "ToolStripButton6"
+        Me.ButtonEleven.Size = New System.Drawing.Size(100, 20)
+        Me.ButtonEleven.Text = "Projection"
+        Me.ButtonEleven.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'ToolStripSeparator26
         '
-        Me.GetToolbarSeparator3().AutoSize = False
-        Me.GetToolbarSeparator3().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetToolbarSeparator3().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetToolbarSeparator3().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetToolbarSeparator3().Name = "ToolStripSeparator26"
-        Me.GetToolbarSeparator3().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorThree.AutoSize = False
+        Me.SeparatorThree.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorThree.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorThree.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorThree.Name = "ToolStripSeparator26"
+        Me.SeparatorThree.Size = New System.Drawing.Size(6, 60)
         '
         'btnDxf
         '
-        Me.GetToolbarButton12().Image = CType(resources.GetObject("btnDxf.Image"), System.Drawing.Image)
-        Me.GetToolbarButton12().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetToolbarButton12().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetToolbarButton12().Name = "btnDxf"
-        Me.GetToolbarButton12().Size = New System.Drawing.Size(76, 20)
-        Me.GetToolbarButton12().Text = "DXF + BoQ"
+        Me.ButtonTwelve.Image = CType(resources.GetObject("btnDxf.Image"), System.Drawing.Image)
+        Me.ButtonTwelve.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonTwelve.ImageTransparentColor = System.Drawing.Color.White
+        Me.ButtonTwelve.Name = "btnDxf"
+        Me.ButtonTwelve.Size = New System.Drawing.Size(76, 20)
+        Me.ButtonTwelve.Text = "DXF + BoQ"
         '
         'btnKml
         '
-        Me.GetToolbarButton13().AutoSize = False
-        Me.GetToolbarButton13().Image = CType(resources.GetObject("btnKml.Image"), System.Drawing.Image)
-        Me.GetToolbarButton13().ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetToolbarButton13().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetToolbarButton13().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetToolbarButton13().Margin = New System.Windows.Forms.Padding(-76, 24, 0, 2)
-        Me.GetToolbarButton13().Name = "btnKml"
-        Me.GetToolbarButton13().Size = New System.Drawing.Size(76, 20)
-        Me.GetToolbarButton13().Text = "Proximity"
+        Me.ButtonThirteen.AutoSize = False
+        Me.ButtonThirteen.Image = CType(resources.GetObject("btnKml.Image"), System.Drawing.Image)
+        Me.ButtonThirteen.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonThirteen.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonThirteen.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonThirteen.Margin = New System.Windows.Forms.Padding(-76, 24, 0, 2)
+        Me.ButtonThirteen.Name = "btnKml"
+        Me.ButtonThirteen.Size = New System.Drawing.Size(76, 20)
+        Me.ButtonThirteen.Text = "Proximity"
         '
         'btnXml
         '
-        Me.GetToolbarButton14().AutoSize = False
-        Me.GetToolbarButton14().Image = Global.App.Drawing.ImageResources.Export
-        Me.GetToolbarButton14().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetToolbarButton14().Margin = New System.Windows.Forms.Padding(-76, 45, 0, 2)
-        Me.GetToolbarButton14().Name = "btnXml"
-        Me.GetToolbarButton14().Size = New System.Drawing.Size(76, 20)
-        Me.GetToolbarButton14().Text = "Excel Table"
+        Me.ButtonFourteen.AutoSize = False
+        Me.ButtonFourteen.Image = Global.App.Drawing.ImageResources.Export
+        Me.ButtonFourteen.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonFourteen.Margin = New System.Windows.Forms.Padding(-76, 45, 0, 2)
+        Me.ButtonFourteen.Name = "btnXml"
+        Me.ButtonFourteen.Size = New System.Drawing.Size(76, 20)
+        Me.ButtonFourteen.Text = "Excel Table"
         '
         'ToolStripSeparator28
         '
-        Me.GetToolbarSeparator5().AutoSize = False
-        Me.GetToolbarSeparator5().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetToolbarSeparator5().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetToolbarSeparator5().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetToolbarSeparator5().Name = "ToolStripSeparator28"
-        Me.GetToolbarSeparator5().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorFive.AutoSize = False
+        Me.SeparatorFive.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorFive.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorFive.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorFive.Name = "ToolStripSeparator28"
+        Me.SeparatorFive.Size = New System.Drawing.Size(6, 60)
         '
         'ToolStripDropDownButton1
         '
-        Me.GetToolbarDropDownButton18().AutoSize = False
-        Me.GetToolbarDropDownButton18().DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetClickedPointItrf96Menu(), Me.GetClickedPointWgs84Menu()})
-        Me.GetToolbarDropDownButton18().Image = CType(resources.GetObject("ToolStripDropDownButton1.Image"), System.Drawing.Image)
-        Me.GetToolbarDropDownButton18().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetToolbarDropDownButton18().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetToolbarDropDownButton18().Name = "ToolStripDropDownButton1"
-        Me.GetToolbarDropDownButton18().Size = New System.Drawing.Size(75, 20)
+        Me.ButtonEighteenDropDown.AutoSize = False
+        Me.ButtonEighteenDropDown.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClickedPointItrf96Menu, Me.ClickedPointWgs84Menu})
+        Me.ButtonEighteenDropDown.Image = CType(resources.GetObject("ToolStripDropDownButton1.Image"), System.Drawing.Image)
+        Me.ButtonEighteenDropDown.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonEighteenDropDown.ImageTransparentColor = System.Drawing.Color.White
+        Me.ButtonEighteenDropDown.Name = "ToolStripDropDownButton1"
+        Me.ButtonEighteenDropDown.Size = New System.Drawing.Size(75, 20)
         '
         'btnEasypointEdas
         '
-        Me.GetClickedPointItrf96Menu().Name = "btnEasypointEdas"
-        Me.GetClickedPointItrf96Menu().Size = New System.Drawing.Size(195, 22)
-        Me.GetClickedPointItrf96Menu().Text = "Easypoint EDAS"
+        Me.ClickedPointItrf96Menu.Name = "btnEasypointEdas"
+        Me.ClickedPointItrf96Menu.Size = New System.Drawing.Size(195, 22)
+        Me.ClickedPointItrf96Menu.Text = "Easypoint EDAS"
         '
         'btnAllTableEDAS
         '
-        Me.GetClickedPointWgs84Menu().Name = "btnAllTableEDAS"
-        Me.GetClickedPointWgs84Menu().Size = New System.Drawing.Size(195, 22)
-        Me.GetClickedPointWgs84Menu().Text = "All Table EDAS"
+        Me.ClickedPointWgs84Menu.Name = "btnAllTableEDAS"
+        Me.ClickedPointWgs84Menu.Size = New System.Drawing.Size(195, 22)
+        Me.ClickedPointWgs84Menu.Text = "All Table EDAS"
         '
         'ToolStripDropDownButton2
         '
-        Me.GetToolbarDropDownButton1().AutoSize = False
-        Me.GetToolbarDropDownButton1().DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetToolbarMenuItem12(), Me.GetToolbarMenuItem11()})
-        Me.GetToolbarDropDownButton1().Image = CType(resources.GetObject("ToolStripDropDownButton2.Image"), System.Drawing.Image)
-        Me.GetToolbarDropDownButton1().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetToolbarDropDownButton1().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetToolbarDropDownButton1().Margin = New System.Windows.Forms.Padding(-75, 25, 0, 2)
-        Me.GetToolbarDropDownButton1().Name = "ToolStripDropDownButton2"
-        Me.GetToolbarDropDownButton1().Size = New System.Drawing.Size(75, 20)
+        Me.ToolStripDropDownButton1.AutoSize = False
+        Me.ToolStripDropDownButton1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuItemTwelve, Me.MenuItemEleven})
+        Me.ToolStripDropDownButton1.Image = CType(resources.GetObject("ToolStripDropDownButton2.Image"), System.Drawing.Image)
+        Me.ToolStripDropDownButton1.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ToolStripDropDownButton1.ImageTransparentColor = System.Drawing.Color.White
+        Me.ToolStripDropDownButton1.Margin = New System.Windows.Forms.Padding(-75, 25, 0, 2)
+        Me.ToolStripDropDownButton1.Name = "ToolStripDropDownButton2"
+        Me.ToolStripDropDownButton1.Size = New System.Drawing.Size(75, 20)
         '
         'btnRastgele
         '
-        Me.GetToolbarMenuItem12().Name = "btnRastgele"
-        Me.GetToolbarMenuItem12().Size = New System.Drawing.Size(202, 22)
-        Me.GetToolbarMenuItem12().Text = "Rastgele"
+        Me.MenuItemTwelve.Name = "btnRastgele"
+        Me.MenuItemTwelve.Size = New System.Drawing.Size(202, 22)
+        Me.MenuItemTwelve.Text = "Rastgele"
         '
         'btnDestekQuery
         '
-        Me.GetToolbarMenuItem11().Name = "btnDestekQuery"
-        Me.GetToolbarMenuItem11().Size = New System.Drawing.Size(202, 22)
-        Me.GetToolbarMenuItem11().Text = "Destek Query"
+        Me.MenuItemEleven.Name = "btnDestekQuery"
+        Me.MenuItemEleven.Size = New System.Drawing.Size(202, 22)
+        Me.MenuItemEleven.Text = "Destek Query"
         '
         'ToolStripSeparator30
         '
-        Me.GetToolbarSeparator10().AutoSize = False
-        Me.GetToolbarSeparator10().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetToolbarSeparator10().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetToolbarSeparator10().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetToolbarSeparator10().Name = "ToolStripSeparator30"
-        Me.GetToolbarSeparator10().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorTen.AutoSize = False
+        Me.SeparatorTen.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorTen.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorTen.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorTen.Name = "ToolStripSeparator30"
+        Me.SeparatorTen.Size = New System.Drawing.Size(6, 60)
         '
         'btnSearching
         '
-        Me.GetButton8().AutoSize = False
-        Me.GetButton8().Image = CType(resources.GetObject("btnSearching.Image"), System.Drawing.Image)
-        Me.GetButton8().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton8().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton8().Name = "btnSearching"
-        Me.GetButton8().Size = New System.Drawing.Size(50, 65)
-        Me.GetButton8().Text = "Find!"
-        Me.GetButton8().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ButtonEight.AutoSize = False
+        Me.ButtonEight.Image = CType(resources.GetObject("btnSearching.Image"), System.Drawing.Image)
+        Me.ButtonEight.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonEight.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonEight.Name = "btnSearching"
+        Me.ButtonEight.Size = New System.Drawing.Size(50, 65)
+        Me.ButtonEight.Text = "Find!"
+        Me.ButtonEight.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'LabelDurum
+        '
+        Me.LabelDurum.Name = "LabelDurum"
+        Me.LabelDurum.Size = New System.Drawing.Size(100, 15)
         '
         'ToolStripDraw
         '
         Me.ToolStripDraw.AutoSize = False
         Me.ToolStripDraw.Dock = System.Windows.Forms.DockStyle.None
-        Me.ToolStripDraw.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetButton2(), Me.GetButton3(), Me.GetButton5(), Me.GetSeparator6(), Me.GetDropDownButton(), Me.GetSeparator1(), Me.GetToolbarButton15(), Me.GetToolbarSeparator8(), Me.GetColorizeButton(), Me.GetToolbarSeparator9()})
+        Me.ToolStripDraw.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton2, Me.ButtonThree, Me.ButtonFive, Me.SeparatorSix, Me.FourthDropDownButton, Me.SeparatorOne, Me.ButtonFifteen, Me.SeparatorEight, Me.ColorizeButton, Me.SeparatorNine})
         Me.ToolStripDraw.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.ToolStripDraw.Location = New System.Drawing.Point(618, 8)
         Me.ToolStripDraw.Name = "ToolStripDraw"
@@ -520,298 +526,298 @@ Partial Class tabedasform
         '
         'btnPoint
         '
-        Me.GetButton2().AutoSize = False
-        Me.GetButton2().Image = CType(resources.GetObject("btnPoint.Image"), System.Drawing.Image)
-        Me.GetButton2().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton2().Margin = New System.Windows.Forms.Padding(3, 3, 0, 2)
-        Me.GetButton2().Name = "btnPoint"
-        Me.GetButton2().Size = New System.Drawing.Size(79, 20)
-        Me.GetButton2().Text = "Catch"
+        Me.ToolStripButton2.AutoSize = False
+        Me.ToolStripButton2.Image = CType(resources.GetObject("btnPoint.Image"), System.Drawing.Image)
+        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton2.Margin = New System.Windows.Forms.Padding(3, 3, 0, 2)
+        Me.ToolStripButton2.Name = "btnPoint"
+        Me.ToolStripButton2.Size = New System.Drawing.Size(79, 20)
+        Me.ToolStripButton2.Text = "Catch"
         '
         'btnLine
         '
-        Me.GetButton3().AutoSize = False
-        Me.GetButton3().Image = CType(resources.GetObject("btnLine.Image"), System.Drawing.Image)
-        Me.GetButton3().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetButton3().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetButton3().Margin = New System.Windows.Forms.Padding(-79, 24, 0, 2)
-        Me.GetButton3().Name = "btnLine"
-        Me.GetButton3().Size = New System.Drawing.Size(79, 20)
-        Me.GetButton3().Text = "Draw Line"
+        Me.ButtonThree.AutoSize = False
+        Me.ButtonThree.Image = CType(resources.GetObject("btnLine.Image"), System.Drawing.Image)
+        Me.ButtonThree.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonThree.ImageTransparentColor = System.Drawing.Color.White
+        Me.ButtonThree.Margin = New System.Windows.Forms.Padding(-79, 24, 0, 2)
+        Me.ButtonThree.Name = "btnLine"
+        Me.ButtonThree.Size = New System.Drawing.Size(79, 20)
+        Me.ButtonThree.Text = "Draw Line"
         '
         'btnSelect
         '
-        Me.GetButton5().AutoSize = False
-        Me.GetButton5().Enabled = False
-        Me.GetButton5().Image = CType(resources.GetObject("btnSelect.Image"), System.Drawing.Image)
-        Me.GetButton5().ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetButton5().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetButton5().Margin = New System.Windows.Forms.Padding(-79, 45, 0, 2)
-        Me.GetButton5().Name = "btnSelect"
-        Me.GetButton5().Size = New System.Drawing.Size(79, 20)
-        Me.GetButton5().Text = "ToolStripButton3"
-        Me.GetButton5().TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.GetButton5().Visible = False
+        Me.ButtonFive.AutoSize = False
+        Me.ButtonFive.Enabled = False
+        Me.ButtonFive.Image = CType(resources.GetObject("btnSelect.Image"), System.Drawing.Image)
+        Me.ButtonFive.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonFive.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonFive.Margin = New System.Windows.Forms.Padding(-79, 45, 0, 2)
+        Me.ButtonFive.Name = "btnSelect"
+        Me.ButtonFive.Size = New System.Drawing.Size(79, 20)
+        Me.ButtonFive.Text = "ToolStripButton3"
+        Me.ButtonFive.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ButtonFive.Visible = False
         '
         'ToolStripSeparator6
         '
-        Me.GetSeparator6().AutoSize = False
-        Me.GetSeparator6().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetSeparator6().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetSeparator6().Margin = New System.Windows.Forms.Padding(0, 10, 0, 0)
-        Me.GetSeparator6().Name = "ToolStripSeparator6"
-        Me.GetSeparator6().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorSix.AutoSize = False
+        Me.SeparatorSix.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorSix.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorSix.Margin = New System.Windows.Forms.Padding(0, 10, 0, 0)
+        Me.SeparatorSix.Name = "ToolStripSeparator6"
+        Me.SeparatorSix.Size = New System.Drawing.Size(6, 60)
         '
         'ToolStripDropDownButton4
         '
-        Me.GetDropDownButton().AutoSize = False
-        Me.GetDropDownButton().DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetRadialNumberingMenuItem(), Me.GetVoltageDropMenuItem(), Me.GetSelectedPointVoltageDropMenu(), Me.GetMenuSeparator6(), Me.GetTrafoPowerMenuItem(), Me.GetToolbarMenuSeparator4(), Me.GetSingleLineSchemeMenuItem(), Me.GetBoxSingleLineDiagramMenu(), Me.GetMenuSeparator9(), Me.GetLvVoltageDropMenuItem(), Me.GetMenuSeparator1(), Me.GetShortCircuitCalcMenu1(), Me.GetMenuSeparator7(), Me.GetExistingPoleTraverseListMenu(), Me.GetNewPoleTraverseListMenu(), Me.GetLightingPoleListMenu(), Me.GetChannelListMenu(), Me.GetMenuSeparator2(), Me.GetRadialCoordinateListMenuItem(), Me.GetMenuSeparator3(), Me.GetVectorDiagramMenuItem(), Me.GetMenuSeparator5(), Me.GetRadialTypesUpdateMenuItem()})
-        Me.GetDropDownButton().Image = CType(resources.GetObject("ToolStripDropDownButton4.Image"), System.Drawing.Image)
-        Me.GetDropDownButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetDropDownButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetDropDownButton().Name = "ToolStripDropDownButton4"
-        Me.GetDropDownButton().Size = New System.Drawing.Size(60, 65)
-        Me.GetDropDownButton().Text = "Shp Layer"
-        Me.GetDropDownButton().TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.GetDropDownButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.FourthDropDownButton.AutoSize = False
+        Me.FourthDropDownButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DirectNumberingMenuItem, Me.VoltageDropMenuItem, Me.SeçilenNoktaGerilimDüşümüHesabıToolStripMenuItem, Me.SeparatorMenuSix, Me.TransformerPowerMenuItem, Me.SeparatorFour2, Me.SingleLineSchemeMenuItem, Me.BoxSingleLineDiagramMenu, Me.SeparatorMenuNine, Me.OgVoltageDropMenuItem, Me.SeparatorMenuOne, Me.ShortCircuitCalcMenu1, Me.SeparatorMenuSeven, Me.ExistingPoleTraverseListMenu, Me.NewPoleTraverseListMenu, Me.LightingPoleListMenu, Me.ChannelListMenu, Me.SeparatorMenuTwo, Me.DirectCoordinateListMenuItem, Me.SeparatorMenuThree, Me.VectorDiagramMenuItem, Me.SeparatorMenuFive, Me.UpdateDirectTypesMenuItem})
+        Me.FourthDropDownButton.Image = CType(resources.GetObject("ToolStripDropDownButton4.Image"), System.Drawing.Image)
+        Me.FourthDropDownButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.FourthDropDownButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.FourthDropDownButton.Name = "ToolStripDropDownButton4"
+        Me.FourthDropDownButton.Size = New System.Drawing.Size(60, 65)
+        Me.FourthDropDownButton.Text = "Shp Layer"
+        Me.FourthDropDownButton.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.FourthDropDownButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripMenuItem7
         '
-        Me.GetRadialNumberingMenuItem().Name = "ToolStripMenuItem7"
-        Me.GetRadialNumberingMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetRadialNumberingMenuItem().Text = "Add Shp File"
+        Me.DirectNumberingMenuItem.Name = "ToolStripMenuItem7"
+        Me.DirectNumberingMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.DirectNumberingMenuItem.Text = "Add Shp File"
         '
         'ToolStripMenuItem8
         '
-        Me.GetVoltageDropMenuItem().Name = "ToolStripMenuItem8"
-        Me.GetVoltageDropMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetVoltageDropMenuItem().Text = "Export Shp file with Differences"
+        Me.VoltageDropMenuItem.Name = "ToolStripMenuItem8"
+        Me.VoltageDropMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.VoltageDropMenuItem.Text = "Export Shp file with Differences"
         '
         'ToolStripMenuItem12
         '
-        Me.GetSelectedPointVoltageDropMenu().Name = "ToolStripMenuItem12"
-        Me.GetSelectedPointVoltageDropMenu().Size = New System.Drawing.Size(354, 22)
-        Me.GetSelectedPointVoltageDropMenu().Text = "Intersect with Boq"
+        Me.SeçilenNoktaGerilimDüşümüHesabıToolStripMenuItem.Name = "ToolStripMenuItem12"
+        Me.SeçilenNoktaGerilimDüşümüHesabıToolStripMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.SeçilenNoktaGerilimDüşümüHesabıToolStripMenuItem.Text = "Intersect with Boq"
         '
         'ToolStripSeparator23
         '
-        Me.GetMenuSeparator6().Name = "ToolStripSeparator23"
-        Me.GetMenuSeparator6().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorMenuSix.Name = "ToolStripSeparator23"
+        Me.SeparatorMenuSix.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem3
         '
-        Me.GetTrafoPowerMenuItem().Name = "ToolStripMenuItem3"
-        Me.GetTrafoPowerMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetTrafoPowerMenuItem().Text = "Visible"
+        Me.TransformerPowerMenuItem.Name = "ToolStripMenuItem3"
+        Me.TransformerPowerMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.TransformerPowerMenuItem.Text = "Visible"
         '
         'ToolStripSeparator25
         '
-        Me.GetToolbarMenuSeparator4().Name = "ToolStripSeparator25"
-        Me.GetToolbarMenuSeparator4().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorFour2.Name = "ToolStripSeparator25"
+        Me.SeparatorFour2.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem17
         '
-        Me.GetSingleLineSchemeMenuItem().Name = "ToolStripMenuItem17"
-        Me.GetSingleLineSchemeMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetSingleLineSchemeMenuItem().Text = "Create Excel File"
+        Me.SingleLineSchemeMenuItem.Name = "ToolStripMenuItem17"
+        Me.SingleLineSchemeMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.SingleLineSchemeMenuItem.Text = "Create Excel File"
         '
         'ToolStripMenuItem6
         '
-        Me.GetBoxSingleLineDiagramMenu().Name = "ToolStripMenuItem6"
-        Me.GetBoxSingleLineDiagramMenu().Size = New System.Drawing.Size(354, 22)
-        Me.GetBoxSingleLineDiagramMenu().Text = "Update Table from Shp"
+        Me.BoxSingleLineDiagramMenu.Name = "ToolStripMenuItem6"
+        Me.BoxSingleLineDiagramMenu.Size = New System.Drawing.Size(354, 22)
+        Me.BoxSingleLineDiagramMenu.Text = "Update Table from Shp"
         '
         'toolstripMenuGCP10
         '
-        Me.GetMenuSeparator9().Name = "toolstripMenuGCP10"
-        Me.GetMenuSeparator9().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorMenuNine.Name = "toolstripMenuGCP10"
+        Me.SeparatorMenuNine.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem15
         '
-        Me.GetLvVoltageDropMenuItem().Name = "ToolStripMenuItem15"
-        Me.GetLvVoltageDropMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetLvVoltageDropMenuItem().Text = "Update Eds Format Independet"
+        Me.OgVoltageDropMenuItem.Name = "ToolStripMenuItem15"
+        Me.OgVoltageDropMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.OgVoltageDropMenuItem.Text = "Update Eds Format Independet"
         '
         'ToolStripSeparator7
         '
-        Me.GetMenuSeparator1().Name = "ToolStripSeparator7"
-        Me.GetMenuSeparator1().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorMenuOne.Name = "ToolStripSeparator7"
+        Me.SeparatorMenuOne.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem5
         '
-        Me.GetShortCircuitCalcMenu1().DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetShortCircuitCalcMenu2(), Me.GetShortCircuitCalcExcelMenu1()})
-        Me.GetShortCircuitCalcMenu1().Name = "ToolStripMenuItem5"
-        Me.GetShortCircuitCalcMenu1().Size = New System.Drawing.Size(354, 22)
-        Me.GetShortCircuitCalcMenu1().Text = "Active Point Layer"
+        Me.ShortCircuitCalcMenu1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShortCircuitCalcMenu2, Me.ShortCircuitCalcExcelMenu1})
+        Me.ShortCircuitCalcMenu1.Name = "ToolStripMenuItem5"
+        Me.ShortCircuitCalcMenu1.Size = New System.Drawing.Size(354, 22)
+        Me.ShortCircuitCalcMenu1.Text = "Active Point Layer"
         '
         'ToolStripMenuItem13
         '
-        Me.GetShortCircuitCalcMenu2().Name = "ToolStripMenuItem13"
-        Me.GetShortCircuitCalcMenu2().Size = New System.Drawing.Size(205, 22)
-        Me.GetShortCircuitCalcMenu2().Text = "Active"
+        Me.ShortCircuitCalcMenu2.Name = "ToolStripMenuItem13"
+        Me.ShortCircuitCalcMenu2.Size = New System.Drawing.Size(205, 22)
+        Me.ShortCircuitCalcMenu2.Text = "Active"
         '
         'ToolStripMenuItem20
         '
-        Me.GetShortCircuitCalcExcelMenu1().Name = "ToolStripMenuItem20"
-        Me.GetShortCircuitCalcExcelMenu1().Size = New System.Drawing.Size(205, 22)
-        Me.GetShortCircuitCalcExcelMenu1().Text = "No Active"
+        Me.ShortCircuitCalcExcelMenu1.Name = "ToolStripMenuItem20"
+        Me.ShortCircuitCalcExcelMenu1.Size = New System.Drawing.Size(205, 22)
+        Me.ShortCircuitCalcExcelMenu1.Text = "No Active"
         '
         'ToolStripMenuItem18
         '
-        Me.GetMenuSeparator7().Name = "ToolStripMenuItem18"
-        Me.GetMenuSeparator7().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorMenuSeven.Name = "ToolStripMenuItem18"
+        Me.SeparatorMenuSeven.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem19
         '
-        Me.GetExistingPoleTraverseListMenu().Name = "ToolStripMenuItem19"
-        Me.GetExistingPoleTraverseListMenu().Size = New System.Drawing.Size(354, 22)
-        Me.GetExistingPoleTraverseListMenu().Text = "Move Updated Metraj to Sql"
+        Me.ExistingPoleTraverseListMenu.Name = "ToolStripMenuItem19"
+        Me.ExistingPoleTraverseListMenu.Size = New System.Drawing.Size(354, 22)
+        Me.ExistingPoleTraverseListMenu.Text = "Move Updated Metraj to Sql"
         '
         'ToolStripMenuItem1
         '
-        Me.GetNewPoleTraverseListMenu().Name = "ToolStripMenuItem1"
-        Me.GetNewPoleTraverseListMenu().Size = New System.Drawing.Size(354, 22)
-        Me.GetNewPoleTraverseListMenu().Text = "Draw Sql"
+        Me.NewPoleTraverseListMenu.Name = "ToolStripMenuItem1"
+        Me.NewPoleTraverseListMenu.Size = New System.Drawing.Size(354, 22)
+        Me.NewPoleTraverseListMenu.Text = "Draw Sql"
         '
         'ToolStripMenuItem4
         '
-        Me.GetLightingPoleListMenu().Name = "ToolStripMenuItem4"
-        Me.GetLightingPoleListMenu().Size = New System.Drawing.Size(354, 22)
-        Me.GetLightingPoleListMenu().Text = "Only Update DB"
+        Me.LightingPoleListMenu.Name = "ToolStripMenuItem4"
+        Me.LightingPoleListMenu.Size = New System.Drawing.Size(354, 22)
+        Me.LightingPoleListMenu.Text = "Only Update DB"
         '
         'ToolStripMenuItem10
         '
-        Me.GetChannelListMenu().Name = "ToolStripMenuItem10"
-        Me.GetChannelListMenu().Size = New System.Drawing.Size(354, 22)
-        Me.GetChannelListMenu().Text = "List"
+        Me.ChannelListMenu.Name = "ToolStripMenuItem10"
+        Me.ChannelListMenu.Size = New System.Drawing.Size(354, 22)
+        Me.ChannelListMenu.Text = "List"
         '
         'toolstripMenuImportSearch8
         '
-        Me.GetMenuSeparator2().Name = "toolstripMenuImportSearch8"
-        Me.GetMenuSeparator2().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorMenuTwo.Name = "toolstripMenuImportSearch8"
+        Me.SeparatorMenuTwo.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem11
         '
-        Me.GetRadialCoordinateListMenuItem().DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetCurrentCoordinateSystemMenu(), Me.GetWgs84Menu(), Me.GetElevationPointsMenu(), Me.GetCoordinatePointsMenu(), Me.GetLeaderCoordinatePointsItrfMenu()})
-        Me.GetRadialCoordinateListMenuItem().Name = "ToolStripMenuItem11"
-        Me.GetRadialCoordinateListMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetRadialCoordinateListMenuItem().Text = "Add  from Aplication"
+        Me.DirectCoordinateListMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CoordinateSystemMenuItem, Me.Wgs84Menu, Me.ElevationPointsMenu, Me.CoordinatePointsMenu, Me.LeaderCoordinatePointsItrfMenu})
+        Me.DirectCoordinateListMenuItem.Name = "ToolStripMenuItem11"
+        Me.DirectCoordinateListMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.DirectCoordinateListMenuItem.Text = "Add  from Aplication"
         '
         'ToolStripMenuItem14
         '
-        Me.GetCurrentCoordinateSystemMenu().Name = "ToolStripMenuItem14"
-        Me.GetCurrentCoordinateSystemMenu().Size = New System.Drawing.Size(268, 22)
-        Me.GetCurrentCoordinateSystemMenu().Text = "Reel"
+        Me.CoordinateSystemMenuItem.Name = "ToolStripMenuItem14"
+        Me.CoordinateSystemMenuItem.Size = New System.Drawing.Size(268, 22)
+        Me.CoordinateSystemMenuItem.Text = "Reel"
         '
         'ToolStripMenuItem9
         '
-        Me.GetWgs84Menu().Name = "ToolStripMenuItem9"
-        Me.GetWgs84Menu().Size = New System.Drawing.Size(268, 22)
-        Me.GetWgs84Menu().Text = "Sheft"
+        Me.Wgs84Menu.Name = "ToolStripMenuItem9"
+        Me.Wgs84Menu.Size = New System.Drawing.Size(268, 22)
+        Me.Wgs84Menu.Text = "Sheft"
         '
         'ToolStripMenuItem21
         '
-        Me.GetElevationPointsMenu().Name = "ToolStripMenuItem21"
-        Me.GetElevationPointsMenu().Size = New System.Drawing.Size(268, 22)
-        Me.GetElevationPointsMenu().Text = "ToolStripMenuItem21"
+        Me.ElevationPointsMenu.Name = "ToolStripMenuItem21"
+        Me.ElevationPointsMenu.Size = New System.Drawing.Size(268, 22)
+        Me.ElevationPointsMenu.Text = "ToolStripMenuItem21"
         '
         'ToolStripMenuItem22
         '
-        Me.GetCoordinatePointsMenu().Name = "ToolStripMenuItem22"
-        Me.GetCoordinatePointsMenu().Size = New System.Drawing.Size(268, 22)
-        Me.GetCoordinatePointsMenu().Text = "ToolStripMenuItem22"
+        Me.CoordinatePointsMenu.Name = "ToolStripMenuItem22"
+        Me.CoordinatePointsMenu.Size = New System.Drawing.Size(268, 22)
+        Me.CoordinatePointsMenu.Text = "ToolStripMenuItem22"
         '
         'ToolStripMenuItem23
         '
-        Me.GetLeaderCoordinatePointsItrfMenu().Name = "ToolStripMenuItem23"
-        Me.GetLeaderCoordinatePointsItrfMenu().Size = New System.Drawing.Size(268, 22)
-        Me.GetLeaderCoordinatePointsItrfMenu().Text = "ToolStripMenuItem23"
+        Me.LeaderCoordinatePointsItrfMenu.Name = "ToolStripMenuItem23"
+        Me.LeaderCoordinatePointsItrfMenu.Size = New System.Drawing.Size(268, 22)
+        Me.LeaderCoordinatePointsItrfMenu.Text = "ToolStripMenuItem23"
         '
         'ToolStripSeparator31
         '
-        Me.GetMenuSeparator3().Name = "ToolStripSeparator31"
-        Me.GetMenuSeparator3().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorMenuThree.Name = "ToolStripSeparator31"
+        Me.SeparatorMenuThree.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem16
         '
-        Me.GetVectorDiagramMenuItem().Name = "ToolStripMenuItem16"
-        Me.GetVectorDiagramMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetVectorDiagramMenuItem().Text = "create siteid"
+        Me.VectorDiagramMenuItem.Name = "ToolStripMenuItem16"
+        Me.VectorDiagramMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.VectorDiagramMenuItem.Text = "create siteid"
         '
         'ToolStripSeparator32
         '
-        Me.GetMenuSeparator5().Name = "ToolStripSeparator32"
-        Me.GetMenuSeparator5().Size = New System.Drawing.Size(351, 6)
+        Me.SeparatorMenuFive.Name = "ToolStripSeparator32"
+        Me.SeparatorMenuFive.Size = New System.Drawing.Size(351, 6)
         '
         'ToolStripMenuItem2
         '
-        Me.GetRadialTypesUpdateMenuItem().Name = "ToolStripMenuItem2"
-        Me.GetRadialTypesUpdateMenuItem().Size = New System.Drawing.Size(354, 22)
-        Me.GetRadialTypesUpdateMenuItem().Text = "Measure Connected Points"
+        Me.UpdateDirectTypesMenuItem.Name = "ToolStripMenuItem2"
+        Me.UpdateDirectTypesMenuItem.Size = New System.Drawing.Size(354, 22)
+        Me.UpdateDirectTypesMenuItem.Text = "Measure Connected Points"
         '
         'ToolStripSeparator3
         '
-        Me.GetSeparator1().AutoSize = False
-        Me.GetSeparator1().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetSeparator1().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetSeparator1().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetSeparator1().Name = "ToolStripSeparator3"
-        Me.GetSeparator1().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorOne.AutoSize = False
+        Me.SeparatorOne.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorOne.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorOne.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorOne.Name = "ToolStripSeparator3"
+        Me.SeparatorOne.Size = New System.Drawing.Size(6, 60)
         '
         'btnOperator
         '
-        Me.GetToolbarButton15().AutoSize = False
-        Me.GetToolbarButton15().Image = CType(resources.GetObject("btnOperator.Image"), System.Drawing.Image)
-        Me.GetToolbarButton15().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetToolbarButton15().ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.GetToolbarButton15().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetToolbarButton15().Name = "btnOperator"
-        Me.GetToolbarButton15().Size = New System.Drawing.Size(50, 65)
-        Me.GetToolbarButton15().Text = "ToolStripButton1"
-        Me.GetToolbarButton15().TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.GetToolbarButton15().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ButtonFifteen.AutoSize = False
+        Me.ButtonFifteen.Image = CType(resources.GetObject("btnOperator.Image"), System.Drawing.Image)
+        Me.ButtonFifteen.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonFifteen.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonFifteen.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.ButtonFifteen.Name = "btnOperator"
+        Me.ButtonFifteen.Size = New System.Drawing.Size(50, 65)
+        Me.ButtonFifteen.Text = "ToolStripButton1"
+        Me.ButtonFifteen.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ButtonFifteen.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripSeparator9
         '
-        Me.GetToolbarSeparator8().AutoSize = False
-        Me.GetToolbarSeparator8().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetToolbarSeparator8().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetToolbarSeparator8().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetToolbarSeparator8().Name = "ToolStripSeparator9"
-        Me.GetToolbarSeparator8().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorEight.AutoSize = False
+        Me.SeparatorEight.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorEight.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorEight.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorEight.Name = "ToolStripSeparator9"
+        Me.SeparatorEight.Size = New System.Drawing.Size(6, 60)
         '
         'btnDuzenle
         '
-        Me.GetColorizeButton().AutoSize = False
-        Me.GetColorizeButton().Image = CType(resources.GetObject("btnDuzenle.Image"), System.Drawing.Image)
-        Me.GetColorizeButton().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        Me.GetColorizeButton().ImageTransparentColor = System.Drawing.Color.White
-        Me.GetColorizeButton().Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
-        Me.GetColorizeButton().Name = "btnDuzenle"
-        Me.GetColorizeButton().Size = New System.Drawing.Size(60, 65)
-        Me.GetColorizeButton().Text = "Profile"
-        Me.GetColorizeButton().TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.GetColorizeButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ColorizeButton.AutoSize = False
+        Me.ColorizeButton.Image = CType(resources.GetObject("btnDuzenle.Image"), System.Drawing.Image)
+        Me.ColorizeButton.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ColorizeButton.ImageTransparentColor = System.Drawing.Color.White
+        Me.ColorizeButton.Margin = New System.Windows.Forms.Padding(3, 1, 0, 2)
+        Me.ColorizeButton.Name = "btnDuzenle"
+        Me.ColorizeButton.Size = New System.Drawing.Size(60, 65)
+        Me.ColorizeButton.Text = "Profile"
+        Me.ColorizeButton.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ColorizeButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripSeparator1
         '
-        Me.GetToolbarSeparator9().AutoSize = False
-        Me.GetToolbarSeparator9().BackColor = System.Drawing.Color.WhiteSmoke
-        Me.GetToolbarSeparator9().ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.GetToolbarSeparator9().Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
-        Me.GetToolbarSeparator9().Name = "ToolStripSeparator1"
-        Me.GetToolbarSeparator9().Size = New System.Drawing.Size(6, 60)
+        Me.SeparatorNine.AutoSize = False
+        Me.SeparatorNine.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.SeparatorNine.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.SeparatorNine.Margin = New System.Windows.Forms.Padding(1, 10, 0, 0)
+        Me.SeparatorNine.Name = "ToolStripSeparator1"
+        Me.SeparatorNine.Size = New System.Drawing.Size(6, 60)
         '
         'tabedasform
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1148, 226)
-        Me.Controls.Add(Me.GetTabControl())
+        Me.Controls.Add(Me.MainTabControl)
         Me.Name = "tabedasform"
         Me.Text = "tabedasform"
-        Me.GetTabControl().ResumeLayout(False)
-        Me.GetTabEds().ResumeLayout(False)
+        Me.MainTabControl.ResumeLayout(False)
+        Me.EdsTabPage.ResumeLayout(False)
         Me.ToolStripEdsMetraj.ResumeLayout(False)
         Me.ToolStripEdsMetraj.PerformLayout()
         Me.ToolStripCalc.ResumeLayout(False)
