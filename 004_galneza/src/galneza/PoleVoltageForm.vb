@@ -149,7 +149,7 @@ Partial Public Class PoleVoltageForm
             ' A pole matches when the point lies within half its bounding-box width of its origin.
             ' With a width of 4, any point closer than 2 units matches. The first such pole in the
             ' list wins, and Nothing comes back when none matches.
-            If (brk.Origin - arananPt).Lenght < brk.BOundingBox().Width / 2 Then
+            If (brk.Origin - arananPt).Lenght < brk.BOundingBox.Width / 2 Then
                 Return brk
             End If
         Next
@@ -710,7 +710,7 @@ NoktaBulundu:
         Next
 
         ' The marker modes take a separate path: the drawing is rebuilt from the source node
-        ' number, and gerilim_hazirla_ag gets the block ID. BuildDropTable is not reached.
+        ' number, and gerilim_hazirla_ag gets the block ID.
         If (Text.Contains(hatsonubaglanmısmı)) Or (Text.Contains(ExcelMetraj)) Or (Text.Contains(ExcelGerilimDüşümü)) Or (Text.Contains(ExcelSayacDagilim)) Then
             CableCalculator.RegenerateDrawing(secilenoktano)
             gerilim_hazirla_ag(no)
@@ -727,6 +727,25 @@ NoktaBulundu:
             CableCalculator.RefreshActiveDoc()
         End If
         CableCalculator.BuildDropTable(no)
+    End Sub
+    ''' <summary>
+    ''' Marker modes: builds the drop table for block no and gives each grid the 25 rows (0 to 24)
+    ''' that the marker-mode export fills; the added rows start empty.
+    ''' </summary>
+    Private Sub gerilim_hazirla_ag(ByVal no As Integer)
+        CableCalculator.BuildDropTable(no)
+        For i As Integer = 0 To CableCalculator.Grids.Count - 1
+            Dim grid As String(,) = CableCalculator.Grids(i)
+            If grid.GetUpperBound(0) < 24 Then
+                Dim wide(24, grid.GetUpperBound(1)) As String
+                For r As Integer = 0 To grid.GetUpperBound(0)
+                    For c As Integer = 0 To grid.GetUpperBound(1)
+                        wide(r, c) = grid(r, c)
+                    Next
+                Next
+                CableCalculator.Grids(i) = wide
+            End If
+        Next
     End Sub
     ''' <summary>
     ''' Handles VoltageExcelButton. The selected block's kaynakNodu must be nonzero before anything
@@ -768,8 +787,8 @@ NoktaBulundu:
         End If
         edsClass.gecici_enerji = True
         If (Text.Contains(hatsonubaglanmısmı)) Or (Text.Contains(ExcelMetraj)) Or (Text.Contains(ExcelGerilimDüşümü)) Or (Text.Contains(ExcelSayacDagilim)) Then
-            ' The marker modes reset block values from the source node and export line data. The
-            ' other mode exports the grids to a worksheet.
+            ' The marker modes reset block values from the source node first. Both modes export the
+            ' grids to a worksheet.
             BlockAttributeUpdater.ResetBlockValues(no)
             gerilim_hazirla()
             For Each bl In CableCalculator.Grids
@@ -792,7 +811,7 @@ NoktaBulundu:
                 Next
             Next
 
-            AngleDimensionTools.ExportLines(CableCalculator.Grids)
+            AngleDimensionTools.ExportGridsToWorksheet(CableCalculator.Grids)
         Else
             gerilim_hazirla()
             For Each bl In CableCalculator.Grids

@@ -140,6 +140,19 @@ Partial Module BlockAttributeUpdater
     End Sub
 
     ''' <summary>
+    ''' Brings a twin queued by SyncLoadAttributes to the calculation type it was queued with: the
+    ''' HESAPLA_TIPI attribute takes y_tip, and the entity is redrawn.
+    ''' </summary>
+    Private Sub YuklerTipeGoreDuzeltVeyaSilVeyaOlustur1(ByVal ent As Entity, ByVal y_tip As HesaplaTipi)
+        Dim struct1 As AttributeStructureShort = ent.Attributes(HESAPLA_TIPI)
+        If CInt(struct1.DefaultValue) <> CInt(y_tip) Then
+            struct1.DefaultValue = CInt(y_tip)
+            ent.Attributes(HESAPLA_TIPI) = struct1
+        End If
+        ent.regen()
+    End Sub
+
+    ''' <summary>
     ''' Returns the first block with the same cross-reference id, in layer order, from layers whose
     ''' name does not contain notStr, or Nothing if none matches.
     ''' </summary>
@@ -317,6 +330,35 @@ Partial Module BlockAttributeUpdater
                     End If
                 Next
             End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Clears the connection data of the EDS lines fed from source n (BagliTrID = n), outside
+    ''' YARDIMCI layers, so the next walk from that source starts from unconnected lines.
+    ''' </summary>
+    Public Sub ResetConnectionData(ByVal n As Integer)
+        For Each lyr As Layers In ActiveDocumentHost.ActiveDoc1.Layers.CollectionLayers
+            If lyr.Name.ToUpper.Contains("YARDIMCI") Then Continue For
+            For Each enty As IntPtr In lyr.CollectionEntities
+                Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
+                If ent.Type = 3 AndAlso ent.TypeAlt = 756 Then
+                    Dim plin As PolyLineObj = ent
+                    If plin.Attributes.ContainsKey(EDS_Hat_Bilgi_Key) Then
+                        Dim temp As AttributeStructureShort = plin.Attributes(EDS_Hat_Bilgi_Key)
+                        Dim bilgi As EdsHatBagliBilgi = temp.DefaultValue
+                        If bilgi.BagliTrID = n Then
+                            bilgi.Enerjili = False
+                            bilgi.BagliTrID = 0
+                            bilgi.BagliHatIDler = Nothing
+                            bilgi.EnerjiAldigiHatID = 0
+                            bilgi.BagliDirekNo = 0
+                            temp.DefaultValue = bilgi
+                            plin.Attributes(EDS_Hat_Bilgi_Key) = temp
+                        End If
+                    End If
+                End If
+            Next
         Next
     End Sub
 
