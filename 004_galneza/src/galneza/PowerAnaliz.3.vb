@@ -9,6 +9,7 @@ Imports Tao.OpenGl.Gl
 Imports System.Drawing.Imaging
 Imports ObjLib
 Imports System.Numerics
+Imports Vector = ObjLib.Vector
 Imports MySql.Data.MySqlClient
 Namespace galneza
 Partial Public Class PowerAnaliz

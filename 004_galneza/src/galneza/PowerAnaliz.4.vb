@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Numerics
+Imports Vector = ObjLib.Vector
 Imports ObjLib
 Imports ObjLib.ActiveDocumentHost
 Imports App.Drawing
@@ -209,40 +210,40 @@ Partial Public Class PowerAnaliz
 
 
         Select Case iletkenType
-            Case IletkenType.NA2XY
+            Case IletkenType.Essential_1X25
                 capkesit = 21.14
                 R_Gmd = 5.88
                 DC = 1.177
-            Case IletkenType.NA2XS2Y
+            Case IletkenType.Steel_Aluminyum_Kablo
                 capkesit = 42.49
                 R_Gmd = 8.34
                 DC = 1.3218
-            Case IletkenType.NA2XS2Y4
+            Case IletkenType.Yalıtımli_Ethylen_Propilen_Kablosu
                 capkesit = 53.48
                 R_Gmd = 9.36
                 DC = 1.8745
-            Case IletkenType.NA2XS2Y6
+            Case IletkenType.Yalıtımlı_Kablo
                 capkesit = 67.14
                 R_Gmd = 10.5
                 DC = 2.1028
 
-            Case IletkenType.NA2XSaY
+            Case IletkenType.Izole_KisaPlastikIletken
                 capkesit = 26.69
                 R_Gmd = 7.14
                 DC = 1.5386
-            Case IletkenType.NA2XSaY3
+            Case IletkenType.Izole_EthylenPropylenIletken
                 capkesit = 53.52
                 R_Gmd = 10.11
                 DC = 2.1786
-            Case IletkenType.NA2XSS2Y
+            Case IletkenType.BasicALproip
                 capkesit = 85.12
                 R_Gmd = 12.75
                 DC = 2.7476
-            Case IletkenType.NA2XSS2Y4
+            Case IletkenType.bakir50
                 capkesit = 134.87
                 R_Gmd = 16.28
                 DC = 6.6068
-            Case IletkenType.NA2XSS2Y6
+            Case IletkenType.bakir95
                 capkesit = 241.65
                 R_Gmd = 21.77
                 DC = 8.846

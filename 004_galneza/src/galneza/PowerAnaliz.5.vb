@@ -1,4 +1,5 @@
 Imports System.Numerics
+Imports Vector = ObjLib.Vector
 Imports ObjLib
 
 Namespace galneza
@@ -61,7 +62,7 @@ Partial Public Class PowerAnaliz
                 End If
                 ' bar10 is the bar centre, (coordinate + Diff) * scale. That is the same point the
                 ' line loop uses for its ends, so lines meet the bars at their middle.
-                Dim bar10 As Vector = (p11(0).Location() + p11(1).Location()) / 2
+                Dim bar10 As Vector = (p11(0).Location + p11(1).Location) / 2
 
                 Dim dpx0 As New TransmissionObj(3, flags, p11, False, l1, ColorNull, False, lt)
 

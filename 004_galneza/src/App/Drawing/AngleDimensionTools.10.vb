@@ -129,7 +129,7 @@ Partial Module AngleDimensionTools
                     ' The loop stops one step short, and the exact end point is added after it.
                     ' Summing acd repeatedly drifts, which could drop or duplicate the final
                     ' vertex.
-                    For a = ars To arf - acd Step acd
+                    For a As Double = ars To arf - acd Step acd
                         Dim x = ip.X + Rd * Math.Cos(a)
                         Dim y = ip.Y + Rd * Math.Sin(a)
                         plv = New PolylineVertex

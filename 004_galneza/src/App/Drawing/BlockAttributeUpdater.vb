@@ -117,45 +117,45 @@ Partial Module BlockAttributeUpdater
         ' A value outside these cases leaves v, m and n at zero, so o divides by zero and the log
         ' below divides by zero too.
         Select Case g
-            Case IletkenType.Ayarlama_Yok
+            Case IletkenType.Essential_1X25
                 v = 21.14
                 m = 5.88
                 n = 1.177
-            Case IletkenType.NYY_50_150
+            Case IletkenType.Steel_Aluminyum_Kablo
                 v = 42.49
                 m = 8.34
                 n = 1.3218
-            Case IletkenType.NYY_185_300
+            Case IletkenType.Yalıtımli_Ethylen_Propilen_Kablosu
                 v = 53.48
                 m = 9.36
                 n = 1.8745
-            Case IletkenType.Tasiyici_Elektrot_05
+            Case IletkenType.Yalıtımlı_Kablo
                 v = 67.14
                 m = 10.5
                 n = 2.1028
-            Case IletkenType.Tasiyici_Elektrot_25
+            Case IletkenType.Izole_KisaPlastikIletken
                 v = 26.69
                 m = 7.14
                 n = 1.5386
-            Case IletkenType.NYY_1
+            Case IletkenType.Izole_EthylenPropylenIletken
                 v = 53.52
                 m = 10.11
                 n = 2.1786
-            Case IletkenType.NYY_3
+            Case IletkenType.BasicALproip
                 v = 85.12
                 m = 12.75
                 n = 2.7476
-            Case IletkenType.XLPE_100
+            Case IletkenType.bakir50
                 v = 134.87
                 m = 16.28
                 n = 6.6068
-            Case IletkenType.CU_35mm2
+            Case IletkenType.bakir95
                 v = 241.65
                 m = 21.77
                 n = 8.846
         End Select
         ' i picks the divisor 35 or 56 and v comes from the cable type. Example: h = 1000, i
-        ' False, NYY_50_150 gives 1000 / (56 * 42.49) = 0.4203.
+        ' False, Steel_Aluminyum_Kablo gives 1000 / (56 * 42.49) = 0.4203.
         Dim o As Double = h / (l * v)
         ' A zero spacing falls back to 20. j is ByVal, so the caller's value is untouched. A
         ' negative j makes Math.Pow return NaN.

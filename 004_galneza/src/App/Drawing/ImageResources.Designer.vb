@@ -10,19 +10,18 @@ Namespace App.Drawing
     '''</summary>
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "17.0.0.0"),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
-     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
-    Friend Module ImageResources
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend NotInheritable Class ImageResources
 
-        Private resourceMan As Global.System.Resources.ResourceManager
+        Private Shared resourceMan As Global.System.Resources.ResourceManager
 
-        Private resourceCulture As Global.System.Globalization.CultureInfo
+        Private Shared resourceCulture As Global.System.Globalization.CultureInfo
 
         '''<summary>
         '''  Returns the cached ResourceManager instance used by this class.
         '''</summary>
         <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+        Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
                     Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("galneza.Resources", GetType(ImageResources).Assembly)
@@ -37,7 +36,7 @@ Namespace App.Drawing
         '''  resource lookups using this strongly typed resource class.
         '''</summary>
         <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-        Friend Property Culture() As Global.System.Globalization.CultureInfo
+        Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
             Get
                 Return resourceCulture
             End Get
@@ -49,7 +48,7 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property J() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property J() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("J", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
@@ -59,7 +58,7 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property r() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property r() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("r", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
@@ -69,7 +68,7 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property Export() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property Export() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("Export", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
@@ -79,7 +78,7 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property cancel() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property cancel() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("cancel", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
@@ -89,7 +88,7 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property CancelIcon() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property CancelIcon() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("CancelIcon", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
@@ -99,7 +98,7 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property OkIcon() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property OkIcon() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("OkIcon", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
@@ -109,7 +108,7 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property icons8_save_26() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property icons8_save_26() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("icons8_save_26", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
@@ -119,11 +118,11 @@ Namespace App.Drawing
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property icons8_clear_symbol_26() As System.Drawing.Bitmap
+        Friend Shared ReadOnly Property icons8_clear_symbol_26() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("icons8_clear_symbol_26", resourceCulture)
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
-    End Module
+    End Class
 End Namespace
