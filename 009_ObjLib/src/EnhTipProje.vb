@@ -55,4 +55,5 @@ Public Enum EnhTipProje
     <Description("3x477 1 Devre Beton zincir İzolatör")>
     Hawk_Beton_1_devre_zincir = 21
 
+    toz = 22
 End Enum

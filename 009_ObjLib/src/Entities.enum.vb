@@ -26,6 +26,9 @@ Public Enum EtiketType
     Tr_uk = 22
     Tr_ur = 23
 
+    Transform = 24
+    dispose = 25
+    Kullanici = 26
 End Enum
 
 ''' <summary>

@@ -111,6 +111,54 @@ Public Enum HesaplaTipi
     Ilerde = 6
     Diger = 7
     Siparis = 8
+    BorutekBorucuhur_ = 9
+    BorutekBorusuhur_ = 10
+    NULL = 11
+    GucDegeri = 12
+    Otomatik = 13
+    katsayılıAyrı = 14
+    MalzemeDahil = 15
+    IsikliUcgenleme = 16
+    Gunes = 17
+    IsikliPoligonometri = 18
+    Hibrit = 19
+    RuzgarEnerjisi = 20
+    Hesaplansin = 21
+    Haritadaki_Bir_Alanı_Yerinde_Gorsellestirme = 22
+    AreaRelatedPrimarySecondaryEstb = 23
+    ProPrimarySecondaryEstb = 24
+    ProSecondaryEstb = 25
+    ProSecondaryEstbWithParallelRing = 26
+    ProWeakEstb = 27
+    ProUndergroundEstb = 28
+    ProDistributionEstb = 29
+    ProMeasurementEstb = 30
+    Sayim = 31
+    Uzunluk = 32
+    KareM = 33
+    M2 = 34
+    Kazı_Temel_Toplam = 35
+    Kazı_Temel_Sadece = 36
+    Kazı_Temel_Sile = 37
+    Kazı_Temel_Sadece_Ihzarat_Haric = 38
+    BirimFiyat = 39
+    Metraj = 40
+    Projeden_Dilimle = 41
+    Birlestir = 42
+    malzeme_montaj_demontaj = 43
+    malzeme_montaj = 44
+    malzeme_demontaj = 45
+    direkMontajveDemontajDahil = 46
+    Yok = 47
+    ApFaz = 48
+    Hat = 49
+    HaritadanOku = 50
+    VektorelCizim = 51
+    TahsisOku = 52
+    suankiDurum = 53
+    Tip_Kroki = 54
+    Kesit_Profil = 55
+    BOSHESAP = 56
 End Enum
 ''' <summary>
 ''' Assigning this value type copies every field, but the list fields are references, so both copies
@@ -327,6 +375,10 @@ Public Enum HucreType
     Salt_olcu_ayirici = 80927
     Salt_olcu_sigorta = 80928
     Salt_olcu_parafudr = 80929
+    Yer = 80930
+    HavaMeydaniAcikAlanSapaGirisi = 80931
+    Unsur_Mc = 80932
+    Unsur_Mk = 80933
 End Enum
 
 #End Region

@@ -18,8 +18,8 @@ Partial Public Class DirekProperty
         End If
         GrideisleReset()
         MaterialCategoryCombo.SelectedIndex = 0
-        GetComboMalzAdet.SelectedIndex = 0
-        GetComboMalzTesisDurumu.SelectedIndex = 0
+        ComboMalzAdet.SelectedIndex = 0
+        ComboMalzTesisDurumu.SelectedIndex = 0
     End Sub
     ''' <summary>
     ''' Removes any earlier cabinet rows from the works list, then adds the materials from the one

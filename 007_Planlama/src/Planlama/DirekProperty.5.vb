@@ -48,22 +48,22 @@ Partial Public Class DirekProperty
                 ' conversion below runs either way, so the text must be numeric after the
                 ' replacement.
                 If DirekTypeGroup.Height > 70 Then
-                    If GetKofreKesitLabel.Text = Localization.UiStrings.Bx() Then
+                    If KofreKesitLabel.Text = Localization.UiStrings.Bx() Then
                         MsgBox(Localization.UiStrings.amV())
                         Exit Sub
                     End If
                     ' The replacement normalises the text before its implicit conversion to a
                     ' number. The comparison rejects zero and negative values.
-                    If GetKofreTextGuc.Text.Replace(Localization.UiStrings.FB(), Localization.UiStrings.Fe()) <= 0 Then
+                    If KofreTextGuc.Text.Replace(Localization.UiStrings.FB(), Localization.UiStrings.Fe()) <= 0 Then
                         MsgBox(Localization.UiStrings.amv())
                         Exit Sub
                     End If
                 End If
-                Dim cable_length As Double = GetKofreTextGuc.Text.Replace(Localization.UiStrings.FB(), Localization.UiStrings.Fe())
+                Dim cable_length As Double = KofreTextGuc.Text.Replace(Localization.UiStrings.FB(), Localization.UiStrings.Fe())
 
                 ' The Tag must hold at least 13 fields separated by semicolons. Their order is the
                 ' order of the assignments below, and fewer fields throw.
-                classplanlama.KofreKesit = GetKofreKesitLabel.Tag
+                classplanlama.KofreKesit = KofreKesitLabel.Tag
 
                 classplanlama.KofreGuc = cable_length
 
@@ -115,8 +115,8 @@ Partial Public Class DirekProperty
                 ' A failing conversion leaves this block silently. Fields assigned before it keep
                 ' their new values, later ones keep their old values, and the save continues.
                 Try
-                    classplanlama.secilenSembolProp.TrafoGerilim1 = GetComboTrafoGerilim.Text
-                    classplanlama.secilenSembolProp.TrafoGerilim2 = GetComboTrafoGerilim2.Text
+                    classplanlama.secilenSembolProp.TrafoGerilim1 = ComboTrafoGerilim.Text
+                    classplanlama.secilenSembolProp.TrafoGerilim2 = ComboTrafoGerilim2.Text
                     classplanlama.secilenSembolProp.TrafoGucu = TrafoPowerCombo.Text
                     ' For a primary voltage of 380 or 154, the power is stored as 0 whatever the
                     ' combo shows.
@@ -124,12 +124,12 @@ Partial Public Class DirekProperty
                         classplanlama.secilenSembolProp.TrafoGucu = 0
                     End If
 
-                    classplanlama.secilenSembolProp.TrafoCinsi = GetComboTrafoCinsi.Text
+                    classplanlama.secilenSembolProp.TrafoCinsi = ComboTrafoCinsi.Text
                     classplanlama.secilenSembolProp.TrafoBaglantiGrubu = ConnectionGroupCombo.Text
                     classplanlama.secilenSembolProp.TrafoSargiTipi = TrafoWindingTypeCombo.Text
-                    classplanlama.secilenSembolProp.TrafoUk = GetTextTrafoUk.Text
-                    classplanlama.secilenSembolProp.TrafoUkr = GetTextTrafoUr.Text
-                    classplanlama.secilenSembolProp.TrafoPk = GetComboBoxTrafoPk.Text
+                    classplanlama.secilenSembolProp.TrafoUk = TextTrafoUk.Text
+                    classplanlama.secilenSembolProp.TrafoUkr = TextTrafoUr.Text
+                    classplanlama.secilenSembolProp.TrafoPk = ComboBoxTrafoPk.Text
                     ' The default is written into the control itself, not just the stored value,
                     ' so the dialog shows what was saved.
                     If ConnectedLoadTextBox.Text = Localization.UiStrings.Bx() Then
@@ -145,19 +145,19 @@ Partial Public Class DirekProperty
                         PowerFactorTextBox.Text = Localization.UiStrings.amW()
                     End If
                     classplanlama.secilenSembolProp.TrafoCosq = CDbl(PowerFactorTextBox.Text)
-                    If GetTextTrafoDiversite.Text = Localization.UiStrings.Bx() Then
-                        GetTextTrafoDiversite.Text = Localization.UiStrings.nI()
+                    If TextTrafoDiversite.Text = Localization.UiStrings.Bx() Then
+                        TextTrafoDiversite.Text = Localization.UiStrings.nI()
                     End If
                     ' A diversity entry equal to FE is also replaced by the default before
                     ' conversion.
-                    If GetTextTrafoDiversite.Text = Localization.UiStrings.FE() Then
-                        GetTextTrafoDiversite.Text = Localization.UiStrings.nI()
+                    If TextTrafoDiversite.Text = Localization.UiStrings.FE() Then
+                        TextTrafoDiversite.Text = Localization.UiStrings.nI()
                     End If
-                    classplanlama.secilenSembolProp.TrafoDiversite = CDbl(GetTextTrafoDiversite.Text)
-                    If GetComboimalyili.Text = Localization.UiStrings.Bx() Then
-                        GetComboimalyili.Text = Localization.UiStrings.aja()
+                    classplanlama.secilenSembolProp.TrafoDiversite = CDbl(TextTrafoDiversite.Text)
+                    If Comboimalyili.Text = Localization.UiStrings.Bx() Then
+                        Comboimalyili.Text = Localization.UiStrings.aja()
                     End If
-                    classplanlama.secilenSembolProp.TrafoimalYili = CInt(GetComboimalyili.Text)
+                    classplanlama.secilenSembolProp.TrafoimalYili = CInt(Comboimalyili.Text)
                 Catch ex As Exception
 
                 End Try
@@ -170,9 +170,9 @@ Partial Public Class DirekProperty
                 ' The voltage is taken from the combo only when the symbol has none. The second
                 ' voltage is reset in the control only and is not stored here.
                 If classplanlama.secilenSembolProp.TrafoGerilim1 = Localization.UiStrings.Bx Then
-                    classplanlama.secilenSembolProp.TrafoGerilim1 = GetComboTrafoGerilim.Text
+                    classplanlama.secilenSembolProp.TrafoGerilim1 = ComboTrafoGerilim.Text
                 End If
-                GetComboTrafoGerilim2.Text = Localization.UiStrings.aMI()
+                ComboTrafoGerilim2.Text = Localization.UiStrings.aMI()
 
                 If classplanlama.secilenSembolProp.GenelDirekTipi = Localization.UiStrings.et Then
                     ' The first two characters of the pole kind choose the power table below.
@@ -260,12 +260,12 @@ Partial Public Class DirekProperty
                 ' reaches the symbol only through the combo text.
                 classplanlama.secilenSembolProp.TrafoGucu = CDbl(TrafoPowerCombo.Text)
 
-                classplanlama.secilenSembolProp.TrafoCinsi = GetComboTrafoCinsi.Text
+                classplanlama.secilenSembolProp.TrafoCinsi = ComboTrafoCinsi.Text
                 classplanlama.secilenSembolProp.TrafoBaglantiGrubu = ConnectionGroupCombo.Text
                 classplanlama.secilenSembolProp.TrafoSargiTipi = TrafoWindingTypeCombo.Text
-                classplanlama.secilenSembolProp.TrafoUk = GetTextTrafoUk.Text
-                classplanlama.secilenSembolProp.TrafoUkr = GetTextTrafoUr.Text
-                classplanlama.secilenSembolProp.TrafoPk = GetComboBoxTrafoPk.Text
+                classplanlama.secilenSembolProp.TrafoUk = TextTrafoUk.Text
+                classplanlama.secilenSembolProp.TrafoUkr = TextTrafoUr.Text
+                classplanlama.secilenSembolProp.TrafoPk = ComboBoxTrafoPk.Text
                 If ConnectedLoadTextBox.Text = Localization.UiStrings.Bx() Then
                     ConnectedLoadTextBox.Text = Localization.UiStrings.fB()
                 End If
@@ -278,17 +278,17 @@ Partial Public Class DirekProperty
                     PowerFactorTextBox.Text = Localization.UiStrings.amW()
                 End If
                 classplanlama.secilenSembolProp.TrafoCosq = CDbl(PowerFactorTextBox.Text)
-                If GetTextTrafoDiversite.Text = Localization.UiStrings.Bx() Then
-                    GetTextTrafoDiversite.Text = Localization.UiStrings.nI()
+                If TextTrafoDiversite.Text = Localization.UiStrings.Bx() Then
+                    TextTrafoDiversite.Text = Localization.UiStrings.nI()
                 End If
-                If GetTextTrafoDiversite.Text = Localization.UiStrings.FE() Then
-                    GetTextTrafoDiversite.Text = Localization.UiStrings.nI()
+                If TextTrafoDiversite.Text = Localization.UiStrings.FE() Then
+                    TextTrafoDiversite.Text = Localization.UiStrings.nI()
                 End If
-                classplanlama.secilenSembolProp.TrafoDiversite = CDbl(GetTextTrafoDiversite.Text)
-                If GetComboimalyili.Text = Localization.UiStrings.Bx() Then
-                    GetComboimalyili.Text = Localization.UiStrings.aja()
+                classplanlama.secilenSembolProp.TrafoDiversite = CDbl(TextTrafoDiversite.Text)
+                If Comboimalyili.Text = Localization.UiStrings.Bx() Then
+                    Comboimalyili.Text = Localization.UiStrings.aja()
                 End If
-                classplanlama.secilenSembolProp.TrafoimalYili = CInt(GetComboimalyili.Text)
+                classplanlama.secilenSembolProp.TrafoimalYili = CInt(Comboimalyili.Text)
 
         End Select
 

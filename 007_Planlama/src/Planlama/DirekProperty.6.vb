@@ -13,33 +13,33 @@ Partial Class DirekProperty
         If Not MainTabControl().TabPages.Contains(TrafoTab()) Then
             MainTabControl().TabPages.Add(TrafoTab())
         End If
-        If Not MainTabControl().TabPages.Contains(GetTabSalt()) Then
-            MainTabControl().TabPages.Add(GetTabSalt())
+        If Not MainTabControl().TabPages.Contains(TabSalt) Then
+            MainTabControl().TabPages.Add(TabSalt)
         End If
         ' The reset runs before the symbol's stored voltages are written back, so those stored
         ' values are what the power list is chosen from.
         tr_gerilim_reset()
         TechnicalGroup().Visible = True
         LoadGroup().Visible = True
-        GetLabelSk().Visible = False
-        GetTextBoxSk().Visible = False
+        LabelSK.Visible = False
+        TextBoxSK.Visible = False
 
-        GetLabelTeias().Visible = False
-        GetTextTeias().Visible = False
+        LabelTeias.Visible = False
+        TextTeias.Visible = False
 
         TrafoPowerCombo().Visible = True
         TrafoPowerLabel().Visible = True
 
-        GetComboTrafoGerilim().Visible = True
-        GetComboTrafoGerilim2().Visible = True
+        ComboTrafoGerilim.Visible = True
+        ComboTrafoGerilim2.Visible = True
 
-        GetComboTrafoGerilim().Text = classplanlama.secilenSembolProp.TrafoGerilim1
-        GetComboTrafoGerilim2().Text = classplanlama.secilenSembolProp.TrafoGerilim2
+        ComboTrafoGerilim.Text = classplanlama.secilenSembolProp.TrafoGerilim1
+        ComboTrafoGerilim2.Text = classplanlama.secilenSembolProp.TrafoGerilim2
 
-        GetComboTrafoCinsi().Items.Clear()
-        GetComboTrafoCinsi().Items.Add(Localization.UiStrings.TrafoType())
+        ComboTrafoCinsi.Items.Clear()
+        ComboTrafoCinsi.Items.Add(Localization.UiStrings.TrafoType())
         ' The type list always holds exactly one entry, so index 0 is always valid here.
-        GetComboTrafoCinsi().SelectedIndex = 0
+        ComboTrafoCinsi.SelectedIndex = 0
 
         ' This default text stands only if no branch below rebuilds the list. The numeric branch
         ' replaces it with 500 through SelectedIndex.
@@ -47,9 +47,9 @@ Partial Class DirekProperty
 
         ' The match is on the displayed text. A stored voltage that is not one of these localized
         ' strings leaves the power list's items untouched.
-        Select Case GetComboTrafoGerilim().Text
+        Select Case ComboTrafoGerilim.Text
             Case Localization.UiStrings.PrimaryVoltage()
-                Select Case GetComboTrafoGerilim2().Text
+                Select Case ComboTrafoGerilim2.Text
                     Case Localization.UiStrings.SecondaryVoltage1(), Localization.UiStrings.SecondaryVoltage2(), Localization.UiStrings.SecondaryVoltage3()
                         ' Clearing first keeps repeated calls from appending a second copy of the
                         ' list.
@@ -107,11 +107,11 @@ Partial Class DirekProperty
 
         TechnicalGroup().Visible = True
         LoadGroup().Visible = True
-        GetLabelSk().Visible = False
-        GetTextBoxSk().Visible = False
+        LabelSK.Visible = False
+        TextBoxSK.Visible = False
 
-        GetLabelTeias().Visible = False
-        GetTextTeias().Visible = False
+        LabelTeias.Visible = False
+        TextTeias.Visible = False
 
         TrafoPowerCombo().Visible = True
         TrafoPowerLabel().Visible = True
@@ -122,8 +122,8 @@ Partial Class DirekProperty
     ''' and Teias fields instead of the technical, load and power controls.
     ''' </summary>
     Sub trdoldurIM()
-        If MainTabControl().TabPages.Contains(GetTabSalt()) Then
-            MainTabControl().TabPages.Remove(GetTabSalt())
+        If MainTabControl().TabPages.Contains(TabSalt) Then
+            MainTabControl().TabPages.Remove(TabSalt)
         End If
         If Not MainTabControl().TabPages.Contains(TrafoTab()) Then
             MainTabControl().TabPages.Add(TrafoTab())
@@ -131,14 +131,14 @@ Partial Class DirekProperty
         tr_gerilim_reset()
 
 #Region "TRAFO GERİLİM SET"
-        GetComboTrafoGerilim().Text = classplanlama.secilenSembolProp.TrafoGerilim1
-        GetComboTrafoGerilim2().Text = classplanlama.secilenSembolProp.TrafoGerilim2
+        ComboTrafoGerilim.Text = classplanlama.secilenSembolProp.TrafoGerilim1
+        ComboTrafoGerilim2.Text = classplanlama.secilenSembolProp.TrafoGerilim2
 
         ' There is no fallback list here. Other voltage pairs keep whatever items the power list
         ' already had.
-        Select Case GetComboTrafoGerilim().Text
+        Select Case ComboTrafoGerilim.Text
             Case Localization.UiStrings.PrimaryVoltage()
-                Select Case GetComboTrafoGerilim2().Text
+                Select Case ComboTrafoGerilim2.Text
                     Case Localization.UiStrings.SecondaryVoltage1(), Localization.UiStrings.SecondaryVoltage2(), Localization.UiStrings.SecondaryVoltage3()
                         TrafoPowerCombo().Items.Clear()
                         TrafoPowerCombo().Items.Add(500)
@@ -168,11 +168,11 @@ Partial Class DirekProperty
 
         TechnicalGroup().Visible = False
         LoadGroup().Visible = False
-        GetLabelSk().Visible = True
-        GetTextBoxSk().Visible = True
+        LabelSK.Visible = True
+        TextBoxSK.Visible = True
 
-        GetLabelTeias().Visible = True
-        GetTextTeias().Visible = True
+        LabelTeias.Visible = True
+        TextTeias.Visible = True
 
         ' The power list is still rebuilt above while hidden, so a stored choice stays consistent
         ' if the window switches back.

@@ -15,11 +15,11 @@ Partial Public Class DirekProperty
         islemyapma = True
         ' Every optional control is hidden first, and each branch shows again only the ones it
         ' needs.
-        GetCheckKonsol.Visible = False
-        GetCheckOgKonsol.Visible = False
-        GetGroupBox5.Visible = False
+        CheckKonsol.Visible = False
+        CheckOgKonsol.Visible = False
+        GroupBox5.Visible = False
         LengthCombo.Items.Clear()
-        GetGroupMuf.Visible = False
+        GroupMuf.Visible = False
         ' The text is converted to Integer implicitly, so a non-numeric region throws
         ' InvalidCastException before anything is filled. Regions above 3 are treated as 3, so
         ' catalogue rows tagged with a region above 3 never match the filters below.
@@ -34,8 +34,8 @@ Partial Public Class DirekProperty
             Case Localization.UiStrings.gI
                 Select Case DirekKindCombo.Text
                     Case Localization.UiStrings.gk
-                        GetCheckKonsol.Visible = True
-                        GetCheckOgKonsol.Visible = False
+                        CheckKonsol.Visible = True
+                        CheckOgKonsol.Visible = False
                         ' Lengths are counted in hundredths so that integer steps of 50 and 100
                         ' can be used, and each is shown as dBoy / 100. For example, dbm = 10 and
                         ' dBoy = 250 give "10" & FD & "2.5". The decimal separator follows the
@@ -109,7 +109,7 @@ Partial Public Class DirekProperty
                             End Select
                         Next
                     Case Localization.UiStrings.JJ
-                        GetGroupBox5.Visible = True
+                        GroupBox5.Visible = True
                         Select Case DirekTipCombo.Text
                             Case Localization.UiStrings.gI
                                 ' The prebuilt list is appended as it stands, with no region
@@ -133,7 +133,7 @@ Partial Public Class DirekProperty
                                 Next
                         End Select
                     Case Localization.UiStrings.jK
-                        GetGroupBox5.Visible = True
+                        GroupBox5.Visible = True
                         Select Case DirekTipCombo.Text
                             Case Localization.UiStrings.gI
                                 LengthCombo.Items.AddRange(Direk_travers_tipleri.ag_galvaniz_direklist)
@@ -159,9 +159,9 @@ Partial Public Class DirekProperty
                 Select Case DirekKindCombo.Text
                     Case Localization.UiStrings.gk
                         ' Both bracket options are shown for this voltage, where the gI branch
-                        ' shows only GetCheckKonsol.
-                        GetCheckKonsol.Visible = True
-                        GetCheckOgKonsol.Visible = True
+                        ' shows only CheckKonsol.
+                        CheckKonsol.Visible = True
+                        CheckOgKonsol.Visible = True
                         For dbm As Integer = 10 To 25
                             Select Case dbm
                                 Case 9
@@ -219,7 +219,7 @@ Partial Public Class DirekProperty
                             End Select
                         Next
                     Case Localization.UiStrings.JJ
-                        GetGroupBox5.Visible = True
+                        GroupBox5.Visible = True
                         Select Case DirekTipCombo.Text
                             Case Localization.UiStrings.gi
                                 ' A row is kept when it applies to all regions (Bolge = 0) or to
@@ -239,7 +239,7 @@ Partial Public Class DirekProperty
                                 Next
                         End Select
                     Case Localization.UiStrings.jK
-                        GetGroupBox5.Visible = True
+                        GroupBox5.Visible = True
                         Select Case DirekTipCombo.Text
                             Case Localization.UiStrings.gi
                                 For Each dr As Direk_travers_tipleri.DirekTipleri In Direk_travers_tipleri.DemirdirekTipleriCollection
@@ -471,7 +471,7 @@ Partial Public Class DirekProperty
             Case Localization.UiStrings.et
                 ' The cable allowance group is hidden for every kind and shown again only in the
                 ' QA case.
-                GetGroupBoxKabloPayi.Visible = False
+                GroupBoxKabloPayi.Visible = False
                 LengthCombo.Items.Clear()
                 If SecilenBirimFiyatKitabi.Datalar <> Localization.UiStrings.Ck Then
                     Dim yayilan As Integer = 0
@@ -803,8 +803,8 @@ Partial Public Class DirekProperty
                             LengthCombo.Items.Add(Localization.UiStrings.aqA)
                             LengthCombo.Items.Add(Localization.UiStrings.aqa)
                             ' The group is placed at a fixed point on the form for this kind.
-                            GetGroupBoxKabloPayi.Visible = True : GetGroupBoxKabloPayi.Location = New Point(5, 140)
-                            GetGroupBoxKabloPayi.Text = Localization.UiStrings.aqB
+                            GroupBoxKabloPayi.Visible = True : GroupBoxKabloPayi.Location = New Point(5, 140)
+                            GroupBoxKabloPayi.Text = Localization.UiStrings.aqB
                         Case Localization.UiStrings.Qa
                             LengthCombo.Items.Add(Localization.UiStrings.aqb)
                             LengthCombo.Items.Add(Localization.UiStrings.aqC)

@@ -16,12 +16,12 @@ Partial Public Class DirekProperty
 
         Select Case direkTipiAdi
             Case UiStrings.PoleKindSeries()
-                GetGroupMuf.Visible = True
+                GroupMuf.Visible = True
 
-                If GetCheckMuf.Checked Then
-                    GetGroupMuf.Height = 90
+                If CheckMuf.Checked Then
+                    GroupMuf.Height = 90
                 Else
-                    GetGroupMuf.Height = 39
+                    GroupMuf.Height = 39
                 End If
 
                 For i = 10 To 25
@@ -112,7 +112,7 @@ Partial Public Class DirekProperty
                     For Each direkTipi In Direk_travers_tipleri.DemirdirekTipleriCollection
                         ' Types with region 0 are offered for every ice-load region; other types
                         ' must match the selected region exactly.
-                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = GetComboBoxBuzYukuBolge.Text Then
+                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = ComboBoxBuzYukuBolge.Text Then
                             If direkTipi.Gerilim = UiStrings.TipFirst() And direkTipi.Tipi = UiStrings.PoleKindLatticeA() Then
                                 If direkTipi.poz.Contains(UiStrings.PositionCodeA()) Then
                                     If Not LengthCombo.Items.Contains(direkTipi.ADI) Then
@@ -125,7 +125,7 @@ Partial Public Class DirekProperty
                 End If
                 If DirekTipCombo.Text = UiStrings.TipSecond() Then
                     For Each direkTipi In Direk_travers_tipleri.DemirdirekTipleriCollection
-                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = GetComboBoxBuzYukuBolge.Text Then
+                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = ComboBoxBuzYukuBolge.Text Then
                             If direkTipi.Gerilim = UiStrings.TipFirst() And direkTipi.Tipi = UiStrings.PoleKindLatticeA() Then
                                 If direkTipi.poz.Contains(UiStrings.PositionCodeA()) Then
                                     ' The second tip uses the same filter as the first, but it
@@ -141,7 +141,7 @@ Partial Public Class DirekProperty
             Case UiStrings.PoleKindLatticeB()
                 If DirekTipCombo.Text = UiStrings.TipFirst() Then
                     For Each direkTipi In Direk_travers_tipleri.DemirdirekTipleriCollection
-                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = GetComboBoxBuzYukuBolge.Text Then
+                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = ComboBoxBuzYukuBolge.Text Then
                             If direkTipi.Gerilim = UiStrings.TipFirst() And direkTipi.Tipi = UiStrings.PoleKindLatticeB() Then
                                 ' For the first tip, position code A or B is accepted. For the
                                 ' second tip only B is accepted, and the excluded names are
@@ -158,7 +158,7 @@ Partial Public Class DirekProperty
 
                 If DirekTipCombo.Text = UiStrings.TipSecond() Then
                     For Each direkTipi In Direk_travers_tipleri.DemirdirekTipleriCollection
-                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = GetComboBoxBuzYukuBolge.Text Then
+                        If direkTipi.Bolge = 0 Or direkTipi.Bolge = ComboBoxBuzYukuBolge.Text Then
                             If direkTipi.Gerilim = UiStrings.TipFirst() And direkTipi.Tipi = UiStrings.PoleKindLatticeB() Then
                                 If direkTipi.poz.Contains(UiStrings.PositionCodeB()) Then
                                     If Not LengthCombo.Items.Contains(direkTipi.ADI) And direkTipi.ADI.Contains(UiStrings.RequiredNamePart()) And Not direkTipi.ADI.Contains(UiStrings.ExcludedNameA()) And Not direkTipi.ADI.Contains(UiStrings.ExcludedNameB()) Then
@@ -282,28 +282,28 @@ Partial Public Class DirekProperty
         ' The picture is reset before the checks, so a type without a picture key leaves it
         ' hidden. The first key found in the text wins, so key order matters when a name contains
         ' more than one.
-        GetPicturePano.Visible = False
-        GetPicturePano.Height = 70
-        GetPicturePano.BackgroundImage = Nothing
+        PicturePano.Visible = False
+        PicturePano.Height = 70
+        PicturePano.BackgroundImage = Nothing
 
         If LengthCombo.Text.Contains(UiStrings.PictureKey1()) Then
-            GetPicturePano.SizeMode = PictureBoxSizeMode.StretchImage
-            GetPicturePano.Image = App.Symbols.ResourceAccessor.Image131()
-            GetPicturePano.Visible = True
+            PicturePano.SizeMode = PictureBoxSizeMode.StretchImage
+            PicturePano.Image = App.Symbols.ResourceAccessor.Image131()
+            PicturePano.Visible = True
 
         ElseIf LengthCombo.Text.Contains(UiStrings.PictureKey2()) Then
-            GetPicturePano.SizeMode = PictureBoxSizeMode.StretchImage
-            GetPicturePano.Image = App.Symbols.ResourceAccessor.Image132()
-            GetPicturePano.Visible = True
+            PicturePano.SizeMode = PictureBoxSizeMode.StretchImage
+            PicturePano.Image = App.Symbols.ResourceAccessor.Image132()
+            PicturePano.Visible = True
 
         ElseIf LengthCombo.Text.Contains(UiStrings.PictureKey3()) Then
-            GetPicturePano.SizeMode = PictureBoxSizeMode.StretchImage
-            GetPicturePano.Image = App.Symbols.ResourceAccessor.Image133()
-            GetPicturePano.Visible = True
+            PicturePano.SizeMode = PictureBoxSizeMode.StretchImage
+            PicturePano.Image = App.Symbols.ResourceAccessor.Image133()
+            PicturePano.Visible = True
         ElseIf LengthCombo.Text.Contains(UiStrings.PictureKey4()) Then
-            GetPicturePano.SizeMode = PictureBoxSizeMode.StretchImage
-            GetPicturePano.Image = App.Symbols.ResourceAccessor.Image134()
-            GetPicturePano.Visible = True
+            PicturePano.SizeMode = PictureBoxSizeMode.StretchImage
+            PicturePano.Image = App.Symbols.ResourceAccessor.Image134()
+            PicturePano.Visible = True
         End If
 
     End Sub
@@ -395,19 +395,19 @@ Partial Public Class DirekProperty
 
             TechnicalGroup.Visible = False
             LoadGroup.Visible = False
-            GetLabel15.Visible = False
-            GetLabel5.Visible = False
-            GetComboTrafoGerilim.Visible = False
-            GetComboTrafoGerilim2.Visible = False
+            Label15.Visible = False
+            Label5.Visible = False
+            ComboTrafoGerilim.Visible = False
+            ComboTrafoGerilim2.Visible = False
 
             Exit Sub
 
         End If
 
-        GetLabel15.Visible = True
-        GetLabel5.Visible = True
-        GetComboTrafoGerilim.Visible = True
-        GetComboTrafoGerilim2.Visible = True
+        Label15.Visible = True
+        Label5.Visible = True
+        ComboTrafoGerilim.Visible = True
+        ComboTrafoGerilim2.Visible = True
 
         ' For these two powers the groups are not shown here; they keep whatever visibility they
         ' already had.
@@ -418,9 +418,9 @@ Partial Public Class DirekProperty
 
         tr_sigorta_sec_guce_gore()
 
-        GetComboBox23.Text = UiStrings.HeightCase4()
+        ComboBox23.Text = UiStrings.HeightCase4()
 
-        If Not GetComboTrafoGerilim2.Text = UiStrings.SpecialVoltageText() Then
+        If Not ComboTrafoGerilim2.Text = UiStrings.SpecialVoltageText() Then
 
             ' Columns used here: 0 is the upper power limit of the row, 1 goes to Uk, 2 to Pk and
             ' 5 to Ur. Columns 3 and 4 are not read. Rows must stay in ascending power order
@@ -446,9 +446,9 @@ Partial Public Class DirekProperty
             For m = 0 To UBound(trVal25_si)
 
                 If Val(TrafoPowerCombo.Text) <= trVal25_si(m, 0) Then
-                    GetComboBoxTrafoPk.Text = trVal25_si(m, 2).ToString
-                    GetTextTrafoUk.Text = trVal25_si(m, 1).ToString
-                    GetTextTrafoUr.Text = trVal25_si(m, 5).ToString
+                    ComboBoxTrafoPk.Text = trVal25_si(m, 2).ToString
+                    TextTrafoUk.Text = trVal25_si(m, 1).ToString
+                    TextTrafoUr.Text = trVal25_si(m, 5).ToString
                     Exit For
                 End If
 
@@ -461,26 +461,26 @@ Partial Public Class DirekProperty
         End If
 
 
-        If GetComboTrafoGerilim2.Text = UiStrings.SpecialVoltageText() Then
+        If ComboTrafoGerilim2.Text = UiStrings.SpecialVoltageText() Then
             ConnectionGroupCombo.Text = UiStrings.SpecialConnectionGroup()
-            If GetComboTrafoGerilim.Text = UiStrings.SpecialPhaseCount() Then
+            If ComboTrafoGerilim.Text = UiStrings.SpecialPhaseCount() Then
                 ' The 36 kV and 15 kV tables use column 1 for Pk, column 4 for Uk and column 6 for
                 ' Ur, not the column order of the table above. They also need ascending power in
                 ' column 0.
                 For m = 0 To UBound(trafo_36_kv)
                     If Val(TrafoPowerCombo.Text) <= trafo_36_kv(m, 0) Then
-                        GetComboBoxTrafoPk.Text = trafo_36_kv(m, 1)
-                        GetTextTrafoUk.Text = trafo_36_kv(m, 4)
-                        GetTextTrafoUr.Text = trafo_36_kv(m, 6)
+                        ComboBoxTrafoPk.Text = trafo_36_kv(m, 1)
+                        TextTrafoUk.Text = trafo_36_kv(m, 4)
+                        TextTrafoUr.Text = trafo_36_kv(m, 6)
                         Exit For
                     End If
                 Next
             Else
                 For m = 0 To UBound(trafo_15_kv)
                     If Val(TrafoPowerCombo.Text) <= Val(trafo_15_kv(m, 0)) Then
-                        GetComboBoxTrafoPk.Text = trafo_15_kv(m, 1)
-                        GetTextTrafoUk.Text = trafo_15_kv(m, 4)
-                        GetTextTrafoUr.Text = trafo_15_kv(m, 6)
+                        ComboBoxTrafoPk.Text = trafo_15_kv(m, 1)
+                        TextTrafoUk.Text = trafo_15_kv(m, 4)
+                        TextTrafoUr.Text = trafo_15_kv(m, 6)
                         Exit For
                     End If
                 Next
@@ -527,14 +527,14 @@ Partial Public Class DirekProperty
                 trAkım = UiStrings.FuseRating13()
         End Select
 
-        If GetComboBox24.Text = UiStrings.EmptyText() Then
-            GetComboBox24.Text = UiStrings.FuseRatingPrefix() & trAkım
+        If ComboBox24.Text = UiStrings.EmptyText() Then
+            ComboBox24.Text = UiStrings.FuseRatingPrefix() & trAkım
         End If
 
         ' The fuse text must contain an "x", because index 1 of the split is read; with no "x"
         ' this line throws. An empty field is filled from the table first, so it gets the prefix
         ' before the split.
-        Dim carpimkısmı = GetComboBox24.Text.Split("x"c)(1)
+        Dim carpimkısmı = ComboBox24.Text.Split("x"c)(1)
 
         ' An existing rating is only ever raised, never lowered. If the part after "x" evaluates
         ' to 40 and the power table gives 25, 40 is kept and written back.
@@ -542,7 +542,7 @@ Partial Public Class DirekProperty
             trAkım = carpimkısmı
         End If
 
-        GetComboBox24.Text = UiStrings.FuseRatingPrefix() & trAkım
+        ComboBox24.Text = UiStrings.FuseRatingPrefix() & trAkım
 
     End Sub
 
@@ -587,7 +587,7 @@ Partial Public Class DirekProperty
 
     Private Sub OnTrafoDiversityChanged(sender As Object, e As EventArgs)
 
-        secilenSembolProp.TrafoDiversite = GetTextTrafoDiversite.Text
+        secilenSembolProp.TrafoDiversite = TextTrafoDiversite.Text
 
     End Sub
 
@@ -595,36 +595,36 @@ Partial Public Class DirekProperty
 
         App.Symbols.EntityExporter.SetPoleFlag(DirekOzellikFlag.direk_dayanimlisec, PotansPresentCheck.Checked)
 
-        GetLabel27.Visible = False
-        GetLabel28.Visible = False
-        GetComboPotansBoyu.Visible = False
-        GetComboPotansIlaveYuk.Visible = False
+        Label27.Visible = False
+        Label28.Visible = False
+        ComboPotansBoyu.Visible = False
+        ComboPotansIlaveYuk.Visible = False
 
         If PotansPresentCheck.Checked Then
             TraversPresentCheck.Visible = False
             ' The console boxes are unchecked before they are hidden, so a hidden box cannot stay
             ' checked while the pole set is active.
-            GetCheckKonsol.Checked = False
-            GetCheckOgKonsol.Checked = False
-            GetCheckKonsol.Visible = False
-            GetCheckOgKonsol.Visible = False
-            GetLabel27.Visible = True
-            GetLabel28.Visible = True
-            GetComboPotansBoyu.Visible = True
-            GetComboPotansIlaveYuk.Visible = True
-            GetComboPotansBoyu.Enabled = True
-            GetComboPotansIlaveYuk.Enabled = True
-            GetComboPotansBoyu.Items.Clear()
+            CheckKonsol.Checked = False
+            CheckOgKonsol.Checked = False
+            CheckKonsol.Visible = False
+            CheckOgKonsol.Visible = False
+            Label27.Visible = True
+            Label28.Visible = True
+            ComboPotansBoyu.Visible = True
+            ComboPotansIlaveYuk.Visible = True
+            ComboPotansBoyu.Enabled = True
+            ComboPotansIlaveYuk.Enabled = True
+            ComboPotansBoyu.Items.Clear()
             ' The available lengths are fixed at 50, 100, 150 and 200, and the first one is
             ' preselected.
-            GetComboPotansBoyu.Items.AddRange({50, 100, 150, 200})
-            GetComboPotansBoyu.SelectedIndex = 0
-            GetComboPotansBoyu.SelectedIndex = 0
-            GetComboPotansIlaveYuk.SelectedIndex = 0
+            ComboPotansBoyu.Items.AddRange({50, 100, 150, 200})
+            ComboPotansBoyu.SelectedIndex = 0
+            ComboPotansBoyu.SelectedIndex = 0
+            ComboPotansIlaveYuk.SelectedIndex = 0
             PotansTipiYaz()
         Else
-            GetComboPotansBoyu.Enabled = False
-            GetComboPotansIlaveYuk.Enabled = False
+            ComboPotansBoyu.Enabled = False
+            ComboPotansIlaveYuk.Enabled = False
 
             ' When the pole set is removed, the bracket check comes back only for the first tip.
             ' The console boxes come back only for the series kind, and the MV console only for
@@ -633,10 +633,10 @@ Partial Public Class DirekProperty
                 TraversPresentCheck.Visible = True
             End If
             If DirekKindCombo.Text = UiStrings.PoleKindSeries() Then
-                GetCheckKonsol.Visible = True
+                CheckKonsol.Visible = True
 
                 If DirekTipCombo.Text = UiStrings.TipFirst() Then
-                    GetCheckOgKonsol.Visible = True
+                    CheckOgKonsol.Visible = True
                 End If
             End If
 

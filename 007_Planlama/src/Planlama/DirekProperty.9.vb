@@ -130,13 +130,13 @@ Namespace Planlama
                 Dim MLZMIKTARI As Double = CDbl(bilgi.Split("|")(2))
                 ' The status combo defaults to its first entry so column 4 always gets a valid
                 ' index. This also changes the visible selection.
-                If GetComboMalzTesisDurumu.SelectedIndex = -1 Then GetComboMalzTesisDurumu.SelectedIndex = 0
+                If ComboMalzTesisDurumu.SelectedIndex = -1 Then ComboMalzTesisDurumu.SelectedIndex = 0
                 yenilevvi.SubItems.Add(ADI)
                 yenilevvi.SubItems.Add(FIYAT)
                 yenilevvi.SubItems.Add(MLZMIKTARI)
                 ' Columns are 1 name, 2 price, 3 quantity and 4 status index. The merge below
                 ' relies on this order.
-                yenilevvi.SubItems.Add(GetComboMalzTesisDurumu.SelectedIndex)
+                yenilevvi.SubItems.Add(ComboMalzTesisDurumu.SelectedIndex)
 
 
 
@@ -250,7 +250,7 @@ Namespace Planlama
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeHesapcincisi)
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeFiyati)
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeMiktari)
-                                yenilistviitemm.SubItems.Add(GetComboMalzTesisDurumu.SelectedIndex)
+                                yenilistviitemm.SubItems.Add(ComboMalzTesisDurumu.SelectedIndex)
 
 
                                 Dim malzememiktariHali As Double = yapacakmalzemeMiktari

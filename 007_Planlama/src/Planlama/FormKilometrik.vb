@@ -183,8 +183,8 @@ Public Class FormKilometrik
 
             MalzemeAttributeList.Clear()
             MalzemeAttributeList.Add(dyn_ktgslm & TreeView1.SelectedNode.Parent.Text & GnlAyrc & TreeView1.SelectedNode.Text & TabKarakterSYRLAMA & OGdepth & TabKarakterSYRLAMA & OGwidth)
-            tesistipi = HesaplaTipi.YeniTesis
-            aktif_iletkenbilgi.ComboTesisDurumu = HesaplaTipi.YeniTesis
+            tesistipi = HesaplaTipi.MalzemeMontaj
+            aktif_iletkenbilgi.ComboTesisDurumu = HesaplaTipi.MalzemeMontaj
             Me.Close()
         Catch ex As Exception
 
@@ -209,7 +209,7 @@ Public Class FormKilometrik
         MalzemeAttributeList.Clear()
         Dim formilet As New Formiletken
         formilet.secilenpozno = PznSglm
-        formilet.tesistipi = HesaplaTipi.YeniTesis
+        formilet.tesistipi = HesaplaTipi.MalzemeMontaj
         formilet.ShowDialog()
         Dim OGkelimeler() As String = {KhmBRKLYRDzn}
         For Each OGString As String In MalzemeAttributeList
@@ -224,7 +224,7 @@ Public Class FormKilometrik
         End If
         MalzemeAttributeList.Clear()
         MalzemeAttributeList.Add("MLZMOZN" & OGkelimeler(0) & GnlAyrc & OGkelimeler(1) & GnlAyrc & OGkelimeler(2))
-        tesistipi = HesaplaTipi.YeniTesis
+        tesistipi = HesaplaTipi.MalzemeMontaj
         aktif_iletkenbilgi.ComboIletkenTertibi = OGkelimeler(1)
         DocumentHost.ActiveDoc1.SendCommand("SSPARS 802" & vbCr)
         DocumentHost.ActiveDoc1.StandartKirilimTipi = EntityType.vEntTypeMalz_kesme

@@ -256,7 +256,7 @@ Public Class FormYeralti
         kesitbilgi.ComboDevreAdedi_ = CInt(devre_adedi)
         kesitbilgi.ComboKabloAdedi = CInt(kablo_adedi)
         kesitbilgi.ComboGerilim = ComboGerilim.SelectedIndex
-        kesitbilgi.ComboTesisDurumu = ObjLib.HesaplaTipi.Yeni
+        kesitbilgi.ComboTesisDurumu = ObjLib.HesaplaTipi.MalzemeMontaj
         kesitbilgi.ComboIletkenTertibi = ComboIletkenTertibi.Text
         kesitbilgi.ComboKabloTipi = ComboKabloTipi.Text
         kesitbilgi.ComboSebekeTuru = ComboSebekeTuru.Text

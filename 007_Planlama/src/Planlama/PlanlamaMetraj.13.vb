@@ -13,20 +13,20 @@ Partial Public Class PlanlamaMetraj
     ''' picks the unit label, either from the fixed code rules or from the selected price book.
     ''' </summary>
     Private Sub OnTreeNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
-        GetToolStripStatusLabel1().Text = Localization.UiStrings.Bx()
-        If e.Node.Tag <> Localization.UiStrings.Bx() Then GetToolStripStatusLabel1().Text = e.Node.Text & Localization.UiStrings.GA() & e.Node.Tag
+        ToolStripStatusLabel1.Text = Localization.UiStrings.Bx()
+        If e.Node.Tag <> Localization.UiStrings.Bx() Then ToolStripStatusLabel1.Text = e.Node.Text & Localization.UiStrings.GA() & e.Node.Tag
 
         ' Everything is disabled first, so a node that exits early through label 10 leaves the
         ' inputs off.
-        GetButtonEkle().Enabled = False
-        GetLabelMetrajMiktar().Text = Localization.UiStrings.Bx()
-        GetTextBoxMetraj().Enabled = False
-        GetLabelMiktar().Enabled = False
+        ButtonEkle.Enabled = False
+        LabelMetrajMiktar.Text = Localization.UiStrings.Bx()
+        TextBoxMetraj.Enabled = False
+        Labelmiktar.Enabled = False
 
 
 
-            GetCheckBoxCiftDirek().Enabled = False
-            GetCheckBoxBuyukAralikli().Enabled = False
+            CheckBoxCiftDirek.Enabled = False
+            CheckBoxBuyukAralikli.Enabled = False
 
 
 
@@ -41,7 +41,7 @@ Partial Public Class PlanlamaMetraj
         ' An untagged node only gets the reset above.
         If e.Node.Tag Is Nothing Then GoTo 10
         If e.Node.Tag <> Localization.UiStrings.Bx() Then
-            GetButtonEkle().Enabled = True
+            ButtonEkle.Enabled = True
             e.Node.ForeColor = Color.Red
             CableTools.SelectedTreeNode = e.Node
             Dim MalzemeKat As String = e.Node.Tag
@@ -53,16 +53,16 @@ Partial Public Class PlanlamaMetraj
             Dim MalzemeKatShort As String = MalzemeKat
             If MalzemeKatShort.Contains(Localization.UiStrings.bq()) Then MalzemeKatShort = MalzemeKatShort.Split(CChar("-"))(0)
             ' Default unit label. It stays in place when no rule or price-book entry overrides it.
-            GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
-            GetTextBoxMetraj().Enabled = True
-            GetLabelMiktar().Enabled = True
+            LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
+            TextBoxMetraj.Enabled = True
+            Labelmiktar.Enabled = True
             ' This is a substring test, so the two checkboxes can be enabled here even for codes
             ' that a case below later labels differently.
             If MalzemeKatShort.Contains(Localization.UiStrings.bnQ()) Then
-                GetCheckBoxCiftDirek().Enabled = True
+                CheckBoxCiftDirek.Enabled = True
 
-                GetCheckBoxBuyukAralikli().Enabled = True
-                GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
+                CheckBoxBuyukAralikli.Enabled = True
+                LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
             End If
 
             ' The cases match the whole short code exactly. Every case returns, so the price book
@@ -71,53 +71,53 @@ Partial Public Class PlanlamaMetraj
 
 
                 Case Localization.UiStrings.Bjs(), Localization.UiStrings.jL(), Localization.UiStrings.bgV(), Localization.UiStrings.Bjt()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
                     Return
                 Case Localization.UiStrings.bMJ(), Localization.UiStrings.bMj(), Localization.UiStrings.bMK(), Localization.UiStrings.bMk()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
                     Return
                 Case Localization.UiStrings.blv()
-                    GetCheckBoxCiftDirek().Enabled = True
-                    GetCheckBoxBuyukAralikli().Enabled = True
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
+                    CheckBoxCiftDirek.Enabled = True
+                    CheckBoxBuyukAralikli.Enabled = True
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
                     Return
                 Case Localization.UiStrings.Kj()
-                    GetCheckBoxCiftDirek().Enabled = True
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
+                    CheckBoxCiftDirek.Enabled = True
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Dahil)
                     Return
                 Case Localization.UiStrings.bls(), Localization.UiStrings.bjb(), Localization.UiStrings.blT(),
                      Localization.UiStrings.blt(), Localization.UiStrings.blU(), Localization.UiStrings.blu()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
                     Return
                 Case Localization.UiStrings.bpB(), Localization.UiStrings.bpb()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
                     Return
                 Case Localization.UiStrings.bpC()
                     ' Adet is shown only when the full, unsplit tag equals bQf(). Otherwise the
                     ' default label from above stays.
-                    If e.Node.Tag = Localization.UiStrings.bQf() Then GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
+                    If e.Node.Tag = Localization.UiStrings.bQf() Then LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
                     Return
                 Case Localization.UiStrings.bpc()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
                     Return
                 Case Localization.UiStrings.bpD(), Localization.UiStrings.bpd()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
                     Return
                 Case Localization.UiStrings.hH(), Localization.UiStrings.bny(), Localization.UiStrings.bpE(),
                      Localization.UiStrings.iK(), Localization.UiStrings.ik(), Localization.UiStrings.iJ(),
                      Localization.UiStrings.ij(), Localization.UiStrings.bpe(), Localization.UiStrings.bpF(),
                      Localization.UiStrings.bpf(), Localization.UiStrings.hh(), Localization.UiStrings.iL(),
                      Localization.UiStrings.bpG()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
                     Return
                 Case Localization.UiStrings.bpg()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Takim)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Takim)
                     Return
                 Case Localization.UiStrings.bpH()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Kilogram)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Kilogram)
                     Return
                 Case Localization.UiStrings.pw(), Localization.UiStrings.bph()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
                     Return
                 Case Localization.UiStrings.[in](), Localization.UiStrings.ls(), Localization.UiStrings.lt(),
                      Localization.UiStrings.lZ(), Localization.UiStrings.MD(), Localization.UiStrings.lU(),
@@ -134,7 +134,7 @@ Partial Public Class PlanlamaMetraj
                      Localization.UiStrings.bpS(), Localization.UiStrings.bps(), Localization.UiStrings.mG(),
                      Localization.UiStrings.bpT(), Localization.UiStrings.bpt(), Localization.UiStrings.bpU(),
                      Localization.UiStrings.mg(), Localization.UiStrings.bpu(), Localization.UiStrings.bpV()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
                     Return
                 Case Localization.UiStrings.bpv(), Localization.UiStrings.bpW(), Localization.UiStrings.bpw(),
                      Localization.UiStrings.bpX(), Localization.UiStrings.bpx(), Localization.UiStrings.bpY(),
@@ -147,13 +147,13 @@ Partial Public Class PlanlamaMetraj
                      Localization.UiStrings.MY(), Localization.UiStrings.MZ(), Localization.UiStrings.mA(),
                      Localization.UiStrings.mB(), Localization.UiStrings.bQE(), Localization.UiStrings.iQ(),
                      Localization.UiStrings.mE()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Metre)
                     Return
                 Case Localization.UiStrings.bQe(), Localization.UiStrings.bQF()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Kilogram)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Kilogram)
                     Return
                 Case Localization.UiStrings.QF()
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(ObjLib.olcutip.Adet)
                     Return
                 Case Else
             End Select
@@ -163,7 +163,7 @@ Partial Public Class PlanlamaMetraj
             ' exactly. The first match wins, and with no match the default label stays.
             For Each clx As ObjLib.malzeme In CallByName(classplanlama.SecilenBirimFiyatKitabi, Localization.UiStrings.IY(), CallType.Get)
                 If clx.pozno = MalzemeKat Then
-                    GetLabelMetrajMiktar().Text = PlanningState.ItemTypeToName(clx.Olcu)
+                    LabelMetrajMiktar.Text = PlanningState.ItemTypeToName(clx.Olcu)
                     Return
                 End If
             Next

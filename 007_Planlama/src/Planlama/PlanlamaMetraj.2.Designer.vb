@@ -2,7 +2,7 @@ Namespace Planlama
 Partial Class PlanlamaMetraj
     Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
-    Friend WithEvents Picture_Kesif As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureKesif As System.Windows.Forms.PictureBox
     Friend WithEvents Panelpicture As System.Windows.Forms.Panel
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
@@ -49,6 +49,17 @@ Partial Class PlanlamaMetraj
     Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
-
+    Friend WithEvents ValueColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents NameColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents FirstLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents StartDateComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents EndDateComboBox As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents FourthSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RefreshButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ThirdSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ApplyButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FirstSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SecondLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents SecondSeparator As System.Windows.Forms.ToolStripSeparator
 End Class
 End Namespace

@@ -18,11 +18,11 @@ Partial Public Class PlanlamaMetraj
         If gr_kesif Is Nothing Then Exit Sub
 
         Dim sec_index As Integer = 0
-        If GetListViewPozMalzemeler().Items.Count > 0 And GetListViewPozMalzemeler().SelectedIndices.Count > 0 Then
-            sec_index = GetListViewPozMalzemeler().SelectedIndices(0)
+        If ListViewPozMalzemeler.Items.Count > 0 And ListViewPozMalzemeler.SelectedIndices.Count > 0 Then
+            sec_index = ListViewPozMalzemeler.SelectedIndices(0)
         End If
 
-        GetListViewPozMalzemeler().Items.Clear()
+        ListViewPozMalzemeler.Items.Clear()
 
         Dim item As ListViewItem
 
@@ -45,23 +45,23 @@ Partial Public Class PlanlamaMetraj
 
             End With
 
-            GetListViewPozMalzemeler().Items.Add(item)
+            ListViewPozMalzemeler.Items.Add(item)
         Next
 
 
         If sec_index > 0 Then
-            GetListViewPozMalzemeler().Items(sec_index).Selected = True
-            GetListViewPozMalzemeler().EnsureVisible(sec_index)
+            ListViewPozMalzemeler.Items(sec_index).Selected = True
+            ListViewPozMalzemeler.EnsureVisible(sec_index)
         End If
 
 
         ' The sorter is set only when the list has more than three columns. Setting
         ' ListViewItemSorter sorts the items at once, ascending by SortColumnIndex.
-        If GetListViewPozMalzemeler().Columns.Count > 3 Then
+        If ListViewPozMalzemeler.Columns.Count > 3 Then
             Dim lvwColumnSorter_liste As New ListViewColumnSorter()
             lvwColumnSorter_liste.SortColumn = SortColumnIndex
             lvwColumnSorter_liste.Order = SortOrder.Ascending
-            GetListViewPozMalzemeler().ListViewItemSorter = lvwColumnSorter_liste
+            ListViewPozMalzemeler.ListViewItemSorter = lvwColumnSorter_liste
             ' This clears only the local variable. The list view keeps its own reference to the
             ' sorter.
             lvwColumnSorter_liste = Nothing
@@ -72,7 +72,7 @@ Partial Public Class PlanlamaMetraj
 
         ' The panel width is scaled to a 1100-unit page. A 550-pixel panel gives 0.5. A zero width
         ' would give a zero scale, so 1 is used then.
-        ScaleFactor = GetPanelPicture().Width / 1100
+        ScaleFactor = Panelpicture.Width / 1100
         If ScaleFactor = 0 Then ScaleFactor = 1
 
         ' Resetting first stops transforms from piling up over calls. Translate is given before
@@ -95,8 +95,8 @@ Partial Public Class PlanlamaMetraj
 
         ' Drawing starts below the space set by y_seviye_ilk plus y_seviye_eski.
         y_seviye = y_seviye_ilk + y_seviye_eski
-        Dim picWidth As Integer = GetPictureKesif().Height
-        Dim picHeight As Integer = GetPictureKesif().Width
+        Dim picWidth As Integer = PictureKesif.Height
+        Dim picHeight As Integer = PictureKesif.Width
 
         ' 10+70+383+80+40+80+90+80+90+120 = 1043 drawing units. This is the paper width used for
         ' the rules and the right-aligned amounts, and it fits the 1100-unit design width.
@@ -417,12 +417,12 @@ Partial Public Class PlanlamaMetraj
 
         ' The picture only grows, keeping 200 units of room below the last row. It is never
         ' shrunk.
-        If GetPictureKesif().Height < y_seviye + 200 Then
-            GetPictureKesif().Height = y_seviye + 200
+        If PictureKesif.Height < y_seviye + 200 Then
+            PictureKesif.Height = y_seviye + 200
             refresh_picture()
         End If
 
-        GetPictureKesif().Image = bitmap_kesif
+        PictureKesif.Image = bitmap_kesif
 
     End Sub
 

@@ -10,479 +10,480 @@ Partial Class PlanlamaMetraj
     Private Sub InitializeComponent()
         Me._components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PlanlamaMetraj))
-        SetPanelPicture(New System.Windows.Forms.Panel)
-        SetPictureKesif(New System.Windows.Forms.PictureBox)
-        SetPanel2(New System.Windows.Forms.Panel)
-        SetTabControl1(New System.Windows.Forms.TabControl)
-        SetTabPage1(New System.Windows.Forms.TabPage)
-        SetTreeView1(New System.Windows.Forms.TreeView)
-        SetTabPage3(New System.Windows.Forms.TabPage)
-        SetGroupBox4(New System.Windows.Forms.GroupBox)
-        SetLabel5(New System.Windows.Forms.Label)
-        SetTextBoxAgacNakliye(New System.Windows.Forms.TextBox)
-        SetLabel10(New System.Windows.Forms.Label)
-        SetButton1(New System.Windows.Forms.Button)
-        SetGroupBox1(New System.Windows.Forms.GroupBox)
-        SetLabel4(New System.Windows.Forms.Label)
-        SetTextBoxBetonNakliye(New System.Windows.Forms.TextBox)
-        SetLabel2(New System.Windows.Forms.Label)
-        SetTabPage2(New System.Windows.Forms.TabPage)
-        SetListViewPozMalzemeler(New System.Windows.Forms.ListView)
-        SetColumnHeader3(New System.Windows.Forms.ColumnHeader)
-        SetValueColumn(New System.Windows.Forms.ColumnHeader)
-        SetColumnHeader4(New System.Windows.Forms.ColumnHeader)
-        SetColumnHeader5(New System.Windows.Forms.ColumnHeader)
-        SetNameColumn(New System.Windows.Forms.ColumnHeader)
-        SetSplitter2(New System.Windows.Forms.Splitter)
-        SetPropertyGrid1(New System.Windows.Forms.PropertyGrid)
-        SetToolStrip2(New System.Windows.Forms.ToolStrip)
-        SetToolStripComboBox1(New System.Windows.Forms.ToolStripComboBox)
-        SetStatusStrip1(New System.Windows.Forms.StatusStrip)
-        SetToolStripStatusLabel1(New System.Windows.Forms.ToolStripStatusLabel)
-        SetSplitter1(New System.Windows.Forms.Splitter)
-        SetToolStrip1(New System.Windows.Forms.ToolStrip)
-        SetLabelMiktar(New System.Windows.Forms.ToolStripLabel)
-        SetTextBoxMetraj(New System.Windows.Forms.ToolStripTextBox)
-        SetLabelMetrajMiktar(New System.Windows.Forms.ToolStripLabel)
-        SetCheckBoxCiftDirek(New System.Windows.Forms.ToolStripButton)
-        SetCheckBoxBuyukAralikli(New System.Windows.Forms.ToolStripButton)
-        SetToolStripSeparator1(New System.Windows.Forms.ToolStripSeparator)
-        SetComboBoxHesaplamaYontem(New System.Windows.Forms.ToolStripComboBox)
-        SetFirstLabel(New System.Windows.Forms.ToolStripLabel)
-        SetToolStripSeparator2(New System.Windows.Forms.ToolStripSeparator)
-        SetButtonEkle(New System.Windows.Forms.ToolStripButton)
-        SetToolStripSeparator4(New System.Windows.Forms.ToolStripSeparator)
-        SetComboBoxYil(New System.Windows.Forms.ToolStripComboBox)
-        SetComboBoxSehir(New System.Windows.Forms.ToolStripComboBox)
+        Me.Panelpicture = New System.Windows.Forms.Panel
+        Me.PictureKesif = New System.Windows.Forms.PictureBox
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.TreeView1 = New System.Windows.Forms.TreeView
+        Me.TabPage3 = New System.Windows.Forms.TabPage
+        Me.GroupBox4 = New System.Windows.Forms.GroupBox
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.TextBoxAgacNakliye = New System.Windows.Forms.TextBox
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.TextBoxBetonNakliye = New System.Windows.Forms.TextBox
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TabPage2 = New System.Windows.Forms.TabPage
+        Me.ListViewPozMalzemeler = New System.Windows.Forms.ListView
+        Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader
+        Me.ValueColumn = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader5 = New System.Windows.Forms.ColumnHeader
+        Me.NameColumn = New System.Windows.Forms.ColumnHeader
+        Me.Splitter2 = New System.Windows.Forms.Splitter
+        Me.PropertyGrid1 = New System.Windows.Forms.PropertyGrid
+        Me.ToolStrip2 = New System.Windows.Forms.ToolStrip
+        Me.ToolStripComboBox1 = New System.Windows.Forms.ToolStripComboBox
+        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
+        Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel
+        Me.Splitter1 = New System.Windows.Forms.Splitter
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
+        Me.Labelmiktar = New System.Windows.Forms.ToolStripLabel
+        Me.TextBoxMetraj = New System.Windows.Forms.ToolStripTextBox
+        Me.LabelMetrajMiktar = New System.Windows.Forms.ToolStripLabel
+        Me.CheckBoxCiftDirek = New System.Windows.Forms.ToolStripButton
+        Me.CheckBoxBuyukAralikli = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
+        Me.ComboBoxHesaplamaYontem = New System.Windows.Forms.ToolStripComboBox
+        Me.ToolStripLabel2 = New System.Windows.Forms.ToolStripLabel
+        Me.FirstLabel = New System.Windows.Forms.ToolStripLabel
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
+        Me.ButtonEkle = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
+        Me.ComboBoxYil = New System.Windows.Forms.ToolStripComboBox
+        Me.ComboBoxSehir = New System.Windows.Forms.ToolStripComboBox
         Me.ComboBolge = New System.Windows.Forms.ToolStripComboBox
-        SetToolStripSeparator3(New System.Windows.Forms.ToolStripSeparator)
-        SetStartDateComboBox(New System.Windows.Forms.ToolStripComboBox)
-        SetEndDateComboBox(New System.Windows.Forms.ToolStripComboBox)
-        SetFourthSeparator(New System.Windows.Forms.ToolStripSeparator)
-        SetRefreshButton(New System.Windows.Forms.ToolStripButton)
-        SetThirdSeparator(New System.Windows.Forms.ToolStripSeparator)
-        SetToolStripButton2(New System.Windows.Forms.ToolStripButton)
-        SetToolStripButton1(New System.Windows.Forms.ToolStripButton)
-        SetApplyButton(New System.Windows.Forms.ToolStripButton)
-        SetFirstSeparator(New System.Windows.Forms.ToolStripSeparator)
-        SetSecondLabel(New System.Windows.Forms.ToolStripLabel)
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
+        Me.StartDateComboBox = New System.Windows.Forms.ToolStripComboBox
+        Me.EndDateComboBox = New System.Windows.Forms.ToolStripComboBox
+        Me.FourthSeparator = New System.Windows.Forms.ToolStripSeparator
+        Me.RefreshButton = New System.Windows.Forms.ToolStripButton
+        Me.ThirdSeparator = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
+        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
+        Me.ApplyButton = New System.Windows.Forms.ToolStripButton
+        Me.FirstSeparator = New System.Windows.Forms.ToolStripSeparator
+        Me.SecondLabel = New System.Windows.Forms.ToolStripLabel
         Me.ComboTrBolgesi = New System.Windows.Forms.ToolStripComboBox
-        SetSecondSeparator(New System.Windows.Forms.ToolStripSeparator)
-        SetContextMenuStrip1(New System.Windows.Forms.ContextMenuStrip(Me._components))
-        SetSilToolStripMenuItem(New System.Windows.Forms.ToolStripMenuItem)
-        GetPanelPicture().SuspendLayout()
-        CType(GetPictureKesif(), System.ComponentModel.ISupportInitialize).BeginInit()
-        GetPanel2().SuspendLayout()
-        GetTabControl1().SuspendLayout()
-        GetTabPage1().SuspendLayout()
-        GetTabPage3().SuspendLayout()
-        GetGroupBox4().SuspendLayout()
-        GetGroupBox1().SuspendLayout()
-        GetTabPage2().SuspendLayout()
-        GetToolStrip2().SuspendLayout()
-        GetStatusStrip1().SuspendLayout()
-        GetToolStrip1().SuspendLayout()
-        GetContextMenuStrip1().SuspendLayout()
+        Me.SecondSeparator = New System.Windows.Forms.ToolStripSeparator
+        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me._components)
+        Me.SilToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.Panelpicture.SuspendLayout()
+        CType(Me.PictureKesif, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel2.SuspendLayout()
+        Me.TabControl1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        Me.TabPage3.SuspendLayout()
+        Me.GroupBox4.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        Me.TabPage2.SuspendLayout()
+        Me.ToolStrip2.SuspendLayout()
+        Me.StatusStrip1.SuspendLayout()
+        Me.ToolStrip1.SuspendLayout()
+        Me.ContextMenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
         'PanelPicture
         '
-        GetPanelPicture().Controls.Add(GetPictureKesif())
-        GetPanelPicture().Dock = System.Windows.Forms.DockStyle.Fill
-        GetPanelPicture().Location = New System.Drawing.Point(311, 52)
-        GetPanelPicture().Margin = New System.Windows.Forms.Padding(3, 5, 3, 3)
-        GetPanelPicture().Name = "Panel1"
-        GetPanelPicture().Size = New System.Drawing.Size(848, 479)
-        GetPanelPicture().TabIndex = 63
+        Me.Panelpicture.Controls.Add(Me.PictureKesif)
+        Me.Panelpicture.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panelpicture.Location = New System.Drawing.Point(311, 52)
+        Me.Panelpicture.Margin = New System.Windows.Forms.Padding(3, 5, 3, 3)
+        Me.Panelpicture.Name = "Panel1"
+        Me.Panelpicture.Size = New System.Drawing.Size(848, 479)
+        Me.Panelpicture.TabIndex = 63
         '
         'PictureKesif
         '
-        GetPictureKesif().BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        GetPictureKesif().Location = New System.Drawing.Point(0, 71)
-        GetPictureKesif().Name = "PictureBox1"
-        GetPictureKesif().Size = New System.Drawing.Size(248, 181)
-        GetPictureKesif().TabIndex = 61
-        GetPictureKesif().TabStop = False
+        Me.PictureKesif.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.PictureKesif.Location = New System.Drawing.Point(0, 71)
+        Me.PictureKesif.Name = "PictureBox1"
+        Me.PictureKesif.Size = New System.Drawing.Size(248, 181)
+        Me.PictureKesif.TabIndex = 61
+        Me.PictureKesif.TabStop = False
         '
         'Panel2
         '
-        GetPanel2().Controls.Add(GetTabControl1())
-        GetPanel2().Controls.Add(GetToolStrip2())
-        GetPanel2().Controls.Add(GetStatusStrip1())
-        GetPanel2().Dock = System.Windows.Forms.DockStyle.Left
-        GetPanel2().Location = New System.Drawing.Point(0, 52)
-        GetPanel2().Name = "Panel3"
-        GetPanel2().Size = New System.Drawing.Size(304, 479)
-        GetPanel2().TabIndex = 64
+        Me.Panel2.Controls.Add(Me.TabControl1)
+        Me.Panel2.Controls.Add(Me.ToolStrip2)
+        Me.Panel2.Controls.Add(Me.StatusStrip1)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Panel2.Location = New System.Drawing.Point(0, 52)
+        Me.Panel2.Name = "Panel3"
+        Me.Panel2.Size = New System.Drawing.Size(304, 479)
+        Me.Panel2.TabIndex = 64
         '
         'TabControl1
         '
-        GetTabControl1().Controls.Add(GetTabPage1())
-        GetTabControl1().Controls.Add(GetTabPage3())
-        GetTabControl1().Controls.Add(GetTabPage2())
-        GetTabControl1().Dock = System.Windows.Forms.DockStyle.Fill
-        GetTabControl1().Location = New System.Drawing.Point(0, 25)
-        GetTabControl1().Name = "TabControl"
-        GetTabControl1().SelectedIndex = 0
-        GetTabControl1().Size = New System.Drawing.Size(304, 432)
-        GetTabControl1().TabIndex = 3
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage3)
+        Me.TabControl1.Controls.Add(Me.TabPage2)
+        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.Location = New System.Drawing.Point(0, 25)
+        Me.TabControl1.Name = "TabControl"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(304, 432)
+        Me.TabControl1.TabIndex = 3
         '
         'TabPage1
         '
-        GetTabPage1().Controls.Add(GetTreeView1())
-        GetTabPage1().Location = New System.Drawing.Point(4, 22)
-        GetTabPage1().Name = "tpTrl"
-        GetTabPage1().Padding = New System.Windows.Forms.Padding(3)
-        GetTabPage1().Size = New System.Drawing.Size(296, 406)
-        GetTabPage1().TabIndex = 0
-        GetTabPage1().Text = "Transmission Lines"
-        GetTabPage1().UseVisualStyleBackColor = True
+        Me.TabPage1.Controls.Add(Me.TreeView1)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage1.Name = "tpTrl"
+        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage1.Size = New System.Drawing.Size(296, 406)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "Transmission Lines"
+        Me.TabPage1.UseVisualStyleBackColor = True
         '
         'TreeView1
         '
-        GetTreeView1().Dock = System.Windows.Forms.DockStyle.Fill
-        GetTreeView1().Location = New System.Drawing.Point(3, 3)
-        GetTreeView1().Name = "treeViewTrl"
-        GetTreeView1().Size = New System.Drawing.Size(290, 400)
-        GetTreeView1().TabIndex = 0
+        Me.TreeView1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TreeView1.Location = New System.Drawing.Point(3, 3)
+        Me.TreeView1.Name = "treeViewTrl"
+        Me.TreeView1.Size = New System.Drawing.Size(290, 400)
+        Me.TreeView1.TabIndex = 0
         '
         'TabPage3
         '
-        GetTabPage3().Controls.Add(GetGroupBox4())
-        GetTabPage3().Controls.Add(GetButton1())
-        GetTabPage3().Controls.Add(GetGroupBox1())
-        GetTabPage3().Location = New System.Drawing.Point(4, 22)
-        GetTabPage3().Name = "tpNokta"
-        GetTabPage3().Size = New System.Drawing.Size(296, 406)
-        GetTabPage3().TabIndex = 2
-        GetTabPage3().Text = "Points"
-        GetTabPage3().UseVisualStyleBackColor = True
+        Me.TabPage3.Controls.Add(Me.GroupBox4)
+        Me.TabPage3.Controls.Add(Me.Button1)
+        Me.TabPage3.Controls.Add(Me.GroupBox1)
+        Me.TabPage3.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage3.Name = "tpNokta"
+        Me.TabPage3.Size = New System.Drawing.Size(296, 406)
+        Me.TabPage3.TabIndex = 2
+        Me.TabPage3.Text = "Points"
+        Me.TabPage3.UseVisualStyleBackColor = True
         '
         'GroupBox4
         '
-        GetGroupBox4().Controls.Add(GetLabel5())
-        GetGroupBox4().Controls.Add(GetTextBoxAgacNakliye())
-        GetGroupBox4().Controls.Add(GetLabel10())
-        GetGroupBox4().Location = New System.Drawing.Point(8, 70)
-        GetGroupBox4().Name = "GroupBox2"
-        GetGroupBox4().Size = New System.Drawing.Size(181, 56)
-        GetGroupBox4().TabIndex = 15
-        GetGroupBox4().TabStop = False
-        GetGroupBox4().Text = "Arc"
+        Me.GroupBox4.Controls.Add(Me.Label5)
+        Me.GroupBox4.Controls.Add(Me.TextBoxAgacNakliye)
+        Me.GroupBox4.Controls.Add(Me.Label10)
+        Me.GroupBox4.Location = New System.Drawing.Point(8, 70)
+        Me.GroupBox4.Name = "GroupBox2"
+        Me.GroupBox4.Size = New System.Drawing.Size(181, 56)
+        Me.GroupBox4.TabIndex = 15
+        Me.GroupBox4.TabStop = False
+        Me.GroupBox4.Text = "Arc"
         '
         'Label5
         '
-        GetLabel5().AutoSize = True
-        GetLabel5().Location = New System.Drawing.Point(140, 22)
-        GetLabel5().Name = "Label11"
-        GetLabel5().Size = New System.Drawing.Size(21, 13)
-        GetLabel5().TabIndex = 12
-        GetLabel5().Text = "m²"
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(140, 22)
+        Me.Label5.Name = "Label11"
+        Me.Label5.Size = New System.Drawing.Size(21, 13)
+        Me.Label5.TabIndex = 12
+        Me.Label5.Text = "m²"
         '
         'TextBoxAgacNakliye
         '
-        GetTextBoxAgacNakliye().Location = New System.Drawing.Point(48, 19)
-        GetTextBoxAgacNakliye().Name = "txtMetraj"
-        GetTextBoxAgacNakliye().Size = New System.Drawing.Size(86, 20)
-        GetTextBoxAgacNakliye().TabIndex = 10
+        Me.TextBoxAgacNakliye.Location = New System.Drawing.Point(48, 19)
+        Me.TextBoxAgacNakliye.Name = "txtMetraj"
+        Me.TextBoxAgacNakliye.Size = New System.Drawing.Size(86, 20)
+        Me.TextBoxAgacNakliye.TabIndex = 10
         '
         'Label10
         '
-        GetLabel10().AutoSize = True
-        GetLabel10().Location = New System.Drawing.Point(6, 22)
-        GetLabel10().Name = "Label15"
-        GetLabel10().Size = New System.Drawing.Size(39, 13)
-        GetLabel10().TabIndex = 9
-        GetLabel10().Text = "Area :"
+        Me.Label10.AutoSize = True
+        Me.Label10.Location = New System.Drawing.Point(6, 22)
+        Me.Label10.Name = "Label15"
+        Me.Label10.Size = New System.Drawing.Size(39, 13)
+        Me.Label10.TabIndex = 9
+        Me.Label10.Text = "Area :"
         '
         'Button1
         '
-        GetButton1().Location = New System.Drawing.Point(114, 132)
-        GetButton1().Name = "btnApply"
-        GetButton1().Size = New System.Drawing.Size(75, 23)
-        GetButton1().TabIndex = 14
-        GetButton1().Text = "Apply "
-        GetButton1().UseVisualStyleBackColor = True
+        Me.Button1.Location = New System.Drawing.Point(114, 132)
+        Me.Button1.Name = "btnApply"
+        Me.Button1.Size = New System.Drawing.Size(75, 23)
+        Me.Button1.TabIndex = 14
+        Me.Button1.Text = "Apply "
+        Me.Button1.UseVisualStyleBackColor = True
         '
         'GroupBox1
         '
-        GetGroupBox1().Controls.Add(GetLabel4())
-        GetGroupBox1().Controls.Add(GetTextBoxBetonNakliye())
-        GetGroupBox1().Controls.Add(GetLabel2())
-        GetGroupBox1().Location = New System.Drawing.Point(8, 12)
-        GetGroupBox1().Name = "GroupBox4"
-        GetGroupBox1().Size = New System.Drawing.Size(181, 52)
-        GetGroupBox1().TabIndex = 13
-        GetGroupBox1().TabStop = False
-        GetGroupBox1().Text = "Select Lines"
+        Me.GroupBox1.Controls.Add(Me.Label4)
+        Me.GroupBox1.Controls.Add(Me.TextBoxBetonNakliye)
+        Me.GroupBox1.Controls.Add(Me.Label2)
+        Me.GroupBox1.Location = New System.Drawing.Point(8, 12)
+        Me.GroupBox1.Name = "GroupBox4"
+        Me.GroupBox1.Size = New System.Drawing.Size(181, 52)
+        Me.GroupBox1.TabIndex = 13
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "Select Lines"
         '
         'Label4
         '
-        GetLabel4().AutoSize = True
-        GetLabel4().Location = New System.Drawing.Point(140, 22)
-        GetLabel4().Name = "Label12"
-        GetLabel4().Size = New System.Drawing.Size(21, 13)
-        GetLabel4().TabIndex = 12
-        GetLabel4().Text = "m²"
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(140, 22)
+        Me.Label4.Name = "Label12"
+        Me.Label4.Size = New System.Drawing.Size(21, 13)
+        Me.Label4.TabIndex = 12
+        Me.Label4.Text = "m²"
         '
         'TextBoxBetonNakliye
         '
-        GetTextBoxBetonNakliye().Location = New System.Drawing.Point(48, 19)
-        GetTextBoxBetonNakliye().Name = "txtSum"
-        GetTextBoxBetonNakliye().Size = New System.Drawing.Size(86, 20)
-        GetTextBoxBetonNakliye().TabIndex = 10
+        Me.TextBoxBetonNakliye.Location = New System.Drawing.Point(48, 19)
+        Me.TextBoxBetonNakliye.Name = "txtSum"
+        Me.TextBoxBetonNakliye.Size = New System.Drawing.Size(86, 20)
+        Me.TextBoxBetonNakliye.TabIndex = 10
         '
         'Label2
         '
-        GetLabel2().AutoSize = True
-        GetLabel2().Location = New System.Drawing.Point(3, 22)
-        GetLabel2().Name = "Label23"
-        GetLabel2().Size = New System.Drawing.Size(39, 13)
-        GetLabel2().TabIndex = 9
-        GetLabel2().Text = "Area :"
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(3, 22)
+        Me.Label2.Name = "Label23"
+        Me.Label2.Size = New System.Drawing.Size(39, 13)
+        Me.Label2.TabIndex = 9
+        Me.Label2.Text = "Area :"
         '
         'TabPage2
         '
-        GetTabPage2().Controls.Add(GetListViewPozMalzemeler())
-        GetTabPage2().Controls.Add(GetSplitter2())
-        GetTabPage2().Controls.Add(GetPropertyGrid1())
-        GetTabPage2().Location = New System.Drawing.Point(4, 22)
-        GetTabPage2().Name = "TabPage1"
-        GetTabPage2().Padding = New System.Windows.Forms.Padding(3)
-        GetTabPage2().Size = New System.Drawing.Size(296, 406)
-        GetTabPage2().TabIndex = 1
-        GetTabPage2().Text = "Stations"
-        GetTabPage2().UseVisualStyleBackColor = True
+        Me.TabPage2.Controls.Add(Me.ListViewPozMalzemeler)
+        Me.TabPage2.Controls.Add(Me.Splitter2)
+        Me.TabPage2.Controls.Add(Me.PropertyGrid1)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage2.Name = "TabPage1"
+        Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage2.Size = New System.Drawing.Size(296, 406)
+        Me.TabPage2.TabIndex = 1
+        Me.TabPage2.Text = "Stations"
+        Me.TabPage2.UseVisualStyleBackColor = True
         '
         'ListViewPozMalzemeler
         '
-        GetListViewPozMalzemeler().BackColor = System.Drawing.Color.White
-        GetListViewPozMalzemeler().Columns.AddRange(New System.Windows.Forms.ColumnHeader() {GetColumnHeader3(), GetValueColumn(), GetColumnHeader4(), GetColumnHeader5(), GetNameColumn()})
-        GetListViewPozMalzemeler().Dock = System.Windows.Forms.DockStyle.Fill
-        GetListViewPozMalzemeler().FullRowSelect = True
-        GetListViewPozMalzemeler().GridLines = True
-        GetListViewPozMalzemeler().HideSelection = False
-        GetListViewPozMalzemeler().Location = New System.Drawing.Point(3, 3)
-        GetListViewPozMalzemeler().Name = "listProfile"
-        GetListViewPozMalzemeler().Size = New System.Drawing.Size(290, 267)
-        GetListViewPozMalzemeler().Sorting = System.Windows.Forms.SortOrder.Ascending
-        GetListViewPozMalzemeler().TabIndex = 60
-        GetListViewPozMalzemeler().UseCompatibleStateImageBehavior = False
-        GetListViewPozMalzemeler().View = System.Windows.Forms.View.Details
+        Me.ListViewPozMalzemeler.BackColor = System.Drawing.Color.White
+        Me.ListViewPozMalzemeler.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader3, Me.ValueColumn, Me.ColumnHeader4, Me.ColumnHeader5, Me.NameColumn})
+        Me.ListViewPozMalzemeler.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ListViewPozMalzemeler.FullRowSelect = True
+        Me.ListViewPozMalzemeler.GridLines = True
+        Me.ListViewPozMalzemeler.HideSelection = False
+        Me.ListViewPozMalzemeler.Location = New System.Drawing.Point(3, 3)
+        Me.ListViewPozMalzemeler.Name = "listProfile"
+        Me.ListViewPozMalzemeler.Size = New System.Drawing.Size(290, 267)
+        Me.ListViewPozMalzemeler.Sorting = System.Windows.Forms.SortOrder.Ascending
+        Me.ListViewPozMalzemeler.TabIndex = 60
+        Me.ListViewPozMalzemeler.UseCompatibleStateImageBehavior = False
+        Me.ListViewPozMalzemeler.View = System.Windows.Forms.View.Details
         '
         'ColumnHeader3
         '
-        GetColumnHeader3().Text = "Station"
+        Me.ColumnHeader3.Text = "Station"
         '
         'ValueColumn
         '
-        GetValueColumn().Text = "x"
+        Me.ValueColumn.Text = "x"
         '
         'ColumnHeader4
         '
-        GetColumnHeader4().Text = "y"
-        GetColumnHeader4().Width = 100
+        Me.ColumnHeader4.Text = "y"
+        Me.ColumnHeader4.Width = 100
         '
         'ColumnHeader5
         '
-        GetColumnHeader5().Text = "z"
+        Me.ColumnHeader5.Text = "z"
         '
         'NameColumn
         '
-        GetNameColumn().Text = "Id"
-        GetNameColumn().Width = 37
+        Me.NameColumn.Text = "Id"
+        Me.NameColumn.Width = 37
         '
         'Splitter2
         '
-        GetSplitter2().Dock = System.Windows.Forms.DockStyle.Bottom
-        GetSplitter2().Location = New System.Drawing.Point(3, 270)
-        GetSplitter2().Name = "Splitter2"
-        GetSplitter2().Size = New System.Drawing.Size(290, 3)
-        GetSplitter2().TabIndex = 64
-        GetSplitter2().TabStop = False
+        Me.Splitter2.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Splitter2.Location = New System.Drawing.Point(3, 270)
+        Me.Splitter2.Name = "Splitter2"
+        Me.Splitter2.Size = New System.Drawing.Size(290, 3)
+        Me.Splitter2.TabIndex = 64
+        Me.Splitter2.TabStop = False
         '
         'PropertyGrid1
         '
-        GetPropertyGrid1().Dock = System.Windows.Forms.DockStyle.Bottom
-        GetPropertyGrid1().HelpVisible = False
-        GetPropertyGrid1().Location = New System.Drawing.Point(3, 273)
-        GetPropertyGrid1().Name = "propGridStation"
-        GetPropertyGrid1().Size = New System.Drawing.Size(290, 130)
-        GetPropertyGrid1().TabIndex = 63
-        GetPropertyGrid1().ToolbarVisible = False
+        Me.PropertyGrid1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.PropertyGrid1.HelpVisible = False
+        Me.PropertyGrid1.Location = New System.Drawing.Point(3, 273)
+        Me.PropertyGrid1.Name = "propGridStation"
+        Me.PropertyGrid1.Size = New System.Drawing.Size(290, 130)
+        Me.PropertyGrid1.TabIndex = 63
+        Me.PropertyGrid1.ToolbarVisible = False
         '
         'ToolStrip2
         '
-        GetToolStrip2().Items.AddRange(New System.Windows.Forms.ToolStripItem() {GetToolStripComboBox1()})
-        GetToolStrip2().Location = New System.Drawing.Point(0, 0)
-        GetToolStrip2().Name = "treeMnuStation"
-        GetToolStrip2().Size = New System.Drawing.Size(304, 25)
-        GetToolStrip2().TabIndex = 4
-        GetToolStrip2().Text = "treeMnuStation"
+        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripComboBox1})
+        Me.ToolStrip2.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip2.Name = "treeMnuStation"
+        Me.ToolStrip2.Size = New System.Drawing.Size(304, 25)
+        Me.ToolStrip2.TabIndex = 4
+        Me.ToolStrip2.Text = "treeMnuStation"
         '
         'ToolStripComboBox1
         '
-        GetToolStripComboBox1().DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        GetToolStripComboBox1().DropDownWidth = 580
-        GetToolStripComboBox1().FlatStyle = System.Windows.Forms.FlatStyle.Standard
-        GetToolStripComboBox1().Font = New System.Drawing.Font("Calibri", 8.0!)
-        GetToolStripComboBox1().Name = "cmbLimitTransparency"
-        GetToolStripComboBox1().Size = New System.Drawing.Size(275, 25)
+        Me.ToolStripComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ToolStripComboBox1.DropDownWidth = 580
+        Me.ToolStripComboBox1.FlatStyle = System.Windows.Forms.FlatStyle.Standard
+        Me.ToolStripComboBox1.Font = New System.Drawing.Font("Calibri", 8.0!)
+        Me.ToolStripComboBox1.Name = "cmbLimitTransparency"
+        Me.ToolStripComboBox1.Size = New System.Drawing.Size(275, 25)
         '
         'StatusStrip1
         '
-        GetStatusStrip1().Items.AddRange(New System.Windows.Forms.ToolStripItem() {GetToolStripStatusLabel1()})
-        GetStatusStrip1().Location = New System.Drawing.Point(0, 457)
-        GetStatusStrip1().Name = "StatusBar"
-        GetStatusStrip1().Size = New System.Drawing.Size(304, 22)
-        GetStatusStrip1().TabIndex = 2
-        GetStatusStrip1().Text = "StatusBar"
+        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel1})
+        Me.StatusStrip1.Location = New System.Drawing.Point(0, 457)
+        Me.StatusStrip1.Name = "StatusBar"
+        Me.StatusStrip1.Size = New System.Drawing.Size(304, 22)
+        Me.StatusStrip1.TabIndex = 2
+        Me.StatusStrip1.Text = "StatusBar"
         '
         'ToolStripStatusLabel1
         '
-        GetToolStripStatusLabel1().Name = "lblStatus"
-        GetToolStripStatusLabel1().Size = New System.Drawing.Size(289, 17)
-        GetToolStripStatusLabel1().Spring = True
-        GetToolStripStatusLabel1().Text = "Ready"
+        Me.ToolStripStatusLabel1.Name = "lblStatus"
+        Me.ToolStripStatusLabel1.Size = New System.Drawing.Size(289, 17)
+        Me.ToolStripStatusLabel1.Spring = True
+        Me.ToolStripStatusLabel1.Text = "Ready"
         '
         'Splitter1
         '
-        GetSplitter1().Location = New System.Drawing.Point(304, 52)
-        GetSplitter1().Name = "Splitter1"
-        GetSplitter1().Size = New System.Drawing.Size(7, 479)
-        GetSplitter1().TabIndex = 65
-        GetSplitter1().TabStop = False
+        Me.Splitter1.Location = New System.Drawing.Point(304, 52)
+        Me.Splitter1.Name = "Splitter1"
+        Me.Splitter1.Size = New System.Drawing.Size(7, 479)
+        Me.Splitter1.TabIndex = 65
+        Me.Splitter1.TabStop = False
         '
         'ToolStrip1
         '
-        GetToolStrip1().AutoSize = False
-        GetToolStrip1().BackColor = System.Drawing.SystemColors.Control
-        GetToolStrip1().GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        GetToolStrip1().Items.AddRange(New System.Windows.Forms.ToolStripItem() {GetLabelMiktar(), GetTextBoxMetraj(), GetLabelMetrajMiktar(), GetCheckBoxCiftDirek(), GetCheckBoxBuyukAralikli(), GetToolStripSeparator1(), GetComboBoxHesaplamaYontem(), GetToolStripLabel2(), GetToolStripSeparator2(), GetButtonEkle(), GetToolStripSeparator4(), GetComboBoxYil(), GetComboBoxSehir(), Me.ComboBolge, GetToolStripSeparator3(), GetStartDateComboBox(), GetEndDateComboBox(), GetFourthSeparator(), GetRefreshButton(), GetThirdSeparator(), GetToolStripButton2(), GetToolStripButton1(), GetApplyButton(), GetFirstSeparator(), GetSecondLabel(), Me.ComboTrBolgesi, GetSecondSeparator()})
-        GetToolStrip1().LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
-        GetToolStrip1().Location = New System.Drawing.Point(0, 0)
-        GetToolStrip1().Name = "ToolStrip1"
-        GetToolStrip1().Size = New System.Drawing.Size(1159, 52)
-        GetToolStrip1().TabIndex = 66
-        GetToolStrip1().Text = "ToolStrip1"
+        Me.ToolStrip1.AutoSize = False
+        Me.ToolStrip1.BackColor = System.Drawing.SystemColors.Control
+        Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Labelmiktar, Me.TextBoxMetraj, Me.LabelMetrajMiktar, Me.CheckBoxCiftDirek, Me.CheckBoxBuyukAralikli, Me.ToolStripSeparator1, Me.ComboBoxHesaplamaYontem, Me.ToolStripLabel2, Me.ToolStripSeparator2, Me.ButtonEkle, Me.ToolStripSeparator4, Me.ComboBoxYil, Me.ComboBoxSehir, Me.ComboBolge, Me.ToolStripSeparator3, Me.StartDateComboBox, Me.EndDateComboBox, Me.FourthSeparator, Me.RefreshButton, Me.ThirdSeparator, Me.ToolStripButton2, Me.ToolStripButton1, Me.ApplyButton, Me.FirstSeparator, Me.SecondLabel, Me.ComboTrBolgesi, Me.SecondSeparator})
+        Me.ToolStrip1.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(1159, 52)
+        Me.ToolStrip1.TabIndex = 66
+        Me.ToolStrip1.Text = "ToolStrip1"
         '
         'LabelMiktar
         '
-        GetLabelMiktar().ForeColor = System.Drawing.Color.Black
-        GetLabelMiktar().Margin = New System.Windows.Forms.Padding(5, 7, 0, 2)
-        GetLabelMiktar().Name = "ToolStripLabel1"
-        GetLabelMiktar().Size = New System.Drawing.Size(44, 15)
-        GetLabelMiktar().Text = "Area :"
+        Me.Labelmiktar.ForeColor = System.Drawing.Color.Black
+        Me.Labelmiktar.Margin = New System.Windows.Forms.Padding(5, 7, 0, 2)
+        Me.Labelmiktar.Name = "ToolStripLabel1"
+        Me.Labelmiktar.Size = New System.Drawing.Size(44, 15)
+        Me.Labelmiktar.Text = "Area :"
         '
         'TextBoxMetraj
         '
-        GetTextBoxMetraj().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        GetTextBoxMetraj().Font = New System.Drawing.Font("Calibri", 8.0!)
-        GetTextBoxMetraj().Margin = New System.Windows.Forms.Padding(1, 5, 1, 0)
-        GetTextBoxMetraj().Name = "txtSearchText"
-        GetTextBoxMetraj().Size = New System.Drawing.Size(60, 22)
+        Me.TextBoxMetraj.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBoxMetraj.Font = New System.Drawing.Font("Calibri", 8.0!)
+        Me.TextBoxMetraj.Margin = New System.Windows.Forms.Padding(1, 5, 1, 0)
+        Me.TextBoxMetraj.Name = "txtSearchText"
+        Me.TextBoxMetraj.Size = New System.Drawing.Size(60, 22)
         '
         'LabelMetrajMiktar
         '
-        GetLabelMetrajMiktar().AutoSize = False
-        GetLabelMetrajMiktar().ForeColor = System.Drawing.Color.Black
-        GetLabelMetrajMiktar().Margin = New System.Windows.Forms.Padding(0, 7, 0, 2)
-        GetLabelMetrajMiktar().Name = "ToolStripLabel2"
-        GetLabelMetrajMiktar().Size = New System.Drawing.Size(30, 15)
-        GetLabelMetrajMiktar().Text = "Find"
+        Me.LabelMetrajMiktar.AutoSize = False
+        Me.LabelMetrajMiktar.ForeColor = System.Drawing.Color.Black
+        Me.LabelMetrajMiktar.Margin = New System.Windows.Forms.Padding(0, 7, 0, 2)
+        Me.LabelMetrajMiktar.Name = "ToolStripLabel2"
+        Me.LabelMetrajMiktar.Size = New System.Drawing.Size(30, 15)
+        Me.LabelMetrajMiktar.Text = "Find"
         '
         'CheckBoxCiftDirek
         '
-        GetCheckBoxCiftDirek().AutoSize = False
-        GetCheckBoxCiftDirek().Enabled = False
-        GetCheckBoxCiftDirek().ForeColor = System.Drawing.Color.White
-        GetCheckBoxCiftDirek().ImageTransparentColor = System.Drawing.Color.Magenta
-        GetCheckBoxCiftDirek().Margin = New System.Windows.Forms.Padding(-110, 30, 0, 2)
-        GetCheckBoxCiftDirek().Name = "btnSearch"
-        GetCheckBoxCiftDirek().Size = New System.Drawing.Size(50, 20)
-        GetCheckBoxCiftDirek().Text = "Search"
+        Me.CheckBoxCiftDirek.AutoSize = False
+        Me.CheckBoxCiftDirek.Enabled = False
+        Me.CheckBoxCiftDirek.ForeColor = System.Drawing.Color.White
+        Me.CheckBoxCiftDirek.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.CheckBoxCiftDirek.Margin = New System.Windows.Forms.Padding(-110, 30, 0, 2)
+        Me.CheckBoxCiftDirek.Name = "btnSearch"
+        Me.CheckBoxCiftDirek.Size = New System.Drawing.Size(50, 20)
+        Me.CheckBoxCiftDirek.Text = "Search"
         '
         'CheckBoxBuyukAralikli
         '
-        GetCheckBoxBuyukAralikli().Enabled = False
-        GetCheckBoxBuyukAralikli().ForeColor = System.Drawing.Color.White
-        GetCheckBoxBuyukAralikli().ImageTransparentColor = System.Drawing.Color.Magenta
-        GetCheckBoxBuyukAralikli().Margin = New System.Windows.Forms.Padding(0, 30, 0, 2)
-        GetCheckBoxBuyukAralikli().Name = "btnSearchOptions"
-        GetCheckBoxBuyukAralikli().Size = New System.Drawing.Size(54, 19)
-        GetCheckBoxBuyukAralikli().Text = "Options"
+        Me.CheckBoxBuyukAralikli.Enabled = False
+        Me.CheckBoxBuyukAralikli.ForeColor = System.Drawing.Color.White
+        Me.CheckBoxBuyukAralikli.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.CheckBoxBuyukAralikli.Margin = New System.Windows.Forms.Padding(0, 30, 0, 2)
+        Me.CheckBoxBuyukAralikli.Name = "btnSearchOptions"
+        Me.CheckBoxBuyukAralikli.Size = New System.Drawing.Size(54, 19)
+        Me.CheckBoxBuyukAralikli.Text = "Options"
         '
         'ToolStripSeparator1
         '
-        GetToolStripSeparator1().AutoSize = False
-        GetToolStripSeparator1().Margin = New System.Windows.Forms.Padding(5, 0, 0, 0)
-        GetToolStripSeparator1().Name = "ToolStripSeparator1"
-        GetToolStripSeparator1().Size = New System.Drawing.Size(6, 50)
+        Me.ToolStripSeparator1.AutoSize = False
+        Me.ToolStripSeparator1.Margin = New System.Windows.Forms.Padding(5, 0, 0, 0)
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 50)
         '
         'ComboBoxHesaplamaYontem
         '
-        GetComboBoxHesaplamaYontem().DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        GetComboBoxHesaplamaYontem().FlatStyle = System.Windows.Forms.FlatStyle.Standard
-        GetComboBoxHesaplamaYontem().Font = New System.Drawing.Font("Calibri", 8.0!)
-        GetComboBoxHesaplamaYontem().Items.AddRange(New Object() {"Daily Works", "Rural Works", "Unit-Price Adjustment", "XS Works"})
-        GetComboBoxHesaplamaYontem().Margin = New System.Windows.Forms.Padding(1, 3, 1, 0)
-        GetComboBoxHesaplamaYontem().Name = "cmbKategori"
-        GetComboBoxHesaplamaYontem().Size = New System.Drawing.Size(120, 21)
+        Me.ComboBoxHesaplamaYontem.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxHesaplamaYontem.FlatStyle = System.Windows.Forms.FlatStyle.Standard
+        Me.ComboBoxHesaplamaYontem.Font = New System.Drawing.Font("Calibri", 8.0!)
+        Me.ComboBoxHesaplamaYontem.Items.AddRange(New Object() {"Daily Works", "Rural Works", "Unit-Price Adjustment", "XS Works"})
+        Me.ComboBoxHesaplamaYontem.Margin = New System.Windows.Forms.Padding(1, 3, 1, 0)
+        Me.ComboBoxHesaplamaYontem.Name = "cmbKategori"
+        Me.ComboBoxHesaplamaYontem.Size = New System.Drawing.Size(120, 21)
         '
         'ToolStripLabel2
         '
-        GetToolStripLabel2().AutoSize = False
-        GetToolStripLabel2().Margin = New System.Windows.Forms.Padding(-120, 32, 0, 2)
-        GetToolStripLabel2().Name = "ToolStripLabel6"
-        GetToolStripLabel2().Size = New System.Drawing.Size(120, 15)
-        GetToolStripLabel2().Text = "Works"
+        Me.ToolStripLabel2.AutoSize = False
+        Me.ToolStripLabel2.Margin = New System.Windows.Forms.Padding(-120, 32, 0, 2)
+        Me.ToolStripLabel2.Name = "ToolStripLabel6"
+        Me.ToolStripLabel2.Size = New System.Drawing.Size(120, 15)
+        Me.ToolStripLabel2.Text = "Works"
         '
         'ToolStripSeparator2
         '
-        GetToolStripSeparator2().AutoSize = False
-        GetToolStripSeparator2().Margin = New System.Windows.Forms.Padding(5, 0, 0, 0)
-        GetToolStripSeparator2().Name = "ToolStripSeparator2"
-        GetToolStripSeparator2().Size = New System.Drawing.Size(6, 50)
+        Me.ToolStripSeparator2.AutoSize = False
+        Me.ToolStripSeparator2.Margin = New System.Windows.Forms.Padding(5, 0, 0, 0)
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
+        Me.ToolStripSeparator2.Size = New System.Drawing.Size(6, 50)
         '
         'ButtonEkle
         '
-        GetButtonEkle().AutoSize = False
-        GetButtonEkle().BackColor = System.Drawing.SystemColors.Control
-        GetButtonEkle().Image = CType(resources.GetObject("btnXuTarama.Image"), System.Drawing.Image)
-        GetButtonEkle().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        GetButtonEkle().ImageTransparentColor = System.Drawing.Color.Magenta
-        GetButtonEkle().Margin = New System.Windows.Forms.Padding(5, 3, 0, 2)
-        GetButtonEkle().Name = "btnXuTarama"
-        GetButtonEkle().Size = New System.Drawing.Size(70, 48)
-        GetButtonEkle().Text = "Transmission Lines"
+        Me.ButtonEkle.AutoSize = False
+        Me.ButtonEkle.BackColor = System.Drawing.SystemColors.Control
+        Me.ButtonEkle.Image = CType(resources.GetObject("btnXuTarama.Image"), System.Drawing.Image)
+        Me.ButtonEkle.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ButtonEkle.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ButtonEkle.Margin = New System.Windows.Forms.Padding(5, 3, 0, 2)
+        Me.ButtonEkle.Name = "btnXuTarama"
+        Me.ButtonEkle.Size = New System.Drawing.Size(70, 48)
+        Me.ButtonEkle.Text = "Transmission Lines"
         '
         'ToolStripSeparator4
         '
-        GetToolStripSeparator4().AutoSize = False
-        GetToolStripSeparator4().Margin = New System.Windows.Forms.Padding(5, 0, 0, 0)
-        GetToolStripSeparator4().Name = "ToolStripSeparator3"
-        GetToolStripSeparator4().Size = New System.Drawing.Size(6, 50)
+        Me.ToolStripSeparator4.AutoSize = False
+        Me.ToolStripSeparator4.Margin = New System.Windows.Forms.Padding(5, 0, 0, 0)
+        Me.ToolStripSeparator4.Name = "ToolStripSeparator3"
+        Me.ToolStripSeparator4.Size = New System.Drawing.Size(6, 50)
         '
         'ComboBoxYil
         '
-        GetComboBoxYil().DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        GetComboBoxYil().FlatStyle = System.Windows.Forms.FlatStyle.Standard
-        GetComboBoxYil().Font = New System.Drawing.Font("Calibri", 8.0!)
-        GetComboBoxYil().Items.AddRange(New Object() {"Add to new Tr"})
-        GetComboBoxYil().Margin = New System.Windows.Forms.Padding(1, 3, 1, 0)
-        GetComboBoxYil().Name = "btnBack"
-        GetComboBoxYil().Size = New System.Drawing.Size(140, 21)
+        Me.ComboBoxYil.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxYil.FlatStyle = System.Windows.Forms.FlatStyle.Standard
+        Me.ComboBoxYil.Font = New System.Drawing.Font("Calibri", 8.0!)
+        Me.ComboBoxYil.Items.AddRange(New Object() {"Add to new Tr"})
+        Me.ComboBoxYil.Margin = New System.Windows.Forms.Padding(1, 3, 1, 0)
+        Me.ComboBoxYil.Name = "btnBack"
+        Me.ComboBoxYil.Size = New System.Drawing.Size(140, 21)
         '
         'ComboBoxSehir
         '
-        GetComboBoxSehir().AutoSize = False
-        GetComboBoxSehir().DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        GetComboBoxSehir().DropDownWidth = 110
-        GetComboBoxSehir().FlatStyle = System.Windows.Forms.FlatStyle.Standard
-        GetComboBoxSehir().Items.AddRange(New Object() {"Station", "Major Works Works", "Incomes/liabilities", "14,1-14,2-Retaining Wall", "14.3-Bridge", "14.4-G/L Valves etc.", "14.5-Manholes", "14.6-Night Security Booth", "15.1-In the street", "15.2-In the field", "16.1-Minor Electromechanic Material", "16.2-Winter Brace", "17.1-Concrete Sleepers", "17.2-Wooden Sleeper", "17.3-Bolt-screw-bar-steel", "17.4-Insulator", "17.5-Grounding Material", "18-Metering Enclosure", "19.1-", "Structures", "20.1-Telecommunications batch", "20.2-Accessory of Telecommunications batch", "21.1-System Reconstruct", "21.2-New Construction", "21.3-Consumer System Install", "22.2-Temporary Power Supply (CEBS)", "24.1-Reocnstruct-New Construction", "24.2-Consumer System", "25.1-Pre-Needls", "25.5-Master Switchboard", "25.6-Tubular Stand", "Oto 01-Self-Standing Auto Pole", "Oto 02-Mast Konsol", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""})
-        GetComboBoxSehir().Margin = New System.Windows.Forms.Padding(-141, 25, 1, 0)
-        GetComboBoxSehir().Name = "txtNewTr"
-        GetComboBoxSehir().Size = New System.Drawing.Size(98, 23)
+        Me.ComboBoxSehir.AutoSize = False
+        Me.ComboBoxSehir.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBoxSehir.DropDownWidth = 110
+        Me.ComboBoxSehir.FlatStyle = System.Windows.Forms.FlatStyle.Standard
+        Me.ComboBoxSehir.Items.AddRange(New Object() {"Station", "Major Works Works", "Incomes/liabilities", "14,1-14,2-Retaining Wall", "14.3-Bridge", "14.4-G/L Valves etc.", "14.5-Manholes", "14.6-Night Security Booth", "15.1-In the street", "15.2-In the field", "16.1-Minor Electromechanic Material", "16.2-Winter Brace", "17.1-Concrete Sleepers", "17.2-Wooden Sleeper", "17.3-Bolt-screw-bar-steel", "17.4-Insulator", "17.5-Grounding Material", "18-Metering Enclosure", "19.1-", "Structures", "20.1-Telecommunications batch", "20.2-Accessory of Telecommunications batch", "21.1-System Reconstruct", "21.2-New Construction", "21.3-Consumer System Install", "22.2-Temporary Power Supply (CEBS)", "24.1-Reocnstruct-New Construction", "24.2-Consumer System", "25.1-Pre-Needls", "25.5-Master Switchboard", "25.6-Tubular Stand", "Oto 01-Self-Standing Auto Pole", "Oto 02-Mast Konsol", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""})
+        Me.ComboBoxSehir.Margin = New System.Windows.Forms.Padding(-141, 25, 1, 0)
+        Me.ComboBoxSehir.Name = "txtNewTr"
+        Me.ComboBoxSehir.Size = New System.Drawing.Size(98, 23)
         '
         'ComboBolge
         '
@@ -497,105 +498,105 @@ Partial Class PlanlamaMetraj
         '
         'ToolStripSeparator3
         '
-        GetToolStripSeparator3().AutoSize = False
-        GetToolStripSeparator3().Margin = New System.Windows.Forms.Padding(1, 0, 0, 0)
-        GetToolStripSeparator3().Name = "ToolStripSeparator4"
-        GetToolStripSeparator3().Size = New System.Drawing.Size(6, 50)
+        Me.ToolStripSeparator3.AutoSize = False
+        Me.ToolStripSeparator3.Margin = New System.Windows.Forms.Padding(1, 0, 0, 0)
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator4"
+        Me.ToolStripSeparator3.Size = New System.Drawing.Size(6, 50)
         '
         'StartDateComboBox
         '
-        GetStartDateComboBox().DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        GetStartDateComboBox().FlatStyle = System.Windows.Forms.FlatStyle.Standard
-        GetStartDateComboBox().Items.AddRange(New Object() {"Select"})
-        GetStartDateComboBox().Margin = New System.Windows.Forms.Padding(1, 3, 1, 0)
-        GetStartDateComboBox().Name = "txtCaliSum"
-        GetStartDateComboBox().Size = New System.Drawing.Size(140, 23)
+        Me.StartDateComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.StartDateComboBox.FlatStyle = System.Windows.Forms.FlatStyle.Standard
+        Me.StartDateComboBox.Items.AddRange(New Object() {"Select"})
+        Me.StartDateComboBox.Margin = New System.Windows.Forms.Padding(1, 3, 1, 0)
+        Me.StartDateComboBox.Name = "txtCaliSum"
+        Me.StartDateComboBox.Size = New System.Drawing.Size(140, 23)
         '
         'EndDateComboBox
         '
-        GetEndDateComboBox().DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        GetEndDateComboBox().FlatStyle = System.Windows.Forms.FlatStyle.Standard
-        GetEndDateComboBox().Items.AddRange(New Object() {"Select", "Calibration", "Format", "Cross Section", "Reach from Longitudinal Profile", "Reach from Plan"})
-        GetEndDateComboBox().Margin = New System.Windows.Forms.Padding(-141, 27, 1, 0)
-        GetEndDateComboBox().Name = "txtNokta"
-        GetEndDateComboBox().Size = New System.Drawing.Size(140, 23)
+        Me.EndDateComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.EndDateComboBox.FlatStyle = System.Windows.Forms.FlatStyle.Standard
+        Me.EndDateComboBox.Items.AddRange(New Object() {"Select", "Calibration", "Format", "Cross Section", "Reach from Longitudinal Profile", "Reach from Plan"})
+        Me.EndDateComboBox.Margin = New System.Windows.Forms.Padding(-141, 27, 1, 0)
+        Me.EndDateComboBox.Name = "txtNokta"
+        Me.EndDateComboBox.Size = New System.Drawing.Size(140, 23)
         '
         'FourthSeparator
         '
-        GetFourthSeparator().AutoSize = False
-        GetFourthSeparator().Margin = New System.Windows.Forms.Padding(2, 0, 0, 0)
-        GetFourthSeparator().Name = "ToolStripSeparator5"
-        GetFourthSeparator().Size = New System.Drawing.Size(6, 50)
+        Me.FourthSeparator.AutoSize = False
+        Me.FourthSeparator.Margin = New System.Windows.Forms.Padding(2, 0, 0, 0)
+        Me.FourthSeparator.Name = "ToolStripSeparator5"
+        Me.FourthSeparator.Size = New System.Drawing.Size(6, 50)
         '
         'RefreshButton
         '
-        GetRefreshButton().AutoSize = False
-        GetRefreshButton().Image = CType(resources.GetObject("btnLimit.Image"), System.Drawing.Image)
-        GetRefreshButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        GetRefreshButton().Name = "btnLimit"
-        GetRefreshButton().Size = New System.Drawing.Size(40, 48)
-        GetRefreshButton().Text = "Signs"
-        GetRefreshButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.RefreshButton.AutoSize = False
+        Me.RefreshButton.Image = CType(resources.GetObject("btnLimit.Image"), System.Drawing.Image)
+        Me.RefreshButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.RefreshButton.Name = "btnLimit"
+        Me.RefreshButton.Size = New System.Drawing.Size(40, 48)
+        Me.RefreshButton.Text = "Signs"
+        Me.RefreshButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ThirdSeparator
         '
-        GetThirdSeparator().AutoSize = False
-        GetThirdSeparator().Margin = New System.Windows.Forms.Padding(2, 0, 0, 0)
-        GetThirdSeparator().Name = "ToolStripSeparator6"
-        GetThirdSeparator().Size = New System.Drawing.Size(6, 50)
+        Me.ThirdSeparator.AutoSize = False
+        Me.ThirdSeparator.Margin = New System.Windows.Forms.Padding(2, 0, 0, 0)
+        Me.ThirdSeparator.Name = "ToolStripSeparator6"
+        Me.ThirdSeparator.Size = New System.Drawing.Size(6, 50)
         '
         'ToolStripButton2
         '
-        GetToolStripButton2().AutoSize = False
-        GetToolStripButton2().BackColor = System.Drawing.SystemColors.Control
-        GetToolStripButton2().Image = CType(resources.GetObject("btnLock.Image"), System.Drawing.Image)
-        GetToolStripButton2().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        GetToolStripButton2().ImageTransparentColor = System.Drawing.Color.Magenta
-        GetToolStripButton2().Margin = New System.Windows.Forms.Padding(5, 3, 0, 2)
-        GetToolStripButton2().Name = "btnLock"
-        GetToolStripButton2().Size = New System.Drawing.Size(40, 48)
-        GetToolStripButton2().Text = "Unlocked"
-        GetToolStripButton2().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ToolStripButton2.AutoSize = False
+        Me.ToolStripButton2.BackColor = System.Drawing.SystemColors.Control
+        Me.ToolStripButton2.Image = CType(resources.GetObject("btnLock.Image"), System.Drawing.Image)
+        Me.ToolStripButton2.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton2.Margin = New System.Windows.Forms.Padding(5, 3, 0, 2)
+        Me.ToolStripButton2.Name = "btnLock"
+        Me.ToolStripButton2.Size = New System.Drawing.Size(40, 48)
+        Me.ToolStripButton2.Text = "Unlocked"
+        Me.ToolStripButton2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripButton1
         '
-        GetToolStripButton1().AutoSize = False
-        GetToolStripButton1().BackColor = System.Drawing.SystemColors.Control
-        GetToolStripButton1().Image = CType(resources.GetObject("btnTransparency.Image"), System.Drawing.Image)
-        GetToolStripButton1().ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
-        GetToolStripButton1().ImageTransparentColor = System.Drawing.Color.Magenta
-        GetToolStripButton1().Margin = New System.Windows.Forms.Padding(1, 3, 0, 2)
-        GetToolStripButton1().Name = "btnTransparency"
-        GetToolStripButton1().Size = New System.Drawing.Size(40, 48)
-        GetToolStripButton1().Text = "Select"
-        GetToolStripButton1().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ToolStripButton1.AutoSize = False
+        Me.ToolStripButton1.BackColor = System.Drawing.SystemColors.Control
+        Me.ToolStripButton1.Image = CType(resources.GetObject("btnTransparency.Image"), System.Drawing.Image)
+        Me.ToolStripButton1.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton1.Margin = New System.Windows.Forms.Padding(1, 3, 0, 2)
+        Me.ToolStripButton1.Name = "btnTransparency"
+        Me.ToolStripButton1.Size = New System.Drawing.Size(40, 48)
+        Me.ToolStripButton1.Text = "Select"
+        Me.ToolStripButton1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ApplyButton
         '
-        GetApplyButton().AutoSize = False
-        GetApplyButton().BackColor = System.Drawing.SystemColors.Control
-        GetApplyButton().Image = CType(resources.GetObject("btnHidden.Image"), System.Drawing.Image)
-        GetApplyButton().ImageTransparentColor = System.Drawing.Color.Magenta
-        GetApplyButton().Margin = New System.Windows.Forms.Padding(1, 3, 0, 2)
-        GetApplyButton().Name = "btnHidden"
-        GetApplyButton().Size = New System.Drawing.Size(40, 48)
-        GetApplyButton().Text = "Show All"
-        GetApplyButton().TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ApplyButton.AutoSize = False
+        Me.ApplyButton.BackColor = System.Drawing.SystemColors.Control
+        Me.ApplyButton.Image = CType(resources.GetObject("btnHidden.Image"), System.Drawing.Image)
+        Me.ApplyButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ApplyButton.Margin = New System.Windows.Forms.Padding(1, 3, 0, 2)
+        Me.ApplyButton.Name = "btnHidden"
+        Me.ApplyButton.Size = New System.Drawing.Size(40, 48)
+        Me.ApplyButton.Text = "Show All"
+        Me.ApplyButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'FirstSeparator
         '
-        GetFirstSeparator().AutoSize = False
-        GetFirstSeparator().Margin = New System.Windows.Forms.Padding(1, 0, 0, 0)
-        GetFirstSeparator().Name = "ToolStripSeparator7"
-        GetFirstSeparator().Size = New System.Drawing.Size(6, 50)
+        Me.FirstSeparator.AutoSize = False
+        Me.FirstSeparator.Margin = New System.Windows.Forms.Padding(1, 0, 0, 0)
+        Me.FirstSeparator.Name = "ToolStripSeparator7"
+        Me.FirstSeparator.Size = New System.Drawing.Size(6, 50)
         '
         'SecondLabel
         '
-        GetSecondLabel().AutoSize = False
-        GetSecondLabel().Margin = New System.Windows.Forms.Padding(3, 5, 0, 2)
-        GetSecondLabel().Name = "lbltr"
-        GetSecondLabel().Size = New System.Drawing.Size(98, 15)
-        GetSecondLabel().Text = "Tr. Bölgesi"
+        Me.SecondLabel.AutoSize = False
+        Me.SecondLabel.Margin = New System.Windows.Forms.Padding(3, 5, 0, 2)
+        Me.SecondLabel.Name = "lbltr"
+        Me.SecondLabel.Size = New System.Drawing.Size(98, 15)
+        Me.SecondLabel.Text = "Tr. Bölgesi"
         '
         'ComboTrBolgesi
         '
@@ -610,57 +611,57 @@ Partial Class PlanlamaMetraj
         '
         'SecondSeparator
         '
-        GetSecondSeparator().AutoSize = False
-        GetSecondSeparator().Margin = New System.Windows.Forms.Padding(2, 0, 0, 0)
-        GetSecondSeparator().Name = "ToolStripSeparator8"
-        GetSecondSeparator().Size = New System.Drawing.Size(6, 50)
+        Me.SecondSeparator.AutoSize = False
+        Me.SecondSeparator.Margin = New System.Windows.Forms.Padding(2, 0, 0, 0)
+        Me.SecondSeparator.Name = "ToolStripSeparator8"
+        Me.SecondSeparator.Size = New System.Drawing.Size(6, 50)
         '
         'ContextMenuStrip1
         '
-        GetContextMenuStrip1().Items.AddRange(New System.Windows.Forms.ToolStripItem() {GetSilToolStripMenuItem()})
-        GetContextMenuStrip1().Name = "contextMenuProject"
-        GetContextMenuStrip1().Size = New System.Drawing.Size(87, 26)
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SilToolStripMenuItem})
+        Me.ContextMenuStrip1.Name = "contextMenuProject"
+        Me.ContextMenuStrip1.Size = New System.Drawing.Size(87, 26)
         '
         'SilToolStripMenuItem
         '
-        GetSilToolStripMenuItem().Name = "mnuItemProperty"
-        GetSilToolStripMenuItem().Size = New System.Drawing.Size(86, 22)
-        GetSilToolStripMenuItem().Text = "Layer"
+        Me.SilToolStripMenuItem.Name = "mnuItemProperty"
+        Me.SilToolStripMenuItem.Size = New System.Drawing.Size(86, 22)
+        Me.SilToolStripMenuItem.Text = "Layer"
         '
         'PlanlamaMetraj
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1159, 531)
-        Me.Controls.Add(GetPanelPicture())
-        Me.Controls.Add(GetSplitter1())
-        Me.Controls.Add(GetPanel2())
-        Me.Controls.Add(GetToolStrip1())
+        Me.Controls.Add(Me.Panelpicture)
+        Me.Controls.Add(Me.Splitter1)
+        Me.Controls.Add(Me.Panel2)
+        Me.Controls.Add(Me.ToolStrip1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
         Me.Name = "PlanlamaMetraj"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Metraj Hesaplama"
-        GetPanelPicture().ResumeLayout(False)
-        CType(GetPictureKesif(), System.ComponentModel.ISupportInitialize).EndInit()
-        GetPanel2().ResumeLayout(False)
-        GetPanel2().PerformLayout()
-        GetTabControl1().ResumeLayout(False)
-        GetTabPage1().ResumeLayout(False)
-        GetTabPage3().ResumeLayout(False)
-        GetGroupBox4().ResumeLayout(False)
-        GetGroupBox4().PerformLayout()
-        GetGroupBox1().ResumeLayout(False)
-        GetGroupBox1().PerformLayout()
-        GetTabPage2().ResumeLayout(False)
-        GetToolStrip2().ResumeLayout(False)
-        GetToolStrip2().PerformLayout()
-        GetStatusStrip1().ResumeLayout(False)
-        GetStatusStrip1().PerformLayout()
-        GetToolStrip1().ResumeLayout(False)
-        GetToolStrip1().PerformLayout()
-        GetContextMenuStrip1().ResumeLayout(False)
+        Me.Panelpicture.ResumeLayout(False)
+        CType(Me.PictureKesif, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel2.ResumeLayout(False)
+        Me.Panel2.PerformLayout()
+        Me.TabControl1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage3.ResumeLayout(False)
+        Me.GroupBox4.ResumeLayout(False)
+        Me.GroupBox4.PerformLayout()
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.TabPage2.ResumeLayout(False)
+        Me.ToolStrip2.ResumeLayout(False)
+        Me.ToolStrip2.PerformLayout()
+        Me.StatusStrip1.ResumeLayout(False)
+        Me.StatusStrip1.PerformLayout()
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.ContextMenuStrip1.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

@@ -167,8 +167,8 @@ Partial Public Class PlanlamaTab
     ''' </summary>
     Private Sub ToggleLayerVisibility(sender As Object, e As EventArgs)
 
-        If GetHideRouteMenuItem().Checked = True Then
-            GetHideRouteMenuItem().Checked = False
+        If HideRouteMenuItem.Checked = True Then
+            HideRouteMenuItem.Checked = False
             If DocumentHost.ActiveDoc1.Layers.LayerDictionary.ContainsKey(Localization.UiStrings.Kesisimler) Then
                 CType(DocumentHost.ActiveDoc1.Layers.LayerDictionary.Item(Localization.UiStrings.Kesisimler), Layers).IsVisible = True
 
@@ -178,7 +178,7 @@ Partial Public Class PlanlamaTab
 
             End If
         Else
-            GetHideRouteMenuItem().Checked = True
+            HideRouteMenuItem.Checked = True
             If DocumentHost.ActiveDoc1.Layers.LayerDictionary.ContainsKey(Localization.UiStrings.Kesisimler) Then
                 CType(DocumentHost.ActiveDoc1.Layers.LayerDictionary.Item(Localization.UiStrings.Kesisimler), Layers).IsVisible = False
 

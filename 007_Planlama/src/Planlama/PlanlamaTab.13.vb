@@ -60,12 +60,12 @@ Partial Public Class PlanlamaTab
         bolgeForm.StartPosition = FormStartPosition.CenterScreen
         bolgeForm.ShowDialog()
         ' The region code is copied even if the dialog is closed without a choice.
-        GetComboBox1().Text = bolgeForm.RegionCode
+        ComboBox1.Text = bolgeForm.RegionCode
     End Sub
 
     Private Sub SaveLoadRegion(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The region only takes effect once it is saved here; picking alone fills the combo box.
-        BuzyukuBolge = GetComboBox1().Text
+        BuzyukuBolge = ComboBox1.Text
     End Sub
 
     Private Sub ResetActiveDrawing(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -20,7 +20,7 @@ Namespace Planlama
     Friend WithEvents SeçilenNesnelerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TümüToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HaritadaAraToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripYerlerim As System.Windows.Forms.ToolStripButton
     Friend WithEvents KMZToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GüzergahToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -28,7 +28,7 @@ Namespace Planlama
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OtomatikGüzergahÇizToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripButtonBox As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButtonAyd As System.Windows.Forms.ToolStripButton
@@ -38,11 +38,11 @@ Namespace Planlama
     Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripButtonNode As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CBSVERISIKMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents KatmanlarıListeleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents IletkenKesitGösterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DirekNoGösterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolPlanProjection As System.Windows.Forms.ToolStrip
@@ -79,7 +79,7 @@ Namespace Planlama
     Friend WithEvents MIFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SecilenNoktalaraEtiketEkleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem30 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents SodyumToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CivaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -87,26 +87,26 @@ Namespace Planlama
     Friend WithEvents İşletmeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents KorumaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripButtonKanal As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripDropDownButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripDropDownButton1 As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents SeçilenGüzargahlarıBirleştirToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuGuzergahGizleGizle As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents YerlerimKlasörüToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripLabel4 As System.Windows.Forms.ToolStripLabel
     Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButton6 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HariciReferansAltlıkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tool_iletken_direk_ayar As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NoktaBulutuToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DModelColladadaeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NoktaBulToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SeçilenGüzergahaOtomatikNoktaEkleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NoktaEkleWGS84ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SeçiliAlanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripButtonBina As System.Windows.Forms.ToolStripDropDownButton
@@ -122,8 +122,8 @@ Namespace Planlama
     Friend WithEvents Tr15804KVToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Tr10504KVToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Tr6304KVToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem18 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem19 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem18 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem19 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DXFDrawingExchangeFormatToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents YeniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -131,7 +131,7 @@ Namespace Planlama
     Friend WithEvents DWGToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem31 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem32 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem20 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
     Private _stringValue As String
     Private _conductorForm As FormDireki_letken

@@ -229,7 +229,7 @@ Partial Public Class classplanlama
                                     Dim newetiket As EtiketType = str.EtiketTipi
                                     ' Only pole labels get the new text. Other labels with the
                                     ' same link keep their text and their layer.
-                                    If newetiket = EtiketType.ETIKET_DIREK Then
+                                    If newetiket = EtiketType.DirekNo Then
                                         ' The text includes the ground suffix when it was added
                                         ' above. The box is refreshed before regen so that the
                                         ' redraw uses the new extent.

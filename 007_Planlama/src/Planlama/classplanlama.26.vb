@@ -148,7 +148,7 @@ Partial Public Class classplanlama
                         ' Yeni and Mevcut poles go to hesaplanandireklayer; every other
                         ' calculation type goes to digerdireklayer. Poles without the attribute
                         ' stay where they are.
-                        Case HesaplaTipi.Yeni, HesaplaTipi.Mevcut
+                        Case HesaplaTipi.MalzemeMontaj, HesaplaTipi.Mevcut
                             direklayer = CType(DocumentHost.ActiveDoc1.GetLayer(hesaplanandireklayer), Layers)
                             direklayer.CollectionEntities.Add(direk.Handle)
                             direk._Layer = direklayer

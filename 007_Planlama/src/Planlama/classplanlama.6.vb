@@ -40,12 +40,12 @@ Partial Public Class classplanlama
                     Select Case kablotip_str(0)
                         Case Localization.UiStrings.CuOgKbTip0, Localization.UiStrings.CuOgKbTip1
                             m.CuAl = cu
-                            m.iletken = ObjLib.IletkenType.Cu_og
-                            m.Kategori = ObjLib.KabloKategori.Kablo_og_cu
+                            m.iletken = ObjLib.IletkenType.og_cu_yeralti
+                            m.Kategori = ObjLib.KabloKategori.OG_YERALTI_CU
                         Case Else
                             m.CuAl = al
-                            m.iletken = ObjLib.IletkenType.Al_og
-                            m.Kategori = ObjLib.KabloKategori.Kablo_og_al
+                            m.iletken = ObjLib.IletkenType.og_al_yeralti
+                            m.Kategori = ObjLib.KabloKategori.OG_YERALTI_AL
                     End Select
 
                     ' The text cell is compared with numeric cases, so it is converted to a number
@@ -123,12 +123,12 @@ Partial Public Class classplanlama
                     Select Case kablotip_str(0)
                         Case Localization.UiStrings.CuAgKbTip_0, Localization.UiStrings.CuAgKbTip_1, Localization.UiStrings.CuAgKbTip_2, Localization.UiStrings.CuAgKbTip_3, Localization.UiStrings.CuAgKbTip_4, Localization.UiStrings.CuAgKbTip_5, Localization.UiStrings.CuAgKbTip_6, Localization.UiStrings.CuAgKbTip_7, Localization.UiStrings.CuAgKbTip_8, Localization.UiStrings.CuAgKbTip_9, Localization.UiStrings.CuAgKbTip_10
                             m.CuAl = cu
-                            m.iletken = ObjLib.IletkenType.Cu
-                            m.Kategori = ObjLib.KabloKategori.Kablo_ag_cu
+                            m.iletken = ObjLib.IletkenType.ag_cu_yeralti
+                            m.Kategori = ObjLib.KabloKategori.AG_YERALTI_NYY
                         Case Else
                             m.CuAl = al
-                            m.iletken = ObjLib.IletkenType.Al
-                            m.Kategori = ObjLib.KabloKategori.Kablo_ag_al
+                            m.iletken = ObjLib.IletkenType.ag_al_yeralti
+                            m.Kategori = ObjLib.KabloKategori.AG_YERALTI_NAYY
                     End Select
 
                     m.gerilim = ObjLib.gerilimtip.Alcak_gerilimsiz
@@ -173,7 +173,7 @@ Partial Public Class classplanlama
                     If kablotip_str(0).Contains(Localization.UiStrings.kablotipleri_ozellikleri_acklm_bgntBalg) Then Continue While
 
                     Dim m As New ObjLib.kablotipleri
-                    m.Kategori = ObjLib.KabloKategori.Kablo_aer
+                    m.Kategori = ObjLib.KabloKategori.AG_HAVAI_AER
                     m.CuAl = al
 
                     m.KesitAdi = kablotip_str(0).Trim.ToUpper

@@ -237,13 +237,13 @@ Partial Module EntityExporter
                             ' already on the entity.
                             If ent._Layer.Name.Contains(Localization.UiStrings.gG()) Then
                                 If ent.Attributes.ContainsKey(Localization.UiStrings.Oq) AndAlso CInt(ent.Attributes.Item(Localization.UiStrings.Oq).DefaultValue) = 1 Then
-                                    ' Hd is set to YenidenKullanilabilirKisminaAit only for the
+                                    ' Hd is set to DemontajdanMontaj only for the
                                     ' ApplyPolylineMaterials call. Afterwards it is left at
-                                    ' SokumVeNakil, not restored to its earlier value, so this
+                                    ' Demontaj, not restored to its earlier value, so this
                                     ' method changes the entity itself.
-                                    UpdateAttributeValue(Localization.UiStrings.Hd, ObjLib.HesaplaTipi.YenidenKullanilabilirKisminaAit, ent)
+                                    UpdateAttributeValue(Localization.UiStrings.Hd, ObjLib.HesaplaTipi.DemontajdanMontaj, ent)
                                     ApplyPolylineMaterials(ent)
-                                    UpdateAttributeValue(Localization.UiStrings.Hd, ObjLib.HesaplaTipi.SokumVeNakil, ent)
+                                    UpdateAttributeValue(Localization.UiStrings.Hd, ObjLib.HesaplaTipi.Demontaj, ent)
                                 End If
 
                             Else
@@ -358,11 +358,11 @@ Partial Module EntityExporter
 
                                 ' Under Option Strict Off, FE is converted to a number for this
                                 ' comparison. On a match, the block is priced as
-                                ' YenidenKullanilabilirKisminaAit instead of its Hd value.
+                                ' DemontajdanMontaj instead of its Hd value.
                                 If ent._Layer.Name.Contains(Localization.UiStrings.gG()) Then
                                     If ent.Attributes.ContainsKey(Localization.UiStrings.Oq) Then
                                         If (CInt(ent.Attributes.Item(Localization.UiStrings.Oq).DefaultValue) = Localization.UiStrings.FE) Then
-                                            HesaplaTipii = ObjLib.HesaplaTipi.YenidenKullanilabilirKisminaAit
+                                            HesaplaTipii = ObjLib.HesaplaTipi.DemontajdanMontaj
                                         End If
                                     End If
                                 End If
@@ -648,14 +648,11 @@ Partial Module EntityExporter
                                         End If
 
                                         Select Case HesaplaTipii
-                                            Case ObjLib.HesaplaTipi.YenidenKullanilabilirKisminaAit
+                                            Case ObjLib.HesaplaTipi.DemontajdanMontaj
                                                 AddPriceItems(BOrucc, AnaAciklama, BOrucAdedi, HesaplaTipii, Miktar, BirimFiyatTipi, DirektOzellikInteger)
-                                            ' Cases are tried in order, so
-                                            ' YenidenKullanilabilirKisminaAit still gets price
-                                            ' items even if its value lies inside the SokumVeNakil
-                                            ' to 7 range. Any other value in that range adds no
-                                            ' price items for the pole.
-                                            Case ObjLib.HesaplaTipi.SokumVeNakil To 7
+                                            ' Demontaj to 7 (dismantled, existing, later, other)
+                                            ' adds no price items for the pole.
+                                            Case ObjLib.HesaplaTipi.Demontaj To 7
                                             Case Else
                                                 AddPriceItems(BOrucc, AnaAciklama, BOrucAdedi, HesaplaTipii, Miktar, BirimFiyatTipi, DirektOzellikInteger)
                                         End Select
@@ -690,7 +687,7 @@ Partial Module EntityExporter
 
                                         Dim TopMiktar As Double = desc(3)
                                         ' This overwrites the block-level HesaplaTipii, including
-                                        ' the YenidenKullanilabilirKisminaAit override from the
+                                        ' the DemontajdanMontaj override from the
                                         ' layer check, so each accessory row uses its own field 4.
                                         ' The main block item was already added with the earlier
                                         ' value. Moving this loop ahead of the Select above would

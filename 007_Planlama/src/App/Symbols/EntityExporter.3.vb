@@ -172,14 +172,14 @@ Partial Module EntityExporter
                         selectedEntityCount += 1
 
                         Select Case e.Type
-                            Case Topology.Nokta
+                            Case EntityType.Point
                                 Dim ent As PointEnt
                                 ent = e
                                 Dim vrts = TransformCoordinate(mainform1, mydoc, New Vector(ent._x, ent._y, ent._z), kaynak_epsg, hedef_epsg)
                                 ' Decimal commas become dots so the output keeps one separator
                                 ' regardless of culture. Import converts them back.
                                 FileW.WriteLine(ent.Etiket & "," & vrts.X.ToString.Replace(",", ".") & "," & vrts.Y.ToString.Replace(",", ".") & "," & vrts.Z.ToString.Replace(",", "."))
-                            Case Topology.Polyline
+                            Case EntityType.PolyLine
 
                                 Dim polyLine As PolyLineObj = e
                                 Dim lpts = polyLine.Points
@@ -219,7 +219,7 @@ Partial Module EntityExporter
                     Dim e As Entity = GCHandle.FromIntPtr(kayitnesne).Target
                     If e.Selected Then
                         Select Case e.Type
-                            Case Topology.BlokEkleme
+                            Case EntityType.Insert
                                 If e.TypeAlt = AltTopoloji.Sembol Then
                                     Dim blok As BlockInsert = e
                                     If blok.Attributes.ContainsKey(zenrotor.objdxf.My.Resources.My_Resources_088) Then
