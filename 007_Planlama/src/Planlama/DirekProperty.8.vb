@@ -322,7 +322,7 @@ Partial Public Class DirekProperty
             If System.IO.File.Exists(dosyaAdi) Then
                 Dim okuyucu As IO.StreamReader
 
-                okuyucu = App.Symbols.Io.FileAccess.FileSystem.OpenTextFileReader(dosyaAdi, System.Text.Encoding.UTF8)
+                okuyucu = My.Computer.FileSystem.OpenTextFileReader(dosyaAdi, System.Text.Encoding.UTF8)
 
                 Do While okuyucu.Peek >= 0
                     Dim satir As String = Trim(okuyucu.ReadLine).Trim

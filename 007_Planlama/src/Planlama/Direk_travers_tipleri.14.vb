@@ -1,5 +1,6 @@
 Imports Localization.UiStrings
 Imports ObjLib
+Imports direktasimatip = ObjLib.direktasimatip
 
 Namespace Planlama
 Partial Public Class Direk_travers_tipleri
@@ -64,7 +65,7 @@ Partial Public Class Direk_travers_tipleri
                 ' Every main-line record whose field traversno equals a conductor's angle is a
                 ' match. A conductor that matches several records is counted and emitted once per
                 ' match.
-                For Each a In classplanlama.anahatiletkenler
+                For Each a As String In classplanlama.anahatiletkenler
                     For Each d In diregebagli_iletken_aci_ve_cerleri_og
                         Dim b = a.Split(";")
                         Dim da = d.Split(";")
@@ -316,7 +317,7 @@ Partial Public Class Direk_travers_tipleri
                     If sag_izolator = -1 Then sag_izolator = orta_izolator
                 End If
                 Dim durdurucuisareti As Boolean = False
-                For Each a In classplanlama.anahatiletkenler
+                For Each a As String In classplanlama.anahatiletkenler
                     For Each d In diregebagli_iletken_aci_ve_cerleri_og
                         Dim b = a.Split(";")
                         Dim da = d.Split(";")

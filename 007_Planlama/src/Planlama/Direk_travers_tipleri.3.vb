@@ -73,7 +73,7 @@ Partial Public Class Direk_travers_tipleri
                     direkTipi = Localization.UiStrings.jK
             End Select
             If System.IO.File.Exists(ccc) = True Then
-                Dim objReader As System.IO.StreamReader = Support.Io.FileAccess.FileSystem.OpenTextFileReader(ccc, System.Text.Encoding.UTF8)
+                Dim objReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(ccc, System.Text.Encoding.UTF8)
                 Do While objReader.Peek() >= 0
                     Dim sLine As String = Trim(objReader.ReadLine()).Trim
                     If sLine <> Localization.UiStrings.Bx Then

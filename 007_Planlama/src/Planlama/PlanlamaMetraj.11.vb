@@ -19,16 +19,16 @@ Partial Public Class PlanlamaMetraj
         CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPh()), Localization.UiStrings.bPI(), CallType.Let, -4152)
         ' The widths are the PlanningState values divided by 7. In VB "/" gives a Double, so a
         ' value of 20 gives about 2.857, not 2.
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPh()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.ItemIndex / 7)
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPJ()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.PrimaryCount / 7)
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPj()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.SecondaryCount / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPh()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.ItemIndex / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPJ()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.PrimaryCount / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPj()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.SecondaryCount / 7)
         ' This width adds 20 before dividing, so a ColumnCount of 50 gives 70 / 7 = 10.
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPK()), Localization.UiStrings.bPi(), CallType.Let, (Support.PlanningState.ColumnCount + 20) / 7)
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPk()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.ColumnIndex / 7)
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPL()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.DepthLimit / 7)
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPl()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.DepthIndex / 7)
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPM()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.EntryCount / 7)
-        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPm()), Localization.UiStrings.bPi(), CallType.Let, Support.PlanningState.GroupIndex / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPK()), Localization.UiStrings.bPi(), CallType.Let, (App.Symbols.PlanningState.ColumnCount + 20) / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPk()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.ColumnIndex / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPL()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.DepthLimit / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPl()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.DepthIndex / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPM()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.EntryCount / 7)
+        CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPm()), Localization.UiStrings.bPi(), CallType.Let, App.Symbols.PlanningState.GroupIndex / 7)
 
         CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPh()), Localization.UiStrings.bPN(), CallType.Let, Localization.UiStrings.bPn())
         CallByName(CallByName(ExcelSheet, Localization.UiStrings.bPH(), CallType.Get, Localization.UiStrings.bPJ()), Localization.UiStrings.bPN(), CallType.Let, Localization.UiStrings.bPn())

@@ -27,7 +27,7 @@ Partial Public Class PlanlamaMetraj
 
         Dim listeYolu = GetSetting(UiStrings.InnerFolder(), UiStrings.RegKeyKlasorler(), UiStrings.RegKeyYonetmelikListesi(), UiStrings.Bnmlistesi()) & UiStrings.ListeDosyaUzantisi()
         If File.Exists(listeYolu) Then
-            Dim ioku As StreamReader = App.Symbols.Io.FileAccess.FileSystem.OpenTextFileReader(listeYolu, System.Text.Encoding.UTF8)
+            Dim ioku As StreamReader = My.Computer.FileSystem.OpenTextFileReader(listeYolu, System.Text.Encoding.UTF8)
             Dim satir As String
             While ioku.Peek >= 0
                 satir = ioku.ReadLine.Trim

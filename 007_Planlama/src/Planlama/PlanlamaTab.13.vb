@@ -22,7 +22,7 @@ Partial Public Class PlanlamaTab
 
         Try
 
-            Dim productName As String = App.Symbols.Io.AppInfo.Info.ProductName
+            Dim productName As String = My.Application.Info.ProductName
             ' The map view only opens for these two product names; for others the click does
             ' nothing.
             If productName = "EviKur" OrElse productName = "VeriKur" Then

@@ -200,7 +200,7 @@ Partial Public Class classplanlama
         Dim coder = System.Text.Encoding.GetEncoding(1254)
         ' Reads the whole file as Windows-1254 just to look for the text "UTF-8", such as in the
         ' XML declaration. The file is then read again with the chosen encoding.
-        If App.Symbols.Io.FileAccess.FileSystem.ReadAllText(PATH1, System.Text.Encoding.GetEncoding(1254)).Contains("UTF-8") Then
+        If My.Computer.FileSystem.ReadAllText(PATH1, System.Text.Encoding.GetEncoding(1254)).Contains("UTF-8") Then
             coder = Text.Encoding.UTF8
         End If
         Using x = New StreamReader(PATH1, coder)

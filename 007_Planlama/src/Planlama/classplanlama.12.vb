@@ -109,7 +109,7 @@ Partial Public Class classplanlama
             DirekPropertyForm.Size = New Size(362, 510)
             ' When secim_sembol equals Bx the form opens modally, so the lines after this run only
             ' after it is closed.
-            If secim_sembol <> Bx Then
+            If secim_sembol <> Localization.UiStrings.Bx Then
                 DirekPropertyForm.Show(ActiveMainform1)
             Else
                 DirekPropertyForm.OkButton.Text = Add
@@ -206,7 +206,7 @@ Partial Public Class classplanlama
                             Dim gerilimseviye = CInt(poly.Attributes(gerilimseviyesi_).DefaultValue)
                             Dim kablotur = CStr(poly.Attributes(kablonunTuru).DefaultValue)
                             Dim kablois = 0
-                            Dim kabloismi = Bx
+                            Dim kabloismi = Localization.UiStrings.Bx
                             If poly.Attributes.ContainsKey(kablonunIsmi) Then
                                 kablois = poly.Attributes(kablonunIsmi).DefaultValue
                             End If
@@ -221,11 +221,11 @@ Partial Public Class classplanlama
 
                             Dim kablotesisati = CStr(poly.Attributes(tesisatturu).DefaultValue)
                             Dim kablotesisatino = CStr(poly.Attributes(tesisatno).DefaultValue)
-                            Dim tesisatisimi = Bx
+                            Dim tesisatisimi = Localization.UiStrings.Bx
                             Dim kablosayisi = 1
-                            Dim trafoisim = Bx
-                            Dim trafoid = Bx
-                            Dim trafotesisatismi = Bx
+                            Dim trafoisim = Localization.UiStrings.Bx
+                            Dim trafoid = Localization.UiStrings.Bx
+                            Dim trafotesisatismi = Localization.UiStrings.Bx
                             ' Only cables with installation type buyuksanayici are measured; all
                             ' others add nothing to the result.
                             If kablotesisati = buyuksanayici Then
@@ -242,7 +242,7 @@ Partial Public Class classplanlama
                                         ' cable counts at least once. The count text is converted
                                         ' to Integer on assignment, and text that is not a number
                                         ' throws.
-                                        If att.Key.Split("|")(2) = Bx Then
+                                        If att.Key.Split("|")(2) = Localization.UiStrings.Bx Then
                                             kablosayisi = 1
                                         Else
                                             kablosayisi = att.Key.Split("|")(2)

@@ -287,7 +287,7 @@ devam:
 
         ' For two product names no type is worked out. Every other name, including the third case,
         ' continues.
-        Select Case App.Symbols.Io.AppInfo.Info.ProductName
+        Select Case My.Application.Info.ProductName
             Case "?"
                 Return ""
             Case "?"

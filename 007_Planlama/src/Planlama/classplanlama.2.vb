@@ -1,4 +1,5 @@
 Imports ObjLib
+Imports Localization.UiStrings
 Imports App.Symbols
 Imports System.IO
 

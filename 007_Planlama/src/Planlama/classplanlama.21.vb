@@ -9,7 +9,7 @@ Partial Public Class classplanlama
     ''' mostly in SecilenBirimFiyatKitabi, and some lookups show a message and stop when no item is
     ''' found. A MalzemeTip with no case adds nothing and shows no message.
     ''' </summary>
-    Public Shared Sub EnhAddMalzeme_2025(ByVal MalzemeTip As Integer, ByVal MalzemeAdi As String, ByVal metrajmiktari As Double, ByVal MetrajMiktari2 As Double, ByVal CiftDirek As Boolean, ByVal BuyukAralikli As Boolean, ByVal HesaplamaYontemi As Integer, ByVal direkTipi As ObjLib.DirekCesitType)
+    Public Shared Sub EnhAddMalzeme_2025(ByVal MalzemeTip As Integer, ByVal MalzemeAdi As String, ByVal metrajmiktari As Double, ByVal MetrajMiktari2 As Double, Optional ByVal CiftDirek As Boolean = False, Optional ByVal BuyukAralikli As Boolean = False, Optional ByVal HesaplamaYontemi As Integer = 0, Optional ByVal direkTipi As ObjLib.DirekCesitType = ObjLib.DirekCesitType.Yok)
         ' MetrajPozTip takes this flag as an Integer: 1 for true, 0 for false.
         Dim BuyukAralikli_ As Integer = 0
         If BuyukAralikli Then BuyukAralikli_ = 1

@@ -166,7 +166,7 @@ Partial Public Class classplanlama
 
             ' Labels are moved only after the scan ends, because moving them inside the loop would
             ' change a collection that is still being enumerated.
-            For Each str In sectik
+            For Each str As TextObj In sectik
                 str._Layer.CollectionEntities.Remove(CType(CLng(str.Handle.ToString()), IntPtr))
                 SecilenKablo._Layer.CollectionEntities.Add(CType(CLng(str.Handle.ToString()), IntPtr))
                 str._Layer = SecilenKablo._Layer
@@ -246,7 +246,7 @@ Partial Public Class classplanlama
             End If
         Next
 
-        For Each str In sectik2
+        For Each str As TextObj In sectik2
             str._Layer.CollectionEntities.Remove(str.Handle)
             ' In the transit case kabloLayer was set to the line's own layer, so these labels stay
             ' with the line.

@@ -82,7 +82,7 @@ Partial Public Class classplanlama
         Dim aktifEPSG As Object = ActiveDoc1.ActiveEPSG
 
 
-        For a = 0 To 3
+        For a As Integer = 0 To 3
             Dim p As Double() = {YeniKoordinats(a).X, YeniKoordinats(a).Y}
             Dim z(0) As Double
             ' Converts each corner from the image's EPSG code to the document's active one.

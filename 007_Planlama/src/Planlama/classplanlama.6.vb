@@ -293,7 +293,7 @@ Partial Public Class classplanlama
             ' This second check covers the case where the write above did not leave a file.
             If Not File.Exists(dosya_yolu_txt) Then Exit Sub
 
-            Dim sr As StreamReader = App.Symbols.Io.FileAccess.FileSystem.OpenTextFileReader(dosya_yolu_txt, System.Text.Encoding.UTF8)
+            Dim sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(dosya_yolu_txt, System.Text.Encoding.UTF8)
             While sr.Peek >= 0
                 Dim a As String = sr.ReadLine.Trim
                 If a = Localization.UiStrings.BosString Then Continue While

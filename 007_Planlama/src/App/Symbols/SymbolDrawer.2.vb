@@ -20,15 +20,15 @@ Partial Module SymbolDrawer
             ' the stem at (0, 0), which becomes the insertion point.
             origin = New ObjLib.Vector(0, 0, 0)
 
-            DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, 0, 0), New ObjLib.Vector(0, -2, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(-0.5, -2, 0), New ObjLib.Vector(0.5, -2, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, 0, 0), New ObjLib.Vector(0, -2, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(-0.5, -2, 0), New ObjLib.Vector(0.5, -2, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             ' A circle of radius 0.5 at y -6.5 spans y -7 to -6. The lines above and below start
             ' at those two points so they touch it.
             DrawCircleEntity(blk, origin, New ObjLib.Vector(0, -6.5, 0), 0.5, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             ' Slants from the circle top to (0.8, -2.3), just below the crossbar at -2, leaving an
             ' open gap.
-            DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -6, 0), New ObjLib.Vector(0.8, -2.3, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -7, 0), New ObjLib.Vector(0, -8.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -6, 0), New ObjLib.Vector(0.8, -2.3, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -7, 0), New ObjLib.Vector(0, -8.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
 
             ' Only set when withSwitch is True; outside that branch it holds no meaningful point.
             Dim center As Vector
@@ -37,16 +37,16 @@ Partial Module SymbolDrawer
                 ' The three bars reach 1.5 each side, past its 0.8 walls.
                 center = New Vector(0, -13, 0)
                 Dim leftSide() As Vector = {center + New Vector(-0.8, -2.5, 0), center + New Vector(-0.8, 2.5, 0)}
-                DrawPolyline(blk, origin, leftSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                DrawLineEntity(blk, origin, leftSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
                 Dim rightSide() As Vector = {center + New Vector(0.8, -2.5, 0), center + New Vector(0.8, 2.5, 0)}
-                DrawPolyline(blk, origin, rightSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-                DrawPolyline(blk, origin, New ObjLib.Vector() {leftSide(0), rightSide(0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer) : DrawPolyline(blk, origin, New ObjLib.Vector() {leftSide(1), rightSide(1)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-                DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0, 0), center + New Vector(1.5, 0, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-                DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, -0.8, 0), center + New Vector(1.5, -0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-                DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0.8, 0), center + New Vector(1.5, 0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                DrawLineEntity(blk, origin, rightSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                DrawLineEntity(blk, origin, New ObjLib.Vector() {leftSide(0), rightSide(0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer) : DrawLineEntity(blk, origin, New ObjLib.Vector() {leftSide(1), rightSide(1)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0, 0), center + New Vector(1.5, 0, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, -0.8, 0), center + New Vector(1.5, -0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0.8, 0), center + New Vector(1.5, 0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
                 ' Vertical run from the lead end at -8.5 through the box to -17.5, which is 2
                 ' below its bottom edge.
-                DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -8.5, 0), New ObjLib.Vector(0, -17.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -8.5, 0), New ObjLib.Vector(0, -17.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             End If
 
             If withTicks = True Then
@@ -54,7 +54,7 @@ Partial Module SymbolDrawer
                 ' Without the box nothing continues the lead below -8.5, so a short stub to -11.5
                 ' is added. With the box, the run above already covers that span.
                 If withSwitch = False Then
-                    DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -8.5, 0), New ObjLib.Vector(0, -11.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+                    DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, -8.5, 0), New ObjLib.Vector(0, -11.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
                 End If
             End If
 
@@ -93,17 +93,17 @@ Partial Module SymbolDrawer
 
             origin = New ObjLib.Vector(0, 0, 0)
 
-            DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, 0, 0), New ObjLib.Vector(0, -10, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, 0, 0), New ObjLib.Vector(0, -10, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
 
             Dim center As Vector = New Vector(0, -5, 0)
             Dim leftSide() As Vector = {center + New Vector(-0.8, -2.5, 0), center + New Vector(-0.8, 2.5, 0)}
-            DrawPolyline(blk, origin, leftSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, leftSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             Dim rightSide() As Vector = {center + New Vector(0.8, -2.5, 0), center + New Vector(0.8, 2.5, 0)}
-            DrawPolyline(blk, origin, rightSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {leftSide(0), rightSide(0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer) : DrawPolyline(blk, origin, New ObjLib.Vector() {leftSide(1), rightSide(1)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0, 0), center + New Vector(1.5, 0, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, -0.8, 0), center + New Vector(1.5, -0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0.8, 0), center + New Vector(1.5, 0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, rightSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {leftSide(0), rightSide(0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer) : DrawLineEntity(blk, origin, New ObjLib.Vector() {leftSide(1), rightSide(1)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0, 0), center + New Vector(1.5, 0, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, -0.8, 0), center + New Vector(1.5, -0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0.8, 0), center + New Vector(1.5, 0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
 
             DrawCircleEntity(blk, origin, New Vector(-5, -5, 0), 2.5, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
 
@@ -135,17 +135,17 @@ Partial Module SymbolDrawer
 
             origin = New ObjLib.Vector(0, 0, 0)
 
-            DrawPolyline(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, 0, 0), New ObjLib.Vector(0, -15, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {New ObjLib.Vector(0, 0, 0), New ObjLib.Vector(0, -15, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
 
             Dim center As Vector = New Vector(0, -7.5, 0)
             Dim leftSide() As Vector = {center + New Vector(-0.8, -2.5, 0), center + New Vector(-0.8, 2.5, 0)}
-            DrawPolyline(blk, origin, leftSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, leftSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             Dim rightSide() As Vector = {center + New Vector(0.8, -2.5, 0), center + New Vector(0.8, 2.5, 0)}
-            DrawPolyline(blk, origin, rightSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {leftSide(0), rightSide(0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer) : DrawPolyline(blk, origin, New ObjLib.Vector() {leftSide(1), rightSide(1)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0, 0), center + New Vector(1.5, 0, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, -0.8, 0), center + New Vector(1.5, -0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0.8, 0), center + New Vector(1.5, 0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, rightSide, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {leftSide(0), rightSide(0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer) : DrawLineEntity(blk, origin, New ObjLib.Vector() {leftSide(1), rightSide(1)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0, 0), center + New Vector(1.5, 0, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, -0.8, 0), center + New Vector(1.5, -0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New ObjLib.Vector() {center + New Vector(-1.5, 0.8, 0), center + New Vector(1.5, 0.8, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
 
             ' This coloured circle lines up with the box centre at y -7.5, not -5 as in the other
             ' symbols.
@@ -159,10 +159,10 @@ Partial Module SymbolDrawer
 
             ' Four bars 0.5 apart, each 0.5 shorter per side, giving widths 4, 3, 2 and 1. The
             ' widest sits on the lead end at -15.
-            DrawPolyline(blk, origin, New Vector() {New Vector(-2, -15, 0), New Vector(2, -15, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New Vector() {New Vector(-1.5, -15.5, 0), New Vector(1.5, -15.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New Vector() {New Vector(-1, -16, 0), New Vector(1, -16, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
-            DrawPolyline(blk, origin, New Vector() {New Vector(-0.5, -16.5, 0), New Vector(0.5, -16.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(-2, -15, 0), New Vector(2, -15, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(-1.5, -15.5, 0), New Vector(1.5, -15.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(-1, -16, 0), New Vector(1, -16, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(-0.5, -16.5, 0), New Vector(0.5, -16.5, 0)}, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
 
             blk.Origin = origin
             blk.Draw()

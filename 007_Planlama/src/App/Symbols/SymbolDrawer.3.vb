@@ -67,15 +67,15 @@ Partial Module SymbolDrawer
             ' The point pairs trace the bottom, right, top and left sides in turn, then the
             ' divider that marks off a 1-unit strip at the top.
             Dim lgn() As Vector = {New Vector(-1.5, -2, 0), New Vector(1.5, -2, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(1.5, -2, 0), New Vector(1.5, 3, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(1.5, 3, 0), New Vector(-1.5, 3, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(-1.5, 3, 0), New Vector(-1.5, -2, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(-1.5, 2, 0), New Vector(1.5, 2, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             ' The circle's right edge at x -2.5 stays 1 unit clear of the frame's left side at
             ' -1.5.
             Call DrawCircleEntity(blk, origin, New ObjLib.Vector(-5, 0, 0), 2.5, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
@@ -111,15 +111,15 @@ Partial Module SymbolDrawer
 
             origin = New ObjLib.Vector(0, 0, 0)
             Dim lgn() As Vector = {New Vector(-1.5, -2, 0), New Vector(1.5, -2, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(1.5, -2, 0), New Vector(1.5, 3, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(1.5, 3, 0), New Vector(-1.5, 3, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(-1.5, 3, 0), New Vector(-1.5, -2, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             lgn = New Vector() {New Vector(-1.5, 2, 0), New Vector(1.5, 2, 0)}
-            Call A(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, lineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             Call DrawCircleEntity(blk, origin, New ObjLib.Vector(-5, 0, 0), 2.5, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
             Dim readAttr As ObjLib.AttributeStructure
             readAttr = CType(CallByName(CallByName(ObjLib.DocumentHost.ActiveDoc1, UiStrings.GX(), CallType.Get), UiStrings.DK(), CallType.Get, UiStrings.bkE()), ObjLib.AttributeStructure)
@@ -155,7 +155,7 @@ Partial Module SymbolDrawer
             origin = New ObjLib.Vector(0, 0, 0)
             ' 18 units long, from y -2 to -20, leaving a 2-unit gap below the insertion point.
             Dim lgn() As Vector = {New Vector(0, -2, 0), New Vector(0, -20, 0)}
-            Call A(blk, origin, lgn, layer, altLineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, lgn, layer, altLineType, New ObjLib.AciColor(256), ObjLib.LineWeight.ByLayer)
             Dim readAttr As ObjLib.AttributeStructure
             readAttr = CType(CallByName(CallByName(ObjLib.DocumentHost.ActiveDoc1, UiStrings.GX(), CallType.Get), UiStrings.DK(), CallType.Get, UiStrings.bkG()), ObjLib.AttributeStructure)
             ' Slot sits 1 unit left of the line at y -15; the other slot at x 1.7 sits to its
@@ -194,9 +194,9 @@ Partial Module SymbolDrawer
             Dim ly As New Vector(0, 0, 0)
 
             ' Vertices are (-1,0), (1,0) and (0,-2), a base 2 wide and 2 tall.
-            Call A(blk, origin, New Vector() {New Vector(-1, 0, 0), New Vector(1, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
-            Call A(blk, origin, New Vector() {New Vector(1, 0, 0), New Vector(0, -2, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
-            Call A(blk, origin, New Vector() {New Vector(0, -2, 0), New Vector(-1, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(-1, 0, 0), New Vector(1, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(1, 0, 0), New Vector(0, -2, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(0, -2, 0), New Vector(-1, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
 
             blk.Origin = origin
             blk.Draw()
@@ -226,9 +226,9 @@ Partial Module SymbolDrawer
             Dim ly As New Vector(0, 0, 0)
 
             ' Vertices are (-1,-2), (1,-2) and (0,0).
-            Call A(blk, origin, New Vector() {New Vector(-1, -2, 0), New Vector(1, -2, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
-            Call A(blk, origin, New Vector() {New Vector(1, -2, 0), New Vector(0, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
-            Call A(blk, origin, New Vector() {New Vector(-1, -2, 0), New Vector(0, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(-1, -2, 0), New Vector(1, -2, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(1, -2, 0), New Vector(0, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
+            DrawLineEntity(blk, origin, New Vector() {New Vector(-1, -2, 0), New Vector(0, 0, 0)}, layer, lineType, New ObjLib.AciColor(40), ObjLib.LineWeight.ByLayer)
 
             blk.Origin = origin
             blk.Draw()

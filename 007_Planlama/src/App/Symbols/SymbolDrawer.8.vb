@@ -214,7 +214,7 @@ Partial Module SymbolDrawer
     ''' Fixed geometry on y -27 that does not depend on width. It meets the stem at x 0 in both
     ''' block kinds, since the stem reaches -35 or -30.
     ''' </summary>
-    Private Sub DrawLeaderArrow(ByVal blk As Block, ByVal origin As Vector, ByVal layer As Layers, ByVal lineType As CizgiTipi, ByVal color As AciColor, ByVal weight As LineWeight)
+    Private Sub DrawLeaderArrow(ByVal blk As Block, ByVal origin As Vector, ByVal layer As Layers, ByVal lineType As CizgiTipi, ByVal color As AciColor, Optional ByVal weight As LineWeight = LineWeight.ByLayer)
         Dim pts() As Vector = New Vector() {New Vector(-1, -27, 0), New Vector(0, -27, 0)}
         DrawLineEntity(blk, origin, pts, layer, lineType, New AciColor(256), LineWeight.ByLayer)
         pts = New Vector() {New Vector(-1, -28, 0), New Vector(-1, -26, 0)}
@@ -247,7 +247,22 @@ Partial Module SymbolDrawer
         DrawLineEntity(blk, origin, pts, layer, lineType, New AciColor(256), LineWeight.ByLayer)
     End Sub
 
-    Private Sub DrawCircleEntity(ByVal blk As Block, ByVal origin As Vector, ByVal center As Vector, ByVal radius As Double, ByVal layer As Layers, ByVal lineType As CizgiTipi, ByVal color As AciColor, ByVal weight As LineWeight)
+    ''' <summary>
+    ''' Adds an open polyline through pts to the block, placed against origin like the circles.
+    ''' </summary>
+    Private Sub DrawLineEntity(ByVal blk As Block, ByVal origin As Vector, ByVal pts() As Vector, ByVal layer As Layers, ByVal lineType As CizgiTipi, ByVal color As AciColor, Optional ByVal weight As LineWeight = LineWeight.ByLayer)
+        Dim vertices(pts.Length - 1) As PolylineVertex
+        For i As Integer = 0 To pts.Length - 1
+            vertices(i).Location = pts(i)
+        Next
+        Dim pline As New PolyLineObj(3, 0, vertices, False, layer, color, False, lineType, weight)
+        pline.BBoxupdate()
+        pline.regen()
+        blk.AddEntity(pline, origin)
+        pline = Nothing
+    End Sub
+
+    Private Sub DrawCircleEntity(ByVal blk As Block, ByVal origin As Vector, ByVal center As Vector, ByVal radius As Double, ByVal layer As Layers, ByVal lineType As CizgiTipi, ByVal color As AciColor, Optional ByVal weight As LineWeight = LineWeight.ByLayer)
         Dim circ As New Circle(0, 0, center, radius, layer, color, lineType, weight)
         circ._Filled = False
         circ.LineWeightUpdate()
@@ -257,8 +272,18 @@ Partial Module SymbolDrawer
         circ = Nothing
     End Sub
 
-    Private Sub DrawTextLabel(ByVal position As Vector, ByVal height As Double, ByVal rotation As Double, ByVal layer As Layers, ByVal textStyle As TextStylesInfo, ByVal lineType As CizgiTipi, ByVal color As AciColor, ByVal weight As LineWeight, ByVal text As String, ByVal fontName As String, ByVal tag As String)
+    Private Sub DrawTextLabel(ByVal position As Vector, ByVal rotation As Double, ByVal height As Double, ByVal layer As Layers, ByVal textStyle As TextStylesInfo, ByVal lineType As CizgiTipi, ByVal color As AciColor, ByVal weight As LineWeight, ByVal text As String, ByVal fontName As String, ByVal tag As String)
         DrawText(text, fontName, tag, textStyle, position, height, rotation)
+    End Sub
+
+    ''' <summary>
+    ''' Defines the document attribute named tag, which the block builders fetch by that name. An
+    ''' existing definition is kept.
+    ''' </summary>
+    Private Sub DrawText(ByVal text As String, ByVal prompt As String, ByVal tag As String, ByVal textStyle As TextStylesInfo, ByVal position As Vector, ByVal height As Double, ByVal rotation As Double)
+        If DocumentHost.ActiveDoc1.Attributes.Contains(tag) Then Exit Sub
+        Dim attr As New AttributeStructure With {.Name = tag, .DefaultValue = text, .Promt = prompt, .TextStyle = textStyle, .InsertPt = position, .TextHeight = height, .TextRotation = rotation}
+        DocumentHost.ActiveDoc1.Attributes.AddRow(attr, attr.Lock)
     End Sub
 
     Private Sub AddAttributeText(ByVal blk As Block, ByVal origin As Vector, ByVal offset As Vector, ByVal attr As AttributeStructure, ByVal layer As Layers, ByVal textStyle As TextStylesInfo, ByVal lineType As CizgiTipi)

@@ -123,12 +123,12 @@ Partial Module SymbolDrawer
             ' The incoming o is discarded. With p = 19 the origin becomes (-9.5, 0, 0).
             o = New Vector(-p / 2, 0, 0)
             Dim pts As Vector() = {New Vector(0, 0, 0), New Vector(p / 2, 0, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(5), 80)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(5), 80)
             pts = {New Vector(-p / 2, -30, 0), New Vector(0, -30, 0)}
             ' ACI colour 256 is ByLayer, so these lines take the layer's colour.
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
             pts = {New Vector(0, 0, 0), New Vector(0, -30, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             ' The centre is at (5 - 9.5, -4) = (-4.5, -4). With radius 2.5 the circle spans x from
             ' -7 to -2, left of the leg.
@@ -151,11 +151,11 @@ Partial Module SymbolDrawer
             Dim sht As New Block With {.Name = n, .Fixscale = False, .FixsHeight = 80910}
             o = New Vector(-p / 2, 0, 0)
             Dim pts As Vector() = {New Vector(0, 0, 0), New Vector(p / 2, 0, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(5), 80)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(5), 80)
             pts = {New Vector(-p / 2, -30, 0), New Vector(0, -30, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
             pts = {New Vector(0, 0, 0), New Vector(0, -30, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             ' Sits at the midpoint of the 0 to -30 leg. This circle is the only difference from
             ' InsertLabeledSymbol.
@@ -182,15 +182,15 @@ Partial Module SymbolDrawer
             ' The top line is split around x = 0, leaving a 6-unit gap between -3 and 3 where the
             ' two legs start.
             Dim pts As Vector() = {New Vector(-p / 2, 0, 0), New Vector(-3, 0, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(5), 80)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(5), 80)
             pts = {New Vector(3, 0, 0), New Vector(p / 2, 0, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(5), 80)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(5), 80)
             pts = {New Vector(-3, 0, 0), New Vector(-3, -20, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
             pts = {New Vector(3, 0, 0), New Vector(3, -20, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
             pts = {New Vector(-3, -20, 0), New Vector(3, -20, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
             ' Centred on the bottom bar, halfway between the legs at x = ±3.
             DrawCircleEntity(sht, o, New Vector(0, -20, 0), 2, q, r, New AciColor(256), -1)
 
@@ -217,7 +217,7 @@ Partial Module SymbolDrawer
             ' nor sizes this symbol.
             o = New Vector(0, 0, 0)
             Dim pts As Vector() = {New Vector(0, 0, 0), New Vector(0, -1.5, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             ' The radius-0.5 circles span y from -1.5 to -2.5 and from -6 to -7. They touch the
             ' ends of the upper lead (0 to -1.5) and the lower lead (-7 to -8.5).
@@ -227,24 +227,24 @@ Partial Module SymbolDrawer
             ' Runs from the top of the lower circle at (0, -6) up and to the right, short of the
             ' upper circle.
             pts = {New Vector(0, -6, 0), New Vector(0.8, -2.3, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             pts = {New Vector(0, -7, 0), New Vector(0, -8.5, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             ' These four lines form a 3.5 × 7 box from x = -1.75 to 1.75 and y = -0.75 to -7.75.
             ' Both leads cross its edges.
             pts = {New Vector(-1.75, -0.75, 0), New Vector(1.75, -0.75, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             pts = {New Vector(-1.75, -7.75, 0), New Vector(1.75, -7.75, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             pts = {New Vector(-1.75, -0.75, 0), New Vector(-1.75, -7.75, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             pts = {New Vector(1.75, -0.75, 0), New Vector(1.75, -7.75, 0)}
-            DrawPolyline(sht, o, pts, q, r, New AciColor(256), -1)
+            DrawLineEntity(sht, o, pts, q, r, New AciColor(256), -1)
 
             DrawCircleEntity(sht, o, New Vector(-5, -5, 0), 2.5, q, r, New AciColor(40), -1)
             Dim at As AttributeStructure = CallByName(CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.GX(), CallType.Get), Localization.UiStrings.DK(), CallType.Get, Localization.UiStrings.bkE())
