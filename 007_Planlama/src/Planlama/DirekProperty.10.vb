@@ -527,8 +527,8 @@ Partial Public Class DirekProperty
                                                          .tesistipi = tesisat_tip}
             ' Opens the material dialog in update mode, where only the update button can be used.
             secilen_malzeme.ButtonOk.Enabled = False
-            secilen_malzeme.ButtonUpdate.Enabled = True
-            secilen_malzeme.ButtonAddToList.Enabled = False
+            secilen_malzeme.ButtonGuncelle.Enabled = True
+            secilen_malzeme.ButtonListeyeEkle.Enabled = False
             secilen_malzeme.ShowDialog()
 
             Dim yaners As String = UiStrings.Bos()

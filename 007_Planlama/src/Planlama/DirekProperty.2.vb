@@ -57,7 +57,7 @@ Partial Public Class DirekProperty
             EntityExporter.SetPoleFlag(DirekOzellikFlag.AutoTip, False)
 
             AutoTipCheck.Checked = False
-            ComboBoxBuzYukuBolge.Text = BuzyukuBolge
+            ComboBoxBuzYukuBolge.Text = classplanlama.BuzyukuBolge
             If DirekTipCombo.Text = Localization.UiStrings.Bx() Then DirekTipCombo.Text = Localization.UiStrings.gI()
             If OkButton.Text <> Localization.UiStrings.HD() Then OkButton.Text = Localization.UiStrings.mN()
 
@@ -70,7 +70,7 @@ Partial Public Class DirekProperty
             PotansPresentCheck.Checked = False
             SectionalizerPresentCheck.Checked = False
 
-            ComboBoxBuzYukuBolge.Text = BuzyukuBolge
+            ComboBoxBuzYukuBolge.Text = classplanlama.BuzyukuBolge
             ' tesistipi must be a valid index for FacilityCombo or -1. Any other value makes
             ' SelectedIndex throw ArgumentOutOfRangeException.
             FacilityCombo.SelectedIndex = tesistipi

@@ -48,6 +48,6 @@ Partial Class DirekProperty
     Friend WithEvents CheckKafes As System.Windows.Forms.CheckBox
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents KopyalaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents YapıştırToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents YapistirToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class
 End Namespace

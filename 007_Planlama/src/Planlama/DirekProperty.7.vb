@@ -23,7 +23,7 @@ Partial Public Class DirekProperty
         ' The text is converted to Integer implicitly, so a non-numeric region throws
         ' InvalidCastException before anything is filled. Regions above 3 are treated as 3, so
         ' catalogue rows tagged with a region above 3 never match the filters below.
-        Dim bolge As Integer = Me.GetComboBoxBuzYukuBolge.Text
+        Dim bolge As Integer = Me.ComboBoxBuzYukuBolge.Text
         If bolge > 3 Then bolge = 3
         Dim DirekBoyHec As Double() = {1.5, 2, 2.5, 3, 3.5}
         Select Case DirekTipCombo.Text

@@ -80,9 +80,9 @@ Namespace Planlama
             ' HesaplaTipi values.
             new_form.tesistipi = CType(FacilityCombo.SelectedIndex, ObjLib.HesaplaTipi)
             ' Opens the dialog in add mode, with OK and add-to-list on and update off.
-            new_form.GetButtonOk.Enabled = True
-            new_form.GetButtonUpdate.Enabled = False
-            new_form.GetButtonAddToList.Enabled = True
+            new_form.ButtonOK.Enabled = True
+            new_form.ButtonGuncelle.Enabled = False
+            new_form.ButtonListeyeEkle.Enabled = True
 
             new_form.ShowDialog()
 

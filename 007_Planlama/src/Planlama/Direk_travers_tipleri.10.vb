@@ -21,7 +21,7 @@ Partial Public Class Direk_travers_tipleri
                     Dim EntityId1 As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(iletkenEtity)
                     Dim Sembols As Entity = EntityId1.Target
                     If Sembols IsNot Nothing Then
-                        Select Case Sembols.Type()
+                        Select Case Sembols.Type
                             Case 3
                                 If Sembols.TypeAlt = 756 Then
 

@@ -1246,10 +1246,10 @@ Public Class FormDireki_letken
         classplanlama.iletkenform.EklenenKesitList.Clear()
         ' The picker's button caption is changed only while this dialog uses it, and is set back
         ' right after ShowDialog returns.
-        classplanlama.iletkenform.buttonSec.Text = Localization.UiStrings.HD
+        classplanlama.iletkenform.ButtonDraw.Text = Localization.UiStrings.HD
         classplanlama.iletkenform.Width = 310
         classplanlama.iletkenform.ShowDialog()
-        classplanlama.iletkenform.buttonSec.Text = Localization.UiStrings.mN
+        classplanlama.iletkenform.ButtonDraw.Text = Localization.UiStrings.mN
 
 
         ' If the picker returns nothing, the label and the rows are left unchanged. Only the first

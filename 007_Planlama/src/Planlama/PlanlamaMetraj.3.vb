@@ -241,7 +241,7 @@ Partial Public Class PlanlamaMetraj
                 PlanningState.VolumeTotal = 0
                 PlanningState.WeightTotal = 0
                 PlanningState.LengthTotal = 0
-                PlanningState.dec = 0
+                PlanningState.UnitTotal = 0
                 PlanningState.CostTotal = 0
                 PlanningState.MarginTotal = 0
                 PlanningState.GrandTotal = 0

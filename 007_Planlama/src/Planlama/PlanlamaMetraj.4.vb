@@ -615,7 +615,7 @@ Partial Public Class PlanlamaMetraj
                     Case UiStrings.SuruculuSigorta_Pozu
                         PlanningState.LengthTotal += metraj.metrajMiktari_orjinal
                     Case UiStrings.KapakSokulmesi_Pozu
-                        PlanningState.PriceTotal += metraj.metrajMiktari_orjinal
+                        PlanningState.UnitTotal += metraj.metrajMiktari_orjinal
                     Case UiStrings.Diger_Pozu
                         PlanningState.CostTotal += metraj.metrajMiktari_orjinal
                 End Select

@@ -140,7 +140,7 @@ Partial Public Class PlanlamaMetraj
 
                             Dim strPozno As String = MetrajPozu.MalzemePozu
 
-                            Select Case Left(strPozno, 3)
+                            Select Case Microsoft.VisualBasic.Left(strPozno, 3)
 
                                 Case UiStrings.lo
 
@@ -205,7 +205,7 @@ Partial Public Class PlanlamaMetraj
                                             ' the seed's. For every other poz, prj_tip_mÜ is
                                             ' overwritten with the seed's type, so the check at
                                             ' 183 always passes and project type is ignored.
-                                            If Left(MetrajPozu_meraj.MalzemePozu, 2) = UiStrings.bno Or Left(MetrajPozu_meraj.MalzemePozu, 2) = UiStrings.blN Then
+                                            If Microsoft.VisualBasic.Left(MetrajPozu_meraj.MalzemePozu, 2) = UiStrings.bno Or Microsoft.VisualBasic.Left(MetrajPozu_meraj.MalzemePozu, 2) = UiStrings.blN Then
                                             Else
                                                 prj_tip_mÜ = MetrajPozu.ProjeTipi_Musterek_or_UzunAralikli
                                             End If
@@ -260,7 +260,7 @@ Partial Public Class PlanlamaMetraj
                 PlanningState.VolumeTotal = 0
                 PlanningState.WeightTotal = 0
                 PlanningState.LengthTotal = 0
-                PlanningState.PriceTotal = 0
+                PlanningState.UnitTotal = 0
                 PlanningState.CostTotal = 0
                 PlanningState.MarginTotal = 0
                 PlanningState.GrandTotal = 0
@@ -297,7 +297,7 @@ Partial Public Class PlanlamaMetraj
                         Dim palan_pozu As String = palan_listesi.PozOrjinal.MalzemePozu
                         Dim palan_pozu_dikkat As String = palan_listesi.PozOrjinal.MalzemePozu
 
-                        Select Case Left(palan_pozu, 3)
+                        Select Case Microsoft.VisualBasic.Left(palan_pozu, 3)
 
                             Case UiStrings.lo
 

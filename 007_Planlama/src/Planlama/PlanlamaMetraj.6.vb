@@ -406,7 +406,7 @@ Partial Public Class PlanlamaMetraj
                     Case UiStrings.biK
                         PlanningState.LengthTotal = PlanningState.LengthTotal + MetrajTipi.metrajMiktari_orjinal
                     Case UiStrings.biL
-                        PlanningState.RateTotal = PlanningState.RateTotal + MetrajTipi.metrajMiktari_orjinal
+                        PlanningState.UnitTotal = PlanningState.UnitTotal + MetrajTipi.metrajMiktari_orjinal
                     Case UiStrings.biM
                         PlanningState.CostTotal = PlanningState.CostTotal + MetrajTipi.metrajMiktari_orjinal
                 End Select

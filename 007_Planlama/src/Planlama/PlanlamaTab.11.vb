@@ -83,12 +83,12 @@ Partial Public Class PlanlamaTab
     End Sub
 
     Private Sub OnTabMouseClick(sender As Object, e As MouseEventArgs)
-        tabContextMenu(Me.GetTabPlanlama(), e)
+        tabContextMenu(Me.TabPlanlama, e)
     End Sub
     Public Sub tabContextMenu(Tab1 As TabPage, e As MouseEventArgs) ' çizgilik obje varken tabların üstüne Context Menu 
         If (e.Button = Windows.Forms.MouseButtons.Right) Then
             Dim ContextMenuStripReaderr As New ContextMenuStrip()
-            ContextMenuStripReaderr.Renderer = ColorClass
+            ContextMenuStripReaderr.Renderer = DocumentHost.ColorClass
 
             Dim controlList As New ArrayList
             For Each Ctrl As Control In Tab1.Controls
@@ -179,7 +179,7 @@ Partial Public Class PlanlamaTab
                                 ' document datum.
                                 FormcsvForm.KaynakEpsg = 4326
                                 FormcsvForm.HedefEpgs = ActiveDoc1.Datum
-                                FormcsvForm.GetLabel2().Text = locationofthePoints
+                                FormcsvForm.Label2.Text = locationofthePoints
                                 FormcsvForm.onizlemetab()
                                 FormcsvForm.ShowDialog()
                         End Select
@@ -251,7 +251,7 @@ Partial Public Class PlanlamaTab
         ' Integer: cursor X 800 and width 301 give 649.5, which becomes 650.
         FormArmatur.Location = New Point(System.Windows.Forms.Cursor.Position.X - (FormArmatur.Width / 2), System.Windows.Forms.Cursor.Position.Y)
         FormArmatur.ArmaturTuru = RM.GetString("Pb")
-        FormArmatur.GetPozisyonGroup().Visible = True
+        FormArmatur.GroupPozisyon.Visible = True
         FormArmatur.ShowDialog()
 
     End Sub
@@ -263,7 +263,7 @@ Partial Public Class PlanlamaTab
         FormArmatur.StartPosition = FormStartPosition.Manual
         FormArmatur.Location = New Point(System.Windows.Forms.Cursor.Position.X - (FormArmatur.Width / 2), System.Windows.Forms.Cursor.Position.Y)
         FormArmatur.ArmaturTuru = RM.GetString("LB")
-        FormArmatur.GetPozisyonGroup().Visible = True
+        FormArmatur.GroupPozisyon.Visible = True
         FormArmatur.ShowDialog()
 
         ' Read after the modal dialog closes. A TesisDurumu outside 0 to 4 leaves BlockName at its
@@ -299,7 +299,7 @@ Partial Public Class PlanlamaTab
         FormArmatur.StartPosition = FormStartPosition.Manual
         FormArmatur.Location = New Point(System.Windows.Forms.Cursor.Position.X - (FormArmatur.Width / 2), System.Windows.Forms.Cursor.Position.Y)
         FormArmatur.ArmaturTuru = RM.GetString("tt3")
-        FormArmatur.GetPozisyonGroup().Visible = True
+        FormArmatur.GroupPozisyon.Visible = True
         FormArmatur.ShowDialog()
 
 

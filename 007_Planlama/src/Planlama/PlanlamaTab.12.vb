@@ -128,7 +128,7 @@ Partial Public Class PlanlamaTab
             DocumentHost.ActiveDoc1.Layers.OzelCizgiSembol.Clear()
             For Each layer As Layers In DocumentHost.ActiveDoc1.Layers.LayerDictionary.Values
                 If layer.IsVisible = True And Not layer.isFrozen Then
-                    For Each handle In layer.CollectionEntities
+                    For Each handle As IntPtr In layer.CollectionEntities
                         ' Each stored IntPtr must be a live GCHandle whose target is an Entity.
                         Dim hndl As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(handle)
                         Dim entity2 As Entity = CType(hndl.Target, Entity)

@@ -65,7 +65,7 @@ Partial Public Class PlanlamaTab
 
     Private Sub SaveLoadRegion(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The region only takes effect once it is saved here; picking alone fills the combo box.
-        BuzyukuBolge = ComboBox1.Text
+        classplanlama.BuzyukuBolge = ComboBox1.Text
     End Sub
 
     Private Sub ResetActiveDrawing(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -254,7 +254,7 @@ Partial Public Class PlanlamaTab
                             If ent2.Attributes IsNot Nothing Then
                                 If ent2.Attributes.ContainsKey(Localization.UiStrings.CoordinateAttribute()) Then
                                     If ent2.Attributes(Localization.UiStrings.CoordinateAttribute()).DefaultValue = Localization.UiStrings.ZeroValue() Then
-                                        Localization.UiStrings.DefaultMarkValue()
+                                        Dim dd As Object = Localization.UiStrings.DefaultMarkValue()
                                     End If
                                 End If
                             End If

@@ -80,7 +80,8 @@ Partial Public Class PlanlamaTab
 
                     If alayer1.IsVisible = True And alayer1.isFrozen = False Then
 
-                        For Each anent As Entity In alayer1.CollectionEntities
+                        For Each anentHandle As IntPtr In alayer1.CollectionEntities
+                            Dim anent As Entity = System.Runtime.InteropServices.GCHandle.FromIntPtr(anentHandle).Target
                             anent.MoveEnd(cursorvector.x - ActiveDoc1.activeVTab.cursorMove.VectorGet.x, cursorvector.y - ActiveDoc1.activeVTab.cursorMove.VectorGet.y, 0)
 
                             ' Regenerating and updating the bounding box after each move lets

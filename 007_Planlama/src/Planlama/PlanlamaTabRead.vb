@@ -217,7 +217,7 @@ Partial Public Class PlanlamaTab
             Next
         End If
 
-        Dim idxidx As Integer() = {}
+        Dim idxidx As Integer()() = {}
         For i As Integer = 0 To xyz1.Count - 1 Step 3
 
         Next

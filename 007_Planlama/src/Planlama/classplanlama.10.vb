@@ -195,7 +195,7 @@ Partial Public Class classplanlama
         frmcbs.PATH1 = PATH1
         frmcbs.HedefEpgs = hedef_epgs
         frmcbs.KaynakEpsg = kaynak_epgs
-        frmcbs.GetLabel2().Text = PATH1
+        frmcbs.Label2.Text = PATH1
 
         Dim coder = System.Text.Encoding.GetEncoding(1254)
         ' Reads the whole file as Windows-1254 just to look for the text "UTF-8", such as in the
@@ -224,7 +224,7 @@ Partial Public Class classplanlama
         frmCBS.PATH1 = PATH1
         frmCBS.HedefEpgs = hedef_epgs
         frmCBS.KaynakEpsg = kaynak_epgs
-        frmCBS.GetLabel2().Text = PATH1
+        frmCBS.Label2.Text = PATH1
         frmCBS.onizlememif()
         frmCBS.ShowDialog()
     End Sub

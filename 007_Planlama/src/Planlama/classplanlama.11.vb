@@ -303,7 +303,7 @@ Partial Public Class classplanlama
                     ' The vertex list is rebuilt for each area, so PolyLineArea always holds the
                     ' current polygon only.
                     For vv As Integer = 0 To poly1.Points.Count - 1
-                        VertexColl.Add(poly1.Points.Item(vv).Location)
+                        VertexColl.Add(poly1.Points(vv).Location)
                     Next
                     PolyLineArea = VertexColl.ToArray
 
@@ -330,7 +330,7 @@ Partial Public Class classplanlama
                                             ' A line-type entity joins the area if any one of its
                                             ' vertices lies inside the polygon. It does not need
                                             ' all of them.
-                                            If TestPtinPolygon(PolyLineArea, poly1Obj.Points.Item(j).Location) = True Then
+                                            If TestPtinPolygon(PolyLineArea, poly1Obj.Points(j).Location) = True Then
                                                 ents1Cont = True
                                             End If
                                         Next

@@ -68,7 +68,7 @@ Partial Public Class classplanlama
         ArmForm.ButtonOK.ForeColor = Color.White
         ArmForm.ButtonOK.BackColor = Color.Red
         ArmForm.ButtonOK.Text = [Global].addLayer
-        ArmForm.GetPozisyonGroup().Visible = False
+        ArmForm.GroupPozisyon.Visible = False
         ArmForm.ComboTuru.Enabled = True
         ArmForm.SecilenArmatur = secilenArm
         ArmForm.Grideisle(secilenArm)
@@ -87,7 +87,7 @@ Partial Public Class classplanlama
             iletkenform = New iletkensecimi()
         Catch ex As Exception
         End Try
-        iletkenform.ButtonOK.Text = Add
+        iletkenform.ButtonDraw.Text = Add
         ' Settings load before ShowDialog because ShowDialog blocks until the form is closed.
         iletkenform.iletkenloadsettings()
         iletkenform.ShowDialog()

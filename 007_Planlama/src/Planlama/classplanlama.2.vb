@@ -14,7 +14,7 @@ Partial Public Class classplanlama
     Public Shared Sub TabPageAdd(MainTab)
 
         PlanlamaTab = New PlanlamaTab()
-        Dim TabPage = PlanlamaTab.GetTabPlanlama()
+        Dim TabPage = PlanlamaTab.TabPlanlama
 
 
         '--Haritalar--
@@ -210,7 +210,7 @@ Partial Public Class classplanlama
 
 
         ' The Integer is converted implicitly to text for the combo.
-        PlanlamaTab.GetComboBox1().Text = BuzyukuBolge
+        PlanlamaTab.ComboBox1.Text = BuzyukuBolge
 
         CheckBoxKorumaVar = GetSetting(AppName, "Kmk", "CheckBoxKorumaVar", True)
         CheckAtipiDaire = GetSetting(AppName, "Kmk", "CheckAtipiDaire", False)

@@ -14,12 +14,12 @@ Partial Public Class classplanlama
         ' The list is cleared first so that a selection left on the shared form from an earlier
         ' call is not returned.
         iletkenform.EklenenKesitList.Clear()
-        iletkenform.GroupBoxSecim.Text = My.Resources.iletkentertibi
+        iletkenform.GroupBoxKesit.Text = My.Resources.iletkentertibi
         iletkenform.Width = 310
         iletkenform.ShowDialog()
         ' The caption is put back after the dialog closes, so the next user of the shared form
         ' sees the material selection caption.
-        iletkenform.GroupBoxSecim.Text = My.Resources.MalzemeSecimi
+        iletkenform.GroupBoxKesit.Text = My.Resources.MalzemeSecimi
         Dim kesit_txt As String
 
         If iletkenform.EklenenKesitList.Count = 0 Then
@@ -39,17 +39,17 @@ Partial Public Class classplanlama
             iletkenform = New iletkensecimi
         End If
         iletkenform.EklenenKesitList.Clear()
-        iletkenform.GroupBoxSecim.Text = My.Resources.iletkentertibi
+        iletkenform.GroupBoxKesit.Text = My.Resources.iletkentertibi
         iletkenform.Width = 310
         ' Both the combos and the stored settings are preset, so the form starts from Cebri and
         ' Asma whatever was saved before.
         iletkenform.ComboSebekeTuru.Text = My.Resources.Cebri
-        iletkenform.comboDoseme.Text = My.Resources.Asma
+        iletkenform.ComboDosemeSekli.Text = My.Resources.Asma
         SaveSetting(My.Resources.settings, My.Resources.ayarlar, My.Resources.sebeketuru, My.Resources.Cebri)
         SaveSetting(My.Resources.settings, My.Resources.ayarlar, My.Resources.dosemesekli, My.Resources.Asma)
 
         iletkenform.ShowDialog()
-        iletkenform.GroupBoxSecim.Text = My.Resources.MalzemeSecimi
+        iletkenform.GroupBoxKesit.Text = My.Resources.MalzemeSecimi
         Dim kesit_txt As String
 
         If iletkenform.EklenenKesitList.Count = 0 Then

@@ -149,7 +149,7 @@ Partial Public Class classplanlama
         ActiveDoc1.LayerManager.Childs = dal
         dal = Nothing
 
-        openLayer.LineKalinlikAyarla()
+        openLayer.LineKalinlikAyarla(openLayer._LineWeight)
         openLayer.IsLocked = False
 
 

@@ -2,6 +2,11 @@
 ' the value or the code that reads it fixes it (noted beside the value).
 Namespace Planlama
 Partial Public Class classplanlama
+    Public Const Bos As String = "" ' empty
+    Public Const PozBaslik As String = "PozBaslik"
+    Public Const YevmiyeBaslik As String = "YevmiyeBaslik"
+    Public Const sertleri As String = "sertleri"
+    Public Const AsilListeBalik As String = "AsilListeBalik"
     Private Const planHarita As String = "planHarita"
     Private Const Add As String = "Add"
     Private Const Enerjili As String = "Enerjili"

@@ -317,7 +317,7 @@ Partial Module EntityExporter
                 .PATH1 = kmzPath
                 .HedefEpgs = targetEpsg
                 .KaynakEpsg = sourceEpsg
-                .GetLabel2().Text = .PATH1
+                .Label2.Text = .PATH1
 
 
                 ' The preview is built before the modal dialog opens.
