@@ -45,5 +45,11 @@ Partial Public Class Direk_travers_tipleri
     Private Const BuzlanmaMV10 As String = "BuzlanmaMV10"
     Private Const YBeyaz_izo_siyah_Baslik As String = "YBeyaz_izo_siyah_Baslik"
     Private Const YEnerjiHattiIzolator As String = "YEnerjiHattiIzolator"
+    Private Const Branser As String = "Branser"
+
+    ''' <summary>Geometry kinds stored in a conductor's aliGeom attribute.</summary>
+    Private NotInheritable Class GeometriTipi
+        Public Const AnaHat As String = "AnaHat"
+    End Class
 End Class
 End Namespace

@@ -669,7 +669,7 @@ Public Class FormCBS
                     Dim memStream As New MemoryStream(file2.ReadFile(strName))
                     xmlKmlDoc.Load(memStream)
                     memStream.Close()
-                    EntityExporter.ImportLayers(xmlKmlDoc, strName, KaynakEpsg, HedefEpgs)
+                    EntityExporter.ImportLayers(xmlKmlDoc, strName, KaynakEpsg, HedefEpgs, Nothing)
                 End If
             Next
             fs.Close()

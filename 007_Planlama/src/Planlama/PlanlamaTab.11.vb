@@ -135,7 +135,8 @@ Partial Public Class PlanlamaTab
 
             ' A new strip is built on every right click, so each strip gets exactly one
             ' ItemClicked handler.
-            AddHandler ContextMenuStripReaderr.ItemClicked, AddressOf ContextMenuStripReader_Item_Clicked_main
+            Dim menuContext As New TabMenuContext With {.HostTab = Tab1}
+            AddHandler ContextMenuStripReaderr.ItemClicked, AddressOf menuContext.OnToolStripItemClicked
             ContextMenuStripReaderr.Show(Me, Tab1.PointToScreen(New Point(e.X - Me.Left, e.Y - Me.Top)))
             controlList = Nothing
             ContextMenuStripReaderr = Nothing

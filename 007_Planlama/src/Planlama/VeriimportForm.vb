@@ -99,6 +99,32 @@ Public Class VeriimportForm
         Close()
     End Sub
 
+    ''' <summary>
+    ''' Open counterpart of dosyaSakladialog: each chosen file is read from KaynakEpsg into the
+    ''' drawing's HedefEpgs. A KML file goes to the GIS import (preview and field mapping); any
+    ''' other file is read as a point list (label, x, y, z per row).
+    ''' </summary>
+    Sub dosyaacdialog(ByVal dosyaformat As String)
+        Application.UseWaitCursor = True
+        Dim OFD As New OpenFileDialog
+        OFD.InitialDirectory = Directory.GetCurrentDirectory
+        OFD.Filter = dosyaformat
+        OFD.Multiselect = True
+        If (OFD.ShowDialog(Me) = DialogResult.OK) Then
+            For Each Dosya As String In OFD.FileNames
+                Directory.SetCurrentDirectory(System.IO.Path.GetDirectoryName(Dosya))
+                Select Case Strings.Right(Dosya.ToString.ToLower(), 3)
+                    Case UiStrings.kmlformat
+                        Call (New classplanlama).ddosya_aca_gonder_kml(Dosya, KaynakEpsg, HedefEpgs)
+                    Case Else
+                        EntityExporter.ImportCoordinates(Dosya, KaynakEpsg, HedefEpgs)
+                End Select
+            Next
+        End If
+        Application.UseWaitCursor = False
+        OFD = Nothing
+    End Sub
+
     Sub dosyaSakladialog(ByVal dosyaformat As String)
 
 

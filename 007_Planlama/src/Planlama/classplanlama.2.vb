@@ -35,7 +35,7 @@ Partial Public Class classplanlama
 
         ' The flag is cleared before the handler is attached, and LayerSec below receives False.
         islemyapma = False
-        AddHandler PlanlamaTab.ToolButtonHarita.DropDownItemClicked, AddressOf DropDownitemClicked
+        AddHandler PlanlamaTab.ToolButtonHarita.DropDownItemClicked, AddressOf DropDownHandlers.Instance.HandleToolItemClicked
 
         PlanlamaTab.ToolButtonHarita.Text = "LEVEL-0"
         PlanlamaTab.ToolHaritaCheckButton.Enabled = False

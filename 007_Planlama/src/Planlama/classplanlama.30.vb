@@ -177,7 +177,7 @@ Partial Public Class classplanlama
 
         tarihkontroltoplam = False
 
-        kontrolsonuclari = RegisterForm.GetRegisterInfo
+        kontrolsonuclari = DocumentHost.RegisterForm.GetRegisterInfo
 
         ' With no registration entry, a placeholder record is stored and the saved counters are
         ' reset. The check below then returns False.
@@ -244,7 +244,7 @@ Partial Public Class classplanlama
             If DateDiff(DateInterval.Day, nowSystem, lastserlimitDate) < 0 Then
                 tarihkontroltoplam = False
 
-                RegisterForm.RESETkeyDates()
+                DocumentHost.RegisterForm.RESETkeyDates()
 
             End If
 
@@ -256,7 +256,7 @@ Partial Public Class classplanlama
         End If
 
 
-        kayitliKGS = RegisterForm.GetLicenceDateFromServer(kontrolsonuclari)
+        kayitliKGS = DocumentHost.RegisterForm.GetLicenceDateFromServer(kontrolsonuclari)
 
         If kayitliKGS.Trim = "No_Entry" Then
             tarihsonuc = False
@@ -267,13 +267,13 @@ Partial Public Class classplanlama
 
         ' Not applies only to the first Contains.
         If Not kayitliKGS.Contains("LAST_SERVER_CHECK ") And kayitliKGS.Contains("Reg. Date") Then
-            RegisterForm.RESETkeyDates()
+            DocumentHost.RegisterForm.RESETkeyDates()
 
         ElseIf Not kayitliKGS.Contains("CheckCount") Then
-            RegisterForm.SetCheckCount()
+            DocumentHost.RegisterForm.SetCheckCount()
         Else
-            RegisterForm.ResetCheckCount()
-            RegisterForm.SetCheckDate()
+            DocumentHost.RegisterForm.ResetCheckCount()
+            DocumentHost.RegisterForm.SetCheckDate()
 
 
             kayitliKGS = kayitliKGS.Replace("LAST_SERVER_CHECK ", "No_Entry")
@@ -291,13 +291,13 @@ Partial Public Class classplanlama
 
             Dim siradakiDate As Date = DateAdd(DateInterval.Month, Int(ay2(2).Trim), RegDate)
 
-            RegisterForm.SetRegDate(RegDate)
+            DocumentHost.RegisterForm.SetRegDate(RegDate)
             tarihkontroltoplam = True
             ' If the last server check falls after the registration date plus the month count, the
             ' key dates are reset.
             If DateDiff(DateInterval.Day, TarihLastSer, siradakiDate) < 0 Then
 
-                RegisterForm.RESETkeyDates()
+                DocumentHost.RegisterForm.RESETkeyDates()
                 tarihkontroltoplam = False
 
             End If

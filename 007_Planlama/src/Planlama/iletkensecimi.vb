@@ -232,7 +232,7 @@ Namespace Planlama
                 EklenenKesitList.Add(SecilenKesitAttribute)
             End If
 
-            PlanlamaTab.ToolStripButtonIletken.ToolTipText = temp.ComboIletkenTertibi
+            classplanlama.PlanlamaTab.ToolStripButtonIletken.ToolTipText = temp.ComboIletkenTertibi
 
             If ButtonDraw.Text <> UiStrings.HD() Then
                 'General Preparetions

@@ -7,7 +7,7 @@ Imports ObjLib
 Namespace App.Symbols
 Partial Module EntityExporter
 
-    Public Sub ImportLayers(document As XmlDocument, sourcePath As String, sourceEpsg As Integer, targetEpsg As Integer)
+    Public Sub ImportLayers(document As XmlDocument, sourcePath As String, sourceEpsg As Integer, targetEpsg As Integer, Optional progress As ProgressBar = Nothing)
 
         CallByName(CallByName(DocumentHost.ActiveMainform1, Localization.UiStrings.bu(), CallType.Get), Localization.UiStrings.fr(), CallType.Get)
         CallByName(CallByName(DocumentHost.ActiveMainform1, Localization.UiStrings.bu(), CallType.Get), Localization.UiStrings.fS(), CallType.Get)

@@ -222,12 +222,12 @@ Namespace App.Symbols
                     Dim reader As New StreamReader(fileName, fileEncoding)
                     document.Load(reader)
                     reader.Close()
-                    ReadXmlFile(document, fileName, firstValue, secondValue, progress)
+                    ImportLayers(document, fileName, firstValue, secondValue, progress)
                 Case UiStrings.bCo()
-                    ReadTextFile(fileName, firstValue, secondValue, progress, fileEncoding)
+                    ImportCoordinates(fileName, firstValue, secondValue)
                 ' Two extensions share the table reader.
                 Case UiStrings.bCP(), UiStrings.bCp()
-                    ReadTableFile(fileName, firstValue, secondValue, progress, fileEncoding)
+                    ImportCoordinates(fileName, firstValue, secondValue)
             End Select
         End Sub
     End Module
