@@ -1,4 +1,5 @@
-' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key.
+' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key;
+' the separators, space and empty text whose name or reading code fixes them hold that value.
 Namespace Planlama
     Partial Public Class Direk_travers_tipleri
         Public NotInheritable Class y
@@ -45,14 +46,14 @@ Namespace Planlama
             Public Shared ReadOnly Property BertiTip7 As String = "BertiTip7"
             Public Shared ReadOnly Property BertiTip8 As String = "BertiTip8"
             Public Shared ReadOnly Property BertiTip9 As String = "BertiTip9"
-            Public Shared ReadOnly Property Bosluk As String = "Bosluk"
+            Public Shared ReadOnly Property Bosluk As String = " " ' space
             Public Shared ReadOnly Property BoslukUzunluksembolu As String = "BoslukUzunluksembolu"
-            Public Shared ReadOnly Property BosString As String = "BosString"
-            Public Shared ReadOnly Property Comma As String = "Comma"
+            Public Shared ReadOnly Property BosString As String = "" ' empty text
+            Public Shared ReadOnly Property Comma As String = ";" ' the entries it joins are split on ";"
             Public Shared ReadOnly Property deg As String = "deg"
             Public Shared ReadOnly Property FiyatKitabiTarihi As String = "FiyatKitabiTarihi"
             Public Shared ReadOnly Property FlagDirekOzellik As String = "FlagDirekOzellik"
-            Public Shared ReadOnly Property FlagNoktaAyırac As String = "FlagNoktaAyırac"
+            Public Shared ReadOnly Property FlagNoktaAyırac As String = "." ' dot
             Public Shared ReadOnly Property FlagTraversYazıBerti As String = "FlagTraversYazıBerti"
             Public Shared ReadOnly Property FlagTraversYazıDemir As String = "FlagTraversYazıDemir"
             Public Shared ReadOnly Property FlagTraversYazıDemir2 As String = "FlagTraversYazıDemir2"
@@ -105,9 +106,9 @@ Namespace Planlama
             Public Shared ReadOnly Property SayisalDeger As String = "SayisalDeger"
             Public Shared ReadOnly Property SecenekHesapla As String = "SecenekHesapla"
             Public Shared ReadOnly Property Secilenduz As String = "Secilenduz"
-            Public Shared ReadOnly Property TraversListeAyirac As String = "TraversListeAyirac"
+            Public Shared ReadOnly Property TraversListeAyirac As String = "|" ' the list is split on "|"
             Public Shared ReadOnly Property TraversSembolAdiDegistirme As String = "TraversSembolAdiDegistirme"
-            Public Shared ReadOnly Property Virgul As String = "Virgul"
+            Public Shared ReadOnly Property Virgul As String = "," ' comma
             Public Shared ReadOnly Property YeniTraversListesi As String = "YeniTraversListesi"
         End Class
     End Class

@@ -1,9 +1,10 @@
-' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key.
+' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key;
+' the separators and the empty text that the code reading them fixes hold that value.
 Namespace Planlama
     Public NotInheritable Class classyeniplanlama
-        Public Shared ReadOnly Property alanayirac As String = "alanayirac"
+        Public Shared ReadOnly Property alanayirac As String = ";" ' checked, then split on ";"
         Public Shared ReadOnly Property blmGercekDirekTipiNedir As String = "blmGercekDirekTipiNedir"
-        Public Shared ReadOnly Property Bosalt As String = "Bosalt"
+        Public Shared ReadOnly Property Bosalt As String = "" ' empty
         Public Shared ReadOnly Property direk_ek_material_list As String = "direk_ek_material_list"
         Public Shared ReadOnly Property direk_nosu As String = "direk_nosu"
         Public Shared ReadOnly Property direk_tipi_beton_alu As String = "direk_tipi_beton_alu"
@@ -14,7 +15,7 @@ Namespace Planlama
         Public Shared ReadOnly Property enh_traverse As String = "enh_traverse"
         Public Shared ReadOnly Property hesapla_tipi As String = "hesapla_tipi"
         Public Shared ReadOnly Property iletken_ozellik_keyi As String = "iletken_ozellik_keyi"
-        Public Shared ReadOnly Property listeayirac As String = "listeayirac"
+        Public Shared ReadOnly Property listeayirac As String = ";" ' checked, then split on ";"
         Public Shared ReadOnly Property Migfx As String = "Migfx"
         Public Shared ReadOnly Property poz_num As String = "poz_num"
         Public Shared ReadOnly Property pozsantinol As String = "pozsantinol"

@@ -1,4 +1,5 @@
-' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key.
+' Placeholder for a hidden-string table whose data is missing: each member returns its own name as a key;
+' the signs its names spell hold that sign.
 Namespace App.Symbols
     Public NotInheritable Class xBUDATA
         Public NotInheritable Class VektorelVeri
@@ -13,10 +14,10 @@ Namespace App.Symbols
             Public Shared ReadOnly Property BaglantiYeri As String = "BaglantiYeri"
             Public Shared ReadOnly Property boru As String = "boru"
             Public Shared ReadOnly Property borut31 As String = "borut31"
-            Public Shared ReadOnly Property Bosluk As String = "Bosluk"
+            Public Shared ReadOnly Property Bosluk As String = " " ' space
             Public Shared ReadOnly Property Cift As String = "Cift"
             Public Shared ReadOnly Property Ck As String = "Ck"
-            Public Shared ReadOnly Property Diyez As String = "Diyez"
+            Public Shared ReadOnly Property Diyez As String = "#" ' hash
             Public Shared ReadOnly Property DiyezSifir As String = "DiyezSifir"
             Public Shared ReadOnly Property DoğalTaşDuvar As String = "DoğalTaşDuvar"
             Public Shared ReadOnly Property Duv_Boya As String = "Duv_Boya"
@@ -41,13 +42,13 @@ Namespace App.Symbols
             Public Shared ReadOnly Property NEV_YSDA_New As String = "NEV_YSDA_New"
             Public Shared ReadOnly Property nevsehirYSDA As String = "nevsehirYSDA"
             Public Shared ReadOnly Property nkaberen As String = "nkaberen"
-            Public Shared ReadOnly Property Nokta As String = "Nokta"
+            Public Shared ReadOnly Property Nokta As String = "." ' dot
             Public Shared ReadOnly Property Otomatik As String = "Otomatik"
             Public Shared ReadOnly Property QAgacIsleme As String = "QAgacIsleme"
             Public Shared ReadOnly Property QAltiKenar As String = "QAltiKenar"
             Public Shared ReadOnly Property QGirintiIleri As String = "QGirintiIleri"
             Public Shared ReadOnly Property QUstKenar As String = "QUstKenar"
-            Public Shared ReadOnly Property SIFIR As String = "SIFIR"
+            Public Shared ReadOnly Property SIFIR As String = "0" ' zero
             Public Shared ReadOnly Property SifirEKle As String = "SifirEKle"
             Public Shared ReadOnly Property Sifirla As String = "Sifirla"
             Public Shared ReadOnly Property SIFIRLayrac As String = "SIFIRLayrac"
@@ -56,7 +57,7 @@ Namespace App.Symbols
             Public Shared ReadOnly Property TEMIR As String = "TEMIR"
             Public Shared ReadOnly Property TemirSifirla As String = "TemirSifirla"
             Public Shared ReadOnly Property TesisatPlastikBoru As String = "TesisatPlastikBoru"
-            Public Shared ReadOnly Property Tire As String = "Tire"
+            Public Shared ReadOnly Property Tire As String = "-" ' dash, split on "-"
             Public Shared ReadOnly Property ToplamaEkle As String = "ToplamaEkle"
             Public Shared ReadOnly Property Tuğla_Dökme As String = "Tuğla_Dökme"
             Public Shared ReadOnly Property VG_ENT As String = "VG_ENT"
