@@ -3,12 +3,10 @@ Partial Class PlanlamaTab
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents DropDownButton4 As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents _isletmeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ChannelButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents DropDownButton1 As System.Windows.Forms.ToolStripButton
     Public WithEvents ToolStripButtonKm As System.Windows.Forms.ToolStripButton
     Friend WithEvents MergeSelectedRoutesMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _guzergahGizleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents ToolStripMetraj As System.Windows.Forms.ToolStripDropDownButton
     Public WithEvents ToolStripButton21 As System.Windows.Forms.ToolStripButton
     Friend WithEvents Separator2 As System.Windows.Forms.ToolStripSeparator
@@ -26,7 +24,6 @@ Partial Class PlanlamaTab
     Friend WithEvents AutoPointMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Separator15 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents Separator17 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents _seciliAlanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripButton
     Friend WithEvents BuildingDropDownButton As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents ToolStripGuzergahLabel As System.Windows.Forms.ToolStripLabel
