@@ -70,4 +70,5 @@ Public Enum EnhTipProje
     PanoAG = 35
     AydinlatmaAG = 36
 
+    toz = 37
 End Enum

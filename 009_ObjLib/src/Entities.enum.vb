@@ -28,6 +28,9 @@ Public Enum EtiketType
     Isik = 24
     TrafoSehpa = 25
 
+    Transform = 26
+    dispose = 27
+    Kullanici = 28
 End Enum
 
 ''' <summary>

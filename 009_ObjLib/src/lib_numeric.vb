@@ -147,6 +147,53 @@ Public Enum HesaplaTipi
     Buyultme = 40
     Kisalatma = 41
     Happer = 42
+    BorutekBorucuhur_ = 43
+    BorutekBorusuhur_ = 44
+    NULL = 45
+    GucDegeri = 46
+    Otomatik = 47
+    katsayılıAyrı = 48
+    MalzemeDahil = 49
+    Hesaplansin = 50
+    Haritadaki_Bir_Alanı_Yerinde_Gorsellestirme = 51
+    AreaRelatedPrimarySecondaryEstb = 52
+    ProPrimarySecondaryEstb = 53
+    ProSecondaryEstb = 54
+    ProSecondaryEstbWithParallelRing = 55
+    ProWeakEstb = 56
+    ProUndergroundEstb = 57
+    ProDistributionEstb = 58
+    ProMeasurementEstb = 59
+    Sayim = 60
+    KareM = 61
+    M2 = 62
+    Kazı_Temel_Toplam = 63
+    Kazı_Temel_Sadece = 64
+    Kazı_Temel_Sile = 65
+    Kazı_Temel_Sadece_Ihzarat_Haric = 66
+    BirimFiyat = 67
+    Metraj = 68
+    Projeden_Dilimle = 69
+    Birlestir = 70
+    malzeme_montaj_demontaj = 71
+    malzeme_montaj = 72
+    malzeme_demontaj = 73
+    direkMontajveDemontajDahil = 74
+    ApFaz = 75
+    Hat = 76
+    HaritadanOku = 77
+    VektorelCizim = 78
+    TahsisOku = 79
+    suankiDurum = 80
+    Tip_Kroki = 81
+    Kesit_Profil = 82
+    BOSHESAP = 83
+    ' ArmaturForm's ComboTesis index is compared with these five
+    IsikliUcgenleme = 0
+    IsikliPoligonometri = 1
+    Gunes = 2
+    Hibrit = 3
+    RuzgarEnerjisi = 4
 End Enum
 ''' <summary>
 ''' Assigning this value type copies every field, but the list fields are references, so both copies
@@ -363,6 +410,10 @@ Public Enum HucreType
     Salt_olcu_ayirici = 80927
     Salt_olcu_sigorta = 80928
     Salt_olcu_parafudr = 80929
+    Yer = 80930
+    HavaMeydaniAcikAlanSapaGirisi = 80931
+    Unsur_Mc = 80932
+    Unsur_Mk = 80933
 End Enum
 
 #End Region

@@ -80,9 +80,9 @@ Namespace Planlama
             ' HesaplaTipi values.
             new_form.tesistipi = CType(FacilityCombo.SelectedIndex, ObjLib.HesaplaTipi)
             ' Opens the dialog in add mode, with OK and add-to-list on and update off.
-            new_form.GetButtonOk.Enabled = True
-            new_form.GetButtonUpdate.Enabled = False
-            new_form.GetButtonAddToList.Enabled = True
+            new_form.ButtonOK.Enabled = True
+            new_form.ButtonGuncelle.Enabled = False
+            new_form.ButtonListeyeEkle.Enabled = True
 
             new_form.ShowDialog()
 
@@ -130,13 +130,13 @@ Namespace Planlama
                 Dim MLZMIKTARI As Double = CDbl(bilgi.Split("|")(2))
                 ' The status combo defaults to its first entry so column 4 always gets a valid
                 ' index. This also changes the visible selection.
-                If GetComboMalzTesisDurumu.SelectedIndex = -1 Then GetComboMalzTesisDurumu.SelectedIndex = 0
+                If ComboMalzTesisDurumu.SelectedIndex = -1 Then ComboMalzTesisDurumu.SelectedIndex = 0
                 yenilevvi.SubItems.Add(ADI)
                 yenilevvi.SubItems.Add(FIYAT)
                 yenilevvi.SubItems.Add(MLZMIKTARI)
                 ' Columns are 1 name, 2 price, 3 quantity and 4 status index. The merge below
                 ' relies on this order.
-                yenilevvi.SubItems.Add(GetComboMalzTesisDurumu.SelectedIndex)
+                yenilevvi.SubItems.Add(ComboMalzTesisDurumu.SelectedIndex)
 
 
 
@@ -250,7 +250,7 @@ Namespace Planlama
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeHesapcincisi)
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeFiyati)
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeMiktari)
-                                yenilistviitemm.SubItems.Add(GetComboMalzTesisDurumu.SelectedIndex)
+                                yenilistviitemm.SubItems.Add(ComboMalzTesisDurumu.SelectedIndex)
 
 
                                 Dim malzememiktariHali As Double = yapacakmalzemeMiktari

@@ -22,7 +22,7 @@ Partial Public Class PlanlamaTab
 
         Try
 
-            Dim productName As String = App.Symbols.Io.AppInfo.Info.ProductName
+            Dim productName As String = My.Application.Info.ProductName
             ' The map view only opens for these two product names; for others the click does
             ' nothing.
             If productName = "EviKur" OrElse productName = "VeriKur" Then
@@ -60,12 +60,12 @@ Partial Public Class PlanlamaTab
         bolgeForm.StartPosition = FormStartPosition.CenterScreen
         bolgeForm.ShowDialog()
         ' The region code is copied even if the dialog is closed without a choice.
-        GetComboBox1().Text = bolgeForm.RegionCode
+        ComboBox1.Text = bolgeForm.RegionCode
     End Sub
 
     Private Sub SaveLoadRegion(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The region only takes effect once it is saved here; picking alone fills the combo box.
-        BuzyukuBolge = GetComboBox1().Text
+        classplanlama.BuzyukuBolge = ComboBox1.Text
     End Sub
 
     Private Sub ResetActiveDrawing(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -1,4 +1,5 @@
 Imports ObjLib
+Imports Localization.UiStrings
 Imports App.Symbols
 Imports System.IO
 
@@ -13,7 +14,7 @@ Partial Public Class classplanlama
     Public Shared Sub TabPageAdd(MainTab)
 
         PlanlamaTab = New PlanlamaTab()
-        Dim TabPage = PlanlamaTab.GetTabPlanlama()
+        Dim TabPage = PlanlamaTab.TabPlanlama
 
 
         '--Haritalar--
@@ -34,7 +35,7 @@ Partial Public Class classplanlama
 
         ' The flag is cleared before the handler is attached, and LayerSec below receives False.
         islemyapma = False
-        AddHandler PlanlamaTab.ToolButtonHarita.DropDownItemClicked, AddressOf DropDownitemClicked
+        AddHandler PlanlamaTab.ToolButtonHarita.DropDownItemClicked, AddressOf DropDownHandlers.Instance.HandleToolItemClicked
 
         PlanlamaTab.ToolButtonHarita.Text = "LEVEL-0"
         PlanlamaTab.ToolHaritaCheckButton.Enabled = False
@@ -209,7 +210,7 @@ Partial Public Class classplanlama
 
 
         ' The Integer is converted implicitly to text for the combo.
-        PlanlamaTab.GetComboBox1().Text = BuzyukuBolge
+        PlanlamaTab.ComboBox1.Text = BuzyukuBolge
 
         CheckBoxKorumaVar = GetSetting(AppName, "Kmk", "CheckBoxKorumaVar", True)
         CheckAtipiDaire = GetSetting(AppName, "Kmk", "CheckAtipiDaire", False)

@@ -14,12 +14,12 @@ Partial Public Class classplanlama
         ' The list is cleared first so that a selection left on the shared form from an earlier
         ' call is not returned.
         iletkenform.EklenenKesitList.Clear()
-        iletkenform.GroupBoxSecim.Text = My.Resources.iletkentertibi
+        iletkenform.GroupBoxKesit.Text = My.Resources.iletkentertibi
         iletkenform.Width = 310
         iletkenform.ShowDialog()
         ' The caption is put back after the dialog closes, so the next user of the shared form
         ' sees the material selection caption.
-        iletkenform.GroupBoxSecim.Text = My.Resources.MalzemeSecimi
+        iletkenform.GroupBoxKesit.Text = My.Resources.MalzemeSecimi
         Dim kesit_txt As String
 
         If iletkenform.EklenenKesitList.Count = 0 Then
@@ -39,17 +39,17 @@ Partial Public Class classplanlama
             iletkenform = New iletkensecimi
         End If
         iletkenform.EklenenKesitList.Clear()
-        iletkenform.GroupBoxSecim.Text = My.Resources.iletkentertibi
+        iletkenform.GroupBoxKesit.Text = My.Resources.iletkentertibi
         iletkenform.Width = 310
         ' Both the combos and the stored settings are preset, so the form starts from Cebri and
         ' Asma whatever was saved before.
         iletkenform.ComboSebekeTuru.Text = My.Resources.Cebri
-        iletkenform.comboDoseme.Text = My.Resources.Asma
+        iletkenform.ComboDosemeSekli.Text = My.Resources.Asma
         SaveSetting(My.Resources.settings, My.Resources.ayarlar, My.Resources.sebeketuru, My.Resources.Cebri)
         SaveSetting(My.Resources.settings, My.Resources.ayarlar, My.Resources.dosemesekli, My.Resources.Asma)
 
         iletkenform.ShowDialog()
-        iletkenform.GroupBoxSecim.Text = My.Resources.MalzemeSecimi
+        iletkenform.GroupBoxKesit.Text = My.Resources.MalzemeSecimi
         Dim kesit_txt As String
 
         If iletkenform.EklenenKesitList.Count = 0 Then
@@ -166,7 +166,7 @@ Partial Public Class classplanlama
 
             ' Labels are moved only after the scan ends, because moving them inside the loop would
             ' change a collection that is still being enumerated.
-            For Each str In sectik
+            For Each str As TextObj In sectik
                 str._Layer.CollectionEntities.Remove(CType(CLng(str.Handle.ToString()), IntPtr))
                 SecilenKablo._Layer.CollectionEntities.Add(CType(CLng(str.Handle.ToString()), IntPtr))
                 str._Layer = SecilenKablo._Layer
@@ -229,7 +229,7 @@ Partial Public Class classplanlama
                                     Dim newetiket As EtiketType = str.EtiketTipi
                                     ' Only pole labels get the new text. Other labels with the
                                     ' same link keep their text and their layer.
-                                    If newetiket = EtiketType.ETIKET_DIREK Then
+                                    If newetiket = EtiketType.DirekNo Then
                                         ' The text includes the ground suffix when it was added
                                         ' above. The box is refreshed before regen so that the
                                         ' redraw uses the new extent.
@@ -246,7 +246,7 @@ Partial Public Class classplanlama
             End If
         Next
 
-        For Each str In sectik2
+        For Each str As TextObj In sectik2
             str._Layer.CollectionEntities.Remove(str.Handle)
             ' In the transit case kabloLayer was set to the line's own layer, so these labels stay
             ' with the line.
