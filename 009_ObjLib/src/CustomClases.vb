@@ -73,6 +73,7 @@ Public Class SayfaStructure
     Public activeViewPortSay As Integer
     Public BaseViewPort As New ViewPortStructure
     Public id As Integer
+    Public activeMap As New SayfaHaritasi
 
 
     Public PowerBuses As New ArrayList

@@ -403,15 +403,16 @@ Partial Public Class SaveFileClass1
     ''' </summary>
     Public Sub open_Blocks(ByVal Fileno As Integer, doc As Object)
 
-        ' Any nonzero value works here; it only lets the loop start.
         Dim white As Integer = 14
         Dim Layercount As Integer = 0
 
-        ' This count never limits the loop; only the length checks below end it.
+        ' This count never limits the loop; only the length checks below end it. white also takes
+        ' the category length, which is 0 for a one-letter category, so the loop runs until the
+        ' zero name length, not while white is nonzero.
         FileGet(Fileno, Layercount)
 
 
-        Do While white <> 0
+        Do
             Try
                 Dim linedata As New Ver1Block
 

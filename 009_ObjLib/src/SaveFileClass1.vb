@@ -41,8 +41,72 @@ Partial Public Class SaveFileClass1
     End Sub
 
     Public Sub SaveFile(ByVal FileName As String, ByVal Doc1 As Object, ByVal SaveOnlyLayerName As String, ByVal _saveSelected As Boolean)
+        ActiveDoc1 = Doc1
+        saveOnlySelected = _saveSelected
+        Dim outFile As Integer = FreeFile()
+        FileSystem.FileOpen(outFile, FileName, OpenMode.Binary)
+        ' The sections go in the order OpenFile reads them (SaveFileClass0.SaveFile's sequence). The
+        ' first failure shows its message and stops, leaving only the sections written so far.
+        Dim bolumler As Action() = {
+            Sub() save_header(outFile),
+            Sub() save_Header2(outFile, Doc1),
+            Sub() save_pages(outFile, Doc1),
+            Sub() save_textstyles(outFile, Doc1),
+            Sub() save_linetypes(outFile, Doc1),
+            Sub() save_layers(outFile, Doc1, SaveOnlyLayerName),
+            Sub() save_attributes(outFile, Doc1),
+            Sub() save_multilinestyles(outFile, Doc1),
+            Sub() save_image_styles(outFile),
+            Sub() save_blocks(outFile, Doc1),
+            Sub() save_dimention_styles(outFile),
+            Sub() save_textures(outFile),
+            Sub() save_entities(outFile, SaveOnlyLayerName)}
+        For Each bolum In bolumler
+            Try
+                bolum()
+            Catch EX As Exception
+                MsgBox(EX.Message)
+                Exit For
+            End Try
+        Next
+        FileSystem.FileClose(outFile)
+    End Sub
 
-
+    ''' <summary>
+    ''' The section readers of the partial pieces fill and look up the by-id tables under names of
+    ''' their own; every name of one table is pointed at the collection made here, so the entity
+    ''' readers find the layers, line types, blocks, pages and styles that the section readers filled.
+    ''' </summary>
+    Private Sub BolumTablolariniBagla()
+        PagesCollection = New Collection
+        BlocksCollection = New Collection
+        textStyles = textStyleCollection
+        styles_1510 = textStyleCollection
+        Objects = LinetypeCollection
+        a = LinetypeCollection
+        linetypetable = LinetypeCollection
+        Linetyps_1510 = LinetypeCollection
+        CizgiTipleri = LinetypeCollection
+        CizgiTipileri = LinetypeCollection
+        lineTypes = LinetypeCollection
+        c = LayersCollection
+        Layertable = LayersCollection
+        Layers_1510 = LayersCollection
+        Layerler = LayersCollection
+        LayerList = LayersCollection
+        Layers = LayersCollection
+        BGCollection = PagesCollection
+        D = PagesCollection
+        BlockCollection = BlocksCollection
+        Blockstable = BlocksCollection
+        Blocks_1510 = BlocksCollection
+        BlockNames = BlocksCollection
+        blocks = BlocksCollection
+        m_Blocks = BlocksCollection
+        dimensionStyles = dimstyllerCollection
+        dimstyles_1510 = dimstyllerCollection
+        multilineStyles = multilinestyllerCollection
+        imageStyles = imageStyleCollection
     End Sub
 
     Public Sub OpenFile(ByVal FileName As String, ByVal Doc1 As Object, ByVal ProgresBar As ProgressBar)
@@ -58,6 +122,7 @@ Partial Public Class SaveFileClass1
         multilinestyllerCollection = New Collection
         imageStyleCollection = New Collection
         dimstyllerCollection = New Collection
+        BolumTablolariniBagla()
         fileLenght = FileLen(FileName)
         ProgresBar.Maximum = fileLenght
         ProgresBar.Visible = True
@@ -189,6 +254,7 @@ Partial Public Class SaveFileClass1
         multilinestyllerCollection = New Collection
         imageStyleCollection = New Collection
         dimstyllerCollection = New Collection
+        BolumTablolariniBagla()
         fileLenght = FileLen(FileName)
         Dim t As Integer = 0
         Dim yazilacaksayi As Integer = 0

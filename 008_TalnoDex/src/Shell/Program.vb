@@ -1,0 +1,38 @@
+''' <summary>
+''' The start: makes the main window (whose GL view gives the current context), the drawing document,
+''' and hands both to the parts before the window runs.
+''' </summary>
+Public Module Program
+
+    <STAThread>
+    Public Sub Main()
+        Application.EnableVisualStyles()
+        Application.SetCompatibleTextRenderingDefault(False)
+        Application.Run(Baslat())
+    End Sub
+
+    ''' <summary>
+    ''' Creates the main window and an empty document and sets Class1's shared holders. A GL
+    ''' context is current when it returns, so entities can be created and files loaded.
+    ''' </summary>
+    Public Function Baslat() As MainForm
+        Class1.GetLanguageSetting(Globalization.CultureInfo.CurrentUICulture.Name)
+        Dim anaForm As New MainForm()
+        anaForm.View.BaglamiHazirla()
+        VarsayilanYaziTipiniYukle()
+        anaForm.YeniBelge()
+        Return anaForm
+    End Function
+
+    ''' <summary>
+    ''' Text needs a font in Class1.FontCollections; the system's default font is imported as one
+    ''' (the glyph files go to Data\Fonts beside the program).
+    ''' </summary>
+    Public Sub VarsayilanYaziTipiniYukle()
+        Dim ad As String = SystemFonts.DefaultFont.FontFamily.Name
+        If Class1.FontCollections.Contains(ad) Then Return
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Data", "Fonts"))
+        YeniFontimportClass.FontYukle(ad, New Label())
+    End Sub
+
+End Module

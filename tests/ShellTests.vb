@@ -1,0 +1,38 @@
+Imports System.Runtime.InteropServices
+
+Public Class ShellTests
+    ''' <summary>File > Save then File > Open: the same entities come back from the native file.</summary>
+    <Fact>
+    Public Sub NativeFile_SavedDrawingOpensWithTheSameEntities()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim sifir As Layers = doc.Layers("0")
+        Dim surekli As CizgiTipi = doc.LineTypes(1)
+        Dim ln As New Line(New Vector(0, 0), New Vector(10, 5), 0, Class1.GetGlID(), sifir, New AciColor(1), surekli)
+        Dim cr As New Circle(0, Class1.GetGlID(), New Vector(5, 5), 3, sifir, New AciColor(3), surekli)
+        Dim tx As New TextObj(New Vector(1, 2), 0, Class1.GetGlID(), sifir, New AciColor(2), surekli, LineWeight.ByLayer, doc.TextStyles("Standard"), 2.5F, "Deneme", New Vector(0, 0), False)
+        Dim kare As New Block With {.Name = "KARE", .Scale = New Vector(1, 1, 1)}
+        kare.AddEntity(New Line(New Vector(0, 0), New Vector(1, 0), 0, 0, sifir, New AciColor(256), surekli), New Vector(0, 0))
+        doc.Blocks.Add(kare, kare.Name)
+        Dim bi As New BlockInsert(New Vector(20, 20), New Vector(2, 2, 2), New Vector(0, 0, 0), "KARE", Class1.GetGlID(), sifir, New AciColor(5), surekli, LineWeight.ByLayer)
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_kaydet_ac.bin")
+        IO.File.Delete(dosya)
+
+        anaForm.BelgeKaydet(dosya)
+        anaForm.BelgeAc(dosya)
+
+        Dim gelen = anaForm.Document.Layers("0").CollectionEntities.Select(Function(h) GCHandle.FromIntPtr(h).Target).ToList()
+        Assert.Equal(4, gelen.Count)
+        Dim ln2 = gelen.OfType(Of Line).Single()
+        Assert.Equal(New Vector(10, 5), ln2.EndPt)
+        Dim cr2 = gelen.OfType(Of Circle).Single()
+        Assert.Equal(New Vector(5, 5), cr2.Center)
+        Assert.Equal(3.0, cr2.radius)
+        Assert.Equal(New Vector(1, 2), gelen.OfType(Of TextObj).Single().Origin)
+        Dim bi2 = gelen.OfType(Of BlockInsert).Single()
+        Assert.Equal(New Vector(20, 20), bi2.Origin)
+        Assert.Equal(New Vector(2, 2, 2), bi2.Scale)
+        Assert.True(anaForm.Document.Blocks.ContainsKey("KARE"))
+        anaForm.Dispose()
+    End Sub
+End Class
