@@ -491,11 +491,11 @@ Public Class Arc
                 ters = True
             End If
             Dim StartAngle, EndAngle, p2Angle As Double
-            ' VectorAngle returns degrees here. The code adds 360 to it and multiplies by π/180 to
+            ' GetAngle returns degrees here. The code adds 360 to it and multiplies by π/180 to
             ' get radians.
-            StartAngle = VectorAngle(New Vector(1, 0, 0), (P1 - centerPt).norm)
-            p2Angle = VectorAngle(New Vector(1, 0, 0), (p2 - centerPt).norm)
-            EndAngle = VectorAngle(New Vector(1, 0, 0), (p3 - centerPt).norm)
+            StartAngle = GetAngle(New Vector(1, 0, 0), (P1 - centerPt).norm)
+            p2Angle = GetAngle(New Vector(1, 0, 0), (p2 - centerPt).norm)
+            EndAngle = GetAngle(New Vector(1, 0, 0), (p3 - centerPt).norm)
             Dim StartAngleRad, EndangleRad As Double
 
             If ters = False Then
@@ -1176,10 +1176,10 @@ Public Class Arc
             Dim StartAngle, EndAngle, p2Angle As Double
             ' Angles come back in degrees and are converted to radians below. A clockwise point
             ' order swaps start and end.
-            StartAngle = VectorAngle(New Vector(1, 0, 0), (p1 - centerPt).norm)
+            StartAngle = GetAngle(New Vector(1, 0, 0), (p1 - centerPt).norm)
 
-            p2Angle = VectorAngle(New Vector(1, 0, 0), (p2 - centerPt).norm)
-            EndAngle = VectorAngle(New Vector(1, 0, 0), (p3 - centerPt).norm)
+            p2Angle = GetAngle(New Vector(1, 0, 0), (p2 - centerPt).norm)
+            EndAngle = GetAngle(New Vector(1, 0, 0), (p3 - centerPt).norm)
             Dim StartAngleRad, EndangleRad As Double
 
             If ters = False Then

@@ -202,7 +202,7 @@ Public Class ArrayTabForm
                     ' Together with the glRotated below, this turns each copy by i about
                     ' PolarCenterPoint. yenikonum is where the origin lands under that turn, so
                     ' the whole selection turns about the centre rather than about the origin.
-                    Dim yenikonum As Vector = (New Vector(0, 0, 0) - Me.PolarCenterPoint).RotateAbout(New Vector(0, 0, 1), i) + Me.PolarCenterPoint
+                    Dim yenikonum As Vector = RotateVectorAxis(New Vector(0, 0, 0) - Me.PolarCenterPoint, New Vector(0, 0, 1), i) + Me.PolarCenterPoint
                     Gl.glPushMatrix()
                     Gl.glTranslated(yenikonum.X, yenikonum.Y, 0)
                     ' glRotated takes degrees while i is in radians; for example, pi/4 becomes 45.
@@ -343,8 +343,7 @@ Public Class ArrayTabForm
         ent.Clone(kopya)
         kopya.ID = GetGlID()
         kopya.Selected = False
-        kopya.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(kopya))
-        kopya._Layer.CollectionEntities.Add(kopya.Handle)
+        RegisterEntity(kopya)
         Return kopya
     End Function
 

@@ -463,7 +463,7 @@ Partial Public Class BlockInsert
     End Sub
 
     Public Overrides Sub LineWeightUpdate()
-        LW.ChangeEntityLW(Me, _Layer, CInt(_LineWeight))
+        UpdateEntityLineWeight(Me, _Layer, _LineWeight)
     End Sub
 
     ''' <summary>

@@ -116,8 +116,8 @@ Partial Public Class BlockInsert
 
         ' Angle.Z is held in degrees and converted here; Angle.X and Angle.Y play no part in
         ' the edge points.
-        vlft = pano1.Origin + VectorMath.RotateAboutAxis(vlft, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
-        vrght = pano1.Origin + VectorMath.RotateAboutAxis(vrght, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
+        vlft = pano1.Origin + RotateVectorAxis(vlft, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
+        vrght = pano1.Origin + RotateVectorAxis(vrght, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
 
         Return {vlft, vrght}
 
@@ -145,8 +145,8 @@ Partial Public Class BlockInsert
         Dim vlft As Vector = verpano1(0)
         Dim vrght As Vector = verpano1(1)
 
-        vlft = pano1.Origin + VectorMath.RotateAboutAxis(vlft, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
-        vrght = pano1.Origin + VectorMath.RotateAboutAxis(vrght, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
+        vlft = pano1.Origin + RotateVectorAxis(vlft, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
+        vrght = pano1.Origin + RotateVectorAxis(vrght, New Vector(0, 0, 1), pano1.Angle.Z * Math.PI / 180)
 
         Return {vlft, vrght}
 

@@ -213,7 +213,7 @@ Partial Public Class BlockInsert
         Dim xDir = New Vector(1, 0, 0)
         Dim ADFA = Me.Origin - p1
 
-        Me.Origin = VectorMath.RotateAboutAxis(ADFA, EksenPt2, Aci) + p1
+        Me.Origin = RotateVectorAxis(ADFA, EksenPt2, Aci) + p1
 
 
         ' A block with negative X scale turns the other way, so the preview angle is subtracted
@@ -255,7 +255,7 @@ Partial Public Class BlockInsert
 
         Dim ADFA = Me.Origin - p1
 
-        Me.Origin = VectorMath.RotateAboutAxis(ADFA, EksenPt2, Aci) + p1
+        Me.Origin = RotateVectorAxis(ADFA, EksenPt2, Aci) + p1
 
 
         ' This commits the rotation that Rotate only previewed, then refreshes the bounds and the

@@ -35,7 +35,7 @@ Partial Public Class BlockInsert
         p2 = (nOriginYPluss - nOrigin).norm
         ' This is the angle of the mirrored upward axis against +X. The -90 below turns it back
         ' into the angle of the symbol's X axis.
-        Dim angletan As Double = VectorAngle(p1, p2)
+        Dim angletan As Double = GetAngle(p1, p2)
 
         ' Mirror only previews. Placement changes just long enough to draw and is then restored
         ' from these copies, while MirrorEnd keeps the result.
@@ -105,7 +105,7 @@ Partial Public Class BlockInsert
 
         p1 = New Vector(1, 0, 0)
         p2 = (nOriginYPluss - Me.Origin).norm
-        Dim angletan As Double = VectorAngle(p1, p2)
+        Dim angletan As Double = GetAngle(p1, p2)
 
         Me.Scale.X *= -1
         If Me.Scale.X < 0.0 Then
@@ -238,7 +238,7 @@ Partial Public Class BlockInsert
                                 edges(i).X *= Scale.X
                                 edges(i).Y *= Scale.Y
 
-                                edges(i) = VectorMath.RotateAboutAxis(edges(i), New Vector(0, 0, 1), teta)
+                                edges(i) = RotateVectorAxis(edges(i), New Vector(0, 0, 1), teta)
 
                                 edges(i) += Origin
 

@@ -210,10 +210,10 @@ Partial Public Class BlockInsert
         Dim tempPt4 As New Vector(BOundingBox.X, BOundingBox.Y + BOundingBox.Height, 0)
         ' Degrees to radians; 90 gives about 1.5708.
         Dim xerr As Double = Angle.z * Math.PI / 180
-        Pt1 = VectorMath.RotateAboutAxis(tempPt1, tmpVec1, xerr)
-        Pt2 = VectorMath.RotateAboutAxis(tempPt2, tmpVec1, xerr)
-        Pt3 = VectorMath.RotateAboutAxis(tempPt3, tmpVec1, xerr)
-        Pt4 = VectorMath.RotateAboutAxis(tempPt4, tmpVec1, xerr)
+        Pt1 = RotateVectorAxis(tempPt1, tmpVec1, xerr)
+        Pt2 = RotateVectorAxis(tempPt2, tmpVec1, xerr)
+        Pt3 = RotateVectorAxis(tempPt3, tmpVec1, xerr)
+        Pt4 = RotateVectorAxis(tempPt4, tmpVec1, xerr)
     End Sub
 
     ''' <summary>

@@ -3176,7 +3176,7 @@ ileriat:
 
                     Dim relativpickpoint = (New Vector(ItmHach.x, ItmHach.y, 0)) * Hultiplier
                     If accumlate <> 0 Then
-                        relativpickpoint = relativpickpoint.RotateAbout(New Vector(0, 0, 1), accumlate)
+                        relativpickpoint = RotateVectorAxis(relativpickpoint, New Vector(0, 0, 1), accumlate)
                     End If
                     relativpickpoint += gyeni
                     fulllenght = ItmHach.dashes.Length

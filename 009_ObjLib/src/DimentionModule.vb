@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' The shared dimension arrow blocks in Class1.DimArrows. An arrow is drawn at unit size with its
 ''' tip at the origin, pointing along +X; the dimension scales it by ArrowSize and turns it.
@@ -55,7 +53,7 @@ Public Module DimentionModule
         sekil._Fillcolor = New AciColor(256S)
         sekil._Color = New AciColor(256S)
         sekil._alpha = 1
-        sekil.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(sekil))
+        RegisterEntity(sekil)
 
         Dim blok As New Block
         blok.Name = anahtar

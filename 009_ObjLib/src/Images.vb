@@ -137,7 +137,7 @@ Inherits Entity
                 Next
                 ' The cursor delta is turned by minus the rotation into the image's local frame,
                 ' so stretched edges follow the cursor on a rotated image.
-                Dim dpt = VectorMath.RotateAboutAxis(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
+                Dim dpt = RotateVectorAxis(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
                 Select Case GripNo
                   ' Grip 1 shifts all four corners, grip 2 the right edge (corners 1 and 2), grip
                   ' 3 the far corner 2 with its neighbours, and grip 4 the top edge (corners 2 and
@@ -187,7 +187,7 @@ Inherits Entity
                 Dim sindx1 As Integer = GripNo - 4
                 Dim sindx2 As Integer = GripNo - 3 : If GripNo = 8 Then sindx2 = 1
 
-                Dim dpt = VectorMath.RotateAboutAxis(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
+                Dim dpt = RotateVectorAxis(New Vector(dx, dy, 0), New Vector(0, 0, 1), -_Rotation * Math.PI / 180)
 
                 Select Case GripNo
                     ' Direction and signed amount multiply back to the plain local delta along
@@ -226,7 +226,7 @@ Inherits Entity
         Dim origin As Vector = _origin
         _Rotation += Aci * 180 / Math.PI
         Dim tp As Vector = _origin - p1
-        tp = VectorMath.RotateAboutAxis(tp, EksenPt2, Aci)
+        tp = RotateVectorAxis(tp, EksenPt2, Aci)
         _origin = tp + p1
         Draw()
 
@@ -239,7 +239,7 @@ Inherits Entity
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         _Rotation += Aci * 180 / Math.PI
         Dim tp As Vector = _origin - p1
-        tp = VectorMath.RotateAboutAxis(tp, EksenPt2, Aci)
+        tp = RotateVectorAxis(tp, EksenPt2, Aci)
         _origin = tp + p1
         Draw()
         BBoxupdate()
@@ -414,7 +414,7 @@ Inherits Entity
         Dim pb As Vector = pc + aynanorm * aynaboy
         p1 = New Vector(1, 0, 0)
         p2 = (pb - _origin).norm()
-        Dim aci As Double = VectorAngle(p1, p2)
+        Dim aci As Double = GetAngle(p1, p2)
         _Rotation = (aci - 90) - _Rotation
         ' Corners are reordered 1,0,3,2, which reverses the winding of the quad; exactly four
         ' points are expected.
@@ -550,10 +550,10 @@ Inherits Entity
         Dim origin As New Vector(0, 0, 0)
         Dim ekz As New Vector(0, 0, 1)
         Dim aci As Double = _Rotation * Math.PI / 180
-        Pt1 = VectorMath.RotateAboutAxis(raw1, ekz, aci)
-        Pt2 = VectorMath.RotateAboutAxis(raw2, ekz, aci)
-        Pt3 = VectorMath.RotateAboutAxis(raw3, ekz, aci)
-        Pt4 = VectorMath.RotateAboutAxis(raw4, ekz, aci)
+        Pt1 = RotateVectorAxis(raw1, ekz, aci)
+        Pt2 = RotateVectorAxis(raw2, ekz, aci)
+        Pt3 = RotateVectorAxis(raw3, ekz, aci)
+        Pt4 = RotateVectorAxis(raw4, ekz, aci)
 
         Pt1.X += _origin.X
         Pt1.Y += _origin.Y

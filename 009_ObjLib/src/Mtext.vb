@@ -73,7 +73,7 @@ Public Class Mtext
         ' so it must come after they are assigned.
         Me.RegenTextData()
 
-        Helpers.RegisterEntity(Me)
+        RegisterEntity(Me)
 
     End Sub
     Public Overrides Sub Draw()
@@ -1301,7 +1301,7 @@ ExitProc1:
         harfwidth = 0.0
         ' The click is turned into the entity's unrotated frame so it can be compared with line
         ' widths.
-        value0 = Helpers.RotatePoint(p1 - Me.Origin, New Vector(0.0, 0.0, 1.0), -Me.Rotation * Math.PI / 180.0)
+        value0 = RotateVectorAxis(p1 - Me.Origin, New Vector(0.0, 0.0, 1.0), -Me.Rotation * Math.PI / 180.0)
 
         cx = 0.0
         Dim str() As String = Me.UnformattedText.Split(CChar(Chr(13)))
@@ -1409,16 +1409,16 @@ ExitProc1:
                 ' no = 0 always puts the chosen beam(s) at 0. beamm 1 sets BeamPos, 2 sets
                 ' BeamPos2, 3 sets both. The return is always BeamPos.
                 If no = 0 Then
-                    p2 = Helpers.RotatePoint(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
-                    Dim p3 As Vector = Helpers.RotatePoint(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    p2 = RotateVectorAxis(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    Dim p3 As Vector = RotateVectorAxis(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
                     If beamm = 1 Then Me.BeamPos = 0
                     If beamm = 2 Then Me.BeamPos2 = 0
                     If beamm = 3 Then Me.BeamPos = 0 : BeamPos2 = 0
 
                     Return Me.BeamPos
                 ElseIf CurrenChar = no Then
-                    p2 = Helpers.RotatePoint(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
-                    Dim p3 As Vector = Helpers.RotatePoint(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    p2 = RotateVectorAxis(New Vector(cx - cy, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
+                    Dim p3 As Vector = RotateVectorAxis(New Vector(cx, hatay, 0.0), New Vector(0.0, 0.0, 1.0), Me.Rotation * Math.PI / 180.0) + Me.Origin
                     If beamm = 1 Then Me.BeamPos = CurrenChar
                     If beamm = 2 Then Me.BeamPos2 = CurrenChar
                     If beamm = 3 Then Me.BeamPos = CurrenChar : BeamPos2 = CurrenChar
@@ -1466,7 +1466,7 @@ ExitProc1:
                 Next i
                 Dim dpt5 As Vector
                 ' The drag is turned into the entity's frame so corner edits follow the text axes.
-                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
+                dpt5 = RotateVectorAxis(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     ' Each corner grip moves its own point fully and its two neighbours along one
                     ' axis only, keeping the box rectangular.
@@ -1515,7 +1515,7 @@ ExitProc1:
                 gripindex1 = GripNo - 4
                 gripindex2 = GripNo - 3
                 If GripNo = 8 Then gripindex2 = 1
-                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
+                dpt5 = RotateVectorAxis(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -Me.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     ' Axis and sign are paired so that the product moves the edge by the drag's
                     ' component along that axis.
@@ -1574,7 +1574,7 @@ ExitProc1:
                     dummypoints(i) = textobj0.Points(i)
                 Next i
                 Dim dpt5 As Vector
-                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
+                dpt5 = RotateVectorAxis(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     Case 1
                         dummypoints(0) += New Vector(dpt5.X, dpt5.Y, 0.0)
@@ -1612,7 +1612,7 @@ ExitProc1:
                 gripindex1 = GripNo - 4
                 gripindex2 = GripNo - 3
                 If GripNo = 8 Then gripindex2 = 1
-                dpt5 = Helpers.RotatePoint(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
+                dpt5 = RotateVectorAxis(New Vector(dx, dy, 0.0), New Vector(0.0, 0.0, 1.0), -textobj0.Angle.Z * Math.PI / 180.0)
                 Select Case GripNo
                     Case 5
                         genislikeksen = New Vector(0, -1, 0)
@@ -1640,7 +1640,7 @@ ExitProc1:
         ' Aci is in radians while Angle.Z is in degrees. Origin and Angle are put back after the
         ' preview.
         Dim dp As Vector = Me.Origin - p1
-        Dim pts As Vector = Helpers.RotatePoint(dp, EksenPt2, Aci) + p1
+        Dim pts As Vector = RotateVectorAxis(dp, EksenPt2, Aci) + p1
         Dim origin0 As New Vector(Me.Origin.X, Me.Origin.Y, Me.Origin.Z)
         Me.Origin = pts
         Dim angle0 As Vector = New Vector(Me.Angle.X, Me.Angle.Y, Me.Angle.Z)
@@ -1652,7 +1652,7 @@ ExitProc1:
     Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim tempvektor As New Vector(1, 0, 0)
         Dim dp As Vector = Me.Origin - p1
-        Dim pts As Vector = Helpers.RotatePoint(dp, EksenPt2, Aci) + p1
+        Dim pts As Vector = RotateVectorAxis(dp, EksenPt2, Aci) + p1
         ' BBoxupdate runs before regen so the display list is built from the new Points.
         Me.Origin = pts
         Me.Angle.Z += Aci * 180.0 / Math.PI

@@ -108,7 +108,7 @@ Partial Public Class PolyLineObj : Inherits Entity
 
             ' The offset from p1 is rotated and p1 added back, so p1 stays fixed.
             Dim pt = vertexler(u).Location - p1
-            pt = pt.rotate(EksenPt2, Aci) + p1
+            pt = RotateVectorAxis(pt, EksenPt2, Aci) + p1
 
             Gl.glVertex3f(pt.X, pt.Y, 0.0F)
 
@@ -126,7 +126,7 @@ Partial Public Class PolyLineObj : Inherits Entity
             pt = New Vector()
 
             pt = Points(u).Location - p1
-            pt = pt.rotate(EksenPt2, Aci) + p1
+            pt = RotateVectorAxis(pt, EksenPt2, Aci) + p1
 
             Points(u).Location = pt
 

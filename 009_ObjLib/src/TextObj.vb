@@ -117,7 +117,7 @@ Public Class TextObj : Inherits Entity
         textStr = d
 
         ' Registration happens only after textStr holds the folded text.
-        Helpers.RegisterEntity(Me)
+        RegisterEntity(Me)
 
     End Sub
 
@@ -287,10 +287,10 @@ Public Class TextObj : Inherits Entity
         ' Rotation is in degrees; 30 becomes about 0.5236 radians.
         Dim Aci As Double = (Rotation * Math.PI) / 180
 
-        Pt1 = Helpers.RotatePoint(Pt1Plan1, EksenNorm, Aci)
-        Pt2 = Helpers.RotatePoint(Pt1Plan2, EksenNorm, Aci)
-        Pt3 = Helpers.RotatePoint(Pt1Plan3, EksenNorm, Aci)
-        Pt4 = Helpers.RotatePoint(Pt1Plan4, EksenNorm, Aci)
+        Pt1 = RotateVectorAxis(Pt1Plan1, EksenNorm, Aci)
+        Pt2 = RotateVectorAxis(Pt1Plan2, EksenNorm, Aci)
+        Pt3 = RotateVectorAxis(Pt1Plan3, EksenNorm, Aci)
+        Pt4 = RotateVectorAxis(Pt1Plan4, EksenNorm, Aci)
 
 
         Pt1.X = Pt1.X + Me.Origin.X : Pt1.Y = Pt1.Y + Me.Origin.Y
@@ -786,7 +786,7 @@ Public Class TextObj : Inherits Entity
     Public Function GetBeamPosition(ByVal p1 As Vector) As Integer
         Dim h As Double = FontSize
 
-        Dim p4 As ObjLib.Vector = Helpers.RotatePoint((p1 - Origin), New Vector(0, 0, 1), -((Rotation * Math.PI) / 180))
+        Dim p4 As ObjLib.Vector = RotateVectorAxis((p1 - Origin), New Vector(0, 0, 1), -((Rotation * Math.PI) / 180))
 
         Dim toplam As Double = 0
         Dim horizadvance As Double = 0
@@ -990,7 +990,7 @@ Public Class TextObj : Inherits Entity
     ''' </summary>
     Public Overrides Sub Rotate(ByVal p1 As ObjLib.Vector, ByVal EksenPt2 As ObjLib.Vector, ByVal Aci As Double)
         Dim Origin1Norm As Vector = Origin - p1
-        Dim newPoint As Vector = Helpers.RotatePoint(Origin1Norm, EksenPt2, Aci) + p1
+        Dim newPoint As Vector = RotateVectorAxis(Origin1Norm, EksenPt2, Aci) + p1
 
         Dim bbb As New Vector(Origin.X, Origin.Y, Origin.Z)
         Origin = newPoint
@@ -1012,7 +1012,7 @@ Public Class TextObj : Inherits Entity
         Dim EksenYONU As New Vector(1, 0, 0)
         Dim Origin1Norm As Vector = Origin - p1
 
-        Dim newPoint As Vector = Helpers.RotatePoint(Origin1Norm, EksenPt2, Aci) + p1
+        Dim newPoint As Vector = RotateVectorAxis(Origin1Norm, EksenPt2, Aci) + p1
         Origin = newPoint
         Angle.Z += Aci * 180 / Math.PI
 

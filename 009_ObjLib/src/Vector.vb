@@ -75,15 +75,6 @@ Imports System.Math
     Public Function Dist(ByVal v As Vector) As Double
         Return (v - Me).Lenght
     End Function
-    ''' <summary>
-    ''' This vector turned about the axis through the origin by Aci radians, counter-clockwise seen
-    ''' from the axis tip (Rodrigues): (1,0,0) about (0,0,1) by π/2 gives (0,1,0).
-    ''' </summary>
-    Public Function rotate(ByVal Axis As Vector, ByVal Aci As Double) As Vector
-        Dim k As Vector = Axis.norm
-        Dim c As Double = Cos(Aci)
-        Return Me * c + crossProduct(k, Me) * Sin(Aci) + k * ((k * Me) * (1 - c))
-    End Function
 
     ''' <summary>
     ''' Reads only its arguments and never the instance, so any Vector can be used to call it.

@@ -16,13 +16,22 @@ Friend Module ortakcizimmodlari
     Public chz As Double = 0
 
     ''' <summary>
-    ''' Called last in an entity's constructor: sets its on-screen thickness and gives it a handle.
-    ''' Entities with an ID (drawn ones) join their layer's entity list; block members (ID 0) only
-    ''' get the handle, which the block keeps. Without a layer nothing is done.
+    ''' Called last in an entity's constructor: sets its on-screen thickness and registers it
+    ''' (RegisterEntity). Without a layer nothing is done.
     ''' </summary>
     Public Sub InitEntity(ByVal ent As Entity)
         If ent._Layer Is Nothing Then Exit Sub
         UpdateEntityLineWeight(ent, ent._Layer, ent._LineWeight)
+        RegisterEntity(ent)
+    End Sub
+
+    ''' <summary>
+    ''' Gives the entity a GCHandle, so it can be reached through its Handle (block members are
+    ''' recorded by Handle). Entities with an ID (drawn ones) join their layer's entity list; block
+    ''' members (ID 0) only get the handle, which the block keeps. The text entities call this
+    ''' alone, as they keep no thickness of their own (their LineWeightUpdate is empty).
+    ''' </summary>
+    Public Sub RegisterEntity(ByVal ent As Entity)
         Dim gch As GCHandle = GCHandle.Alloc(ent)
         ent.Handle = GCHandle.ToIntPtr(gch)
         If ent.ID > 0 Then ent._Layer.CollectionEntities.Add(ent.Handle)
@@ -55,17 +64,14 @@ Friend Module ortakcizimmodlari
     End Function
 
     ''' <summary>
-    ''' Angle of p2 from p1 in degrees, 0 to 360 (Class1.GetAngle).
-    ''' </summary>
-    Public Function VectorAngle(ByVal p1 As Vector, ByVal p2 As Vector) As Double
-        Return GetAngle(p1, p2)
-    End Function
-
-    ''' <summary>
-    ''' Rotates Pt about the axis through the origin by Aci radians (Vector.rotate).
+    ''' Pt turned about the axis through the origin by Aci radians, counter-clockwise seen from the
+    ''' axis tip (Rodrigues' formula). The axis is used as a direction only, so its length does not
+    ''' matter. Example: (1,0,0) about (0,0,1) by π/2 gives (0,1,0).
     ''' </summary>
     Public Function RotateVectorAxis(ByVal Pt As Vector, ByVal Axis As Vector, ByVal Aci As Double) As Vector
-        Return Pt.rotate(Axis, Aci)
+        Dim k As Vector = Axis.norm
+        Dim c As Double = Math.Cos(Aci)
+        Return Pt * c + k.crossProduct(k, Pt) * Math.Sin(Aci) + k * ((k * Pt) * (1 - c))
     End Function
 
     ''' <summary>
@@ -85,7 +91,7 @@ Friend Module ortakcizimmodlari
     End Function
 
     Public Function Distance(ByVal p1 As Vector, ByVal p2 As Vector) As Double
-        Return (p2 - p1).Lenght
+        Return p1.Dist(p2)
     End Function
 
     ''' <summary>
