@@ -1,0 +1,47 @@
+''' <summary>
+''' What the Planlama part calls on the main window (classplanlama.TabPageAdd and the tab's jobs).
+''' </summary>
+Partial Public Class MainForm
+
+    ''' <summary>The layer panel: the visible levels (page and layer) and the current layer's choice.</summary>
+    Public ReadOnly LayerPanel As New KatmanPaneli(Me)
+
+    Public Class KatmanPaneli
+        Private ReadOnly anaForm As MainForm
+
+        Public Sub New(ByVal anaForm As MainForm)
+            Me.anaForm = anaForm
+        End Sub
+
+        ''' <summary>One visible level: the map (page) it stands on and the object (layer) name.</summary>
+        Public Class Seviye
+            Public Harita As String
+            Public Objname As String
+        End Class
+
+        ''' <summary>The visible layers of the current page.</summary>
+        Public ReadOnly Property gorunenleri As List(Of Seviye)
+            Get
+                Dim liste As New List(Of Seviye)
+                Dim doc = anaForm.Document
+                If doc Is Nothing Then Return liste
+                For Each lay As Layers In doc.Layers.Values
+                    If lay.IsVisible Then liste.Add(New Seviye With {.Harita = doc.SeciliSayfa.SayfaAdi, .Objname = lay.Name})
+                Next
+                Return liste
+            End Get
+        End Property
+
+        ''' <summary>Makes the named layer current, when the current page has it.</summary>
+        Public Sub LayerSec(ByVal ad As String, ByVal islemyapma As Boolean)
+            Dim doc = anaForm.Document
+            If doc IsNot Nothing AndAlso doc.Layers.ContainsKey(ad) Then doc.CurrentLayer = doc.Layers(ad)
+        End Sub
+
+        ''' <summary>Shows the layer list again after layers were added (the view redraws).</summary>
+        Public Sub panellist()
+            If anaForm.Document IsNot Nothing Then anaForm.Document.Redraw()
+        End Sub
+    End Class
+
+End Class
