@@ -157,7 +157,7 @@ Partial Public Class DirekProperty
         End Select
     End Sub
 
-    Private Sub ToggleSectionerPanel(sender As Object, e As EventArgs)
+    Private Sub ToggleSectionerPanel(sender As Object, e As EventArgs) Handles SectionalizerPresentCheck.CheckedChanged
         EntityExporter.SetPoleFlag(DirekOzellikFlag.IsOutput, SectionalizerPresentCheck.Checked)
         If SectionalizerPresentCheck.Checked Then
             ComboSeksiyonerBoyu.Visible = True
@@ -170,22 +170,22 @@ Partial Public Class DirekProperty
     ''' The Apply handlers copy the combo value into the selected rows only while Tag equals Var.
     ''' These handlers switch that gate on and off.
     ''' </summary>
-    Private Sub SetFirstFieldTag(sender As Object, e As EventArgs)
+    Private Sub SetFirstFieldTag(sender As Object, e As EventArgs) Handles ComboMalzAdet.Enter
         ComboMalzAdet.Tag = UiStrings.Var()
     End Sub
-    Private Sub SetFirstFieldAltTag(sender As Object, e As EventArgs)
+    Private Sub SetFirstFieldAltTag(sender As Object, e As EventArgs) Handles ComboMalzAdet.Leave
         ComboMalzAdet.Tag = UiStrings.Yok()
 
     End Sub
-    Private Sub SetSecondFieldTag(sender As Object, e As EventArgs)
+    Private Sub SetSecondFieldTag(sender As Object, e As EventArgs) Handles ComboMalzTesisDurumu.Enter
         ComboMalzTesisDurumu.Tag = UiStrings.Var()
     End Sub
 
-    Private Sub SetSecondFieldAltTag(sender As Object, e As EventArgs)
+    Private Sub SetSecondFieldAltTag(sender As Object, e As EventArgs) Handles ComboMalzTesisDurumu.Leave
         ComboMalzTesisDurumu.Tag = UiStrings.Yok()
     End Sub
 
-    Private Sub RefreshEditorsFromSelection(sender As Object, e As EventArgs)
+    Private Sub RefreshEditorsFromSelection(sender As Object, e As EventArgs) Handles TraversListView.SelectedIndexChanged
         ComboMalzAdet.Visible = False
         ComboMalzTesisDurumu.Visible = False
         LabelAdet.Visible = False
@@ -203,7 +203,7 @@ Partial Public Class DirekProperty
         End If
     End Sub
 
-    Private Sub ApplyFieldTextToSelection(sender As Object, e As EventArgs)
+    Private Sub ApplyFieldTextToSelection(sender As Object, e As EventArgs) Handles ComboMalzAdet.SelectedIndexChanged
         Try
             If ComboMalzAdet.Tag = UiStrings.Var() Then
                 For Each s As ListViewItem In TraversListView.SelectedItems
@@ -214,15 +214,15 @@ Partial Public Class DirekProperty
         End Try
     End Sub
 
-    Private Sub SaveTransformerYear(sender As Object, e As EventArgs)
+    Private Sub SaveTransformerYear(sender As Object, e As EventArgs) Handles Comboimalyili.SelectedIndexChanged
         classplanlama.secilenSembolProp.TrafoimalYili = Comboimalyili.Text
     End Sub
 
-    Private Sub SaveTransformerType(sender As Object, e As EventArgs)
+    Private Sub SaveTransformerType(sender As Object, e As EventArgs) Handles ComboTrafoCinsi.SelectedIndexChanged
         classplanlama.secilenSembolProp.TrafoCinsi = ComboTrafoCinsi.Text
     End Sub
 
-    Private Sub OnVoltageSelectionChanged(sender As Object, e As EventArgs)
+    Private Sub OnVoltageSelectionChanged(sender As Object, e As EventArgs) Handles ComboTrafoGerilim.SelectedIndexChanged
         If Not classplanlama.islemyapma Then
             gerilimlistdegistir(ComboTrafoGerilim.Text, ComboTrafoGerilim2.Text)
             classplanlama.islemyapma = False
@@ -309,13 +309,13 @@ Partial Public Class DirekProperty
         classplanlama.islemyapma = False
     End Sub
 
-    Private Sub ClearSelectedSymbol(sender As Object, e As EventArgs)
+    Private Sub ClearSelectedSymbol(sender As Object, e As EventArgs) Handles ButtonResetCommand.Click
         SecilenSembol = Nothing
         OkButton.Text = UiStrings.SecilenSVBos()
         OkButton.BackColor = Color.FromKnownColor(KnownColor.Control)
     End Sub
 
-    Private Sub RemoveSelectedListItems(sender As Object, e As EventArgs)
+    Private Sub RemoveSelectedListItems(sender As Object, e As EventArgs) Handles Button3.Click
         Dim toolsil3 As System.Windows.Forms.ListViewItem
         If TraversListView.SelectedItems.Count > 0 Then
             For Each toolsil3 In TraversListView.SelectedItems
@@ -337,14 +337,14 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub SaveRegion(sender As Object, e As EventArgs)
+    Private Sub SaveRegion(sender As Object, e As EventArgs) Handles ComboBoxBuzYukuBolge.SelectedIndexChanged
         classplanlama.secilenSembolProp.Bolge = ComboBoxBuzYukuBolge.Text
     End Sub
-    Private Sub SaveCbsId(sender As Object, e As EventArgs)
+    Private Sub SaveCbsId(sender As Object, e As EventArgs) Handles TextBoxId.TextChanged
         classplanlama.secilenSembolProp.CBS_ID = TextBoxId.Text
     End Sub
 
-    Private Sub ApplyFlag8OnCheck(sender As Object, e As EventArgs)
+    Private Sub ApplyFlag8OnCheck(sender As Object, e As EventArgs) Handles CheckAgHatDurdurucu.CheckedChanged
 
         Dim str_kutu As Boolean = CheckAgHatDurdurucu.Checked
 
@@ -352,10 +352,10 @@ Partial Public Class DirekProperty
         EntityExporter.SetPoleFlag(DirekOzellikFlag.ENH_Direk_Findik, str_kutu)
 
     End Sub
-    Private Sub SaveSectionerLength(sender As Object, e As EventArgs)
+    Private Sub SaveSectionerLength(sender As Object, e As EventArgs) Handles ComboSeksiyonerBoyu.SelectedIndexChanged
         classplanlama.secilenSembolProp.DirekSeksiyonerBoyu = ComboSeksiyonerBoyu.SelectedItem
     End Sub
-    Private Sub SavePotansLengthAndRefresh(sender As Object, e As EventArgs)
+    Private Sub SavePotansLengthAndRefresh(sender As Object, e As EventArgs) Handles ComboPotansBoyu.SelectedIndexChanged
         classplanlama.secilenSembolProp.DirekPotansBoyu = ComboPotansBoyu.SelectedItem
         PotansTipiYaz()
 
@@ -372,18 +372,18 @@ Partial Public Class DirekProperty
         End Try
 
     End Sub
-    Private Sub SaveEnhIsolatorType(sender As Object, e As EventArgs)
+    Private Sub SaveEnhIsolatorType(sender As Object, e As EventArgs) Handles ComboIzolatorTertipSol.SelectedIndexChanged
         If SecilenSembol IsNot Nothing Then
             classplanlama.secilenSembolProp.ENH_DIREK_IZOLATOR_TIP_SOL = ComboIzolatorTertipSol.SelectedItem
         End If
     End Sub
-    Private Sub ShowTemplateDialog(sender As Object, e As EventArgs)
+    Private Sub ShowTemplateDialog(sender As Object, e As EventArgs) Handles ButtonTemplate.Click
 
         Dim malzuy As New FormTemplateletken With {.StartPosition = FormStartPosition.CenterParent}
 
         malzuy.ShowDialog()
     End Sub
-    Private Sub CollectSelectedMaterials(sender As Object, e As EventArgs)
+    Private Sub CollectSelectedMaterials(sender As Object, e As EventArgs) Handles Button1.Click
         classplanlama.secilenMalzemeList.Clear()
 
         If TraversListView.SelectedItems.Count > 0 Then
@@ -397,7 +397,7 @@ Partial Public Class DirekProperty
         End If
     End Sub
 
-    Private Sub AddMaterialsToList(sender As Object, e As EventArgs)
+    Private Sub AddMaterialsToList(sender As Object, e As EventArgs) Handles Button2.Click
 
 
         For Each yedeksonra As ListViewItem In classplanlama.secilenMalzemeList
@@ -415,10 +415,10 @@ Partial Public Class DirekProperty
         Next
     End Sub
 
-    Private Sub ApplyFlag2048OnCheck(sender As Object, e As EventArgs)
+    Private Sub ApplyFlag2048OnCheck(sender As Object, e As EventArgs) Handles CheckAciOrtay.CheckedChanged
         EntityExporter.SetPoleFlag(DirekOzellikFlag.AciOrtay, CheckAciOrtay.Checked)
     End Sub
-    Private Sub FillRatingList(sender As Object, e As EventArgs)
+    Private Sub FillRatingList(sender As Object, e As EventArgs) Handles ComboTrafoGerilim2.SelectedIndexChanged
         ' Ratings are refilled only for a Trafo with e154 and one of the three listed secondaries.
         ' Every other combination keeps the current items.
         If Not classplanlama.islemyapma Then
@@ -463,30 +463,30 @@ Partial Public Class DirekProperty
         End If
 
     End Sub
-    Private Sub SaveExtraCableAllowance(sender As Object, e As EventArgs)
+    Private Sub SaveExtraCableAllowance(sender As Object, e As EventArgs) Handles TextKabloPayi.TextChanged
         ' Val reads the leading number, so "12abc" gives 12 and non-numeric text gives 0.
         classplanlama.secilenSembolProp.DirekEkstraKabloPayi = Val(TextKabloPayi.Text)
     End Sub
 
-    Private Sub ApplyFlag4096OnCheck(sender As Object, e As EventArgs)
+    Private Sub ApplyFlag4096OnCheck(sender As Object, e As EventArgs) Handles CheckKafes.CheckedChanged
         Dim sahasiz As Boolean = CheckKafes.Checked
         EntityExporter.SetPoleFlag(DirekOzellikFlag.SeksiyonersizSaha, sahasiz)
 
     End Sub
 
-    Private Sub TriggerFirstAction(sender As Object, e As EventArgs)
+    Private Sub TriggerFirstAction(sender As Object, e As EventArgs) Handles KopyalaToolStripMenuItem.Click
         CopySelectedItems()
     End Sub
 
-    Private Sub TriggerSecondAction(sender As Object, e As EventArgs)
+    Private Sub TriggerSecondAction(sender As Object, e As EventArgs) Handles YapistirToolStripMenuItem.Click
         PasteItems()
     End Sub
 
-    Private Sub TriggerThirdAction(sender As Object, e As EventArgs)
+    Private Sub TriggerThirdAction(sender As Object, e As EventArgs) Handles SilToolStripMenuItem.Click
         DeleteSelectedItems()
     End Sub
 
-    Private Sub ShowContextMenuOnRightClick(sender As Object, e As MouseEventArgs)
+    Private Sub ShowContextMenuOnRightClick(sender As Object, e As MouseEventArgs) Handles TraversListView.MouseUp
         If e.Button = MouseButtons.Right Then
             ' Screen point is the form origin plus the mouse point, shifted down by the menu
             ' height. For example, a form at (100,200), a click at (10,20) and height 50 give
@@ -495,7 +495,7 @@ Partial Public Class DirekProperty
         End If
     End Sub
 
-    Private Sub AddSelectedItemFromDialog(sender As Object, e As MouseEventArgs)
+    Private Sub AddSelectedItemFromDialog(sender As Object, e As MouseEventArgs) Handles TraversListView.MouseDoubleClick
         If TraversListView.SelectedItems.Count > 0 Then
             Dim malzeme As String = TraversListView.SelectedItems(0).SubItems(1).Text.Split("-")(0)
             If malzeme.Contains(UiStrings.rektifiye_ref()) Then
@@ -581,23 +581,23 @@ Partial Public Class DirekProperty
         End If
     End Sub
 
-    Private Sub HideForm(sender As Object, e As EventArgs)
+    Private Sub HideForm(sender As Object, e As EventArgs) Handles CancelButton.Click
         Me.Hide()
     End Sub
-    Private Sub ResizePanelByCheck(sender As Object, e As EventArgs)
+    Private Sub ResizePanelByCheck(sender As Object, e As EventArgs) Handles CheckMuf.CheckedChanged
         If CheckMuf.Checked Then
             GroupMuf.Height = 90
         Else
             GroupMuf.Height = 39
         End If
     End Sub
-    Private Sub SaveExtraPotansLoad(sender As Object, e As EventArgs)
+    Private Sub SaveExtraPotansLoad(sender As Object, e As EventArgs) Handles ComboPotansIlaveYuk.SelectedIndexChanged
 
         classplanlama.secilenSembolProp.DirekPotansilaveyuk = Val(ComboPotansIlaveYuk.Text)
 
     End Sub
 
-    Private Sub ApplySecondIndexToSelection(sender As Object, e As EventArgs)
+    Private Sub ApplySecondIndexToSelection(sender As Object, e As EventArgs) Handles ComboMalzTesisDurumu.SelectedIndexChanged
         Try
             If ComboMalzTesisDurumu.Tag = UiStrings.Var() Then
                 For Each s As ListViewItem In TraversListView.SelectedItems
@@ -610,7 +610,7 @@ Partial Public Class DirekProperty
         End Try
     End Sub
 
-    Private Sub ApplyFieldTextOnChange(sender As Object, e As EventArgs)
+    Private Sub ApplyFieldTextOnChange(sender As Object, e As EventArgs) Handles ComboMalzAdet.TextChanged
         Try
             If ComboMalzAdet.Tag = UiStrings.Var() Then
                 For Each s As ListViewItem In TraversListView.SelectedItems
@@ -621,7 +621,7 @@ Partial Public Class DirekProperty
         End Try
     End Sub
 
-    Private Sub SaveConsoleAngle(sender As Object, e As EventArgs)
+    Private Sub SaveConsoleAngle(sender As Object, e As EventArgs) Handles ComboKonsolAci.SelectedIndexChanged
         classplanlama.secilenSembolProp.AydKonsolAci = ComboKonsolAci.Text
 
     End Sub

@@ -6,11 +6,11 @@ Namespace Planlama
     Partial Public Class DirekProperty
         Inherits System.Windows.Forms.Form
 
-        Private Sub ArmatureAngleChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub ArmatureAngleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboArmaturAci.SelectedIndexChanged
             classplanlama.secilenSembolProp.AydArmaturAci = ComboArmaturAci.Text
         End Sub
 
-        Private Sub DirectModeToggled(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub DirectModeToggled(ByVal sender As Object, ByVal e As EventArgs) Handles CheckKonsol.CheckedChanged
             EntityExporter.SetPoleFlag(DirekOzellikFlag.TOPRAK_ILKE_MARKIZ, CheckKonsol.Checked)
             If CheckKonsol.Checked = True Then
                 Label27.Visible = True
@@ -45,7 +45,7 @@ Namespace Planlama
             End If
         End Sub
 
-        Private Sub ReverseModeToggled(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub ReverseModeToggled(ByVal sender As Object, ByVal e As EventArgs) Handles CheckOgKonsol.CheckedChanged
             EntityExporter.SetPoleFlag(DirekOzellikFlag.TOPRAK_IACK_GARNITURU, CheckOgKonsol.Checked)
             If CheckOgKonsol.Checked Then
                 PotansPresentCheck.Visible = False
@@ -62,7 +62,7 @@ Namespace Planlama
 
         End Sub
 
-        Private Sub ComputeCurrentFromTable(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub ComputeCurrentFromTable(ByVal sender As Object, ByVal e As EventArgs) Handles TextTeias.SelectedIndexChanged
             If Not TextTeias.Text = UiStrings.none Then
                 Dim balik = UiStrings.EnerjiAydinlatmaArmaturleri
                 Dim mytxtassembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly() ' mevcut assembly alınıyor
@@ -238,7 +238,7 @@ Namespace Planlama
 
         End Sub
 
-        Private Sub RebuildConductorControls(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub RebuildConductorControls(ByVal sender As Object, ByVal e As EventArgs) Handles ComboCikisSayisi.SelectedIndexChanged
             For Each ct As Control In PanelCikisKablolari.Controls
                 ct.Dispose()
             Next
@@ -279,26 +279,26 @@ Namespace Planlama
 
         End Sub
 
-        Private Sub OnFirstConductorClick(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnFirstConductorClick(ByVal sender As Object, ByVal e As EventArgs) Handles KofreKesitLabel.Click
             ' Click and activation both open the same selection dialog for this label.
             iletken_sec(KofreKesitLabel)
 
 
         End Sub
 
-        Private Sub OnFirstConductorActivated(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnFirstConductorActivated(ByVal sender As Object, ByVal e As EventArgs) Handles Button12.Click
             iletken_sec(KofreKesitLabel)
 
 
         End Sub
 
-        Private Sub OnSecondConductorClick(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnSecondConductorClick(ByVal sender As Object, ByVal e As EventArgs) Handles Combobox22.Click
             iletken_sec(Combobox22)
 
 
         End Sub
 
-        Private Sub OnSecondConductorActivated(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnSecondConductorActivated(ByVal sender As Object, ByVal e As EventArgs) Handles Button4.Click
             iletken_sec(Combobox22)
 
 

@@ -7,7 +7,7 @@ Partial Public Class DirekProperty
     ''' last choices, then either updates SecilenSembol in the drawing or adds a new symbol. A
     ''' validation message exits early, but values assigned before that point stay changed.
     ''' </summary>
-    Private Sub ApplyDirekSettings(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ApplyDirekSettings(ByVal sender As Object, ByVal e As EventArgs) Handles OkButton.Click
         ' These three properties are set by name at run time on an object fetched from the active
         ' main form, so a renamed member fails only when this runs.
         CallByName(CallByName(ObjLib.DocumentHost.ActiveMainform1, Localization.UiStrings.gF(), CallType.Get), Localization.UiStrings.amT(), CallType.Let, classplanlama.secilenSembolProp.TesisDurumu)

@@ -7,7 +7,7 @@ Partial Public Class DirekProperty
     ''' Afterwards it appends one common item, restores the saved choice, and then applies the
     ''' minimum-size defaults, which override the saved choice for the kinds they cover.
     ''' </summary>
-    Private Sub FillDropdownItems(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FillDropdownItems(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DirekKindCombo.SelectedIndexChanged
         ' The kind is stored before any branching, so it is recorded even on the early exit below.
         SecilenSembolProp.DirekCinsi = DirekKindCombo.Text
         ' islemyapma is held True while the list is rebuilt and set back to False at the end of

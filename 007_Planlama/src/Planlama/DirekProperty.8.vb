@@ -217,7 +217,7 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnDirekFlagChanged(sender As Object, e As EventArgs)
+    Private Sub OnDirekFlagChanged(sender As Object, e As EventArgs) Handles AutoTipCheck.CheckedChanged
         If AutoTipCheck.Checked Then
             AutoTipCheck.Image = App.Symbols.ResourceAccessor.Image073()
             AutoTipCheck.ImageAlign = ContentAlignment.MiddleCenter
@@ -248,13 +248,13 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnDirekNoChanged(sender As Object, e As EventArgs)
+    Private Sub OnDirekNoChanged(sender As Object, e As EventArgs) Handles DirekNoTextBox.TextChanged
 
         secilenSembolProp.DirekNo = DirekNoTextBox.Text
 
     End Sub
 
-    Private Sub OnDirekTipiChanged(sender As Object, e As EventArgs)
+    Private Sub OnDirekTipiChanged(sender As Object, e As EventArgs) Handles LengthCombo.SelectedIndexChanged
 
         secilenSembolProp.DirekTipiAdi = LengthCombo.Text
 
@@ -350,7 +350,7 @@ Partial Public Class DirekProperty
 
     End Function
 
-    Private Sub OnFlag4Changed(sender As Object, e As EventArgs)
+    Private Sub OnFlag4Changed(sender As Object, e As EventArgs) Handles StopperCheck.CheckedChanged
 
         App.Symbols.EntityExporter.SetPoleFlag(DirekOzellikFlag.PotansCBSEkle, StopperCheck.Checked)
 
@@ -358,32 +358,32 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnTesisDurumuChanged(sender As Object, e As EventArgs)
+    Private Sub OnTesisDurumuChanged(sender As Object, e As EventArgs) Handles FacilityCombo.SelectedIndexChanged
 
         ' SelectedIndex is -1 when nothing is selected, and that value is stored as it is.
         secilenSembolProp.TesisDurumu = FacilityCombo.SelectedIndex
     End Sub
 
-    Private Sub OnDurumKoduChanged(sender As Object, e As EventArgs)
+    Private Sub OnDurumKoduChanged(sender As Object, e As EventArgs) Handles StatusCodeCombo.SelectedIndexChanged
 
         secilenSembolProp.DurumKodu = StatusCodeCombo.Text
 
     End Sub
 
-    Private Sub OnMulkiyetChanged(sender As Object, e As EventArgs)
+    Private Sub OnMulkiyetChanged(sender As Object, e As EventArgs) Handles OwnershipCombo.SelectedIndexChanged
 
         secilenSembolProp.Mulkiyet = OwnershipCombo.Text
     End Sub
 
-    Private Sub NoOpEventHandler(sender As Object, e As EventArgs)
+    Private Sub NoOpEventHandler(sender As Object, e As EventArgs) Handles RadioMufYatay.CheckedChanged
 
     End Sub
 
-    Private Sub NoOpEventHandler2(sender As Object, e As EventArgs)
+    Private Sub NoOpEventHandler2(sender As Object, e As EventArgs) Handles RadioMufDikey.CheckedChanged
 
     End Sub
 
-    Private Sub OnTrafoPowerChanged(sender As Object, e As EventArgs)
+    Private Sub OnTrafoPowerChanged(sender As Object, e As EventArgs) Handles TrafoPowerCombo.SelectedIndexChanged
 
         secilenSembolProp.TrafoGucu = TrafoPowerCombo.Text
 
@@ -546,19 +546,19 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnTrafoConnectionGroupChanged(sender As Object, e As EventArgs)
+    Private Sub OnTrafoConnectionGroupChanged(sender As Object, e As EventArgs) Handles ConnectionGroupCombo.SelectedIndexChanged
 
         secilenSembolProp.TrafoBaglantiGrubu = ConnectionGroupCombo.Text
 
     End Sub
 
-    Private Sub OnTrafoWindingTypeChanged(sender As Object, e As EventArgs)
+    Private Sub OnTrafoWindingTypeChanged(sender As Object, e As EventArgs) Handles TrafoWindingTypeCombo.SelectedIndexChanged
 
         secilenSembolProp.TrafoSargiTipi = TrafoWindingTypeCombo.Text
 
     End Sub
 
-    Private Sub OnTrafoConnectedLoadChanged(sender As Object, e As EventArgs)
+    Private Sub OnTrafoConnectedLoadChanged(sender As Object, e As EventArgs) Handles ConnectedLoadTextBox.TextChanged
 
         ' An empty load is replaced by DefaultNumberText, so an empty string is never stored.
         If ConnectedLoadTextBox.Text = UiStrings.EmptyText() Then
@@ -569,14 +569,14 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnTrafoProbableLoadChanged(sender As Object, e As EventArgs)
+    Private Sub OnTrafoProbableLoadChanged(sender As Object, e As EventArgs) Handles PotentialLoadTextBox.TextChanged
 
         ' Val turns non-numeric or empty text into 0 instead of failing.
         secilenSembolProp.TrafoMuhtemelTopluYuk = Val(PotentialLoadTextBox.Text)
 
     End Sub
 
-    Private Sub OnTrafoPowerFactorChanged(sender As Object, e As EventArgs)
+    Private Sub OnTrafoPowerFactorChanged(sender As Object, e As EventArgs) Handles PowerFactorTextBox.TextChanged
 
         ' Empty text keeps the previously stored power factor.
         If PowerFactorTextBox.Text = UiStrings.EmptyText() Then Exit Sub
@@ -585,13 +585,13 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnTrafoDiversityChanged(sender As Object, e As EventArgs)
+    Private Sub OnTrafoDiversityChanged(sender As Object, e As EventArgs) Handles TextTrafoDiversite.SelectedIndexChanged
 
         secilenSembolProp.TrafoDiversite = TextTrafoDiversite.Text
 
     End Sub
 
-    Private Sub OnFlag1Changed(sender As Object, e As EventArgs)
+    Private Sub OnFlag1Changed(sender As Object, e As EventArgs) Handles PotansPresentCheck.CheckedChanged
 
         App.Symbols.EntityExporter.SetPoleFlag(DirekOzellikFlag.direk_dayanimlisec, PotansPresentCheck.Checked)
 
@@ -644,7 +644,7 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnFlag2Changed(sender As Object, e As EventArgs)
+    Private Sub OnFlag2Changed(sender As Object, e As EventArgs) Handles TraversPresentCheck.CheckedChanged
         App.Symbols.EntityExporter.SetPoleFlag(DirekOzellikFlag.BaglantiNoktasiSec, TraversPresentCheck.Checked)
     End Sub
 

@@ -8,7 +8,7 @@ Namespace Planlama
 #Region "iletken"
 
 
-        Private Sub OnPoleSelectionChanged(sender As Object, e As EventArgs)
+        Private Sub OnPoleSelectionChanged(sender As Object, e As EventArgs) Handles MaterialCategoryCombo.SelectedIndexChanged
             ' Index 0 is the placeholder that PopulateMaterialCombo always adds first, and -1
             ' means no selection. Both are ignored.
             If MaterialCategoryCombo.SelectedIndex < 1 Then Exit Sub
@@ -165,7 +165,7 @@ Namespace Planlama
             classplanlama.MalzemeAttributeList.Clear()
         End Sub
 
-        Private Sub OnListKeyDown(sender As Object, e As KeyEventArgs)
+        Private Sub OnListKeyDown(sender As Object, e As KeyEventArgs) Handles TraversListView.KeyDown
             Select Case e.KeyCode
                 Case Keys.Delete
                     DeleteSelectedItems()
@@ -287,7 +287,7 @@ Namespace Planlama
 #End Region
 
 
-        Private Sub PopulateMaterialCombo(sender As Object, e As EventArgs)
+        Private Sub PopulateMaterialCombo(sender As Object, e As EventArgs) Handles MaterialCategoryCombo.DropDown
             MaterialCategoryCombo.Items.Clear()
             ' This placeholder is always index 0, and ManuelEkleBirimFiyat is always the last
             ' item.

@@ -154,7 +154,7 @@ Partial Public Class DirekProperty
     ''' Resets the shared layout, refills the facility list, and applies the settings for the pole
     ''' type in DirekTipCombo. It then sets the isolator fields and restores the last saved kind.
     ''' </summary>
-    Private Sub ConfigureDirekPanels(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfigureDirekPanels(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DirekTipCombo.SelectedIndexChanged
         ' The transformer tabs are removed up front. Only trDoldurDirek adds them back, so they
         ' appear only for the transformer type.
         MainTabControl.TabPages.Remove(TrafoTab)

@@ -134,7 +134,7 @@ Public Class Formiletken
     Sub iletkenaktiflayerayarla()
 
     End Sub
-    Private Sub Panel2_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Panel2_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel2.Resize
 
     End Sub
 

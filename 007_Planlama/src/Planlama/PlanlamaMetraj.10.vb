@@ -305,7 +305,7 @@ Partial Public Class PlanlamaMetraj
         End Try
     End Sub
 
-    Private Sub HandleResize(sender As Object, e As EventArgs)
+    Private Sub HandleResize(sender As Object, e As EventArgs) Handles Panelpicture.Resize
         ' The height follows the last drawn y position plus 800 px, so the next bitmap has room
         ' for the content drawn so far.
         PictureKesif.Height = y_seviye + 800

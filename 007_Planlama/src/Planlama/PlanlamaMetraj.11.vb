@@ -7,7 +7,7 @@ Partial Public Class PlanlamaMetraj
     ''' ExcelSatirBilgiCollection must be set before this runs, because For Each on Nothing throws
     ''' after Excel has already been started.
     ''' </summary>
-    Private Sub ExportExcelReport(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportExcelReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         Dim ExcelApp = CreateObject(Localization.UiStrings.bPf(), Localization.UiStrings.Bx())
         Dim ExcelBook = CallByName(CallByName(ExcelApp, Localization.UiStrings.bPG(), CallType.Get), Localization.UiStrings.bs(), CallType.Get)
         ' Excel collections are 1-based, so index 1 is the first sheet of the new workbook.

@@ -78,14 +78,14 @@ Partial Public Class PlanlamaMetraj
         End With
     End Sub
 
-    Private Sub RememberDragStart(sender As Object, e As MouseEventArgs)
+    Private Sub RememberDragStart(sender As Object, e As MouseEventArgs) Handles PictureKesif.MouseDown
         _anchorPoint = e.Location
     End Sub
 
-    Private Sub ReadMouseButton(sender As Object, e As MouseEventArgs)
+    Private Sub ReadMouseButton(sender As Object, e As MouseEventArgs) Handles PictureKesif.MouseUp
     End Sub
 
-    Private Sub DragFormVertically(sender As Object, e As MouseEventArgs)
+    Private Sub DragFormVertically(sender As Object, e As MouseEventArgs) Handles PictureKesif.MouseMove
         If e.Button = MouseButtons.Left Then
             ' e.Y is relative to the moving picture, so it stays glued to the cursor; X is always
             ' pinned to 0.
@@ -93,7 +93,7 @@ Partial Public Class PlanlamaMetraj
         End If
     End Sub
 
-    Private Sub ScrollFormOnWheel(sender As Object, e As MouseEventArgs)
+    Private Sub ScrollFormOnWheel(sender As Object, e As MouseEventArgs) Handles PictureKesif.MouseWheel
         ' Wheel up moves the picture down 50 px; zero or negative Delta moves it up.
         If e.Delta > 0 Then
             PictureKesif.Location = New Point(0, PictureKesif.Top + 50)
@@ -102,7 +102,7 @@ Partial Public Class PlanlamaMetraj
         End If
     End Sub
 
-    Private Sub HandleNoOpEvent(sender As Object, e As EventArgs)
+    Private Sub HandleNoOpEvent(sender As Object, e As EventArgs) Handles PictureKesif.Click
 
 
     End Sub

@@ -12,7 +12,7 @@ Partial Public Class PlanlamaMetraj
     ''' Resets the quantity panel and then, for a tagged node, highlights it, enables the inputs and
     ''' picks the unit label, either from the fixed code rules or from the selected price book.
     ''' </summary>
-    Private Sub OnTreeNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub OnTreeNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         ToolStripStatusLabel1.Text = Localization.UiStrings.Bx()
         If e.Node.Tag <> Localization.UiStrings.Bx() Then ToolStripStatusLabel1.Text = e.Node.Text & Localization.UiStrings.GA() & e.Node.Tag
 

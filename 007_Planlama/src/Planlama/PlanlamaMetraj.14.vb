@@ -11,7 +11,7 @@ Namespace Planlama
 Partial Public Class PlanlamaMetraj
     Inherits DockContent
 
-    Private Sub CheckActiveMainform(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckActiveMainform(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Late-bound read of the property named by UiStrings.gE(); a value CBool cannot convert
         ' throws.
         If CBool(CallByName(DocumentHost.ActiveMainform1, UiStrings.gE(), CallType.Get)) Then

@@ -14,7 +14,7 @@ Partial Public Class PlanlamaMetraj
       hesaptazele()
    End Sub
 
-   Private Sub ComboIl_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+   Private Sub ComboIl_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxSehir.SelectedIndexChanged
       ' Region codes 1 to 3 become indexes 0 to 2. An unknown province gives 0, so the index is -1
       ' and the region selection is cleared. Changing the index raises
       ' ComboBolge_SelectedIndexChanged, which saves and refreshes.
@@ -196,7 +196,7 @@ Partial Public Class PlanlamaMetraj
    End Function
 
 
-   Private Sub btnMetrajYap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub btnMetrajYap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
       ' Ignores the click while another planning operation is running.
       If classplanlama.islemyapma = True Then
          Exit Sub
@@ -248,11 +248,11 @@ Partial Public Class PlanlamaMetraj
       classplanlama.bfGuncelle(ComboBoxYil.Text)
    End Sub
 
-   Private Sub CBTip_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub CBTip_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxHesaplamaYontem.SelectedIndexChanged
       PlanningState.CalculationMode = ComboBoxHesaplamaYontem.SelectedIndex
    End Sub
 
-   Private Sub buragekle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub buragekle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonEkle.Click
       hesapeklebasla()
    End Sub
 
@@ -308,14 +308,14 @@ Partial Public Class PlanlamaMetraj
    End Sub
 #End Region
 
-   Private Sub BListSayfa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub BListSayfa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
       Pany = 0
       hesaptazele()
 
       hesaptazele()
    End Sub
 
-   Private Sub ListView1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs)
+   Private Sub ListView1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles ListViewPozMalzemeler.ItemSelectionChanged
       ' The grid edits the item object itself, so changes show up in the next refresh.
       PropertyGrid1.SelectedObject = e.Item.Tag
 
@@ -326,7 +326,7 @@ Partial Public Class PlanlamaMetraj
       hesaptazele()
    End Sub
 
-   Private Sub guncelle_malz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub guncelle_malz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
       If TextBoxBetonNakliye.Text <> UiStrings.Bx() Then
          ' An empty field leaves the stored value unchanged. The same '.'-to-',' conversion is
          ' used for the entered number.
@@ -339,13 +339,13 @@ Partial Public Class PlanlamaMetraj
       hesaptazele()
    End Sub
 
-   Private Sub dgvPoz_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+   Private Sub dgvPoz_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListViewPozMalzemeler.MouseClick
       If e.Button = MouseButtons.Right Then
          ContextMenuStrip1.Show(Cursor.Position)
       End If
    End Sub
 
-   Private Sub tsmElemanDelAyap_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+   Private Sub tsmElemanDelAyap_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SilToolStripMenuItem.Click
       For Each vI As ListViewItem In ListViewPozMalzemeler.SelectedItems
          If PlanningState.ItemsByCode.Count > 0 Then
             ' DirectCast throws InvalidCastException if a row's Tag is not a MetrajPozTip.

@@ -7,7 +7,7 @@ Namespace Planlama
 Partial Public Class PlanlamaMetraj
     Inherits DockContent
 
-    Private Sub RunCalculation(sender As System.Object, e As System.EventArgs)
+    Private Sub RunCalculation(sender As System.Object, e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
 
         If islemyapma = False Then
             Me.Cursor = Cursors.WaitCursor
@@ -19,7 +19,7 @@ Partial Public Class PlanlamaMetraj
 
     End Sub
 
-    Private Sub LoadMaterialTree(sender As System.Object, e As System.EventArgs)
+    Private Sub LoadMaterialTree(sender As System.Object, e As System.EventArgs) Handles ToolStripComboBox1.TextUpdate
         ' Runs only when the text differs from UiStrings.Bx() and its part before the first dot is
         ' numeric, e.g. "12.3" checks "12".
         If ToolStripComboBox1.Text.Trim() <> UiStrings.Bx() AndAlso IsNumeric(ToolStripComboBox1.Text.Split("."c)(0)) Then
@@ -50,7 +50,7 @@ Partial Public Class PlanlamaMetraj
         End If
     End Sub
 
-    Private Sub ScrollOnMouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ScrollOnMouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panelpicture.MouseWheel
 
         ' The picture moves a fixed 50 pixels per event whatever the Delta size. A Delta of 0
         ' scrolls up. X is always reset to 0.
@@ -65,7 +65,7 @@ Partial Public Class PlanlamaMetraj
 
     End Sub
 
-    Private Sub RefreshOnActivate(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshOnActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Late-bound through CObj, so veriyuklendi is resolved only at run time.
         If CObj(DocumentHost.ActiveMainform1).veriyuklendi Then
             EntityExporter.ShowInfoMessage()
@@ -81,18 +81,18 @@ Partial Public Class PlanlamaMetraj
 
     End Sub
 
-    Private Sub OnColumnClick(sender As System.Object, e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub OnColumnClick(sender As System.Object, e As System.Windows.Forms.ColumnClickEventArgs) Handles ListViewPozMalzemeler.ColumnClick
         SortColumnIndex = e.Column
         hesaptazele()
 
     End Sub
 
-    Private Sub OnRecalcRequested(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnRecalcRequested(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
         hesaptazele()
 
     End Sub
 
-    Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnRefreshRequested(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartDateComboBox.SelectedIndexChanged, EndDateComboBox.SelectedIndexChanged
         hesaptazele()
     End Sub
 

@@ -15,7 +15,7 @@ Partial Public Class PlanlamaTab
     ''' active document reports 0 for this property, only a message is shown; otherwise the dialog
     ''' converts from fixed EPSG 4326 to the document's own code.
     ''' </summary>
-    Private Sub OpenCbsForm(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OpenCbsForm(ByVal sender As Object, ByVal e As EventArgs) Handles KmzMenuItem.Click
         classplanlama.layerleriekle()
         If CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.Dd(), CallType.Get) = 0 Then
             MsgBox(Localization.UiStrings.buu())
@@ -32,7 +32,7 @@ Partial Public Class PlanlamaTab
     ''' Builds a plain-text report over visible, unfrozen layers: per-layer line length or item
     ''' count, per-name block and text counts, then totals.
     ''' </summary>
-    Private Sub ShowEntityReport(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowEntityReport(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem43.Click
         If CallByName(ObjLib.DocumentHost.ActiveMainform1, Localization.UiStrings.gE(), CallType.Get) Then
             EntityExporter.ShowInfoMessage()
             Exit Sub
@@ -151,7 +151,7 @@ Partial Public Class PlanlamaTab
     ''' Flips the menu check and writes the new state as "True" or "False" into two attributes on
     ''' every Arazi polyline in visible, unfrozen layers. Then it refreshes each label.
     ''' </summary>
-    Private Sub ToggleLineLabels(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToggleLineLabels(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem3.Click
         CallByName(ObjLib.DocumentHost.ActiveMainform1, Localization.UiStrings.bVO(), CallType.Set, Cursors.WaitCursor)
         Dim goster As Boolean = False
         If ToolStripMenuItem3.Checked = True Then
@@ -197,7 +197,7 @@ Partial Public Class PlanlamaTab
     ''' <summary>
     ''' Same toggle as for lines, applied to Sembol blocks and driven by the other menu item.
     ''' </summary>
-    Private Sub ToggleBlockLabels(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToggleBlockLabels(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem4.Click
         CallByName(ObjLib.DocumentHost.ActiveMainform1, Localization.UiStrings.bVO(), CallType.Set, Cursors.WaitCursor)
         Dim goster As Boolean = False
         If ToolStripMenuItem4.Checked = True Then
@@ -262,7 +262,7 @@ Partial Public Class PlanlamaTab
     ''' Samples an elevation for each selected point on visible, unfrozen layers and writes it to
     ''' the point's Z.
     ''' </summary>
-    Private Sub AssignPointElevations(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AssignPointElevations(ByVal sender As Object, ByVal e As EventArgs) Handles PointMenuItem.Click
         Dim f As Object = CallByName(ObjLib.DocumentHost.ActiveMainform1, Localization.UiStrings.fq(), CallType.Get)
         Dim GPSS As Object = CallByName(ObjLib.DocumentHost.ActiveMainform1, Localization.UiStrings.fR(), CallType.Get)
         Dim olcek_X = CallByName(GPSS, Localization.UiStrings.fr(), CallType.Get)
@@ -340,27 +340,27 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub FocusBlockLabelMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FocusBlockLabelMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStrip1.MouseEnter
         ToolStrip1.Focus()
     End Sub
 
-    Private Sub FocusOpenFileMenu(sender As Object, e As EventArgs)
+    Private Sub FocusOpenFileMenu(sender As Object, e As EventArgs) Handles ToolStrip2.MouseEnter
         ToolStrip2.Focus()
     End Sub
 
-    Private Sub FocusAuxiliaryMenu(sender As Object, e As EventArgs)
+    Private Sub FocusAuxiliaryMenu(sender As Object, e As EventArgs) Handles ToolStrip5.MouseEnter
         ToolStrip5.Focus()
     End Sub
 
-    Private Sub FocusReportMenu(sender As Object, e As EventArgs)
+    Private Sub FocusReportMenu(sender As Object, e As EventArgs) Handles ToolStrip4.MouseEnter
         ToolStrip4.Focus()
     End Sub
 
-    Private Sub FocusElevationMenu(sender As Object, e As EventArgs)
+    Private Sub FocusElevationMenu(sender As Object, e As EventArgs) Handles ToolStrip3.MouseEnter
         ToolStrip3.Focus()
     End Sub
 
-    Private Sub OpenSettings(sender As Object, e As EventArgs)
+    Private Sub OpenSettings(sender As Object, e As EventArgs) Handles DwgMenuItem.Click
         Dim cls As New FormSettings
         cls.ShowDialog()
 

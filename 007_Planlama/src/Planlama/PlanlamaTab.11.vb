@@ -82,7 +82,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub OnTabMouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub OnTabMouseClick(sender As Object, e As MouseEventArgs) Handles TabPlanlama.MouseClick
         tabContextMenu(Me.TabPlanlama, e)
     End Sub
     Public Sub tabContextMenu(Tab1 As TabPage, e As MouseEventArgs) ' çizgilik obje varken tabların üstüne Context Menu 
@@ -145,7 +145,7 @@ Partial Public Class PlanlamaTab
 #End Region
 #Region "pointler için açıklama ekle"
 
-    Private Sub OnOpenCbsFilesClick(sender As Object, e As EventArgs)
+    Private Sub OnOpenCbsFilesClick(sender As Object, e As EventArgs) Handles KmlMenuItem.Click
         classplanlama.layerleriekle()
         ' Import needs a non-zero datum. layerleriekle still runs before this check.
         If ActiveDoc1.Datum = 0 Then
@@ -191,13 +191,13 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub OnMainformActivated(sender As Object, e As EventArgs)
+    Private Sub OnMainformActivated(sender As Object, e As EventArgs) Handles Me.Activated
         If ActiveMainform1.ShowInfo Then
             EntityExporter.ShowInfoMessage()
         End If
     End Sub
 
-    Private Sub OnLabelPointsClick(sender As Object, e As EventArgs)
+    Private Sub OnLabelPointsClick(sender As Object, e As EventArgs) Handles ToolStripMenuItem14.Click
         secilinoktalara_etiket_ekle()
     End Sub
 
@@ -242,7 +242,7 @@ Partial Public Class PlanlamaTab
 
 #Region "Armaturları ekle menü"
 
-    Private Sub OnArmaturAddClick(sender As Object, e As EventArgs)
+    Private Sub OnArmaturAddClick(sender As Object, e As EventArgs) Handles ToolStripMenuItem20.Click
         classplanlama.layerleriekle()
         classplanlama.MalzemeAttributeList.Clear()
 
@@ -256,7 +256,7 @@ Partial Public Class PlanlamaTab
         FormArmatur.ShowDialog()
 
     End Sub
-    Private Sub OnArmaturInsertBlockClick(sender As Object, e As EventArgs)
+    Private Sub OnArmaturInsertBlockClick(sender As Object, e As EventArgs) Handles ToolStripMenuItem21.Click
         classplanlama.layerleriekle()
         classplanlama.MalzemeAttributeList.Clear()
 
@@ -291,7 +291,7 @@ Partial Public Class PlanlamaTab
         ActiveMainform1.PlanSatirView()
     End Sub
 
-    Private Sub OnArmaturPlaceClick(sender As Object, e As EventArgs)
+    Private Sub OnArmaturPlaceClick(sender As Object, e As EventArgs) Handles ToolStripMenuItem22.Click
         classplanlama.layerleriekle()
         classplanlama.MalzemeAttributeList.Clear()
 
@@ -323,7 +323,7 @@ Partial Public Class PlanlamaTab
 #End Region
 
 #Region "Koruma"
-    Private Sub OnIsletmeBlockClick(sender As Object, e As EventArgs)
+    Private Sub OnIsletmeBlockClick(sender As Object, e As EventArgs) Handles OperationsMenuItem.Click
         classplanlama.layerleriekle()
         BlockInsertForm.BlockName = RM.GetString("IsletmeBlok")
         classplanlama.isletmeToprTesis = CType(4, HesaplaTipi)
@@ -333,7 +333,7 @@ Partial Public Class PlanlamaTab
         ActiveMainform1.PlanSatirView()
     End Sub
 
-    Private Sub OnKorumaBlockClick(sender As Object, e As EventArgs)
+    Private Sub OnKorumaBlockClick(sender As Object, e As EventArgs) Handles ProtectionMenuItem.Click
         classplanlama.layerleriekle()
         BlockInsertForm.BlockName = RM.GetString("Fgf")
         classplanlama.KorumaToprTesis = CType(4, HesaplaTipi)
@@ -346,7 +346,7 @@ Partial Public Class PlanlamaTab
 
 #Region "klemens ekle"
 
-    Private Sub OnPlanMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub OnPlanMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles BuildingDropDownButton.DropDownItemClicked
         Dim BlkNAme As String = RM.GetString("Text")
         ActiveDoc1.DrawingMode = CType(770, EntityType)
         ActiveDoc1.ColorObject = CType(770, EntityType)

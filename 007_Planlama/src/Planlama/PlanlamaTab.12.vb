@@ -12,7 +12,7 @@ Partial Public Class PlanlamaTab
     ''' Puts the document into the ModuleKablolar800 cable state and starts polyline drawing,
     ''' labelled with the clicked item's text.
     ''' </summary>
-    Private Sub RunSelectedPlanItem(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub RunSelectedPlanItem(sender As Object, e As ToolStripItemClickedEventArgs) Handles TransformerDropDownButton.DropDownItemClicked
         Dim ComboBoxRegion1 As String = Localization.UiStrings.Bos
         DocumentHost.ActiveDoc1.CurrentStateType = EntityType.ModuleKablolar800
         DocumentHost.ActiveDoc1.CurrentState = EntityType.ModuleKablolar800
@@ -34,7 +34,7 @@ Partial Public Class PlanlamaTab
     ''' Picks the cable state from the clicked item's Tag. If the tag matches neither string, the
     ''' state is left unchanged and the label stays Bos, but drawing below still starts.
     ''' </summary>
-    Private Sub RunTaggedPlanItem(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub RunTaggedPlanItem(sender As Object, e As ToolStripItemClickedEventArgs) Handles MapDropDownButton.DropDownItemClicked
 
         Dim ComboBoxRegion1 As String = Localization.UiStrings.Bos
         Dim secilen As Object = e.ClickedItem.Tag
@@ -67,7 +67,7 @@ Partial Public Class PlanlamaTab
     ''' defaults. Unlike SelectSecondaryCableLayer, this does not call CanvasMenu.Calistir or reset
     ''' AktifHesaplaTipi.
     ''' </summary>
-    Private Sub SelectPrimaryCableLayer(sender As Object, e As EventArgs)
+    Private Sub SelectPrimaryCableLayer(sender As Object, e As EventArgs) Handles MenuItemThirtyOne.Click
 
         Dim ComboBoxRegion1 As String = Localization.UiStrings.Bos
 
@@ -85,7 +85,7 @@ Partial Public Class PlanlamaTab
         classplanlama.MalzemeAttributeList.Clear()
     End Sub
 
-    Private Sub SelectSecondaryCableLayer(sender As Object, e As EventArgs)
+    Private Sub SelectSecondaryCableLayer(sender As Object, e As EventArgs) Handles MenuItemThirtyTwo.Click
 
         Dim ComboBoxRegion1 As String = Localization.UiStrings.Bos
         DocumentHost.ActiveDoc1.CurrentStateType = EntityType.ModuleKablolar410
@@ -120,7 +120,7 @@ Partial Public Class PlanlamaTab
     ''' Gathers selected symbols that have Type 3 and TypeAlt ModuleSyno, taken only from visible,
     ''' unfrozen layers, and builds a material list from them. At least two symbols are needed.
     ''' </summary>
-    Private Sub ProcessVisibleSelectedEntities(sender As Object, e As EventArgs)
+    Private Sub ProcessVisibleSelectedEntities(sender As Object, e As EventArgs) Handles ToolStripMenuItem44.Click
 
         Try
             ' The list is cleared first so handles left over from an earlier or failed run are not
@@ -165,7 +165,7 @@ Partial Public Class PlanlamaTab
     ''' Flips the menu check and the Kesisimler layer visibility together: checked means hidden. If
     ''' that layer does not exist, only the check changes.
     ''' </summary>
-    Private Sub ToggleLayerVisibility(sender As Object, e As EventArgs)
+    Private Sub ToggleLayerVisibility(sender As Object, e As EventArgs) Handles HideRouteMenuItem.Click
 
         If HideRouteMenuItem.Checked = True Then
             HideRouteMenuItem.Checked = False

@@ -12,7 +12,7 @@ Namespace Planlama
 Partial Public Class PlanlamaTab
     Inherits System.Windows.Forms.Form
 
-    Private Sub ToggleMapView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleMapView(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripYerlerim.Click
 
         ' The command is ignored while a document is still opening.
         If DocumentHost.ActiveMainform1.IsUnderOpeningWait Then
@@ -55,7 +55,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub PickLoadRegion(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PickLoadRegion(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim bolgeForm As New BuzYukuBolge
         bolgeForm.StartPosition = FormStartPosition.CenterScreen
         bolgeForm.ShowDialog()
@@ -63,7 +63,7 @@ Partial Public Class PlanlamaTab
         ComboBox1.Text = bolgeForm.RegionCode
     End Sub
 
-    Private Sub SaveLoadRegion(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveLoadRegion(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button6.Click
         ' The region only takes effect once it is saved here; picking alone fills the combo box.
         classplanlama.BuzyukuBolge = ComboBox1.Text
     End Sub
@@ -73,7 +73,7 @@ Partial Public Class PlanlamaTab
         DocumentHost.ActiveDoc1.DrawType = DrawType.GoruntuAktarma
     End Sub
 
-    Private Sub ImportDataForm(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ImportDataForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExternalReferenceMenuItem.Click
 
         layerleriekle()
 
@@ -214,12 +214,12 @@ Partial Public Class PlanlamaTab
         showiletkenForm(UiStrings.Bos(), UiStrings.Bos())
     End Sub
 
-    Private Sub OnConductorFormRequested(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnConductorFormRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles DirectConductorSettingMenuItem.Click
         iletkenformshow()
     End Sub
 
 
-    Private Sub LoadLasFile(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LoadLasFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles PointCloudMenuItem.Click
         Application.UseWaitCursor = True
         Dim dialog As New OpenFileDialog
         dialog.Title = UiStrings.Las()

@@ -86,6 +86,25 @@ Partial Public Class PlanlamaTab
         End If
     End Sub
     ''' <summary>
+    ''' The underlay toggle beside the map toggle: the button's checked state shows or hides the
+    ''' drawing's underlays (the locked layers that images are loaded on, see openecwfile), and the
+    ''' icon follows it as the map toggle's does.
+    ''' </summary>
+    Private Sub OnUnderlayToggleClick(sender As System.Object, e As System.EventArgs) Handles ToolimarAltlik.Click
+        ToolimarAltlik.Checked = Not ToolimarAltlik.Checked
+        If ActiveDoc1 IsNot Nothing Then
+            For Each altlik As Layers In ActiveDoc1.Layers.Values
+                If altlik.IsLocked Then altlik.IsVisible = ToolimarAltlik.Checked
+            Next
+            ActiveDoc1.Redraw()
+        End If
+        If ToolimarAltlik.Checked Then
+            ToolimarAltlik.Image = ResourceAccessor.Image013()
+        Else
+            ToolimarAltlik.Image = ResourceAccessor.Image012()
+        End If
+    End Sub
+    ''' <summary>
     ''' Opens the main map tab only while classplanlama.islemyapma is False.
     ''' </summary>
     Private Sub OnMapToolClick(sender As System.Object, e As System.EventArgs) Handles ToolStripButtonIletken.MouseUp

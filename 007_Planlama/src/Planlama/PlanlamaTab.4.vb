@@ -142,7 +142,7 @@ Partial Public Class PlanlamaTab
         ObjLib.DocumentHost.formag.layerupdate()
     End Sub
 
-    Private Sub SyncSelectionToMainform(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SyncSelectionToMainform(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem2.Click
         Dim Merkez As Object = ObjLib.DocumentHost.ActiveDoc1.cZ.bKJ.bum
         ObjLib.DocumentHost.ActiveMainform1.nenobje.nuazif = Merkez.Y
         ObjLib.DocumentHost.ActiveMainform1.nenobje.nuylat = Merkez.X

@@ -105,7 +105,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub SwitchToModeZero(sender As Object, e As EventArgs)
+    Private Sub SwitchToModeZero(sender As Object, e As EventArgs) Handles ToolStripMenuItem5.Click
         ActiveDoc1.griddurumu = 0
 
         ActiveDoc1.gridchangeEvent()
@@ -116,7 +116,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub SwitchToModeOne(sender As Object, e As EventArgs)
+    Private Sub SwitchToModeOne(sender As Object, e As EventArgs) Handles ToolStripMenuItem6.Click
         ActiveDoc1.griddurumu = 1
         ActiveDoc1.gridchangeEvent()
 
@@ -126,7 +126,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub SwitchToModeTwo(sender As Object, e As EventArgs)
+    Private Sub SwitchToModeTwo(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click
         ActiveDoc1.griddurumu = 2
 
         ActiveDoc1.ZoomExtends(False)
@@ -157,7 +157,7 @@ Partial Public Class PlanlamaTab
     End Sub
 
 
-    Private Sub ShowVeriImportForm(sender As Object, e As EventArgs)
+    Private Sub ShowVeriImportForm(sender As Object, e As EventArgs) Handles ToolStripMenuItem17.Click
 
         ' Layers are added even when the EPSG check below stops the dialog.
         classplanlama.layerleriekle()
@@ -182,7 +182,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub OnNcnButtonClick(sender As Object, e As EventArgs)
+    Private Sub OnNcnButtonClick(sender As Object, e As EventArgs) Handles NcnMenuItem.Click
         ncnverisial()
     End Sub
 
@@ -207,7 +207,7 @@ Partial Public Class PlanlamaTab
 
 
     End Sub
-    Private Sub ShowVeriImportFormAlt(sender As Object, e As EventArgs)
+    Private Sub ShowVeriImportFormAlt(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
 
         classplanlama.layerleriekle()
 
@@ -229,7 +229,7 @@ Partial Public Class PlanlamaTab
 
 
     End Sub
-    Private Sub OnFirstToolClick(sender As Object, e As EventArgs)
+    Private Sub OnFirstToolClick(sender As Object, e As EventArgs) Handles ChannelButton.Click
 
         ' The notice appears only while acikkadastrala is true. Otherwise the click does nothing.
         If ActiveMainform1.acikkadastrala Then
@@ -238,7 +238,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub OnSecondToolClick(sender As Object, e As EventArgs)
+    Private Sub OnSecondToolClick(sender As Object, e As EventArgs) Handles DropDownButton1.Click
 
         If ActiveMainform1.acikkadastrala Then
             EntityExporter.ShowInfoMessage()
@@ -246,7 +246,7 @@ Partial Public Class PlanlamaTab
 
     End Sub
 
-    Private Sub OnThirdToolClick(sender As Object, e As EventArgs)
+    Private Sub OnThirdToolClick(sender As Object, e As EventArgs) Handles ToolButtonThree.Click
 
         If ActiveMainform1.acikkadastrala Then
             EntityExporter.ShowInfoMessage()

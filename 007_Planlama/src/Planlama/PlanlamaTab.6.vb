@@ -85,7 +85,7 @@ Partial Public Class PlanlamaTab
     ''' Collects the selected entities from every layer except those whose upper-cased name contains
     ''' the marker string, then opens the takeoff dialog.
     ''' </summary>
-    Private Sub HandleMetrajClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleMetrajClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedObjectsMenuItem.Click
         Dim layerEntList As New List(Of IntPtr)
         For Each layer As Layers In CallByName(CallByName(CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.cZ(), CallType.Get), Localization.UiStrings.cz(), CallType.Get), Localization.UiStrings.DA(), CallType.Get)
             If layer.Name.ToUpper.Contains(Localization.UiStrings.gn()) Then
@@ -117,11 +117,18 @@ Partial Public Class PlanlamaTab
         formumetraj.ShowDialog()
     End Sub
 
-    Private Sub RunMetrajCommand(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ''' <summary>
+    ''' The project folders: opens the project folder window, docked in the main window.
+    ''' </summary>
+    Private Sub OpenProjectFolders(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FoldersMenuItem.Click
+        Call (New classplanlama).PlanlamaProjeBaslat()
+    End Sub
+
+    Private Sub RunMetrajCommand(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click, AllMenuItem.Click
         classplanlama.MetrajYapKomut(False)
     End Sub
 
-    Private Sub SyncCursorPosition(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SyncCursorPosition(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchOnMapMenuItem.Click
         Dim bilgiMenu = CallByName(DocumentHost.ActiveMainform1, Localization.UiStrings.fR(), CallType.Get)
         Dim imlecArgs() As Object = {System.Windows.Forms.Cursor.Position}
         Dim imlecCopyBack() As Boolean = {True}
@@ -153,7 +160,7 @@ Partial Public Class PlanlamaTab
         CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.arG(), CallType.Let, EntityType.Yarma)
     End Sub
 
-    Private Sub RefreshPlan(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshPlan(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem15.Click
         Try
             classplanlama.refresh()
         Catch ex As Exception
@@ -163,7 +170,7 @@ Partial Public Class PlanlamaTab
     End Sub
 
 
-    Private Sub OpenVeriImport(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenVeriImport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NcnNoktaMenuItem.Click
         classplanlama.layerleriekle()
         ' A stored code of 0 means the drawing has no coordinate system. Import is refused with a
         ' message, because the form needs a real EPSG code.
@@ -188,7 +195,7 @@ Partial Public Class PlanlamaTab
         CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.my(), CallType.Method)
     End Sub
 
-    Private Sub ActivateZoneLayer(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ActivateZoneLayer(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GuzergahMenuItem.Click
         CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.are(), CallType.Method, Localization.UiStrings.arF())
         CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.buZ(), CallType.Let, EntityType.Guzergah2)
         ' The layer is created only when the lookup reports it missing, so repeated clicks do not
@@ -199,7 +206,7 @@ Partial Public Class PlanlamaTab
         aktiflayeryap(Localization.UiStrings.ED())
     End Sub
 
-    Private Sub ActivateZoneSymbol(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ActivateZoneSymbol(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles YanProfilMenuItem.Click
         CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.are(), CallType.Method, Localization.UiStrings.arF())
         CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.buZ(), CallType.Let, ZeminSembolTip.KatmanKakizindan)
     End Sub
@@ -208,7 +215,7 @@ Partial Public Class PlanlamaTab
     ''' The wait cursor is turned off on every exit path, including the early exit for an empty
     ''' route.
     ''' </summary>
-    Private Sub AddPointsToRoute(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AddPointsToRoute(ByVal sender As Object, ByVal e As EventArgs) Handles AutoPointMenuItem.Click
 
         Application.UseWaitCursor = True
         Dim aktifharita = CallByName(DocumentHost.ActiveMainform1, Localization.UiStrings.fq(), CallType.Get)

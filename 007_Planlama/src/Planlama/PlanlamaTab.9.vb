@@ -14,7 +14,7 @@ Partial Public Class PlanlamaTab
     ''' Rebuilds the route line from the first route's point IDs. Before that, selected map points
     ''' are dropped from the route unless their label contains either of the two marker strings.
     ''' </summary>
-    Private Sub BuildRoutePolyline(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BuildRoutePolyline(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MergeSelectedRoutesMenuItem.Click
         If ActiveDoc1 Is Nothing Then Exit Sub
         Dim Mf = ActiveMainform1.GetForm()
         Dim DocMain = ActiveMainform1.GetDocMain()
@@ -153,7 +153,7 @@ Partial Public Class PlanlamaTab
     ''' UseWaitCursor is reset only on the normal path, so an exception from these calls leaves the
     ''' wait cursor on.
     ''' </summary>
-    Private Sub RunAutoRouteAndRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunAutoRouteAndRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OtomatikGuzergahCizMenuItem.Click
         Application.UseWaitCursor = True
         Dim Mf = ActiveMainform1.GetForm()
         classplanlama.layerleriekle()
@@ -270,37 +270,37 @@ Partial Public Class PlanlamaTab
     ''' view name and a second value. SaveSetting stores them per user. Profile six also calls
     ''' layerleriekle first.
     ''' </summary>
-    Private Sub ApplyProfileOne(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyProfileOne(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click
         ActiveMainform1.MapForm.mapviewtype(dil.getString(1800))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1800))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1802), dil.getString(1803))
     End Sub
 
-    Private Sub ApplyProfileTwo(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyProfileTwo(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click
         ActiveMainform1.MapForm.mapviewtype(dil.getString(1804))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1804))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1802), dil.getString(1809))
     End Sub
 
-    Private Sub ApplyProfileThree(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyProfileThree(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem10.Click
         ActiveMainform1.MapForm.mapviewtype(dil.getString(1806))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1806))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1802), dil.getString(1809))
     End Sub
 
-    Private Sub ApplyProfileFour(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyProfileFour(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem11.Click
         ActiveMainform1.MapForm.mapviewtype(dil.getString(1810))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1810))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1802), dil.getString(1803))
     End Sub
 
-    Private Sub ApplyProfileFive(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyProfileFive(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem12.Click
         ActiveMainform1.MapForm.mapviewtype(dil.getString(1812))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1812))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1802), dil.getString(1803))
     End Sub
 
-    Private Sub ApplyProfileSix(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyProfileSix(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click
         classplanlama.layerleriekle()
         ActiveMainform1.MapForm.mapviewtype(dil.getString(1814))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1800))

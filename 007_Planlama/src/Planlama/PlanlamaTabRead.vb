@@ -6,7 +6,7 @@ Namespace Planlama
 Partial Public Class PlanlamaTab
     Inherits Form
 
-    Private Sub ImportXmlModels(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ImportXmlModels(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColladaModelMenuItem.Click
 
         'https://stackoverflow.com/questions/12420431/storing-child-node-innertext-value-in-a-string-array
         Application.UseWaitCursor = True

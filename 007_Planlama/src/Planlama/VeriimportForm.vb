@@ -16,7 +16,7 @@ Public Class VeriimportForm
         konum_sec()
     End Sub
 
-    Private Sub ShowHelpImage(sender As Object, e As EventArgs)
+    Private Sub ShowHelpImage(sender As Object, e As EventArgs) Handles Labelepsg.Click
 
         Dim helpForm As New Form With {.Size = New System.Drawing.Size(800, 640)}
         Dim helpPicture As New PictureBox

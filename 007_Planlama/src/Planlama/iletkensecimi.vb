@@ -1049,15 +1049,15 @@ Namespace Planlama
             End If
         End Sub
 
-        Private Sub ComboKesit_SelectionChangeCommitted(sender As Object, e As EventArgs)
+        Private Sub ComboKesit_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboBoxAg2.SelectionChangeCommitted
             iletken_doldur()
         End Sub
 
-        Private Sub ComboSebekeTuru_SelectionChangeCommitted(sender As Object, e As EventArgs)
+        Private Sub ComboSebekeTuru_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboSebekeTuru.SelectionChangeCommitted
             iletken_doldur()
         End Sub
 
-        Private Sub ComboTesisDurumu_SelectionChangeCommitted(sender As Object, e As EventArgs)
+        Private Sub ComboTesisDurumu_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboTesisDurumu.SelectionChangeCommitted
             iletken_doldur()
         End Sub
 
