@@ -1206,7 +1206,7 @@ Partial Class PlanlamaTab
         '
         Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox1.FlatStyle = System.Windows.Forms.FlatStyle.Standard
-        Me.ComboBox1.Items.AddRange(New Object() {"CONECTION", "34 Dilimi", "33 Dilimi", "32 Dilimi", "31 Dilimi"})
+        Me.ComboBox1.Items.AddRange(New Object() {"1", "2", "3", "4", "5"})
         Me.ComboBox1.Margin = New System.Windows.Forms.Padding(0, 52, 1, 0)
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.Size = New System.Drawing.Size(75, 23)

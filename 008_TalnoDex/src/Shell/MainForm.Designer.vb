@@ -196,7 +196,7 @@ Partial Class MainForm
     Friend WithEvents ZoomExtentsButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents DuzenPage As System.Windows.Forms.TabPage
     Friend WithEvents DuzenToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents 停靠管理面板 As WeifenLuo.WinFormsUI.Docking.DockPanel
+    Public WithEvents 停靠管理面板 As WeifenLuo.WinFormsUI.Docking.DockPanel
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents KoordinatLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ToolStripProgressBar

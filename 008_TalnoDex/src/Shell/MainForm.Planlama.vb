@@ -1,3 +1,5 @@
+Imports Planlama
+
 ''' <summary>
 ''' What the Planlama part calls on the main window (classplanlama.TabPageAdd and the tab's jobs).
 ''' </summary>
@@ -5,6 +7,31 @@ Partial Public Class MainForm
 
     ''' <summary>The layer panel: the visible levels (page and layer) and the current layer's choice.</summary>
     Public ReadOnly LayerPanel As New KatmanPaneli(Me)
+
+    ''' <summary>
+    ''' Builds the Planlama tab in MainTab (classplanlama.TabPageAdd). It runs while this window has
+    ''' no document yet: the tab's layer set-up and price-book update run only with a document (the
+    ''' part's own guards), and the price book is read when a job first needs it. The part keeps its
+    ''' five panels in shared fields, which a closed main window disposes; a new window gets new ones.
+    ''' </summary>
+    Public Sub PlanlamaSekmesiniKur()
+        Class1.ActiveDoc1 = Nothing
+        Class1.ActiveMainform1 = Me
+        If classplanlama.PanelPlanlamaImport.IsDisposed Then
+            classplanlama.PanelPlanlamaImport = New CustomPanel
+            classplanlama.PanelPlanProjection = New CustomPanel
+            classplanlama.PanelPlanSemboller = New CustomPanel
+            classplanlama.PanelPlanEnhEngel = New CustomPanel
+            classplanlama.PanelPlanMetraj = New CustomPanel
+        End If
+        classplanlama.TabPageAdd(MainTab)
+    End Sub
+
+    ''' <summary>Set while a document is being opened; the map view command waits for it.</summary>
+    Public IsUnderOpeningWait As Boolean
+
+    ''' <summary>Set while a cadastre view is open; the chainage/stationing buttons then only inform.</summary>
+    Public acikkadastrala As Boolean
 
     Public Class KatmanPaneli
         Private ReadOnly anaForm As MainForm

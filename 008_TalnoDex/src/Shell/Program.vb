@@ -20,10 +20,7 @@ Public Module Program
         Dim anaForm As New MainForm()
         anaForm.View.BaglamiHazirla()
         VarsayilanYaziTipiniYukle()
-        ' Planlama's tab is built before the first document: its layer set-up and price-book update
-        ' run only with a document (its own guards); the price book is read when a job first needs it.
-        Class1.ActiveMainform1 = anaForm
-        Planlama.classplanlama.TabPageAdd(anaForm.MainTab)
+        anaForm.PlanlamaSekmesiniKur()
         anaForm.YeniBelge()
         Return anaForm
     End Function

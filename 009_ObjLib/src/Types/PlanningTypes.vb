@@ -68,9 +68,10 @@ Public Class kablotipleri
 End Class
 
 ''' <summary>
-''' The last choices of the conductor dialog, stored on a pole as ";"-separated text.
+''' The last choices of the conductor dialog, stored on a pole as ";"-separated text. A value type:
+''' the planning part fills the members of a field declared "= Nothing" (aktif_iletkenbilgi).
 ''' </summary>
-Public Class iletken_history_type
+Public Structure iletken_history_type
     Public AG2 As String
     Public CheckGevsekBag As Boolean
     Public CheckToprak As Boolean
@@ -84,7 +85,7 @@ Public Class iletken_history_type
     Public ComboSebekeTuru As String
     Public DosemeSekli As String
     Public ComboDevreAdedi_ As Integer
-End Class
+End Structure
 
 ''' <summary>
 ''' Hourly load profile: active, reactive and apparent power, voltage, and generation.

@@ -1,0 +1,30 @@
+''' <summary>
+''' What the Planlama part's jobs call on the document, beside the tables DrawingDocument holds.
+''' </summary>
+Partial Public Class DrawingDocument
+
+    ''' <summary>Set when a LAS point cloud has been read into the planning part's point buffers.</summary>
+    Public IsLasImport As Boolean
+
+    ''' <summary>The EPSG code of the drawing's coordinates (0: none chosen, 4326: WGS 84 degrees).</summary>
+    Public CoordinateSystem As Integer
+    Public Property CoordSystem As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+        Set(ByVal value As Integer)
+            CoordinateSystem = value
+        End Set
+    End Property
+
+    ''' <summary>The document's title, shown on the drawing window's tab.</summary>
+    Public Baslik As String = ""
+
+    ''' <summary>Sets the document's title (the project folder window names the project folder).</summary>
+    Public Sub 设置文档标题(ByVal baslik As String)
+        Me.Baslik = baslik
+        Dim pencere = View.FindForm()
+        If pencere IsNot Nothing Then pencere.Text = baslik
+    End Sub
+
+End Class

@@ -1,0 +1,197 @@
+Imports System.Reflection
+Imports Planlama
+
+''' <summary>
+''' The Planlama tab as the start joins it: the tab and its catalogues, the ice-load region, the
+''' underlay toggle and the project folder window, run from the main window's controls.
+''' </summary>
+Public Class PlanlamaJoinTests
+
+    ''' <summary>A control of a form by its designer name (most are Friend).</summary>
+    Private Shared Function Uye(ByVal form As Object, ByVal ad As String) As Object
+        Return form.GetType().GetProperty(ad, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form)
+    End Function
+
+    Private Shared Function Kontrol(ByVal ad As String) As Object
+        Return Uye(classplanlama.PlanlamaTab, ad)
+    End Function
+
+    ''' <summary>A click on the ice-load map at (x, y), as the map's MouseDown handler receives it.</summary>
+    Private Shared Sub HaritayaTikla(ByVal form As BuzYukuBolge, ByVal harita As Bitmap, ByVal x As Integer, ByVal y As Integer)
+        CType(Uye(form, "PictureBox1"), PictureBox).Image = harita
+        form.GetType().GetMethod("PictureBox2_MouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {Uye(form, "PictureBox2"), New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' Drives the modal windows a click opens: message boxes are closed (their text kept), any
+    ''' other modal form is handed to the given action. Runs on the WinForms timer, which the
+    ''' modal loops pump.
+    ''' </summary>
+    Private NotInheritable Class PencereSurucu
+        Implements IDisposable
+        Private ReadOnly zamanlayici As New Timer With {.Interval = 100}
+        Public ReadOnly Mesajlar As New List(Of String)
+
+        Public Sub New(Optional ByVal formIcin As Action(Of Form) = Nothing)
+            AddHandler zamanlayici.Tick, Sub()
+                                             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                 If f.GetType().Name = "MessageBoxForm" Then
+                                                     Mesajlar.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                                     f.Close()
+                                                 ElseIf f.Modal AndAlso formIcin IsNot Nothing Then
+                                                     formIcin(f)
+                                                 End If
+                                             Next
+                                         End Sub
+            zamanlayici.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            zamanlayici.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The start builds the Planlama page in MainTab: the edition gate leaves four of its five
+    ''' panels (EnhEngel only in the DAHILFK/PLANLAMA editions), and the shipped MV, LV and aerial
+    ''' catalogues are read with their sections, resistances, currents and wind diameters.
+    ''' </summary>
+    <Fact>
+    Public Sub Start_BuildsThePlanlamaPageAndReadsTheCableCatalogues()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim mainTab As TabControl = anaForm.GetType().GetProperty("MainTab", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(anaForm)
+
+        Dim sayfa = mainTab.TabPages.Cast(Of TabPage)().Last()
+        Assert.Same(Kontrol("TabPlanlama"), sayfa)
+        Assert.Equal(4, sayfa.Controls.OfType(Of CustomPanel)().Count())
+        Assert.DoesNotContain(classplanlama.PanelPlanEnhEngel, sayfa.Controls.Cast(Of Control)())
+
+        Dim og = classplanlama.Kablolar_katalog_og.Values.Single(Function(k) k.TipAdi = "NA2XSY" AndAlso k.KesitAdi = "3X95")
+        Assert.Equal(95.0, og.Kesit)
+        Assert.Equal(3, og.FazSayisi)
+        Assert.Equal(gerilimtip.Alcak_Gerilim_20, og.gerilim)
+        Assert.Equal(0.32, og.Direnc20_derece, 6)
+        Assert.Equal(225.0, og.AkimTasimaToprak.X)
+        Assert.Equal(2, classplanlama.Kablolar_katalog_og.Values.Where(Function(k) k.KesitAdi = "3X150").Count())
+        Dim ag = classplanlama.Kablolar_katalog_ag.Values.Single(Function(k) k.KesitAdi = "3X35+16")
+        Assert.Equal(35.0, ag.Kesit)
+        Assert.Equal(0.524, ag.Direnc20_derece, 6)
+        Assert.Equal(gerilimtip.Alcak_gerilimsiz, ag.gerilim)
+        Dim aer = classplanlama.Kablolar_katalog_aer.Values.Single(Function(k) k.KesitAdi = "3X35+54")
+        Assert.Equal(35.0, aer.Kesit)
+        Assert.Equal(115.0, aer.AkimTasimaHava.Z)
+        Assert.Equal(28.0, aer.Dw)
+        Assert.Contains(classplanlama.KanalTipleri, Function(k) k(0) = "Kanal 4" AndAlso k(4) = "100")
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The price book is read from the shipped tab-separated list (code page 1254): a row with
+    ''' seven or more columns is a material with its unit price and labour prices, keyed by code.
+    ''' </summary>
+    <Fact>
+    Public Sub PriceBook_ReadsMaterialsWithTheirPrices()
+        Dim kitap As New BirimFiyat_tedas_2021()
+        kitap.ReadBirimFiyat()
+
+        Dim malzemeler = kitap.publiccollection.Cast(Of malzeme)().ToList()
+        Assert.Equal(8, malzemeler.Count)
+        Dim trafo As malzeme = kitap.publiccollection("30.100.1001")
+        Assert.Equal("Trafo 34,5/0,4 kV 100 kVA", trafo.Malzemeadi)
+        Assert.Equal(310000.0, trafo.Fiyat_malzeme)
+        Assert.Equal(14000.0, trafo.Montaj1)
+        Assert.Equal(6000.0, trafo.Montaj3)
+        Assert.Equal("NYY 3x35+16 mm² kablo", CType(kitap.publiccollection("20.200.1001"), malzeme).Malzemeadi)
+        Assert.True(kitap.publiccollection_categori.Contains("10.100"))
+    End Sub
+
+    ''' <summary>
+    ''' The ice-load region from the main window: the region button opens the map, a click on it
+    ''' gives the region of the clicked colour, which goes into the zone box; the save button makes
+    ''' it the planning region.
+    ''' </summary>
+    <Fact>
+    Public Sub IceLoadRegion_PickedOnTheMapIsSavedAsThePlanningRegion()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim harita As New Bitmap(20, 20)
+        Using g = Graphics.FromImage(harita)
+            g.Clear(Color.FromArgb(100, 40, 40))
+        End Using
+        Using surucu As New PencereSurucu(Sub(f)
+                                             Dim bolge = TryCast(f, BuzYukuBolge)
+                                             If bolge IsNot Nothing Then HaritayaTikla(bolge, harita, 5, 5)
+                                         End Sub)
+            CType(Kontrol("Button1"), ToolStripButton).PerformClick()
+        End Using
+        Assert.Equal("3", CType(Kontrol("ComboBox1"), ToolStripComboBox).Text)
+
+        CType(Kontrol("Button6"), ToolStripButton).PerformClick()
+
+        Assert.Equal(3, classplanlama.BuzyukuBolge)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The map's colours give the regions: dark red is region 4, the reds 3 and 2, the light
+    ''' colours region 1, a saturated red (R 200-249, G under 100) region 4.
+    ''' </summary>
+    <Theory>
+    <InlineData(30, 0, 4)>
+    <InlineData(100, 40, 3)>
+    <InlineData(140, 40, 2)>
+    <InlineData(220, 50, 4)>
+    <InlineData(220, 150, 1)>
+    <InlineData(255, 120, 3)>
+    <InlineData(255, 230, 1)>
+    Public Sub IceLoadRegion_FollowsTheMapColour(ByVal r As Integer, ByVal g As Integer, ByVal bolge As Integer)
+        Using harita As New Bitmap(4, 4), form As New BuzYukuBolge()
+            Using gr = Graphics.FromImage(harita)
+                gr.Clear(Color.FromArgb(r, g, 0))
+            End Using
+            HaritayaTikla(form, harita, 1, 1)
+            Assert.Equal(bolge, form.RegionCode)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' "Çizim Göster" beside "Harita Göster": unchecking it hides the underlays (locked layers),
+    ''' checking it shows them again; the other layers stay as they are.
+    ''' </summary>
+    <Fact>
+    Public Sub UnderlayToggle_HidesAndShowsTheLockedLayers()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim altlik As New Layers("Altlik", New AciColor(8), False, True, True, doc.LineTypes(1))
+        doc.Layers.Add("Altlik", altlik)
+        Dim dugme = classplanlama.PlanlamaTab.ToolimarAltlik
+        Assert.True(dugme.Checked)
+
+        dugme.PerformClick()
+        Assert.False(dugme.Checked)
+        Assert.False(altlik.IsVisible)
+        Assert.True(doc.Layers("0").IsVisible)
+
+        dugme.PerformClick()
+        Assert.True(dugme.Checked)
+        Assert.True(altlik.IsVisible)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>The folders item opens the project folder window docked on the left of the main window.</summary>
+    <Fact>
+    Public Sub ProjectFolders_DockTheFolderWindowOnTheLeft()
+        Dim klasor = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_projeler")
+        IO.Directory.CreateDirectory(klasor)
+        SaveSetting("PLANLAMA", "DosyaYolu", "DosyaYolu", klasor)
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Using surucu As New PencereSurucu()
+            CType(Kontrol("FoldersMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
+
+        Dim pencere = classplanlama.PlanFolderForm
+        Assert.Equal(WeifenLuo.WinFormsUI.Docking.DockState.DockLeft, pencere.DockState)
+        Assert.Same(anaForm.GetType().GetProperty("停靠管理面板").GetValue(anaForm), pencere.DockPanel)
+        Assert.Equal("DosyaYolu", anaForm.Document.Baslik)
+        anaForm.Dispose()
+    End Sub
+End Class
