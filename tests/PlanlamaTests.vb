@@ -21,4 +21,48 @@ Public Class PlanlamaTests
         Assert.Equal(New Vector(0, 1000, 0), classplanlama.vectorList(0))
         Assert.Equal(New Vector(120, 600, 0), classplanlama.vectorList(1))
     End Sub
+
+    ''' <summary>
+    ''' A dead-end pole carries the sum of the positive tensions; the directions of those
+    ''' conductors (not weighted by tension) give the resultant's direction. A slack conductor
+    ''' (tension 0) adds nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub DeadEndPole_SumsPositiveTensionsAndTheirDirections()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        classplanlama.diregebagli_acilar.Clear()
+        classplanlama.diregebagli_acilar.Add("0")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Clear()
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("A;1;0;800;1;0")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("B;0;1;450;1;90")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("C;-1;0;0;1;180")
+
+        Dim cer = Direk_travers_tipleri.get_cer_nihayet()
+
+        Assert.Equal(1250.0, cer, 6)
+        Assert.Equal(New Vector(1, 1, 0), classplanlama.BileskeVecHam)
+        Assert.Equal(Math.Sqrt(0.5), classplanlama.BileskeVec.X, 9)
+        Assert.Equal(New Vector(0, 1250, 0), classplanlama.vectorList.Single())
+    End Sub
+
+    ''' <summary>
+    ''' On a line pole the wind load is the mean of the two sides' conductor wind loads (field 8),
+    ''' each side summing its conductors; a pole with a single direction carries none.
+    ''' </summary>
+    <Fact>
+    Public Sub LinePoleWind_IsTheMeanOfBothSides()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        classplanlama.diregebagli_acilar.Clear()
+        classplanlama.diregebagli_acilar.AddRange({"0", "180"})
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Clear()
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("A;1;0;800;1;0;K;40;21.12")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("N;1;0;300;1;0;K;40;10")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("A;-1;0;800;1;180;K;50;26.4")
+
+        Assert.Equal((31.12 + 26.4) / 2, Direk_travers_tipleri.Get_cer_ruzgar_yuku(), 9)
+        Assert.Equal(New Vector(180, (31.12 + 26.4) / 2, 0), classplanlama.vectorList(1))
+
+        classplanlama.diregebagli_acilar.RemoveAt(1)
+        Assert.Equal(0.0, Direk_travers_tipleri.Get_cer_ruzgar_yuku())
+    End Sub
 End Class

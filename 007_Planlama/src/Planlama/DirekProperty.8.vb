@@ -585,7 +585,7 @@ Partial Public Class DirekProperty
 
     End Sub
 
-    Private Sub OnTrafoDiversityChanged(sender As Object, e As EventArgs) Handles TextTrafoDiversite.SelectedIndexChanged
+    Private Sub OnTrafoDiversityChanged(sender As Object, e As EventArgs) Handles TextTrafoDiversite.SelectionChangeCommitted
 
         secilenSembolProp.TrafoDiversite = TextTrafoDiversite.Text
 
