@@ -20,6 +20,7 @@ Public Module Program
         Dim anaForm As New MainForm()
         anaForm.View.BaglamiHazirla()
         VarsayilanYaziTipiniYukle()
+        anaForm.PlanlamaSekmesiniKur()
         anaForm.YeniBelge()
         Return anaForm
     End Function
