@@ -179,7 +179,7 @@ Partial Public Class setcadmapclass
         ' The request is skipped when a key is required but empty, and the function then
         ' returns Nothing.
         If Not ActiveElevationProvider.apikeyrequired Or apiKey1 <> "" Then
-            Dim RequestURLa As String = "https://dev.virtualearth.net/REST/v1/Elevation/List?key=" + apiKey1 + "&points=" + elvstr
+            Dim RequestURLa As String = My.Settings.ElevationListUrl + "?key=" + apiKey1 + "&points=" + elvstr
 
 
             Try
@@ -240,7 +240,7 @@ Partial Public Class setcadmapclass
             End If
         Next
 
-        Dim GoogleRouteURL As String = "https://maps.googleapis.com/maps/api/directions/xml?" + strurl + "&sensor=false&mode=driving"
+        Dim GoogleRouteURL As String = My.Settings.DirectionsUrl + strurl + "&sensor=false&mode=driving"
         Try
 
             Dim client1 As New System.Net.WebClient()
@@ -286,13 +286,13 @@ Partial Public Class setcadmapclass
                                 Case "distance"
 
                                     ' The first child of these nodes is parsed as a number and
-                                    ' summed over all steps.
-                                    sodx = sodx + CDbl(Replace(node4.ChildNodes(0).InnerText, ".", ","))
+                                    ' summed over all steps: metres into sody, seconds into sodx.
+                                    sody = sody + CDbl(Replace(node4.ChildNodes(0).InnerText, ".", ","))
 
 
                                 Case "duration"
 
-                                    sody = sody + CDbl(Replace(node4.ChildNodes(0).InnerText, ".", ","))
+                                    sodx = sodx + CDbl(Replace(node4.ChildNodes(0).InnerText, ".", ","))
                             End Select
                         Next
                     Next

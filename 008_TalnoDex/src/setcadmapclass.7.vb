@@ -70,10 +70,11 @@ Partial Public Class setcadmapclass
             End If
             lng += If((result And 1) = 1, Not (result >> 1), result >> 1)
 
-            ' The result is a flat list that alternates latitude and longitude. It is scaled by
-            ' 1E+08, the same factor ConvertPolylineToMapCoord divides by.
-            resulte.Add(Convert.ToDouble(lat) / 1E+08)
-            resulte.Add(Convert.ToDouble(lng) / 1E+08)
+            ' The result is a flat list that alternates latitude and longitude, in degrees: the
+            ' encoded form counts 1E-05 degree steps (the Integer sums hold no finer step at
+            ' Turkey's latitudes and longitudes).
+            resulte.Add(Convert.ToDouble(lat) / 100000.0)
+            resulte.Add(Convert.ToDouble(lng) / 100000.0)
 
         End While
 
@@ -354,7 +355,7 @@ KonumGuncellendi:
                     Dim p1 As Vector = drwln.Points(ik).Location
 
                     ' This maps drawing units back to map units: divide by the scale, add the
-                    ' offset, then divide by 1E+08, as in decodePolyline.
+                    ' offset, then divide by 1E+08 (degrees, as decodePolyline gives).
                     Dim ptx As Object = (p1.X / yatayscale + kaydirvec.X) / 100000000
                     Dim pty As Object = (p1.Y / dikeyscale + kaydirvec.Y) / 100000000
 

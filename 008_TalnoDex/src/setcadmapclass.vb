@@ -261,10 +261,9 @@ Partial Public Class setcadmapclass
                     Case "title"
                         elevationprovider.Title = sonuc(1)
                     Case "domain"
-                        elevationprovider.domain = sonuc(1)
-                        If sonuc.Count > 2 Then
-                            elevationprovider.domain = sonuc(1) & ":" & sonuc(2)
-                        End If
+                        ' The elevation domain is the whole URL prefix the request is built on, so
+                        ' every piece after the key is joined back (scheme, host, port and path).
+                        elevationprovider.domain = String.Join(":", sonuc, 1, sonuc.Length - 1)
                     Case "apiKey"
                         elevationprovider.apiKey = sonuc(1)
                     Case "apikeyrequired"
