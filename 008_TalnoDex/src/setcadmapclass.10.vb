@@ -6,7 +6,7 @@ Partial Public Class setcadmapclass
     ''' <summary>
     ''' Text constants whose value is not in the repository hold their own name.
     ''' </summary>
-    Private Const MAP_LAYER As String = "MAP_LAYER"
+    Friend Const MAP_LAYER As String = "MAP_LAYER"
     Private Const MapServerAddress As String = "MapServerAddress"
     Private Const MapNone As String = "MapNone"
     Private Const MapGoogleEngHybrid As String = "MapGoogleEngHybrid"

@@ -96,6 +96,7 @@ Public Class DrawingView
         Gl.glLoadIdentity()
         Gl.glClearColor(0, 0, 0, 1)
         Gl.glClear(Gl.GL_COLOR_BUFFER_BIT Or Gl.GL_DEPTH_BUFFER_BIT)
+        HaritaCiz()
         For Each lay As Layers In Document.Layers.Values
             If Not lay.IsVisible OrElse lay.isFrozen Then Continue For
             For Each h As IntPtr In lay.CollectionEntities.ToArray()

@@ -19,6 +19,7 @@ Public Module Program
         Class1.GetLanguageSetting(Globalization.CultureInfo.CurrentUICulture.Name)
         Dim anaForm As New MainForm()
         anaForm.View.BaglamiHazirla()
+        anaForm.HaritaYukle()
         VarsayilanYaziTipiniYukle()
         anaForm.YeniBelge()
         Return anaForm
