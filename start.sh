@@ -1,0 +1,9 @@
+#!/usr/bin/env bash
+# Starts the program with the local map services (stubs/MapServer: tiles, elevation, route) beside
+# it; the services stop when the program ends. Run after the build, under xvfb-run without a desktop.
+set -u
+cd "$(dirname "$0")"
+mono stubs/MapServer/bin/Debug/net48/MapServer.exe >/dev/null &
+sunucu=$!
+trap 'kill $sunucu 2>/dev/null' EXIT
+MONO_IOMAP=all mono 008_TalnoDex/src/bin/Debug/net48/TalnoDex.exe "$@"
