@@ -106,6 +106,7 @@ Public Class DrawingView
                 ent.Draw()
             Next
         Next
+        EditCiz()
         SwapBuffers()
     End Sub
 

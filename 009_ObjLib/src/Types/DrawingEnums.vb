@@ -43,6 +43,10 @@ Public Enum UndoRedoEvent
     StartPt = 1
     EndPt = 2
     Tasi = 3
+    Sil = 4
+    Dondur = 5
+    Olcekle = 6
+    Aynala = 7
 End Enum
 
 <Flags()>
