@@ -165,7 +165,7 @@ Partial Public Class DrawingDocument
         Dim enKucuk As Double = Tolerans(5)
         For Each h As IntPtr In Entities.Tumu(True)
             Dim ent As Entity = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
-            If ent Is Nothing OrElse (SelectionMode <> 0 AndAlso ent.Type <> SelectionMode) Then Continue For
+            If Not Secilebilir(ent) Then Continue For
             Dim d As Double = Uzaklik(ent, pt)
             If d <= enKucuk Then
                 enKucuk = d
@@ -184,12 +184,19 @@ Partial Public Class DrawingDocument
         Dim icinde As Boolean = p2.X >= p1.X
         For Each h As IntPtr In Entities.Tumu(True)
             Dim ent As Entity = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
-            If ent Is Nothing OrElse (SelectionMode <> 0 AndAlso ent.Type <> SelectionMode) Then Continue For
+            If Not Secilebilir(ent) Then Continue For
             ent.BBoxupdate()
             If If(icinde, kutu.Contains(ent.BOundingBox), kutu.IntersectsWith(ent.BOundingBox)) Then SelectedObjects.Add(ent)
         Next
         Redraw()
     End Sub
+
+    ''' <summary>Whether picking may take the entity: of SelectionMode's type when one is set, on the current layer when SelectOnlyCurrentLayer.</summary>
+    Private Function Secilebilir(ByVal ent As Entity) As Boolean
+        If ent Is Nothing Then Return False
+        If SelectionMode <> 0 AndAlso ent.Type <> SelectionMode AndAlso ent.TypeAlt <> SelectionMode Then Return False
+        Return Not SelectOnlyCurrentLayer OrElse ent._Layer Is CurrentLayer
+    End Function
 
     ''' <summary>Distance from the point to the entity's outline (to its box for kinds without one).</summary>
     Private Shared Function Uzaklik(ByVal ent As Entity, ByVal p As Vector) As Double
@@ -300,8 +307,35 @@ Partial Public Class DrawingDocument
     Public IsEditModeActive As Boolean
     ''' <summary>Set while a part's pick command (the array's object pick) takes the clicks as selection.</summary>
     Public ArrayPickMode As Integer
-    ''' <summary>When not 0, picking takes only entities of this type.</summary>
+    ''' <summary>When not 0, picking takes only entities of this type (Type or TypeAlt); SelectEntityType is its other name.</summary>
     Public SelectionMode As Integer
+    Public Property SelectEntityType As Integer
+        Get
+            Return SelectionMode
+        End Get
+        Set(ByVal value As Integer)
+            SelectionMode = value
+        End Set
+    End Property
+    ''' <summary>When set, picking takes only entities on the current layer.</summary>
+    Public SelectOnlyCurrentLayer As Boolean
+    Public SelectOtherLayer As Integer
+    ''' <summary>Points given to a command lie level or plumb with the one before (F8 turns it over).</summary>
+    Public SetOrthoMode As Boolean
+    ''' <summary>The entity type the main window's BtnAddEntites places next, and the TypeAlt it gets.</summary>
+    Public ActiveDrawObject As Integer
+    Public NextObjectType As Integer
+    Public IsBlocksAttributesAreFixed As Boolean
+
+    Public Sub FunctionKeyF8()
+        SetOrthoMode = Not SetOrthoMode
+    End Sub
+
+    ''' <summary>A part's pick: the selection starts empty and the next clicks select (the filter text is the part's own).</summary>
+    Public Sub SelectObject(ByVal filtre As String)
+        ClearSelection()
+        UserText("Nesne seçin")
+    End Sub
 
     ''' <summary>Setting it True starts the drawing command of SelectedNewItem's entity type.</summary>
     Public Property StartupAction As Boolean
@@ -360,7 +394,7 @@ Partial Public Class DrawingDocument
     ''' <summary>Places a circle with this centre and radius on the current layer (the tangent-circle constructions' answers).</summary>
     Public Sub CiziliyorModunaGec(ByVal merkez As Vector, ByVal yaricap As Double)
         OV.Add()
-        Dim c As New Circle(0, GetGlID(), merkez, yaricap, CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight)
+        Dim c As New Circle(EntityType.Circle, GetGlID(), merkez, yaricap, CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight)
         Yerlestir(c)
         Redraw()
     End Sub
@@ -410,7 +444,7 @@ Partial Public Class DrawingDocument
 
     ''' <summary>Starts a command: drawing commands wait for points, editing commands for a selection first.</summary>
     Public Sub KomutBaslat(ByVal k As Komut)
-        KomutIptal()
+        Temizle()
         _komut = k
         If k < Komut.Tasi Then CommandMemory = KomutunTuru(k)
         secimBekleniyor = k >= Komut.Tasi AndAlso k <= Komut.Aynala
@@ -438,6 +472,11 @@ Partial Public Class DrawingDocument
 
     ''' <summary>Ends the running command without placing anything more.</summary>
     Public Sub KomutIptal()
+        Temizle()
+        NextObjectType = 0
+    End Sub
+
+    Private Sub Temizle()
         _komut = Komut.Yok
         tiklananlar.Clear()
         pencereBasi = Nothing
@@ -492,6 +531,7 @@ Partial Public Class DrawingDocument
     ''' picked entity out of the selection.
     ''' </summary>
     Public Sub NoktaTiklandi(ByVal pt As Vector, Optional ByVal sag As Boolean = False, Optional ByVal cikar As Boolean = False)
+        pt = OrtoNokta(pt)
         fareNoktasi = pt
         If sag Then
             GirisBitir()
@@ -519,20 +559,43 @@ Partial Public Class DrawingDocument
 
     ''' <summary>The mouse moved to a drawing point: the previews follow it.</summary>
     Public Sub FareHareket(ByVal pt As Vector)
-        fareNoktasi = pt
+        fareNoktasi = OrtoNokta(pt)
         If _komut <> Komut.Yok OrElse pencereBasi.HasValue Then Redraw()
     End Sub
+
+    ''' <summary>With ortho mode on, a command's next point lies level or plumb with its last one.</summary>
+    Private Function OrtoNokta(ByVal pt As Vector) As Vector
+        If Not SetOrthoMode OrElse tiklananlar.Count = 0 OrElse _komut = Komut.Yok Then Return pt
+        Dim son As Vector = tiklananlar(tiklananlar.Count - 1)
+        If Math.Abs(pt.X - son.X) >= Math.Abs(pt.Y - son.Y) Then Return New Vector(pt.X, son.Y, pt.Z)
+        Return New Vector(son.X, pt.Y, pt.Z)
+    End Function
+
+    ''' <summary>The last point given to the running command (a multiline's next segment starts there).</summary>
+    Public Property LastPoint As Vector
+        Get
+            Return If(tiklananlar.Count > 0, tiklananlar(tiklananlar.Count - 1), fareNoktasi)
+        End Get
+        Set(ByVal value As Vector)
+            If tiklananlar.Count > 0 Then tiklananlar(tiklananlar.Count - 1) = value Else fareNoktasi = value
+        End Set
+    End Property
 
     ''' <summary>Keys: Escape cancels, Enter ends the input, Delete deletes the selection, Ctrl+Z/Ctrl+Y undo and redo.</summary>
     Public Function TusBasildi(ByVal tus As Keys) As Boolean
         Select Case tus
             Case Keys.Escape
                 If _komut = Komut.Yok AndAlso Not pencereBasi.HasValue Then ClearSelection(False)
+                ' Escape also ends a part's pick: its type and layer filters go.
+                SelectionMode = 0
+                SelectOnlyCurrentLayer = False
                 KomutIptal()
             Case Keys.Enter, Keys.Space
                 GirisBitir()
             Case Keys.Delete
                 DeleteSelected()
+            Case Keys.F8
+                FunctionKeyF8()
             Case Keys.Control Or Keys.Z
                 Undo()
             Case Keys.Control Or Keys.Y
@@ -617,12 +680,12 @@ Partial Public Class DrawingDocument
             Case Komut.CokluCizgi
                 If tiklananlar.Count >= 2 Then
                     OV.Add()
-                    Yerlestir(New PolyLineObj(0, GetGlID(), Kosegenler(tiklananlar), False, CurrentLayer, YeniRenk(), False, CurrentLinetype, CurrentLineWeight))
+                    Yerlestir(New PolyLineObj(EntityType.PolyLine, GetGlID(), Kosegenler(tiklananlar), False, CurrentLayer, YeniRenk(), False, CurrentLinetype, CurrentLineWeight))
                 End If
             Case Komut.Egri
                 If tiklananlar.Count >= 2 Then
                     OV.Add()
-                    Yerlestir(New Spline(0, GetGlID(), Kosegenler(tiklananlar), False, CurrentLayer, YeniRenk(), False, CurrentLinetype, CurrentLineWeight))
+                    Yerlestir(New Spline(EntityType.Spline, GetGlID(), Kosegenler(tiklananlar), False, CurrentLayer, YeniRenk(), False, CurrentLinetype, CurrentLineWeight))
                 End If
         End Select
         KomutIptal()
@@ -641,6 +704,7 @@ Partial Public Class DrawingDocument
     ''' <summary>A new entity (its constructor already put it on its layer): box, display list, undo record.</summary>
     Private Sub Yerlestir(ByVal ent As Entity)
         If Not ent._Layer.CollectionEntities.Contains(ent.Handle) Then ent._Layer.CollectionEntities.Add(ent.Handle)
+        If NextObjectType <> 0 AndAlso _komut <> Komut.Kopyala Then ent.TypeAlt = NextObjectType
         ent.regen()
         ent.BBoxupdate()
         OV.Add(ent, Nothing, Nothing, UndoRedoEvent.Yeni, OV.Sira)
@@ -658,9 +722,9 @@ Partial Public Class DrawingDocument
                 End If
                 OV.Add()
                 Select Case _komut
-                    Case Komut.Cizgi : Yerlestir(New Line(p(0), p(1), 0, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
-                    Case Komut.Isin : Yerlestir(New RayLine(p(0), p(1), 0, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
-                    Case Komut.SonsuzCizgi : Yerlestir(New ConstLine(p(0), p(1), 0, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+                    Case Komut.Cizgi : Yerlestir(New Line(p(0), p(1), EntityType.Line, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+                    Case Komut.Isin : Yerlestir(New RayLine(p(0), p(1), EntityType.Ray, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+                    Case Komut.SonsuzCizgi : Yerlestir(New ConstLine(p(0), p(1), EntityType.XLine, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
                 End Select
                 ' A line goes on from its end point; a ray and a construction line from the same start.
                 If _komut = Komut.Cizgi Then p.RemoveAt(0) Else p.RemoveAt(1)
@@ -668,7 +732,7 @@ Partial Public Class DrawingDocument
                 If n = 2 Then
                     OV.Add()
                     Dim koseler = {p(0), New Vector(p(1).X, p(0).Y), p(1), New Vector(p(0).X, p(1).Y)}
-                    Dim pl As New PolyLineObj(0, GetGlID(), Kosegenler(koseler), True, CurrentLayer, YeniRenk(), False, CurrentLinetype, CurrentLineWeight)
+                    Dim pl As New PolyLineObj(EntityType.PolyLine, GetGlID(), Kosegenler(koseler), True, CurrentLayer, YeniRenk(), False, CurrentLinetype, CurrentLineWeight)
                     Yerlestir(pl)
                     KomutIptal()
                     Return
@@ -676,7 +740,7 @@ Partial Public Class DrawingDocument
             Case Komut.Daire
                 If n = 2 Then
                     OV.Add()
-                    Yerlestir(New Circle(0, GetGlID(), p(0), (p(1) - p(0)).Lenght, CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+                    Yerlestir(New Circle(EntityType.Circle, GetGlID(), p(0), (p(1) - p(0)).Lenght, CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
                     KomutIptal()
                     Return
                 End If
@@ -690,7 +754,7 @@ Partial Public Class DrawingDocument
                             Dim t As Double = a0 : a0 = a2 : a2 = t
                         End If
                         OV.Add()
-                        Yerlestir(New Arc(0, GetGlID(), merkez, r, a0, a2, CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+                        Yerlestir(New Arc(EntityType.Arc, GetGlID(), merkez, r, a0, a2, CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
                     End If
                     KomutIptal()
                     Return
@@ -702,7 +766,7 @@ Partial Public Class DrawingDocument
                     If a.Lenght > 0 AndAlso b > 0 Then
                         ' Ellipse keeps the whole major axis and the minor radius over it (its regenVertex).
                         OV.Add()
-                        Yerlestir(New Ellipse(p(0), 0, 2 * Math.PI, a * 2, b / (2 * a.Lenght), 0, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+                        Yerlestir(New Ellipse(p(0), 0, 2 * Math.PI, a * 2, b / (2 * a.Lenght), EntityType.Ellipse, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
                     End If
                     KomutIptal()
                     Return
@@ -942,6 +1006,49 @@ Partial Public Class DrawingDocument
     Public ReadOnly Property DAteScale As Double
         Get
             Return SeciliSayfa.ActiveLineTypeScale
+        End Get
+    End Property
+    ''' <summary>The document under the name a construction line reads its line type scale (LineWeight) and layers by.</summary>
+    Public ReadOnly Property drawing1 As CizimOlcegi
+        Get
+            Return New CizimOlcegi(Me)
+        End Get
+    End Property
+    ''' <summary>Whether block inserts draw their members with their own line weights (off: the view's thin lines).</summary>
+    Public KalinlikGoster As Boolean
+    ''' <summary>The attribute definitions and the installed images under the names a block insert reads them by as it draws.</summary>
+    Public ReadOnly Property layouts As KeyedTable(Of AttributeStructure)
+        Get
+            Return Attributs
+        End Get
+    End Property
+    Public ReadOnly Property imagebase As KeyedTable(Of InstalledImageStructure)
+        Get
+            Return InstalledImages
+        End Get
+    End Property
+    ''' <summary>Segments a spline without a display list (a preview) is drawn with; 0 would give 4.</summary>
+    Public VertexSegmentNo As Integer = segmentsayisi
+
+End Class
+
+''' <summary>The drawing as a construction line reads it: its line type scale, under the name LineWeight, and its layers.</summary>
+Public Class CizimOlcegi
+    Private ReadOnly doc As DrawingDocument
+
+    Public Sub New(ByVal doc As DrawingDocument)
+        Me.doc = doc
+    End Sub
+
+    Public ReadOnly Property LineWeight As Double
+        Get
+            Return doc.SeciliSayfa.ActiveLineTypeScale
+        End Get
+    End Property
+
+    Public ReadOnly Property layers As KeyedTable(Of Layers)
+        Get
+            Return doc.Layers
         End Get
     End Property
 

@@ -71,6 +71,11 @@ Partial Class MainForm
         _doc.Redo()
     End Sub
 
+    ''' <summary>Starts placing the document's ActiveDrawObject (a part sets it and the block or next type first).</summary>
+    Public Sub BtnAddEntites()
+        _doc.KomutBaslat(DrawingDocument.TurunKomutu(_doc.ActiveDrawObject))
+    End Sub
+
     Private Sub View_KomutMesaji(ByVal metin As String) Handles View.KomutMesaji
         KomutLabel.Text = metin
     End Sub
