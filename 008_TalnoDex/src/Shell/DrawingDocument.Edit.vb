@@ -92,6 +92,7 @@ Partial Public Class DrawingDocument
             If ent IsNot Nothing Then ent.Selected = False
         Next
         SelectedObjects.Clear()
+        SecimDegisti()
         If ciz Then Redraw()
     End Sub
     Public Sub Selected_clearAll(Optional ByVal ciz As Boolean = True)
@@ -115,6 +116,7 @@ Partial Public Class DrawingDocument
                 SelectedObjects.Add(CType(GCHandle.FromIntPtr(h).Target, Entity))
             Next
         End If
+        SecimDegisti()
         Redraw()
     End Sub
     Public Sub SelectAllElements(ByVal deger As Boolean)
@@ -127,6 +129,7 @@ Partial Public Class DrawingDocument
             Dim ent As Entity = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
             If ent IsNot Nothing AndAlso ent.Selected Then SelectedObjects.Add(ent)
         Next
+        SecimDegisti()
         Redraw()
     End Sub
     Public Sub FinishAddToCollection()
@@ -148,7 +151,16 @@ Partial Public Class DrawingDocument
             UndoRedo.Add(ent, Nothing, Nothing, UndoRedoEvent.Sil, UndoRedo.Sira)
         Next
         SelectedObjects.Clear()
+        SecimDegisti()
         Redraw()
+    End Sub
+
+    ''' <summary>Shows the selection in the property window when it is open (Class1.PropertyForm).</summary>
+    Public Sub SecimDegisti()
+        Dim pf As PropForm = PropertyForm
+        If pf Is Nothing OrElse Not pf.Visible Then Return
+        pf.PropertyGridObjeArray = SelectedObjects.Entities.Cast(Of Object)().ToArray()
+        pf.selectedObjects = pf.PropertyGridObjeArray
     End Sub
 
     ''' <summary>Pixels of pick tolerance turned into drawing units at the current zoom.</summary>
@@ -188,6 +200,7 @@ Partial Public Class DrawingDocument
             ent.BBoxupdate()
             If If(icinde, kutu.Contains(ent.BOundingBox), kutu.IntersectsWith(ent.BOundingBox)) Then SelectedObjects.Add(ent)
         Next
+        SecimDegisti()
         Redraw()
     End Sub
 
@@ -621,6 +634,7 @@ Partial Public Class DrawingDocument
         Else
             SelectedObjects.Add(ent)
         End If
+        SecimDegisti()
         Redraw()
     End Sub
 
@@ -851,6 +865,7 @@ Partial Public Class DrawingDocument
             Yerlestir(kopya)
             SelectedObjects.Add(kopya)
         Next
+        SecimDegisti()
         Redraw()
     End Sub
 
@@ -1218,6 +1233,7 @@ Public Class GeriAlmaListesi
         Next
         Sayfa.UndoRedoDuzey = adim - 1
         doc.SelectedObjects.Invalidate()
+        doc.SecimDegisti()
         doc.Redraw()
         Return True
     End Function
@@ -1232,6 +1248,7 @@ Public Class GeriAlmaListesi
         Next
         Sayfa.UndoRedoDuzey = adim
         doc.SelectedObjects.Invalidate()
+        doc.SecimDegisti()
         doc.Redraw()
         Return True
     End Function
