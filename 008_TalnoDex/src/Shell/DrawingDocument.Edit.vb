@@ -80,11 +80,6 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>Adds the entity to the selection.</summary>
-    Public Sub Sec(ByVal ent As Entity)
-        SelectedObjects.Add(ent)
-    End Sub
-
     ''' <summary>Empties the selection and clears every entity's Selected flag; redraws when asked.</summary>
     Public Sub ClearSelection(Optional ByVal ciz As Boolean = True)
         For Each h As IntPtr In Entities.Tumu()
@@ -445,13 +440,6 @@ Partial Public Class DrawingDocument
     Public ReadOnly Property AktifKomut As Komut
         Get
             Return _komut
-        End Get
-    End Property
-
-    ''' <summary>The points clicked so far in the running command.</summary>
-    Public ReadOnly Property TiklananNoktalar As List(Of Vector)
-        Get
-            Return tiklananlar
         End Get
     End Property
 
