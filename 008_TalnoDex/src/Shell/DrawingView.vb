@@ -107,6 +107,7 @@ Public Class DrawingView
                 ent.Draw()
             Next
         Next
+        EditCiz()
         SwapBuffers()
     End Sub
 
