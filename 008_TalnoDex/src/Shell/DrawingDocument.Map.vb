@@ -4,16 +4,16 @@
 ''' </summary>
 Partial Public Class DrawingDocument
 
-    Private _nesneler As CizimNesneleri
+    Private _ayarlar As CizimAyarlari
 
     ''' <summary>The drawing's current settings and layers, as the map's profile, KML and elevation jobs reach them.</summary>
-    Public ReadOnly Property Objects As CizimNesneleri
+    Public ReadOnly Property Objects As CizimAyarlari
         Get
-            If _nesneler Is Nothing Then _nesneler = New CizimNesneleri(Me)
-            Return _nesneler
+            If _ayarlar Is Nothing Then _ayarlar = New CizimAyarlari(Me)
+            Return _ayarlar
         End Get
     End Property
-    Public ReadOnly Property getDatabase As CizimNesneleri
+    Public ReadOnly Property getDatabase As CizimAyarlari
         Get
             Return Objects
         End Get
@@ -47,9 +47,6 @@ Partial Public Class DrawingDocument
     Public Sub AddLayer(ByVal lay As Layers)
         Layers.Add(lay.Name, lay)
     End Sub
-
-    ''' <summary>Set while an importer adds entities (selection in progress).</summary>
-    Public Selecting As Boolean
 
     ''' <summary>The map type ("Title,MapType") chosen for this drawing.</summary>
     Public SnapModeOption As String = ""
@@ -85,21 +82,6 @@ Partial Public Class DrawingDocument
         Regen()
     End Sub
 
-    ''' <summary>The line type scale a new polyline takes (PolyLineObj's constructor: EntitiesCet.DAteScale).</summary>
-    Public ReadOnly Property EntitiesCet As DrawingDocument
-        Get
-            Return Me
-        End Get
-    End Property
-    Public ReadOnly Property DAteScale As Double
-        Get
-            Return LineTypeScales
-        End Get
-    End Property
-
-    ''' <summary>Whether line weights are shown (a block insert draws its entities thicker then); not shown.</summary>
-    Public KalinlikGoster As Boolean
-
     ''' <summary>The line types under the name points take theirs by (PointEnt: Tiplerimiz.Item("Solid"), Tiplerimiz(1)).</summary>
     Public ReadOnly Property Tiplerimiz As CizgiTipiAdlari
         Get
@@ -117,7 +99,7 @@ End Class
 ''' The document's current line type, colour, line weight and layer and its layer table, under the
 ''' names the map code uses (Objects.*, getDatabase.*).
 ''' </summary>
-Public Class CizimNesneleri
+Public Class CizimAyarlari
 
     Private ReadOnly _doc As DrawingDocument
 
@@ -161,7 +143,7 @@ Public Class CizimNesneleri
     End Property
 
     ''' <summary>The layer table as the route adds its layer to it.</summary>
-    Public ReadOnly Property getLayers As CizimNesneleri
+    Public ReadOnly Property getLayers As CizimAyarlari
         Get
             Return Me
         End Get
