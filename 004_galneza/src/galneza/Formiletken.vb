@@ -9,7 +9,7 @@ Namespace galneza
 ''' </summary>
 Public Class Formiletken
     Dim lstAddressGrid As ListViewHitTestInfo
-    Dim itemNew As New TextBox
+    Dim WithEvents itemNew As New TextBox
     Public secilenpozno As String = donusturucuS1
     Public tesistipi As HesaplaTipi
     Public semboltipi As EntityType
@@ -98,7 +98,7 @@ Public Class Formiletken
 
     End Sub
 
-    Private Sub TemplateTree_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub TemplateTree_DoubleClick(sender As Object, e As EventArgs) Handles TemplateTree.DoubleClick
 
     End Sub
 
@@ -106,7 +106,7 @@ Public Class Formiletken
         If edsClass.islemyapma = True Then Exit Sub
     End Sub
 
-    Private Sub ApplyItemEdit(sender As Object, e As EventArgs)
+    Private Sub ApplyItemEdit(sender As Object, e As EventArgs) Handles itemNew.LostFocus
         lstAddressGrid.SubItem.Text = itemNew.Text
         itemNew.Hide()
     End Sub

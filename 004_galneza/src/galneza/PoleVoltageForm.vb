@@ -835,7 +835,7 @@ NoktaBulundu:
 
 
 
-    Private Sub CheckBox1_CheckedChanged_EDG(sender As Object, e As EventArgs)
+    Private Sub CheckBox1_CheckedChanged_EDG(sender As Object, e As EventArgs) Handles TrLowVoltageExitCheck.CheckedChanged
         If Not PoleTree.SelectedNode Is Nothing Then
             ButtonGerilim.Enabled = True
             VoltageExcelButton.Enabled = True

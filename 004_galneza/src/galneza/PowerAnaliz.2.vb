@@ -133,16 +133,16 @@ Partial Public Class PowerAnaliz
 
             Dim n, i As Integer
 
-            ' Each row becomes one Trafo entry at index row + 1. Columns 1 to 4 hold Bus1, Bus2, R
-            ' and X.
-            n = UBound(ResultMatrix) + 1
+            ' Each row of the transformer table (TrafoData333) becomes one Trafo entry at index
+            ' row + 1. Columns 1 to 4 hold Bus1, Bus2, R and X.
+            n = UBound(TrafoData333) + 1
             ReDim Trafo(n)
             For i = 1 To n
                 Trafo(i) = New TrafoYapi
-                Trafo(i).Bus1 = ResultMatrix(i - 1, 1)
-                Trafo(i).Bus2 = ResultMatrix(i - 1, 2)
-                Trafo(i).R = ResultMatrix(i - 1, 3)
-                Trafo(i).X = ResultMatrix(i - 1, 4)
+                Trafo(i).Bus1 = TrafoData333(i - 1, 1)
+                Trafo(i).Bus2 = TrafoData333(i - 1, 2)
+                Trafo(i).R = TrafoData333(i - 1, 3)
+                Trafo(i).X = TrafoData333(i - 1, 4)
             Next
 
             ' Buses start at index 1, so 0 means no slack bus was found. If several buses are

@@ -374,17 +374,17 @@ Partial Public Class PowerAnaliz
                                     ' BusNumber n is read as Transmission(n - 1), so bus numbers
                                     ' start at 1 and follow list order. Double.Parse and CStr both
                                     ' use the current culture.
-                                    ActiveDoc1.Network.Transmission(bus1 - 1).Values(AttributeKeys.ETrafoKayip_Bakır) += Double.Parse(hat.xDataNew.Item(AttributeKeys.ETrafoKayip_Bakır))
-                                    ActiveDoc1.Network.Transmission(bus1 - 1).Values(AttributeKeys.enerjiKaybi) += Double.Parse(hat.xDataNew.Item(AttributeKeys.enerjiKaybi))
+                                    ActiveDoc1.Network.Transmission(bus1 - 1).xDataNew(AttributeKeys.ETrafoKayip_Bakır) += Double.Parse(hat.xDataNew.Item(AttributeKeys.ETrafoKayip_Bakır))
+                                    ActiveDoc1.Network.Transmission(bus1 - 1).xDataNew(AttributeKeys.enerjiKaybi) += Double.Parse(hat.xDataNew.Item(AttributeKeys.enerjiKaybi))
                                 End If
                                 If hat.TypeAlt = 8 Then 'AG Kablosu
-                                    ActiveDoc1.Network.Transmission(bus1 - 1).Values(AttributeKeys.ENakledilenEnerji) += Double.Parse(hat.xDataNew.Item(AttributeKeys.ENakledilenEnerji))
-                                    ActiveDoc1.Network.Transmission(bus1 - 1).Values(AttributeKeys.ETrafoKayip_Demir) += Double.Parse(hat.xDataNew.Item(AttributeKeys.ETrafoKayip_Demir))
+                                    ActiveDoc1.Network.Transmission(bus1 - 1).xDataNew(AttributeKeys.ENakledilenEnerji) += Double.Parse(hat.xDataNew.Item(AttributeKeys.ENakledilenEnerji))
+                                    ActiveDoc1.Network.Transmission(bus1 - 1).xDataNew(AttributeKeys.ETrafoKayip_Demir) += Double.Parse(hat.xDataNew.Item(AttributeKeys.ETrafoKayip_Demir))
 
                                 End If
                                 If hat.TypeAlt = 9 Then 'AG pano
-                                    ActiveDoc1.Network.Transmission(bus1 - 1).Values(AttributeKeys.EHattanGelenEnerji) += Double.Parse(hat.xDataNew.Item(AttributeKeys.EHattanGelenEnerji))
-                                    ActiveDoc1.Network.Transmission(bus1 - 1).Values(AttributeKeys.EHatKayip) += Double.Parse(hat.xDataNew.Item(AttributeKeys.EHatKayip))
+                                    ActiveDoc1.Network.Transmission(bus1 - 1).xDataNew(AttributeKeys.EHattanGelenEnerji) += Double.Parse(hat.xDataNew.Item(AttributeKeys.EHattanGelenEnerji))
+                                    ActiveDoc1.Network.Transmission(bus1 - 1).xDataNew(AttributeKeys.EHatKayip) += Double.Parse(hat.xDataNew.Item(AttributeKeys.EHatKayip))
 
                                 End If
                             End If

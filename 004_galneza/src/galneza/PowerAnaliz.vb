@@ -30,7 +30,11 @@ Partial Public Class PowerAnaliz
     Public Ybus() As Numerics.Complex
     Public PowerLine() As LineYapi
     Public solvedIterationNo As Integer
-    Public PowerMisMachFactor As Double
+    ''' <summary>
+    ''' The largest power mismatch, MVA, at which the Newton-Raphson iteration stops. Nothing in the
+    ''' repository sets it, and at 0 the iteration never runs; 0.0001 is a usual tolerance.
+    ''' </summary>
+    Public PowerMisMachFactor As Double = 0.0001
 
     Private LineLabels(,) As String
     Private SourceMatrix(,) As Double
@@ -50,7 +54,8 @@ Partial Public Class PowerAnaliz
     Public Busdata333(,) As String
     Public LineData333(,) As Double
     Public BusCoord333(,) As Double
-    Public TrafoData333(,) As Double
+    ''' <summary>The transformer table (Bus1, Bus2, R, X in columns 1 to 4); empty until one is handed in.</summary>
+    Public TrafoData333(,) As Double = New Double(-1, 4) {}
 
     ''' <summary>
     ''' Shared as well, so changing a base value affects every instance.

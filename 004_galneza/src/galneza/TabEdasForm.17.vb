@@ -5,7 +5,7 @@ Namespace galneza
 Partial Public Class tabedasform
     Inherits System.Windows.Forms.Form
 
-    Private Sub CopyVolumeReport(sender As Object, e As System.EventArgs)
+    Private Sub CopyVolumeReport(sender As Object, e As System.EventArgs) Handles ButtonTwentyTwo.Click
         Dim lines As New List(Of PolyLineObj)
         Dim lineIds As New List(Of String)
         For Each l As ObjLib.Layers In CallByName(CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveDoc1, My.Resources.DocMemberA, CallType.Get), My.Resources.DocMemberB, CallType.Get), My.Resources.LayersMember, CallType.Get)

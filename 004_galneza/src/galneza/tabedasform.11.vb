@@ -85,7 +85,7 @@ Partial Public Class tabedasform
     ''' Reuses the voltage form with the voltage controls hidden and the numbering group shown.
     ''' OpenAlternateNumberingForm differs only in its title.
     ''' </summary>
-    Private Sub OpenNumberingForm(sender As Object, e As EventArgs)
+    Private Sub OpenNumberingForm(sender As Object, e As EventArgs) Handles DirectNumberingMenuItem.Click
         Dim frm As New PoleVoltageForm
         frm.ButtonGerilim.Visible = False
         frm.ButtonNumaralandirma.Visible = True
@@ -97,7 +97,7 @@ Partial Public Class tabedasform
         frm.Text = AttributeKeys.NumberingTitle()
         frm.Show(ObjLib.ActiveDocumentHost.ActiveMainform1)
     End Sub
-    Private Sub OpenAlternateNumberingForm(sender As Object, e As EventArgs)
+    Private Sub OpenAlternateNumberingForm(sender As Object, e As EventArgs) Handles ButtonSeventeen.Click
         Dim frm As New PoleVoltageForm
         frm.ButtonGerilim.Visible = False
         frm.ButtonNumaralandirma.Visible = True
@@ -111,7 +111,7 @@ Partial Public Class tabedasform
 
     End Sub
 
-    Private Sub RunMainformCommand(sender As Object, e As EventArgs)
+    Private Sub RunMainformCommand(sender As Object, e As EventArgs) Handles ButtonFourteen.Click
         Try
             ' Both the tools object and its export command are reached by name at run time. Any
             ' failure is ignored and the panel stays open.
@@ -124,7 +124,7 @@ Partial Public Class tabedasform
     ''' Draws angle arcs, arrowheads and degree labels around each selected pole that has at least
     ''' two line directions. The arcs go on a shared grey layer.
     ''' </summary>
-    Private Sub DrawArcDimensions(sender As Object, e As EventArgs)
+    Private Sub DrawArcDimensions(sender As Object, e As EventArgs) Handles ButtonTwelve.Click
         CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, AttributeKeys.MainformTools(), CallType.Get), AttributeKeys.ArcDimensionStartCommand(), CallType.Method)
         Dim selectedIds As New List(Of IntPtr)
         Dim arcLayer As ObjLib.Layers
@@ -344,13 +344,13 @@ Partial Public Class tabedasform
         CallByName(ObjLib.ActiveDocumentHost.ActiveDoc1, AttributeKeys.UpdateViewCommand(), CallType.Method)
     End Sub
 
-    Private Sub ShowColorPicker(sender As Object, e As EventArgs)
+    Private Sub ShowColorPicker(sender As Object, e As EventArgs) Handles ColorizeButton.Click
         Dim frm As New FormRenk
         frm.Location = Cursor.Position
         frm.Show(ObjLib.ActiveDocumentHost.ActiveMainform1)
     End Sub
 
-    Private Sub ShowManualNumberingForm(sender As Object, e As EventArgs)
+    Private Sub ShowManualNumberingForm(sender As Object, e As EventArgs) Handles ButtonEight.Click
         ' Only one manual numbering form is kept. An open one is closed before a new one is made.
         If edsClass.form_NumaralandırManuel IsNot Nothing Then
             edsClass.form_NumaralandırManuel.Close()

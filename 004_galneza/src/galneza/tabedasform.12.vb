@@ -7,7 +7,7 @@ Namespace galneza
     Partial Public Class tabedasform
         Inherits Form
 
-        Private Sub ExportBlockData(sender As Object, e As EventArgs)
+        Private Sub ExportBlockData(sender As Object, e As EventArgs) Handles LightingPoleListMenu.Click
 
             ' Demo mode exits before the clipboard is touched.
             If ActiveMainform1.SiralamaGirisi Then

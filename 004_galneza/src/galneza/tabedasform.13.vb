@@ -6,7 +6,7 @@ Namespace galneza
     Partial Public Class tabedasform
         Inherits Form
 
-        Private Sub ExportBlockCoordinates(sender As Object, e As EventArgs)
+        Private Sub ExportBlockCoordinates(sender As Object, e As EventArgs) Handles CoordinatePointsMenu.Click
 
             If ActiveDocumentHost.ActiveMainform1.CaizDemo() Then
                 DemoMessage()
@@ -158,7 +158,7 @@ Namespace galneza
 
         End Sub
 
-        Private Sub ShowSaltForm(sender As Object, e As EventArgs)
+        Private Sub ShowSaltForm(sender As Object, e As EventArgs) Handles ButtonFifteen.Click
             ' The side form is reused only while it is visible. A hidden or closed instance is
             ' replaced by a new one.
             If edsClass.FormSaltYeni Is Nothing Then
@@ -173,7 +173,7 @@ Namespace galneza
             edsClass.FormSaltYeni.Show(ActiveDocumentHost.ActiveMainform1)
         End Sub
 
-        Private Sub ResetDrawType(sender As Object, e As EventArgs)
+        Private Sub ResetDrawType(sender As Object, e As EventArgs) Handles MenuItemTwelve.Click
             Try
                 ' Both the working mode and the selection flag are reset to DrawType.Z together.
                 ActiveDocumentHost.ActiveDoc1.WorkingMode = DrawType.Z
@@ -186,7 +186,7 @@ Namespace galneza
 
         End Sub
 
-        Private Sub ProcessSelectedBlock(sender As Object, e As EventArgs)
+        Private Sub ProcessSelectedBlock(sender As Object, e As EventArgs) Handles MenuItemEleven.Click
             Try
 
                 ' With no selected block, a message is shown and nothing else runs.
@@ -203,7 +203,7 @@ Namespace galneza
             End Try
         End Sub
 
-        Private Sub CreateHighlightLayer(sender As Object, e As EventArgs)
+        Private Sub CreateHighlightLayer(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
             Dim layer As Layers = Nothing
             Dim cizgitipi As CizgiTipi = ActiveDocumentHost.ActiveDoc1.LineType_GET(1)
             ' The labelling layer is created only once. Later calls reuse the existing layer by

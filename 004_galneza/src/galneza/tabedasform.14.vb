@@ -5,7 +5,7 @@ Partial Public Class tabedasform
     Inherits System.Windows.Forms.Form
 
     ' Lider cizimini baslatir
-    Private Sub CreateLeaderLayer(sender As Object, e As EventArgs)
+    Private Sub CreateLeaderLayer(sender As Object, e As EventArgs) Handles ButtonThree.Click
         Dim lay1 As Layers = Nothing
         Dim cl1 As CizgiTipi = ActiveDoc1.GetLtypeByName(1)
         If ActiveDoc1.aktifDocument.Tables.containsLayerName(LTVBavaname) = False Then
@@ -30,7 +30,7 @@ Partial Public Class tabedasform
     End Sub
 
     ' Polyline dan baska uzantili yazilari ayni uzantiyla devam eden baska yazilara donusturur
-    Private Sub CreateLeadersFromSelection(sender As Object, e As EventArgs)
+    Private Sub CreateLeadersFromSelection(sender As Object, e As EventArgs) Handles ButtonFive.Click
         ActiveMainform1.XneticPLugin.SaveToLog()
         Dim multi As New List(Of System.IntPtr)
         For Each la As Layers In ActiveDoc1.aktifDocument.Tables.Items

@@ -5,7 +5,7 @@ Namespace galneza
 Partial Public Class tabedasform
     Inherits System.Windows.Forms.Form
 
-    Private Sub AddCoordinateLabels(sender As Object, e As EventArgs)
+    Private Sub AddCoordinateLabels(sender As Object, e As EventArgs) Handles CoordinateSystemMenuItem.Click
         ActiveMainform1.ActiveDrawingCtrl.ClearObjectSnap()
         Dim ucizgiler As New List(Of IntPtr)
         For Each nesne As Layers In ActiveDoc1.Layers.CollectionLayers.Values
@@ -91,7 +91,7 @@ Partial Public Class tabedasform
         ActiveDoc1.regen()
         ActiveDoc1.Refresh()
     End Sub
-    Private Sub AddNumberedLeaders(sender As Object, e As EventArgs)
+    Private Sub AddNumberedLeaders(sender As Object, e As EventArgs) Handles ButtonThirteen.Click
         ActiveMainform1.ActiveDrawingCtrl.ClearObjectSnap()
         Dim ucizgiler As New List(Of IntPtr)
         For Each nesne As Layers In ActiveDoc1.Layers.CollectionLayers.Values

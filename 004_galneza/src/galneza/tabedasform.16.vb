@@ -10,7 +10,7 @@ Partial Public Class tabedasform
 	''' Exports each visible, unfrozen point, sorted by label, with the drawing offset added to X
 	''' and Y and coordinates rounded to two decimals.
 	''' </summary>
-	Private Sub ExportPointCoordinates(sender As Object, e As EventArgs)
+	Private Sub ExportPointCoordinates(sender As Object, e As EventArgs) Handles ElevationPointsMenu.Click
 		Dim points As New List(Of ObjLib.PointEnt)()
 		Dim keys As New List(Of String)()
 		For Each layer As ObjLib.Layers In CallByName(CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.aM(), CallType.Get), App2.AttributeKeys.am(), CallType.Get), App2.AttributeKeys.ci(), CallType.Get)
@@ -71,7 +71,7 @@ Partial Public Class tabedasform
 	''' <summary>
 	''' Exports leaders as label plus the first point's X and Y with the drawing offset.
 	''' </summary>
-	Private Sub ExportLeaderPositions(sender As Object, e As EventArgs)
+	Private Sub ExportLeaderPositions(sender As Object, e As EventArgs) Handles LeaderCoordinatePointsItrfMenu.Click
 		Dim leaders As New List(Of ObjLib.Leader)()
 		Dim keys As New List(Of String)()
 		For Each layer As ObjLib.Layers In CallByName(CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.aM(), CallType.Get), App2.AttributeKeys.am(), CallType.Get), App2.AttributeKeys.ci(), CallType.Get)
@@ -119,7 +119,7 @@ Partial Public Class tabedasform
 	''' Exports leaders as geographic coordinates converted to EPSG 4326 from the document's
 	''' coordinate system.
 	''' </summary>
-	Private Sub ExportLeaderCoordinates(sender As Object, e As EventArgs)
+	Private Sub ExportLeaderCoordinates(sender As Object, e As EventArgs) Handles Wgs84Menu.Click
 		Dim leaders As New List(Of ObjLib.Leader)()
 		Dim keys As New List(Of String)()
 		For Each layer As ObjLib.Layers In CallByName(CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.aM(), CallType.Get), App2.AttributeKeys.am(), CallType.Get), App2.AttributeKeys.ci(), CallType.Get)
@@ -171,20 +171,20 @@ Partial Public Class tabedasform
 		lines = Nothing
 	End Sub
 
-	Private Sub ShowDemoWarning(sender As Object, e As EventArgs)
+	Private Sub ShowDemoWarning(sender As Object, e As EventArgs) Handles ButtonEighteenDropDown.Click
 		' The warning appears only when the main form's WR property converts to True.
 		If CBool(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.WR(), CallType.Get)) Then
 			DemoMessage()
 		End If
 	End Sub
 
-	Private Sub ShowDemoWarningAlt(sender As Object, e As EventArgs)
+	Private Sub ShowDemoWarningAlt(sender As Object, e As EventArgs) Handles ToolStripDropDownButton1.Click
 		If CBool(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.WR(), CallType.Get)) Then
 			DemoMessage()
 		End If
 	End Sub
 
-	Private Sub OpenEdasForm(sender As Object, e As EventArgs)
+	Private Sub OpenEdasForm(sender As Object, e As EventArgs) Handles VoltageDropMenuItem.Click
 		CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.CH(), CallType.Get), App2.AttributeKeys.Ls(), CallType.Method)
 		Dim secili_cebir_form As New PoleVoltageForm()
 		secili_cebir_form.SecilenNoktaGerilimDusumu = False
@@ -198,7 +198,7 @@ Partial Public Class tabedasform
 
 	End Sub
 
-	Private Sub OpenEdasFormWithPointVoltageDrop(sender As Object, e As EventArgs)
+	Private Sub OpenEdasFormWithPointVoltageDrop(sender As Object, e As EventArgs) Handles SeçilenNoktaGerilimDüşümüHesabıToolStripMenuItem.Click
 		CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.CH(), CallType.Get), App2.AttributeKeys.Ls(), CallType.Method)
 		Dim secili_cebir_form As New PoleVoltageForm()
 		' This is the only setting that differs from OpenEdasForm.
@@ -212,13 +212,13 @@ Partial Public Class tabedasform
 
 	End Sub
 
-	Private Sub ShowDemoWarningThird(sender As Object, e As EventArgs)
+	Private Sub ShowDemoWarningThird(sender As Object, e As EventArgs) Handles ShortCircuitCalcMenu1.Click
 		If CBool(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.WR(), CallType.Get)) Then
 			DemoMessage()
 		End If
 	End Sub
 
-	Private Sub ShowDemoWarningFourth(sender As Object, e As EventArgs)
+	Private Sub ShowDemoWarningFourth(sender As Object, e As EventArgs) Handles LabelDurum.Click
 		If CBool(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.WR(), CallType.Get)) Then
 			DemoMessage()
 		End If

@@ -12,7 +12,7 @@ Partial Public Class tabedasform
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub ShowSettingsAndRefresh(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowSettingsAndRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles CheckFacilityStatusButton.Click
         ' ShowDialog blocks, so the refresh below runs only after the settings dialog closes.
         Dim settingsForm As New FormAyarlar
         settingsForm.ShowDialog()

@@ -10,7 +10,7 @@ Partial Public Class tabedasform
     ''' Clears the loss report, runs the load flow, then shows a modal chart of bus voltage and
     ''' minimum voltage with a per-bus text listing above it.
     ''' </summary>
-    Private Sub ShowBusVoltageChart(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowBusVoltageChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SolveButton.Click
         Me.Cursor = Cursors.WaitCursor
         Dim OSysModel As Object
         OSysModel = edsClass.PowerFlowObj
@@ -23,11 +23,11 @@ Partial Public Class tabedasform
         ReDim LRaporlar.LineLoss(LRaporlar.LineLoss.Count - 1)
         ReDim LRaporlar.MinMaxV(LRaporlar.MinMaxV.Count - 1)
         edsClass.PowerFlowObj.LossRaporTR = LRaporlar
-        ' OSysModel is declared As Object, so PowerFlowEasy, BusYapi, Nbus, nominalvoltage and
+        ' OSysModel is declared As Object, so PowerFlowEasy, Buss, Nbus, nominalvoltage and
         ' TrStandartName are resolved at run time.
         OSysModel.PowerFlowEasy(Now, Now)
         Dim BusData() As PowerAnaliz.BusYapi
-        BusData = OSysModel.BusYapi
+        BusData = OSysModel.Buss
         Dim chartForm As New Form
         Dim myChart As New Chart
         myChart.ChartAreas.Clear()
@@ -110,7 +110,7 @@ Partial Public Class tabedasform
         chartForm.ShowDialog()
         Me.Cursor = Cursors.Default
     End Sub
-    Private Sub OnTabMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnTabMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles EdsTabPage.MouseDown
         If e.Button = MouseButtons.Right Then
             ' The menu is built for the tab from EdsTabPage, not for the sender.
             Call tabContextMenu(EdsTabPage, e)
@@ -190,7 +190,7 @@ Partial Public Class tabedasform
         ToolStripCalc.Focus()
     End Sub
 #End Region
-    Private Sub OpenDataForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenDataForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataButton.Click
         Dim Frm As New DataForm
         Frm.ShowDialog()
         ' Buttons are enabled only after the dialog closes with at least one load profile; nothing
@@ -202,7 +202,7 @@ Partial Public Class tabedasform
         End If
     End Sub
 
-    Private Sub ShowPowerFlowReport(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowPowerFlowReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadFlowButton.Click
         Dim osysmodel As Object = edsClass.PowerFlowObj.Modelsystem
         Dim sonucstr As Object = edsClass.PowerFlowObj.PowerFlowResultSTR
         ' VB evaluates a For limit once, so PowerflowResultsWriteTxt runs a single time and
@@ -227,7 +227,7 @@ Partial Public Class tabedasform
         reportForm.ShowDialog()
     End Sub
 
-    Private Sub ShowLossChart(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowLossChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LossButton.Click
         Try
 
 
@@ -326,14 +326,14 @@ Partial Public Class tabedasform
             MsgBox(ex.Message)
         End Try
     End Sub
-    Private Sub ShowEnerjiForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowEnerjiForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSeven.Click
 
         Dim MyForm As New EnerjiForm
         ' The flag is set before the modeless energy form opens, owned by the main form.
         ActiveDocumentHost.iletkenrenklendirmeyap = True
         MyForm.Show(ActiveDocumentHost.ActiveMainform1)
     End Sub
-    Private Sub ApplyFirstEntityStyle(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyFirstEntityStyle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClickedPointItrf96Menu.Click
         ' Only this drawing handler calls ApplyLayer before starting its command.
         BlockAttributeUpdater.ApplyLayer("")
 
@@ -343,16 +343,16 @@ Partial Public Class tabedasform
         ActiveDocumentHost.ActiveDoc1.StartupAction = True
         ActiveDocumentHost.ActiveDoc1.CommandMemory = EntityType.AktifEnerjiOkuma
     End Sub
-    Private Sub ShowJjForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowJjForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonTwentyThree.Click
         edsClass.Showjjform()
     End Sub
-    Private Sub ApplySecondEntityStyle(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ApplySecondEntityStyle(ByVal sender As Object, ByVal e As EventArgs) Handles ClickedPointWgs84Menu.Click
         ActiveDocumentHost.ActiveDoc1.PerformAction(edsClass.AppStrMng.GetString(17505))
         ActiveDocumentHost.ActiveDoc1.SelectedNewItem = EntityType.SayacGirdisi
         ActiveDocumentHost.ActiveDoc1.StartupAction = True
         ActiveDocumentHost.ActiveDoc1.CommandMemory = EntityType.SayacGirdisi
     End Sub
-    Private Sub ShowFaultList(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowFaultList(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ErrorButton.Click
         Dim MyForm As New FormHata
         MyForm.Text = edsClass.AppStrMng.GetString(8184) '"Uyarı sonuçları" Çoklu dil desteği için
         MyForm.Width = 450

@@ -8,7 +8,7 @@ Partial Public Class tabedasform
     ''' <summary>
     ''' Adds pole labels to selected lines that have none yet of the listed kinds.
     ''' </summary>
-    Private Sub ApplyPolyLineLabels(am As Object, an As EventArgs)
+    Private Sub ApplyPolyLineLabels(am As Object, an As EventArgs) Handles ButtonNine.Click
 
 
         ObjLib.ActiveDocumentHost.ActiveMainform1.AppActivate()
@@ -144,7 +144,7 @@ Partial Public Class tabedasform
     ''' Adds pole labels to selected pole blocks that have no light, cross-section or
     ''' transformer-stand label.
     ''' </summary>
-    Private Sub UpdateBlockLabels(am As Object, an As EventArgs)
+    Private Sub UpdateBlockLabels(am As Object, an As EventArgs) Handles ButtonTen.Click
 
 
         ObjLib.ActiveDocumentHost.ActiveMainform1.AppActivate()
@@ -276,7 +276,7 @@ Partial Public Class tabedasform
     End Sub
 
 
-    Private Sub NumberBlockAttributes(am As Object, an As EventArgs)
+    Private Sub NumberBlockAttributes(am As Object, an As EventArgs) Handles ButtonSix.Click
 
         Dim x = 1
 
@@ -327,7 +327,7 @@ Partial Public Class tabedasform
 
     End Sub
 
-    Private Sub UpdateButtonStates(am As Object, an As EventArgs)
+    Private Sub UpdateButtonStates(am As Object, an As EventArgs) Handles EdsTabPage.Enter
 
         ' Disabled first so they stay off unless the checks below pass.
         ButtonNine.Enabled = False
@@ -364,7 +364,7 @@ Partial Public Class tabedasform
 
     End Sub
 
-    Private Sub RefreshDocument(am As Object, an As EventArgs)
+    Private Sub RefreshDocument(am As Object, an As EventArgs) Handles ButtonOne.Click
 
 
         ' Attributes are synced before the redraw so it shows the new values.
@@ -377,7 +377,7 @@ Partial Public Class tabedasform
     End Sub
 
 
-    Private Sub RunIfLicensed(am As Object, an As EventArgs)
+    Private Sub RunIfLicensed(am As Object, an As EventArgs) Handles ButtonEleven.Click
         ' In demo mode nothing is sent; only the message is shown.
         If ObjLib.ActiveDocumentHost.ActiveMainform1.IsDemo Then
             DemoMessage()
@@ -404,7 +404,7 @@ Partial Public Class tabedasform
 
     End Sub
 
-    Private Sub OpenEdasForm2(am As Object, an As EventArgs)
+    Private Sub OpenEdasForm2(am As Object, an As EventArgs) Handles ButtonSixteen.Click
 
         ' Sets up the pole form for numbering only, hiding the voltage and Excel controls.
         Dim mainForm = New PoleVoltageForm()
@@ -422,7 +422,7 @@ Partial Public Class tabedasform
         mainForm.Show(ObjLib.ActiveDocumentHost.ActiveMainform1)
     End Sub
 
-    Private Sub RunDirectNoUpdate(am As Object, an As EventArgs)
+    Private Sub RunDirectNoUpdate(am As Object, an As EventArgs) Handles ExistingPoleTraverseListMenu.Click
 
 
         direk_no_guncelle = False

@@ -8,7 +8,7 @@ Partial Public Class tabedasform
     ''' Writes one row per block whose user attribute equals the organisation value, in the order of
     ''' the sorted code-and-handle keys. The rows are passed to AngleDimensionTools.ExportLines.
     ''' </summary>
-    Private Sub ExportBlockTable(sender As Object, e As EventArgs)
+    Private Sub ExportBlockTable(sender As Object, e As EventArgs) Handles ChannelListMenu.Click
         ObjLib.ActiveDocumentHost.ActiveMainform1.ppernode.Expanded = True
         Clipboard.SetText(My.Resources.obraltyapi_secilir)
 

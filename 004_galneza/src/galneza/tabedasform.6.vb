@@ -11,7 +11,7 @@ Partial Public Class tabedasform
     ''' station, left, right, an always-default column, other-side duration, four material lists, an
     ''' empty column and the duration type.
     ''' </summary>
-    Private Sub BuildAndCopyReport(sender As System.Object, e As System.EventArgs)
+    Private Sub BuildAndCopyReport(sender As System.Object, e As System.EventArgs) Handles NewPoleTraverseListMenu.Click
         ' When this is True, only DemoMessage runs; nothing is marked or exported.
         If ActiveDocumentHost.ActiveMainform1.A6() Then DemoMessage() : Exit Sub
         ActiveDocumentHost.ActiveMainform1.A94.A5024 = True

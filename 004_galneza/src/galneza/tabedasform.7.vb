@@ -9,17 +9,17 @@ Namespace galneza
 Partial Public Class tabedasform
     Inherits Form
 
-    Private Sub DemoCheckHandler(ByVal am As Object, ByVal an As EventArgs)
+    Private Sub DemoCheckHandler(ByVal am As Object, ByVal an As EventArgs) Handles DirectCoordinateListMenuItem.Click
         If ActiveDocumentHost.ActiveMainform1.heryer() Then DemoMessage()
     End Sub
 
-    Private Sub DemoCheckClickHandler(ByVal am As Object, ByVal an As EventArgs)
+    Private Sub DemoCheckClickHandler(ByVal am As Object, ByVal an As EventArgs) Handles FourthDropDownButton.Click
         If ActiveDocumentHost.ActiveMainform1.heryer() Then
             DemoMessage()
         End If
     End Sub
 
-    Private Sub UpdateBlockInserts(ByVal am As Object, ByVal an As EventArgs)
+    Private Sub UpdateBlockInserts(ByVal am As Object, ByVal an As EventArgs) Handles UpdateDirectTypesMenuItem.Click
         If ActiveDocumentHost.ActiveMainform1.heryer() Then
             DemoMessage()
             Exit Sub
@@ -70,7 +70,7 @@ Partial Public Class tabedasform
         End If
     End Sub
 
-    Private Sub ShowDorvalixForm(ByVal am As Object, ByVal an As EventArgs)
+    Private Sub ShowDorvalixForm(ByVal am As Object, ByVal an As EventArgs) Handles OgVoltageDropMenuItem.Click
         ActiveDocumentHost.ActiveMainform1.CadControl.EndCommand()
         Dim frm As New PoleVoltageForm
         frm.ButtonGerilim.Visible = True

@@ -66,7 +66,7 @@ Public Class DrawingDocument
     Public Function SayfaEkle(ByVal ad As String) As SayfaStructure
         SonSayfaNo += 1
         Dim sayfa As New SayfaStructure With {.SayfaAdi = ad, .id = SonSayfaNo}
-        sayfa.LayerCollection = New KeyedTable(Of Layers)
+        sayfa.LayerCollection = New LayerTable
         sayfa.SecilenCizgiler = New List(Of IntPtr)
         sayfa.SecilenCizgiler2 = New List(Of Entity)
         For i = 0 To 3
@@ -329,12 +329,12 @@ Public Class DrawingDocument
         End Get
     End Property
     ''' <summary>The current page's layers.</summary>
-    Public ReadOnly Property Layers As KeyedTable(Of Layers)
+    Public ReadOnly Property Layers As LayerTable
         Get
             ' A page read from a file comes with a plain Dictionary; it is taken over into a table.
-            Dim tablo = TryCast(_seciliSayfa.LayerCollection, KeyedTable(Of Layers))
+            Dim tablo = TryCast(_seciliSayfa.LayerCollection, LayerTable)
             If tablo Is Nothing Then
-                tablo = New KeyedTable(Of Layers)
+                tablo = New LayerTable
                 For Each kv In _seciliSayfa.LayerCollection
                     tablo.Add(kv.Key, kv.Value)
                 Next

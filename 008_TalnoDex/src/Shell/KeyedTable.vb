@@ -35,6 +35,11 @@ Public Class KeyedTable(Of T)
         Return ContainsKey(key)
     End Function
 
+    ''' <summary>Whether an item stands under the name (the line type table's check before Item).</summary>
+    Public Function CizgiTipiKontrol(ByVal key As String) As Boolean
+        Return ContainsKey(key)
+    End Function
+
     ''' <summary>Adds the item under the name, replacing one that stands there.</summary>
     Public Sub TipEkle(ByVal item As T, ByVal key As String)
         Me(key) = item

@@ -1734,14 +1734,14 @@ Namespace App.Drawing
             ' time.
             Dim trfstring As Object = edsClass.PowerFlowObj
 
-            trfstring.TrafoMetatrix(metatrix, metatrix1, metatrix2)
+            trfstring.UpdateLineData(metatrix, metatrix1, metatrix2)
             trfstring.TrafoYukProfili = edsClass.TrafoYukProfili
             trfstring.AnalizorYukProfili = edsClass.AnalizorYukProfili
-            trfstring.Noktalar = Nodes
-            trfstring.baslangicTarihi = StartTime
-            trfstring.bitisTarihi = EndTime
-            trfstring.baslangicIndex = IterationCount
-            trfstring.bitisIndex = WarningCount
+            trfstring.Nodeler = Nodes
+            trfstring.Date1 = StartTime
+            trfstring.Date2 = EndTime
+            trfstring.FiderID = IterationCount
+            trfstring.analizorid = WarningCount
             linelist = Nothing
             hatSatirlari = Nothing
             linelist3 = Nothing

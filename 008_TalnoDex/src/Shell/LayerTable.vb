@@ -1,0 +1,39 @@
+''' <summary>
+''' A page's layer table (the document's Layers). The parts reach the layers through it under
+''' several names; each is a thin member over the one table.
+''' </summary>
+Public Class LayerTable
+    Inherits KeyedTable(Of Layers)
+
+    ''' <summary>The layers in name order.</summary>
+    Public ReadOnly Property SortLayer As List(Of Layers)
+        Get
+            Return Values.OrderBy(Function(l) l.Name, StringComparer.OrdinalIgnoreCase).ToList()
+        End Get
+    End Property
+
+    ''' <summary>The table itself, for callers that ask for its layer collection.</summary>
+    Public ReadOnly Property CollectionLayers As LayerTable
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>The layers, for callers that walk them as a list.</summary>
+    Public ReadOnly Property ci As List(Of Layers)
+        Get
+            Return Values.ToList()
+        End Get
+    End Property
+
+    ''' <summary>The layers as a list (the hatch-block pass of the box single-line diagram).</summary>
+    Public Function GetList() As List(Of Layers)
+        Return Values.ToList()
+    End Function
+    Public ReadOnly Property GetLayers As List(Of Layers)
+        Get
+            Return Values.ToList()
+        End Get
+    End Property
+
+End Class
