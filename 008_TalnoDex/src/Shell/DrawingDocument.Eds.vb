@@ -33,18 +33,6 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>The entity settings a new polyline reads (its line type scale, DAteScale).</summary>
-    Public ReadOnly Property EntitiesCet As DrawingDocument
-        Get
-            Return Me
-        End Get
-    End Property
-    Public ReadOnly Property DAteScale As Double
-        Get
-            Return LineTypeScales
-        End Get
-    End Property
-
     ''' <summary>
     ''' What a TransmissionObj reads when it is made: the drawing (OrjinalDoc, its line type scale),
     ''' the text styles (VarsayilanlariUret) and the line types (CizgiTipiEkle).
@@ -174,19 +162,9 @@ Partial Public Class DrawingDocument
         End Set
     End Property
 
-    ''' <summary>Unselects every entity of the current page.</summary>
-    Public Sub ClearSelection()
-        For Each ent In Varliklar()
-            ent.Selected = False
-        Next
-        SeciliSayfa.SecilenCizgiler.Clear()
-        SeciliSayfa.SecilenCizgiler2.Clear()
-    End Sub
-
     ''' <summary>The selection grips go with the selection (DeleteHandles(False) keeps the view as it is).</summary>
     Public Sub DeleteHandles(ByVal cizimiYenile As Boolean)
-        ClearSelection()
-        If cizimiYenile Then Redraw()
+        ClearSelection(cizimiYenile)
     End Sub
 
     ''' <summary>Recomputes every entity's bounding box.</summary>
@@ -230,14 +208,5 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
-    ''' <summary>Whether blocks are drawn with their line weights (off: thin lines).</summary>
-    Public KalinlikGoster As Boolean
-
-    ''' <summary>
-    ''' The command the view is in (DrawType.Z when none): the view hands the next picked point to
-    ''' the command (DrawingView.Eds). SecimYapabilirMi is the selection state that goes with it.
-    ''' </summary>
-    Public WorkingMode As DrawType = DrawType.Z
-    Public SecimYapabilirMi As DrawType = DrawType.Z
 
 End Class

@@ -16,6 +16,11 @@ Partial Public Class MainForm
     ''' </summary>
     Public Sub EdsSekmesiniEkle()
         If CheckBoxYapiSelectedItems.Items.Count = 0 Then CheckBoxYapiSelectedItems.Items.Add("", False)
+        ' The part keeps its three panels in shared fields; a main window closed before this one
+        ' disposed them with its page, so this window gets new ones.
+        If edsClass.PanelEdsSettings.IsDisposed Then edsClass.PanelEdsSettings = New CustomPanel
+        If edsClass.PanelEdsMetraj.IsDisposed Then edsClass.PanelEdsMetraj = New CustomPanel
+        If edsClass.PanelEdsDraw.IsDisposed Then edsClass.PanelEdsDraw = New CustomPanel
         Try
             edsClass.TabPageAdd(MainTab)
         Catch ex As MissingMemberException
