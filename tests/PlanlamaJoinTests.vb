@@ -61,8 +61,8 @@ Public Class PlanlamaJoinTests
         Dim anaForm = TalnoDex.Program.Baslat()
         Dim mainTab As TabControl = anaForm.GetType().GetProperty("MainTab", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(anaForm)
 
-        Dim sayfa = mainTab.TabPages.Cast(Of TabPage)().Last()
-        Assert.Same(Kontrol("TabPlanlama"), sayfa)
+        Dim sayfa As TabPage = Kontrol("TabPlanlama")
+        Assert.Contains(sayfa, mainTab.TabPages.Cast(Of TabPage)())
         Assert.Equal(4, sayfa.Controls.OfType(Of CustomPanel)().Count())
         Assert.DoesNotContain(classplanlama.PanelPlanEnhEngel, sayfa.Controls.Cast(Of Control)())
 

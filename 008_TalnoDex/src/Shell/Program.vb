@@ -23,6 +23,7 @@ Public Module Program
         VarsayilanYaziTipiniYukle()
         anaForm.PlanlamaSekmesiniKur()
         anaForm.YeniBelge()
+        anaForm.EdsSekmesiniEkle()
         Return anaForm
     End Function
 
