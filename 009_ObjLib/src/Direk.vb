@@ -142,7 +142,7 @@ Public Class Direk
         Me._LineTypeScale = 1.0
         Me._LineWeight = lineweight1
         TextObj.TextStyle = ActiveDoc1.TextStyles.ActiveTextStyle
-        TipProjeNo = ActiveMainform1.TesisHesapContainer.aktifteklif.EnhTipProje
+        TipProjeNo = ActiveMainform1.TesisHesapContainer.aktifteklif.Type
         TipProje = ActiveMainform1.TesisHesapContainer.aktifteklif
         Type = myCzType.czDirekKutu
         regen()
@@ -556,7 +556,7 @@ Public Class Direk
                 ' A height marked as special by the user is kept instead of being read from the
                 ' project.
                 If SablonBoyuOzel = False Then
-                    SablonBoyu = TipProje.Get_ENH_Sablon_Boyu(Me)
+                    SablonBoyu = TipProje.GetSablonBoyu(Me)
                 Else
                     SablonBoyu = SablonBoyu
 

@@ -6,7 +6,7 @@ Imports ProjectText
 Namespace EnhProfil
 Partial Public Class EnhProfil
     
-    Private Shared Function CheckLicence() As Boolean
+    Public Shared Function CheckLicence() As Boolean
         CheckLicence = False
         Dim evalstat As Boolean = False
         Dim registerinitems As ArrayList

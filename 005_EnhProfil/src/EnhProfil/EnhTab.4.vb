@@ -100,7 +100,7 @@ Partial Public Class EnhTab
         MsgBox(TextResources.qE)
     End Sub
 
-    Private Sub RecalculateRoutes(v As Object, w As EventArgs)
+    Private Sub RecalculateRoutes(v As Object, w As EventArgs) Handles AgawHesabiToolStripMenuItem.Click
         ' The demo check comes before the wait cursor is set, so the cursor is never left waiting.
         If ActiveMainform1.dM Then
             DemoMessage()
@@ -175,7 +175,7 @@ Partial Public Class EnhTab
         MsgBox(msg, MsgBoxStyle.OkOnly, TextResources.lc)
     End Sub
 
-    Private Sub EditHeaderAndSyncProject(v As Object, w As EventArgs)
+    Private Sub EditHeaderAndSyncProject(v As Object, w As EventArgs) Handles ToolStripSettings.Click
         If Not ToolStripComboTipProje.Enabled Then
             MsgBox("TİP PROJE Seçilmelidir.")
             Exit Sub

@@ -59,7 +59,7 @@ Partial Public Class EnhTab
 
 #Region "Planlama İşlemleri"
 
-    Private Sub ResetFromPlanning(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub ResetFromPlanning(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripButtonDirekAl.Click
         ' The demo version stops here before any pole is deleted.
         If ObjLib.AppSession.ActiveMainform1.DemoSurum Then
             DemoMessage()
@@ -81,7 +81,7 @@ Partial Public Class EnhTab
         ObjLib.AppSession.ActiveDoc1.Refresh()
     End Sub
 
-    Private Sub SendToPlanning(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub SendToPlanning(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripGotur.Click
         ' Captured before selectAll and restored both after selecting and after the sends, so the
         ' view ends where it started.
         Dim viewport As ObjLib.ViewPortStructure = ObjLib.AppSession.ActiveDoc1.Gorunum.ActiveViewPort
@@ -100,7 +100,7 @@ Partial Public Class EnhTab
 
     End Sub
 
-    Private Sub DeleteDirections(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub DeleteDirections(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripSil.Click
         ' No is the default button, so pressing Enter keeps the poles.
         If MsgBox(language.evet_istiyor_musunuz, vbYesNo + vbDefaultButton2, language.onayla) = vbNo Then
             Exit Sub
@@ -119,7 +119,7 @@ Partial Public Class EnhTab
 
 
 #Region "Profil Düzenleme"
-    Private Sub ApplyScales(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub ApplyScales(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripYenile.Click
         If ObjLib.AppSession.ActiveMainform1.DemoSurum Then
             DemoMessage()
             Exit Sub
@@ -157,7 +157,7 @@ Partial Public Class EnhTab
     End Sub
 
 
-    Private Sub ShowTemplateReport(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub ShowTemplateReport(ByVal v As Object, ByVal w As System.EventArgs) Handles TnToolStripMenuItem.Click
         Try
             ' Reads the template curve of the pole at index 1.
             Dim direk1 = CType(ObjLib.AppSession.ActiveDoc1.ActiveProfil, ENH_profil).Direkler(1)
@@ -221,7 +221,7 @@ Partial Public Class EnhTab
     ''' Resets like ResetFromPlanning, but asks for confirmation instead of checking for the demo
     ''' version.
     ''' </summary>
-    Private Sub ConfirmResetFromPlanning(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub ConfirmResetFromPlanning(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripButton3.Click
         If MsgBox(language.evet_istiyor_musunuz, vbYesNo + vbDefaultButton2, language.onayla) = vbNo Then
             Exit Sub
         End If
@@ -242,7 +242,7 @@ Partial Public Class EnhTab
 #End Region
 
 #Region "Excel Çıktısı"
-    Private Sub ExportExcelList(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub ExportExcelList(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripExport.Click, DirekDagitimListesiToolStripMenuItem.Click
         If ObjLib.AppSession.ActiveDoc1.ActiveProfil IsNot Nothing Then
             ' The wait cursor covers the export, which may take a while.
             ObjLib.AppSession.ActiveMainform1.Cursor = System.Windows.Forms.Cursors.WaitCursor

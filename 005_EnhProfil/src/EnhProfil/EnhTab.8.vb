@@ -5,7 +5,7 @@ Namespace EnhProfil
 Partial Public Class EnhTab
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnDrawButtonClick(ByVal v As Object, ByVal w As EventArgs)
+    Private Sub OnDrawButtonClick(ByVal v As Object, ByVal w As EventArgs) Handles SehimCetveliToolStripMenuItem.Click
         Try
             Dim ENH As ENH_profil = AppSession.ActiveDoc1.Dr
             Dim list As New EnhMontajListesi
@@ -25,7 +25,7 @@ Partial Public Class EnhTab
         End Try
     End Sub
 
-    Private Sub OnComputeClick(ByVal v As Object, ByVal w As EventArgs)
+    Private Sub OnComputeClick(ByVal v As Object, ByVal w As EventArgs) Handles DirekKoordinatListesiToolStripMenuItem.Click
         Try
             Dim ENH As ENH_profil = AppSession.ActiveDoc1.Dr
             Drafting.ProfileDrawer.BuildPoleRows(ENH)
@@ -38,7 +38,7 @@ Partial Public Class EnhTab
     ''' Any exception from the clipboard or Excel steps is shown in a message box. The preview form
     ''' is still closed and the cursor restored afterwards, because the Catch does not rethrow.
     ''' </summary>
-    Private Sub OnExportClick(ByVal v As Object, ByVal w As EventArgs)
+    Private Sub OnExportClick(ByVal v As Object, ByVal w As EventArgs) Handles AmaxDfdsHesaplariToolStripMenuItem.Click
         AppSession.ActiveMainform1.Cursor = Cursors.WaitCursor
         Dim onizleme As New FormOnizleme
         onizleme.Show(AppSession.ActiveMainform1)
@@ -81,7 +81,7 @@ Partial Public Class EnhTab
         MsgBox(TextResources.Column_1_n12 & Environment.NewLine & TextResources.Column_2_n12 & Environment.NewLine & TextResources.Column_3_3_n12 & Environment.NewLine & TextResources.Column_4_n12 & Environment.NewLine, MsgBoxStyle.Question Or MsgBoxStyle.OkOnly, TextResources.Temel_tasarim_rapor_baslik)
     End Sub
 
-    Private Sub OnAutoAddClick(ByVal v As Object, ByVal w As EventArgs)
+    Private Sub OnAutoAddClick(ByVal v As Object, ByVal w As EventArgs) Handles OtomatikDirekYerlestirToolStripMenuItem.Click
         ' DefaultButton2 makes No the default, so pressing Enter leaves the drawing unchanged.
         Dim result As MsgBoxResult = MsgBox(TextResources.Raporueklensin, MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, TextResources.Raporueklensin_baslik)
         If result = MsgBoxResult.No Then

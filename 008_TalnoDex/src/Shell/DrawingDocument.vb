@@ -14,7 +14,7 @@ Public Class DrawingDocument
     Public Sayfalar As New KeyedTable(Of SayfaStructure)
     Private _seciliSayfa As SayfaStructure
     Public CizgiTipleri As New KeyedTable(Of CizgiTipi)
-    Public TextStyles As New KeyedTable(Of TextStylesInfo)
+    Public TextStyles As New TextStyleTable
     Public Blocks As New KeyedTable(Of Block)
     Public DimensionStyles As New KeyedTable(Of DimensionStyle)
     Public MultiLineStyles As New KeyedTable(Of MultilineStructure)

@@ -48,6 +48,13 @@ Public Class KeyedTable(Of T)
         Return ContainsKey(key)
     End Function
 
+    ''' <summary>The items, as the profile part (EnhProfil) reads a table's contents.</summary>
+    Public ReadOnly Property fP As List(Of T)
+        Get
+            Return Values.ToList()
+        End Get
+    End Property
+
     ''' <summary>Late-bound For Each (the Collection style) walks the items, not the pairs.</summary>
     Private Function ItemEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return Values.GetEnumerator()

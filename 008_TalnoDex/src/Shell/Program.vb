@@ -21,6 +21,7 @@ Public Module Program
         anaForm.View.BaglamiHazirla()
         VarsayilanYaziTipiniYukle()
         anaForm.YeniBelge()
+        anaForm.EnhOlustur()
         Return anaForm
     End Function
 
