@@ -87,7 +87,7 @@ Partial Public Class EnhTab
     ''' Has the EventHandler signature, so it can be attached to any control event to move keyboard
     ''' focus to the toolbar.
     ''' </summary>
-    Private Sub FocusToolstrip(sender As Object, e As EventArgs)
+    Private Sub FocusToolstrip(sender As Object, e As EventArgs) Handles TabENHProfile.Enter
         ToolstripEnh.Focus()
     End Sub
 End Class

@@ -96,7 +96,7 @@ Partial Public Class EnhTab
         ActiveDoc1.dT()
         ActiveDoc1.dt()
     End Sub
-    Private Sub ShowInfoMessage(v As Object, w As EventArgs)
+    Private Sub ShowInfoMessage(v As Object, w As EventArgs) Handles ToolStripLabel10.Click
         MsgBox(TextResources.qE)
     End Sub
 

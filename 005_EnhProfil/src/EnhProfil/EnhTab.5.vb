@@ -191,7 +191,7 @@ Partial Public Class EnhTab
         End Try
     End Sub
 
-    Private Sub CopyControlReport(ByVal v As Object, ByVal w As System.EventArgs)
+    Private Sub CopyControlReport(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripButton1.Click
         Try
             Dim raporu As String = ObjLib.AppSession.ActiveDoc1.ActiveProfil.Bazi_Profil_Kontrolleri_Yap
             ' Compares case-insensitively under Option Compare Text. The problem box appears only

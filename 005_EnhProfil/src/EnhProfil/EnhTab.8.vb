@@ -16,7 +16,7 @@ Partial Public Class EnhTab
         End Try
     End Sub
 
-    Private Sub OnProcessClick(ByVal v As Object, ByVal w As EventArgs)
+    Private Sub OnProcessClick(ByVal v As Object, ByVal w As EventArgs) Handles AkrToolStripMenuItem.Click
         Try
             Dim ENH As ENH_profil = AppSession.ActiveDoc1.Dr
             Drafting.ProfileDrawer.BuildDirectionRows(ENH)
@@ -77,7 +77,7 @@ Partial Public Class EnhTab
         AppSession.ActiveMainform1.Cursor = Cursors.Default
     End Sub
 
-    Private Sub OnShowInfoClick(ByVal v As Object, ByVal w As EventArgs)
+    Private Sub OnShowInfoClick(ByVal v As Object, ByVal w As EventArgs) Handles ToolStripLabel11.Click
         MsgBox(TextResources.Column_1_n12 & Environment.NewLine & TextResources.Column_2_n12 & Environment.NewLine & TextResources.Column_3_3_n12 & Environment.NewLine & TextResources.Column_4_n12 & Environment.NewLine, MsgBoxStyle.Question Or MsgBoxStyle.OkOnly, TextResources.Temel_tasarim_rapor_baslik)
     End Sub
 

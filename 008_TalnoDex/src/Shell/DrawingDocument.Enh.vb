@@ -96,6 +96,10 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
+    ''' <summary>How map points are marked (0: a dot) and the marker's size on screen (pixels).</summary>
+    Public NoktaTipi As Integer
+    Public NoktaBoyut As Double = 5
+
     ''' <summary>The obstacles (ground symbols) of the ENH project.</summary>
     Public MapEngelleri As New List(Of MapEngel)
     Public ReadOnly Property EngelListesi As List(Of MapEngel)

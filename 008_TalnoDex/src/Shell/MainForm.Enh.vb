@@ -165,6 +165,12 @@ Partial Public Class MainForm
             Return View
         End Get
     End Property
+    ''' <summary>The open document (the map point entity asks whether there is one).</summary>
+    Public ReadOnly Property ActiveDoc As DrawingDocument
+        Get
+            Return Document
+        End Get
+    End Property
     Public ReadOnly Property ActiveView As DrawingView
         Get
             Return View
@@ -202,8 +208,6 @@ Public Class EnhProfilAyarlari
     ''' <summary>The pole length (number) and pole type name chosen in the ribbon's length box.</summary>
     Public Qn As Object
     Public Nd As String
-    ''' <summary>The symbol being placed, when one is.</summary>
-    Public qc As Object
 
     ''' <summary>Whether poles are drawn ("True"), as the pole entity reads the setting.</summary>
     Public DirekGosterAyar As String = "True"

@@ -1,0 +1,255 @@
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Imports EnhProfil
+
+''' <summary>
+''' The overhead-line profile part as the main window runs it: a small line of four map points with
+''' elevations and four poles, read from an ENH project file, with the profile's ground line
+''' measured along it; then the ribbon's commands on it.
+''' </summary>
+Public Class EnhJoinTests
+
+    ''' <summary>Answers the part's message boxes (Yes or No) and keeps their texts.</summary>
+    Private Class MesajKapatici
+        Implements IDisposable
+        Public ReadOnly Metinler As New List(Of String)
+        Public Cevap As DialogResult = DialogResult.Yes
+        Private WithEvents Zaman As New Timer With {.Interval = 100}
+
+        Public Sub New()
+            Zaman.Start()
+        End Sub
+
+        Private Sub Zaman_Tick(sender As Object, e As EventArgs) Handles Zaman.Tick
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                Dim alan = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                If alan Is Nothing Then Continue For
+                Metinler.Add(CStr(alan.GetValue(f)))
+                f.DialogResult = Cevap
+                f.Close()
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Zaman.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function Oge(ByVal sekme As EnhTab, ByVal ad As String) As ToolStripItem
+        Return CType(sekme.GetType().GetProperty(ad, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase).GetValue(sekme), ToolStripItem)
+    End Function
+
+    ''' <summary>
+    ''' Shows the main window, as the commands' dialogs need an open window to return to. The ENH
+    ''' reader's route line has no points (its route string is not readable), and an empty
+    ''' polyline cannot be drawn, so it leaves the drawing first.
+    ''' </summary>
+    Private Shared Sub PencereyiAc(ByVal anaForm As TalnoDex.MainForm)
+        For Each lay As Layers In anaForm.Document.Layers.Values
+            lay.CollectionEntities.RemoveAll(Function(h) TypeOf GCHandle.FromIntPtr(h).Target Is PolyLineObj AndAlso CType(GCHandle.FromIntPtr(h).Target, PolyLineObj).Points.Length < 2)
+        Next
+        anaForm.Show()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function CizimdekiDirekler(ByVal doc As TalnoDex.DrawingDocument) As List(Of Direk)
+        Return doc.ITK.Select(Function(h) GCHandle.FromIntPtr(h).Target).OfType(Of Direk)().ToList()
+    End Function
+
+    ''' <summary>
+    ''' The small line: an ENH project file with four points (elevations 100, 104, 98 and 101 m, at 0,
+    ''' 80, 170 and 260 m along the line) and four 12 m poles on the conductor template
+    ''' "2_Swallow_100" (Swallow, region 2, average span 100 m), read by the part's reader; the
+    ''' profile's ground points are the file's points, measured by the profile's own code.
+    ''' </summary>
+    Private Shared Function KucukHat(ByVal anaForm As TalnoDex.MainForm, Optional ByVal direkSayisi As Integer = 4) As ENH_profil
+        Dim doc = anaForm.Document
+        ' The point entity takes the solid line type by name; a new drawing holds only CONTINUOUS.
+        doc.CizgiTipleri.Add(New CizgiTipi With {.name = "SOLID", .LineTypeScale = 1, .id = 2}, "SOLID")
+        Dim sifir As Layers = doc.Layers("0")
+        Dim sablon As New Enhsablon(0, New Vector(0, 0, 0), sifir, New AciColor(256), LineWeight.ByLayer, iletkentip.Swallow, 2, 100, 1, 1, 0) With {.Name = "2_Swallow_100"}
+        EnhProfil.EnhProfil.enhSablonCollection.Add(sablon, sablon.Name)
+        anaForm.SablonPaneli.SablonListesi.Yenile()
+        anaForm.SablonPaneli.SablonListesi.SelectedIndex = 0
+
+        Dim noktalar = {(0, 100), (80, 104), (170, 98), (260, 101)}
+        Dim xml As New Text.StringBuilder("<ENH><ProjeBilgileri><srid>0</srid><ProjeIDs>15</ProjeIDs><ProjeAdi>Deneme hatti</ProjeAdi></ProjeBilgileri><NoktaList>")
+        For i = 0 To noktalar.Length - 1
+            xml.AppendFormat("<Nokta><ProjeID>N{0}</ProjeID><ID>{0}</ID><Tag>Direk</Tag><nDD_MapX>{1}</nDD_MapX><nDD_MapY>4400000</nDD_MapY><nDD_Alt>{2}</nDD_Alt><Srid_kaynak>0</Srid_kaynak><Srid_hedef>0</Srid_hedef></Nokta>", i + 1, 500000 + noktalar(i).Item1, noktalar(i).Item2)
+        Next
+        xml.Append("</NoktaList>")
+        For i = 0 To direkSayisi - 1
+            xml.AppendFormat("<direkList><X>{0}</X><Y>20</Y><SablonAdi>2_Swallow_100</SablonAdi><DirekTip>12/500</DirekTip></direkList>", i * 60)
+        Next
+        xml.Append("</ENH>")
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "enh_kucuk_hat.xml")
+        IO.File.WriteAllText(dosya, xml.ToString())
+        anaForm.EnhIslem.setcadenhac(dosya)
+
+        ' The profile's constructor reads its line type scale through a hidden name, so the profile
+        ' is made empty and given what the constructor gives it.
+        Dim profil As New ENH_profil With {.Type = 46, .ID = Class1.GetGlID(), ._Layer = sifir, ._Color = New AciColor(256), ._LineTypeScale = 1, ._LineWeight = LineWeight.ByLayer, .ProjeBilgi = New ProjeBilgiTip}
+        profil.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(profil))
+        sifir.CollectionEntities.Add(profil.Handle)
+        doc.Dr = profil
+        profil.KotPtler = doc.MapNoktalari.Values.OrderBy(Function(m) m.ID).Select(Function(m) New KotPtStructure With {.utm = New Vector(m.NoktaEnt._x, m.NoktaEnt._y, 0), .z = m.NoktaEnt._z, .label = m.NoktaEnt.label, .Kotmapid = m.NoktaEnt.ID}).ToArray()
+        profil.KotNoktalariniUTMyeCevir()
+        Return profil
+    End Function
+
+    ''' <summary>
+    ''' ENH > open: the project's points (with their elevations) and poles come into the drawing, and
+    ''' the profile measures its ground points along the line from the lowest level rounded down.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhFile_LoadsPointsAndPoles_AndTheProfileMeasuresItsGroundLine()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim profil = KucukHat(anaForm)
+        Dim doc = anaForm.Document
+
+        Assert.Equal("Deneme hatti", doc.ProjeBilgileri.ProjeAdi)
+        Assert.Equal({100.0, 104.0, 98.0, 101.0}, doc.MapNoktalari.Values.OrderBy(Function(m) m.ID).Select(Function(m) m.NoktaEnt._z).ToArray())
+        Dim direkler = CizimdekiDirekler(doc)
+        Assert.Equal(4, direkler.Count)
+        Assert.All(direkler, Sub(d)
+                                 Assert.Equal(12.0, d.DirekBoyu)
+                                 Assert.Equal("2_Swallow_100", d.SablonEgrisi.Name)
+                             End Sub)
+        ' 10 * Int(98 / 10) - 10: the base level sits 10 m under the lowest level rounded down.
+        Assert.Equal(80.0, profil.TabiiZeminKotuBaslangic)
+        Assert.Equal(104.0, profil.TabiiZeminKotuMax)
+        Assert.Equal({0.0, 80.0, 170.0, 260.0}, profil.KotPtler.Select(Function(k) k.BastanMesafe).ToArray())
+        Assert.Equal({20.0, 24.0, 18.0, 21.0}, profil.KotPtler.Select(Function(k) k.Gercek_Coord.Y).ToArray())
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The Tn menu item: the template report window lists the conductor tensions of the template
+    ''' (state-change equation) for its nine states.
+    ''' </summary>
+    <Fact>
+    Public Sub TnMenu_ShowsTheTemplateTensionsInAWindow()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim profil = KucukHat(anaForm)
+        ' The profile orders its poles when it regenerates (the pass stops later, at the conductor
+        ' height the span drawing reads through a hidden name).
+        Try
+            profil.regen()
+        Catch ex As MissingMemberException
+        End Try
+        Dim sekme = EnhProfil.EnhProfil.ENHTabForm
+        Using New MesajKapatici
+            Oge(sekme, "TnToolStripMenuItem").PerformClick()
+        End Using
+        Dim rapor = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) f.Controls.OfType(Of TextBox)()).Single()
+        For Each deger In {"342.53 m", "516.45 m", "115.67 m", "87.48 m", "230.38 m", "182.63 m", "102.53 m", "61.15 m", "78.38 m"}
+            Assert.Contains(deger.Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), rapor.Text)
+        Next
+        rapor.FindForm().Close()
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>The delete button asks first; Yes removes every pole from the drawing, No keeps them.</summary>
+    <Fact>
+    Public Sub DeleteButton_RemovesThePolesOnlyWhenConfirmed()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        KucukHat(anaForm)
+        PencereyiAc(anaForm)
+        Dim sil = Oge(EnhProfil.EnhProfil.ENHTabForm, "ToolStripSil")
+        Using kapatici As New MesajKapatici With {.Cevap = DialogResult.No}
+            sil.PerformClick()
+            Assert.Single(kapatici.Metinler)
+        End Using
+        Assert.Equal(4, CizimdekiDirekler(anaForm.Document).Count)
+        Using New MesajKapatici With {.Cevap = DialogResult.Yes}
+            sil.PerformClick()
+        End Using
+        Assert.Empty(CizimdekiDirekler(anaForm.Document))
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Unregistered, the program is the demo: refresh (the scales the profile panel gives) stops at
+    ''' the demo message and leaves the profile's scale as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub DemoGate_StopsTheRefreshBeforeTheScalesChange()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim profil = KucukHat(anaForm)
+        PencereyiAc(anaForm)
+        Assert.True(anaForm.DemoSurum)
+        anaForm.ProfilPaneli.OlcekYatay = 2
+        Using kapatici As New MesajKapatici
+            Dim yenile = Oge(EnhProfil.EnhProfil.ENHTabForm, "ToolStripYenile")
+            yenile.PerformClick()
+            Assert.Single(kapatici.Metinler)
+            Assert.Contains(ProjectText.TextResources.lB, kapatici.Metinler(0))
+        End Using
+        Assert.Equal(1.0, profil.YatayOlcek)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>In the demo a profile keeps its first five poles; the others leave the drawing.</summary>
+    <Fact>
+    Public Sub DemoGate_ProfileKeepsFivePoles()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim profil = KucukHat(anaForm, 6)
+        ' The first pass collects the poles; the second keeps five. Each pass stops later, at the
+        ' conductor-height setting the span drawing reads through a hidden name.
+        For i = 1 To 2
+            Try
+                profil.regen()
+            Catch ex As MissingMemberException
+            End Try
+        Next
+        Assert.Equal(5, profil.Direkler.Count)
+        Assert.Equal(5, CizimdekiDirekler(anaForm.Document).Count)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Ice load per metre: a region coefficient times the square root of the conductor diameter,
+    ''' region 1 only above 600 m (or under the ice voltage case), region 2 and 3 heavier higher up.
+    ''' </summary>
+    <Fact>
+    Public Sub IceLoad_FollowsRegionAndAltitude()
+        Dim liste As New EnhMontajListesi
+        Dim iletken As New Enhsablon With {.D = 16}
+        Assert.Equal(0.0, liste.GetBuzYuku(iletken, 1, 2, 500))
+        Assert.Equal(0.8, liste.GetBuzYuku(iletken, 1, 2, 700), 9)
+        Assert.Equal(0.8, liste.GetBuzYuku(iletken, 1, 5, 100), 9)
+        Assert.Equal(0.8, liste.GetBuzYuku(iletken, 2, 2, 900), 9)
+        Assert.Equal(1.2, liste.GetBuzYuku(iletken, 2, 2, 901), 9)
+        Assert.Equal(2.0, liste.GetBuzYuku(iletken, 3, 2, 2000), 9)
+        Assert.Equal(4.8, liste.GetBuzYuku(iletken, 5, 2, 0), 9)
+        Assert.Equal(0.0, liste.GetBuzYuku(iletken, 6, 2, 0))
+    End Sub
+
+    ''' <summary>
+    ''' Wind load per metre: pressure coefficient by diameter band, 53 daN/m² at 20 m, times the
+    ''' diameter; spans of 200 m and more are reduced by 0.6 + 80 / span.
+    ''' </summary>
+    <Fact>
+    Public Sub WindLoad_ReducedForLongSpans()
+        Dim liste As New EnhMontajListesi
+        Assert.Equal(1.2 * 53 * 10 * 0.001, liste.GetRuzgarYuku(New Enhsablon With {.D = 10}, 2, 150), 9)
+        Assert.Equal(1.1 * 53 * 14 * 0.001, liste.GetRuzgarYuku(New Enhsablon With {.D = 14}, 2, 150), 9)
+        Assert.Equal(0.8 * 1.0 * 53 * 16 * 0.001, liste.GetRuzgarYuku(New Enhsablon With {.D = 16}, 2, 400), 9)
+    End Sub
+
+    ''' <summary>
+    ''' The stringing table solves x³ + a·x² − c = 0 for the catenary parameter x (the sag of a span
+    ''' being span² / 8x): the positive root in both the one-root and the three-root case.
+    ''' </summary>
+    <Fact>
+    Public Sub SagCubic_GivesThePositiveRoot()
+        Dim liste As New EnhMontajListesi
+        ' (x - 1000)(x² + ...) : x³ - 500·x² - 5·10⁸ = 0 has its one real root at x = 1000.
+        Dim x = liste.solveequation(-500, 0, -500000000.0, 0)
+        Assert.Equal(1000.0, x, 6)
+        Assert.Equal(1.25, 100 ^ 2 / (8 * x), 9)
+        ' x³ - 7x + 6 = (x - 1)(x - 2)(x + 3): three real roots, the first positive one is taken.
+        Assert.Equal(1.0, liste.solveequation(0, -7, 6, 0), 6)
+    End Sub
+
+End Class
