@@ -24,6 +24,7 @@ Public Module Program
         anaForm.PlanlamaSekmesiniKur()
         anaForm.YeniBelge()
         anaForm.EdsSekmesiniEkle()
+        anaForm.EnhOlustur()
         Return anaForm
     End Function
 
