@@ -73,9 +73,9 @@ Partial Public Class DxfMain
         _mainForm = myMainForm1
         Document = MyActivedoc1
         Dim flDurumCubugu As Boolean
-        Dim collev As Collection
+        Dim collev As Object
         Dim layerColorsL As Collection
-        Dim lTypeL As Collection
+        Dim lTypeL As Object
         Dim Dimsty As Dictionary(Of String, DimensionStyle)
         Dim TxtStyleL As Dictionary(Of String, TextStylesInfo)
         Dim layersdic1 As Dictionary(Of String, Layers)

@@ -4,7 +4,7 @@
 ''' Add(name, item), typed For Each over pairs) and as a VB Collection (Add(item, name), 1-based
 ''' Item(index), Contains/Contain(name), late-bound For Each over the items); this one table serves both.
 ''' </summary>
-Public Class KeyedTable(Of T)
+Partial Public Class KeyedTable(Of T)
     Inherits Dictionary(Of String, T)
     Implements IEnumerable
 
