@@ -250,7 +250,7 @@ Partial Public Class FontImport
         End Try
 
     End Sub
-    Private Sub ComboBoxHeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ComboBoxHeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBoxFontsize.KeyPress
         Dim sep As String = System.Convert.ToChar(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator).ToString
 
         If (e.KeyChar = sep) Then
@@ -792,7 +792,7 @@ Partial Public Class FontImport
         End Try
     End Sub
 
-    Private Sub PicturePreview_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PicturePreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PicturePreview.Click
         PicturePreview.Invalidate()
     End Sub
 

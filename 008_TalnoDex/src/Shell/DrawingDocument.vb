@@ -14,7 +14,6 @@ Public Class DrawingDocument
     Public Sayfalar As New KeyedTable(Of SayfaStructure)
     Private _seciliSayfa As SayfaStructure
     Public CizgiTipleri As New KeyedTable(Of CizgiTipi)
-    Public TextStyles As New KeyedTable(Of TextStylesInfo)
     Public Blocks As New KeyedTable(Of Block)
     Public DimensionStyles As New KeyedTable(Of DimensionStyle)
     Public MultiLineStyles As New KeyedTable(Of MultilineStructure)
@@ -287,7 +286,7 @@ Public Class DrawingDocument
     End Property
     Public ReadOnly Property GetTextStyleList As KeyedTable(Of TextStylesInfo)
         Get
-            Return TextStyles
+            Return _textStyles
         End Get
     End Property
     Public ReadOnly Property GetMultiLine_Style As KeyedTable(Of MultilineStructure)

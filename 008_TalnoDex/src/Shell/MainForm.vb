@@ -17,6 +17,7 @@ Public Class MainForm
     Public Sub New()
         InitializeComponent()
         DxfOlustur()
+        FontsOlustur()
         CizimPenceresi.Controls.Add(View)
         ' Docked before any handle exists, so the view's window (and its GL context) is made once,
         ' in its final place.
@@ -47,6 +48,7 @@ Public Class MainForm
         _doc = doc
         View.Document = doc
         Class1.DegerAta(doc, Me, View, doc.CizgiTipleri.Values.ToArray())
+        YaziStilleri.ObjeAta(doc)
         Text = "TalnoDex - " & If(doc.FileName = "", "Yeni", IO.Path.GetFileName(doc.FileName))
         View.Invalidate()
     End Sub
