@@ -60,6 +60,7 @@ Public Class DrawingDocument
         Dim ok As Block = DimArrows(DimentionModule.ok2)
         DimensionStyles.Add(StandardName, New DimensionStyle With {.name = StandardName, .LeaderArrow = ok, .DimArrow1 = ok, .DimArrow2 = ok, .TextStyle = TextStyles(StandardName)})
         SayfaEkle(ModelName)
+        DialogVarsayilanlari()
     End Sub
 
     ''' <summary>Adds a page with layer "0" and its four viewports and makes it the current page.</summary>

@@ -16,6 +16,7 @@ Public Class MainForm
 
     Public Sub New()
         InitializeComponent()
+        DialogsOlustur()
         CizimPenceresi.Controls.Add(View)
         ' Docked before any handle exists, so the view's window (and its GL context) is made once,
         ' in its final place.
