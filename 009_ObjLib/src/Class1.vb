@@ -135,7 +135,7 @@ Public Class Class1
     Private Const MainforminitialName As String = "MainforminitialName"
     Public Const DoubleCadGeneralString As String = "DoubleCadGeneralString"
     Public Const AngleDefaultText As String = "AngleDefaultText"
-    Public Const sepToRef As String = "sepToRef"
+    Public Const sepToRef As String = "|"
     ''' <summary>
     ''' Shared initialisers run once, before Class1 is first used. FontFamily throws
     ''' ArgumentException if MainformFontName is not installed, and the whole type then fails to

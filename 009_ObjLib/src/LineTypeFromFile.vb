@@ -51,7 +51,7 @@ Public Class LineTypeFromFile
 
         Dim FS As FileStream
         If IO.File.Exists(FileName) Then
-            If Microsoft.VisualBasic.Right(Microsoft.VisualBasic.LCase(FileName), 4) = "" Then
+            If Microsoft.VisualBasic.Right(Microsoft.VisualBasic.LCase(FileName), 4) = ".lin" Then
                 Dim objselectioncollection As New Collection
 
                 FS = New FileStream(FileName, FileMode.Open)
@@ -65,10 +65,10 @@ Public Class LineTypeFromFile
                 Do While sr.Peek >= 0
                     Line = sr.ReadLine
                     SEARCHname = Microsoft.VisualBasic.Left(Line, 1)
-                    If SEARCHname = "" Then
+                    If SEARCHname = "*" Then
                         Dim count As Integer = CizgiTipleri.Count
                         ReDim Preserve CizgiTipleri(count)
-                        Dim RLN() As String = Split(Line, "")
+                        Dim RLN() As String = Split(Line, ",")
                         tavx = New CizgiTipi
 
                         ' Drops the first character, the marker tested above, so a 7-character
@@ -80,7 +80,7 @@ Public Class LineTypeFromFile
                         ' added when the pattern line passes this test.
                         Line = sr.ReadLine
                         Dim TYPELINE As String = Microsoft.VisualBasic.Left(Line, 1)
-                        If TYPELINE = "" Then
+                        If TYPELINE = "A" Then
                             ' Skips the first two characters, so a 10-character line yields an
                             ' 8-character pattern.
                             Dim OZELTIP As String = Microsoft.VisualBasic.Right(Line, Microsoft.VisualBasic.Len(Line) - 2)

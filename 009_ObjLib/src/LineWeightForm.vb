@@ -58,8 +58,10 @@ Public Class LineWeightForm
 
         ' The returned string is ignored. The call is made so that the shared defaultWeight
         ' matches the document's current weight before any row is drawn.
+        ' A current weight with no width of its own (ByLayer, ByBlock, Default: index 0) leaves the
+        ' combo with no selection, the state getdefaultweight reads as index 2.
         Dim itm As Integer = getdefaultweightIndex() : GetdefaultWeightStr(itm)
-        ComboBox1.SelectedIndex = itm - 3
+        ComboBox1.SelectedIndex = Math.Max(itm - 3, -1)
 
 
         'load trackbar starts here

@@ -121,6 +121,17 @@ Public Class Layers
     ''' </summary>
     ''' <remarks></remarks>
     Public CollectionEntities As New List(Of IntPtr)
+    ''' <summary>The layer's entities under the names LineWeightForm and LineTypeForm walk them by.</summary>
+    Public ReadOnly Property Childrens As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    Public ReadOnly Property Entities As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
     ''' <summary>
     ''' Handle Numarası
     ''' </summary>

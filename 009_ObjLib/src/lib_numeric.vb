@@ -45,6 +45,12 @@ Public Structure DrawingProperties
     ''' CodePage is Nothing, not an empty string, until it is set.
     ''' </summary>
     Public CodePage As String
+    ''' <summary>The global line type scale, as LineTypeForm shows and sets it.</summary>
+    Public ReadOnly Property DrawingUnits As Double
+        Get
+            Return DrawingUnits_LTscale
+        End Get
+    End Property
 End Structure
 ''' <summary>
 ''' Triangles and EdgePoint are Nothing until assigned. Copying a Face copies only the array

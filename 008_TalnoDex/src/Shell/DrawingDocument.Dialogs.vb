@@ -29,4 +29,234 @@ Partial Public Class DrawingDocument
         Return MultiLineStyles
     End Function
 
+    ' ---- Layers (LayerForm, LayerOrder, the reference-layer reader) ----
+
+    ''' <summary>The document under the names LayerForm and MultiLineForm reach the current page through.</summary>
+    Public ReadOnly Property layout As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property mainviewport As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>The current page's id as text, the owner a layer records (LayerForm: mainviewport.Name).</summary>
+    Public ReadOnly Property Name As String
+        Get
+            Return CStr(_seciliSayfa.id)
+        End Get
+    End Property
+
+    ''' <summary>The current layer (LayerForm: layout.activeViewportDoc).</summary>
+    Public Property activeViewportDoc As Layers
+        Get
+            Return CurrentLayer
+        End Get
+        Set(ByVal value As Layers)
+            CurrentLayer = value
+        End Set
+    End Property
+
+    Public ReadOnly Property layersDoc As KeyedTable(Of Layers)
+        Get
+            Return Layers
+        End Get
+    End Property
+    Public ReadOnly Property LayerCollection As KeyedTable(Of Layers)
+        Get
+            Return Layers
+        End Get
+    End Property
+
+    ''' <summary>The current page's layers; LayerOrder sets them in a new order.</summary>
+    Public Property LAYER As Dictionary(Of String, Layers)
+        Get
+            Return Layers
+        End Get
+        Set(ByVal value As Dictionary(Of String, Layers))
+            If value IsNot Nothing Then _seciliSayfa.LayerCollection = value
+        End Set
+    End Property
+
+    ''' <summary>The last layer id given (a new layer takes the next).</summary>
+    Public Property GlID As Integer
+        Get
+            Return LayerNo
+        End Get
+        Set(ByVal value As Integer)
+            LayerNo = value
+        End Set
+    End Property
+
+    Public ReadOnly Property CizgiTipi As KeyedTable(Of CizgiTipi)
+        Get
+            Return CizgiTipleri
+        End Get
+    End Property
+
+    ''' <summary>The names of the changes made, newest last (the smallest history; issue 8 owns undo).</summary>
+    Public ReadOnly History As New List(Of String)
+
+    Public Sub EventAddToHistory(ByVal olay As String)
+        History.Add(olay)
+    End Sub
+
+    ''' <summary>Ends an edit in progress on the layer or entity and shows the result.</summary>
+    Public Sub EntityEditStop(ByVal katman As Object, ByVal ent As Object)
+        Redraw()
+    End Sub
+
+    Public Sub EntityValueChaged()
+        Redraw()
+    End Sub
+
+    Public Sub regenAllEntities(ByVal tumSayfalar As Boolean)
+        Regen()
+    End Sub
+
+    Public Sub UpdateAll(ByVal tumSayfalar As Boolean)
+        Regen()
+    End Sub
+
+    Public Sub ZoomExtends1()
+        ZoomExtents()
+    End Sub
+
+    ' ---- Line weights (LineWeightForm) ----
+
+    ''' <summary>The document under the name LineWeightForm reads the current line weight through.</summary>
+    Public ReadOnly Property CurrentLineWeightStyle As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+
+    Public Property LineWeight As LineWeight
+        Get
+            Return CurrentLineWeight
+        End Get
+        Set(ByVal value As LineWeight)
+            CurrentLineWeight = value
+        End Set
+    End Property
+
+    ''' <summary>Whether line weights are shown on screen.</summary>
+    Public _DisplayLwt As Boolean
+
+    ''' <summary>The default line weight in hundredths of a millimetre (the weight "Default" stands for).</summary>
+    Public DefaultLineWeight As Integer = 25
+
+    ''' <summary>
+    ''' Runs a command the dialogs send: a number is the new default line weight in hundredths of a
+    ''' millimetre (LineWeightForm), any other command ends the edit in progress (AttributeForm's escape).
+    ''' </summary>
+    Public Sub Execute(ByVal komut As Object)
+        If IsNumeric(komut) Then
+            DefaultLineWeight = CInt(komut)
+        Else
+            EntityEditStop(Nothing, Nothing)
+        End If
+    End Sub
+
+    ''' <summary>Redraws (the dialogs' draw(False)/Refresh after a change).</summary>
+    Public Sub draw(ByVal Optional tumu As Boolean = False)
+        Redraw()
+    End Sub
+
+    Public Sub Refresh()
+        Redraw()
+    End Sub
+
+    ' ---- Line types (LineTypeForm, LineTypeFromFile) ----
+
+    Public ReadOnly Property GetLineTypes As KeyedTable(Of CizgiTipi)
+        Get
+            Return CizgiTipleri
+        End Get
+    End Property
+
+    ''' <summary>The current line type and weight, as LineTypeForm reads and sets them (MainLayer).</summary>
+    Public ReadOnly Property MainLayer As GuncelCizgi
+        Get
+            Return New GuncelCizgi(Me)
+        End Get
+    End Property
+    Public ReadOnly Property GetLayers As IEnumerable(Of Layers)
+        Get
+            Return Layers.Values
+        End Get
+    End Property
+
+    Public Class GuncelCizgi
+        Public ReadOnly Parent As DrawingDocument
+
+        Public Sub New(ByVal doc As DrawingDocument)
+            Parent = doc
+        End Sub
+
+        ''' <summary>
+        ''' The current line type. LineTypeForm sets a line type, or for the list's first three entries
+        ''' their position as -1, 0 or 1, which stands for that entry.
+        ''' </summary>
+        Public Property LineType As Object
+            Get
+                Return Parent.CurrentLinetype
+            End Get
+            Set(ByVal value As Object)
+                If TypeOf value Is CizgiTipi Then
+                    Parent.CurrentLinetype = value
+                ElseIf CInt(value) + 2 <= Parent.CizgiTipleri.Count Then
+                    Parent.CurrentLinetype = Parent.CizgiTipleri(CInt(value) + 2)
+                End If
+            End Set
+        End Property
+
+        Public ReadOnly Property linewidth As LineWeight
+            Get
+                Return Parent.CurrentLineWeight
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>The drawing's settings (units, line type scale) under LineTypeForm's name.</summary>
+    Public Property fileOptions As DrawingProperties
+        Get
+            Return Properties
+        End Get
+        Set(ByVal value As DrawingProperties)
+            Properties = value
+        End Set
+    End Property
+
+    Public Property MyHeaderVariables As MyHeaderVariables
+        Get
+            Return HeaderVariables
+        End Get
+        Set(ByVal value As MyHeaderVariables)
+            HeaderVariables = value
+        End Set
+    End Property
+
+    Private _sonCizgiTipiNo As Integer
+
+    ''' <summary>The last line type id given; ids of 10000 mark types loaded from a file and not yet numbered.</summary>
+    Public Property LtypeCnt As Integer
+        Get
+            For Each ct As CizgiTipi In CizgiTipleri.Values
+                If ct.id <> 10000 Then _sonCizgiTipiNo = Math.Max(_sonCizgiTipiNo, ct.id)
+            Next
+            Return _sonCizgiTipiNo
+        End Get
+        Set(ByVal value As Integer)
+            _sonCizgiTipiNo = value
+        End Set
+    End Property
+
+    Public Sub upd(ByVal tumSayfalar As Boolean)
+        Regen()
+    End Sub
+
 End Class

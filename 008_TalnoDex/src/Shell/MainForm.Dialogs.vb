@@ -472,4 +472,22 @@ Partial Class MainForm
         _doc.ZoomExtents()
     End Sub
 
+    ' ---- Members the dialogs call on the main window ----
+
+    ''' <summary>The row of the property bar being edited (-1: none; LineWeightForm).</summary>
+    Public EditItemIndex As Integer = -1
+
+    ''' <summary>
+    ''' Sets the current properties the property bar shows: kind 2 is the line weight (the one value
+    ''' LineWeightForm sends); the others are left as they are when Nothing.
+    ''' </summary>
+    Public Sub getsetEditItemvalues(ByVal satir As Integer, ByVal tur As Integer, ByVal katman As Object, ByVal renk As Object, ByVal kalinlik As Object, ByVal cizgiTipi As Object)
+        If tur = 2 AndAlso kalinlik IsNot Nothing Then _doc.CurrentLineWeight = CType(kalinlik, LineWeight)
+    End Sub
+
+    ''' <summary>Redraws the drawing view.</summary>
+    Public Sub Cizdir()
+        View.Invalidate()
+    End Sub
+
 End Class

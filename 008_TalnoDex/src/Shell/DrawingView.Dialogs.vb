@@ -1,0 +1,11 @@
+''' <summary>The view members that ObjLib's dialogs call.</summary>
+Partial Public Class DrawingView
+
+    ''' <summary>The layers the view shows (LineWeightForm walks their entities).</summary>
+    Public ReadOnly Property BHsLayers As IEnumerable(Of Layers)
+        Get
+            Return Document.Layers.Values
+        End Get
+    End Property
+
+End Class

@@ -1,0 +1,13 @@
+''' <summary>The table members that ObjLib's dialogs call (LayerForm, the reference-layer reader).</summary>
+Partial Public Class KeyedTable(Of T)
+
+    ''' <summary>Adds the item under the name, or puts it in place of the one standing there.</summary>
+    Public Sub AddEditTable(ByVal key As String, ByVal item As T)
+        Me(key) = item
+    End Sub
+
+    Public Function containsLayer(ByVal key As String) As Boolean
+        Return ContainsKey(key)
+    End Function
+
+End Class
