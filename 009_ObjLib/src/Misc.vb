@@ -121,7 +121,7 @@ Public Class Layers
     ''' </summary>
     ''' <remarks></remarks>
     Public CollectionEntities As New List(Of IntPtr)
-    ''' <summary>The layer's entities under the names LineWeightForm and LineTypeForm walk them by.</summary>
+    ''' <summary>The layer's entities under the names LineWeightForm, LineTypeForm, DimentionOption and MultiLineForm walk them by.</summary>
     Public ReadOnly Property Childrens As List(Of IntPtr)
         Get
             Return CollectionEntities
@@ -130,6 +130,28 @@ Public Class Layers
     Public ReadOnly Property Entities As List(Of IntPtr)
         Get
             Return CollectionEntities
+        End Get
+    End Property
+    Public ReadOnly Property HandlersList As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    ''' <summary>IsVisible under the name DimentionOption reads.</summary>
+    Public ReadOnly Property Visible As Boolean
+        Get
+            Return IsVisible
+        End Get
+    End Property
+    Public ReadOnly Property Items As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    ''' <summary>isFrozen under the name MultiLineForm reads.</summary>
+    Public ReadOnly Property Frozen As Boolean
+        Get
+            Return isFrozen
         End Get
     End Property
     ''' <summary>

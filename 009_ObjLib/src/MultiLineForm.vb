@@ -4,7 +4,8 @@ Public Class MultiLineForm
     Private Const SLnLineByBlock As String = "BYBLOCK"
     ' Text constants whose value is not in the repository hold their own name.
     Private Const SLnLineNone As String = "SLnLineNone"
-    Private Const DefaultLayerName As String = "DefaultLayerName"
+    ' The layer every drawing has, whose colour a by-layer element shows.
+    Private Const DefaultLayerName As String = "0"
     ''' <summary>
     ''' While False, ComboBox1_SelectedIndexChanged writes nothing back. Getitem clears it while
     ''' loading a style's justification into ComboBox1.

@@ -259,4 +259,122 @@ Partial Public Class DrawingDocument
         Regen()
     End Sub
 
+    ' ---- Dimension styles (DimentionOption) ----
+
+    Private _olcuStilleri As New KeyedTable(Of DimensionStyle)
+
+    ''' <summary>
+    ''' The dimension styles (a KeyedTable). DimentionOption hands back a rebuilt dictionary: its entries
+    ''' are taken over, in its order.
+    ''' </summary>
+    Public Property DimensionStyles As Dictionary(Of String, DimensionStyle)
+        Get
+            Return _olcuStilleri
+        End Get
+        Set(ByVal value As Dictionary(Of String, DimensionStyle))
+            Dim tablo = TryCast(value, KeyedTable(Of DimensionStyle))
+            If tablo Is Nothing Then
+                tablo = New KeyedTable(Of DimensionStyle)
+                For Each kv In value
+                    tablo.Add(kv.Key, kv.Value)
+                Next
+            End If
+            _olcuStilleri = tablo
+        End Set
+    End Property
+
+    ''' <summary>The current dimension style (its name is CurrentDimensionStyleName).</summary>
+    Public Property CurrentDimStyle As DimensionStyle
+        Get
+            Return _olcuStilleri(CurrentDimensionStyleName)
+        End Get
+        Set(ByVal value As DimensionStyle)
+            CurrentDimensionStyleName = value.name
+        End Set
+    End Property
+
+    Public ReadOnly Property TextStyleDb As KeyedTable(Of TextStylesInfo)
+        Get
+            Return TextStyles
+        End Get
+    End Property
+
+    ''' <summary>The attribute definitions (DimentionOption: Attributes(name).Invisible).</summary>
+    Public ReadOnly Property Attributes As KeyedTable(Of AttributeStructure)
+        Get
+            Return Attributs
+        End Get
+    End Property
+
+    ''' <summary>Whether a block's attribute text of that name is drawn: it is when the attribute is defined.</summary>
+    Public Function DrawAttribs(ByVal ad As String) As Boolean
+        Return Attributs.ContainsKey(ad)
+    End Function
+
+    ''' <summary>The document under the name DimentionOption reaches the layers through (CollectionManager.LayersCollectionInfo).</summary>
+    Public ReadOnly Property CollectionManager As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property LayersCollectionInfo As KeyedTable(Of Layers)
+        Get
+            Return Layers
+        End Get
+    End Property
+
+    ''' <summary>While True, the view may skip detail when it redraws.</summary>
+    Public DrawFast As Boolean
+
+    ''' <summary>Whether the document has changes not yet saved.</summary>
+    Public Modified As Boolean
+
+    Public Sub ModifiedDoc(ByVal deger As Boolean)
+        Modified = deger
+    End Sub
+
+    ''' <summary>Rebuilds the entities after a style change, so dimensions show their style's new values.</summary>
+    Public Sub CVKI()
+        Regen()
+    End Sub
+
+    ' ---- Multiline styles (MultiLineForm) ----
+
+    ''' <summary>The document under the name MultiLineForm reaches the current page's view through.</summary>
+    Public ReadOnly Property ActiveLayOut As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>The current page as MultiLineForm reads it: its layers by name and as a list (ActiveLayOut.ActiveViewPort).</summary>
+    Public ReadOnly Property ActiveViewPort As SayfaGorunumu
+        Get
+            Return New SayfaGorunumu(Me)
+        End Get
+    End Property
+
+    Public Class SayfaGorunumu
+        Private ReadOnly doc As DrawingDocument
+
+        Public Sub New(ByVal doc As DrawingDocument)
+            Me.doc = doc
+        End Sub
+
+        Public Function GetLayer(ByVal ad As String) As Layers
+            Return doc.Layers(ad)
+        End Function
+
+        ''' <summary>The page's layers (each with its entities).</summary>
+        Public ReadOnly Property Entities As IEnumerable(Of Layers)
+            Get
+                Return doc.Layers.Values
+            End Get
+        End Property
+    End Class
+
+    Public Sub Redraw(ByVal tumu As Boolean)
+        Redraw()
+    End Sub
+
 End Class

@@ -16,7 +16,6 @@ Public Class DrawingDocument
     Public CizgiTipleri As New KeyedTable(Of CizgiTipi)
     Public TextStyles As New KeyedTable(Of TextStylesInfo)
     Public Blocks As New KeyedTable(Of Block)
-    Public DimensionStyles As New KeyedTable(Of DimensionStyle)
     Public MultiLineStyles As New KeyedTable(Of MultilineStructure)
     Public InstalledImages As New KeyedTable(Of InstalledImageStructure)
     Public Attributs As New KeyedTable(Of AttributeStructure)
