@@ -377,4 +377,45 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
+    ' ---- Point style (PointStylesForm; PointEnt draws with NoktaTipi and NoktaBoyut) ----
+
+    ''' <summary>The point style: 0 dot, 1 nothing, 2 plus, 3 cross, 4 tick, then the circled and boxed forms.</summary>
+    Public idxPtCurStyle As Integer
+    ''' <summary>The point size as typed; 0 in bPtSizeAbs means relative to the screen, 1 absolute.</summary>
+    Public PtCurSize As Double = 5
+    Public bPtSizeAbs As Integer
+    ''' <summary>The point size the markers are drawn with.</summary>
+    Public PtSizeRel As Double = 5
+
+    Public Property NoktaTipi As Integer
+        Get
+            Return idxPtCurStyle
+        End Get
+        Set(ByVal value As Integer)
+            idxPtCurStyle = value
+        End Set
+    End Property
+    Public ReadOnly Property NoktaBoyut As Double
+        Get
+            Return PtSizeRel
+        End Get
+    End Property
+
+    ''' <summary>The view, whose drawing surface (Page) gives the screen size a relative point size refers to.</summary>
+    Public ReadOnly Property Cv As DrawingView
+        Get
+            Return View
+        End Get
+    End Property
+
+    Public Sub DrawPLAY(ByVal tumu As Boolean)
+        Regen()
+    End Sub
+    Public Sub RedrawDrawing()
+        Redraw()
+    End Sub
+    Public Sub ResetBuffers()
+        Redraw()
+    End Sub
+
 End Class

@@ -8,4 +8,11 @@ Partial Public Class DrawingView
         End Get
     End Property
 
+    ''' <summary>The drawing surface (PointStylesForm: Cv.Page.Size).</summary>
+    Public ReadOnly Property Page As DrawingView
+        Get
+            Return Me
+        End Get
+    End Property
+
 End Class
