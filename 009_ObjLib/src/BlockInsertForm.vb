@@ -40,7 +40,7 @@ Public Class BlockInsertForm
         ' Rebuilds the icons when there are none, or when placed blocks outnumber images by more
         ' than 4. For example, 10 placed and 5 images gives 6 > 5 and rebuilds, while 9 placed and
         ' 5 images gives 5 > 5 and does not.
-        If ActiveDoc1.Blocks.Images.Count = 0 Or ActiveDoc1.PlacedBlocks.Count - 4 > ActiveDoc1.Blocks.Images.Count Then
+        If ActiveDoc1.BlockImageList.Images.Count = 0 Or ActiveDoc1.PlacedBlocks.Count - 4 > ActiveDoc1.BlockImageList.Images.Count Then
             BlockImageUpdate(ListViewBlocks)
         End If
         BlockListUpdate()
@@ -49,12 +49,12 @@ Public Class BlockInsertForm
 
     Public Sub BlockListUpdate()
 
-        If ActiveDoc1.Blocks.Images.Count = 0 Or ActiveDoc1.PlacedBlocks.Count - 4 > ActiveDoc1.Blocks.Images.Count Then
+        If ActiveDoc1.BlockImageList.Images.Count = 0 Or ActiveDoc1.PlacedBlocks.Count - 4 > ActiveDoc1.BlockImageList.Images.Count Then
             BlockImageUpdate(ListViewBlocks)
         End If
 
         ListViewBlocks.Items.Clear()
-        ListViewBlocks.LargeImageList = ActiveDoc1.Blocks
+        ListViewBlocks.LargeImageList = ActiveDoc1.BlockImageList
 
         Dim pos As Integer = 0
 

@@ -121,13 +121,18 @@ Public Class Layers
     ''' </summary>
     ''' <remarks></remarks>
     Public CollectionEntities As New List(Of IntPtr)
-    ''' <summary>The layer's entities under the names LineWeightForm, LineTypeForm, DimentionOption and MultiLineForm walk them by.</summary>
+    ''' <summary>The layer's entities under the names the dialogs walk them by (LineWeightForm, LineTypeForm, DimentionOption, MultiLineForm, BlockEditTabForm).</summary>
     Public ReadOnly Property Childrens As List(Of IntPtr)
         Get
             Return CollectionEntities
         End Get
     End Property
     Public ReadOnly Property Entities As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    Public ReadOnly Property EntTable As List(Of IntPtr)
         Get
             Return CollectionEntities
         End Get

@@ -418,4 +418,233 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
+    ' ---- Blocks (BlockDefinition, BlockInsertForm, BlocksManager, BlockEditTabForm, AttributeForm) ----
+
+    ''' <summary>The block thumbnails by block name (Class1.BlockImageUpdate draws them; BlockInsertForm and Semboller list them).</summary>
+    Public ReadOnly BlockImageList As New ImageList With {.ImageSize = New Size(48, 48), .ColorDepth = ColorDepth.Depth24Bit}
+
+    ''' <summary>The document under the name BlockImageUpdate reaches the thumbnail list through (CurrentViewPort.MyDisplayScreen).</summary>
+    Public ReadOnly Property CurrentViewPort As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property MyDisplayScreen As BlokResimleri
+        Get
+            Return New BlokResimleri(BlockImageList)
+        End Get
+    End Property
+
+    ''' <summary>Where BlockImageUpdate puts the thumbnails: their size, and each block's image under its name.</summary>
+    Public Class BlokResimleri
+        Private ReadOnly liste As ImageList
+        Public GroupImageBlocks As Boolean
+
+        Public Sub New(ByVal liste As ImageList)
+            Me.liste = liste
+        End Sub
+
+        Public Property Size As Size
+            Get
+                Return liste.ImageSize
+            End Get
+            Set(ByVal value As Size)
+                liste.ImageSize = value
+            End Set
+        End Property
+
+        Public Sub currentImageBlocks(ByVal ad As String, ByVal resim As Bitmap)
+            If liste.Images.ContainsKey(ad) Then liste.Images.RemoveByKey(ad)
+            liste.Images.Add(ad, resim)
+        End Sub
+    End Class
+
+    Public ReadOnly Property PlacedBlocks As KeyedTable(Of Block)
+        Get
+            Return Blocks
+        End Get
+    End Property
+    Public ReadOnly Property BlockTable As KeyedTable(Of Block)
+        Get
+            Return Blocks
+        End Get
+    End Property
+
+    ''' <summary>The scale the next insert takes (0: the block's own).</summary>
+    Public InsertScale As Double
+    ''' <summary>The block BlockDefinition's pick point works on, while a picked base point is awaited.</summary>
+    Public entity_NotBlock_Temp As Boolean
+    Public entity_NotBlock_Name_Temp As String = ""
+    ''' <summary>The mode a dialog asked for (a DrawType: block, block pick point ...).</summary>
+    Public Toggle As DrawType
+
+    Public Sub setToggle(ByVal mod1 As DrawType)
+        Toggle = mod1
+    End Sub
+
+    ''' <summary>The change records by number (BlockDefinition drops those of entities it moves into a block).</summary>
+    Public ReadOnly EventList As New Dictionary(Of String, EventItem)
+
+    ''' <summary>
+    ''' After BlockDefinition made the block: with "convert to block" (RetainMode 1) the selected
+    ''' entities, now in the block, are replaced by an insert of it at the base point.
+    ''' </summary>
+    Public Sub Block(ByVal taban As Vector)
+        If BlockDefinition.RetainMode <> 1 OrElse Not Blocks.ContainsKey(BlockInsertForm.BlockName) Then Return
+        OV.Add()
+        Dim bi As New BlockInsert(taban, New Vector(1, 1, 1), New Vector(0, 0, 0), BlockInsertForm.BlockName, GetGlID(), CurrentLayer, New AciColor(256), CurrentLinetype, CurrentLineWeight)
+        Entities.Add(bi, Nothing, Nothing, UndoRedoEvent.Yeni, Nothing)
+        bi.regen()
+        Redraw()
+    End Sub
+
+    Public Sub DrawRefresh()
+        Redraw()
+    End Sub
+
+    ''' <summary>How many inserts of the block the drawing holds (a block in use is not deleted).</summary>
+    Public Function isignored(ByVal ad As String) As Integer
+        Dim n As Integer = 0
+        For Each sayfa As SayfaStructure In Sayfalar.Values
+            For Each lay As Layers In sayfa.LayerCollection.Values
+                For Each h As IntPtr In lay.CollectionEntities
+                    Dim bi = TryCast(GCHandle.FromIntPtr(h).Target, BlockInsert)
+                    If bi IsNot Nothing AndAlso String.Equals(bi.BlockName, ad, StringComparison.OrdinalIgnoreCase) Then n += 1
+                Next
+            Next
+        Next
+        Return n
+    End Function
+
+    ' The insert form's preview state (BlockInsertForm).
+    Public Get_From_Editor As Boolean
+    Public SelectedBlock As Integer
+
+    Public Sub GetFromEditor()
+        Redraw()
+    End Sub
+    Public Sub RestoreFromEditor()
+        Redraw()
+    End Sub
+    Public Sub CloseEditor()
+        Redraw()
+    End Sub
+
+    ''' <summary>Shows a command's text in the status bar (the command line's echo).</summary>
+    Public Sub commandinput1(ByVal metin As String)
+        UserText(metin)
+    End Sub
+
+    ' The block editor: BlocksManager opens it on a block (its entities on a page of their own, the
+    ' block's base point marked), the Block tab's close button ends it (BlockEditTabForm).
+    Public BlockEditorBlockName As String = ""
+    Public BlockEditEnabled As Boolean
+    Public BlockEditorOriginalDefaultBlockName As Vector
+    Private blokOncekiSayfa As SayfaStructure
+    Public Const BlokEditorSayfasi As String = "*BlockEditor"
+
+    ''' <summary>The document's settings under the name the block editor reads them (Options.DefaultBlock).</summary>
+    Public ReadOnly Property Options As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    ''' <summary>The block the block editor works on.</summary>
+    Public ReadOnly Property DefaultBlock As Block
+        Get
+            Return Blocks(BlockEditorBlockName)
+        End Get
+    End Property
+    Public ReadOnly Property BlockEdit As String
+        Get
+            Return BlockEditorBlockName
+        End Get
+    End Property
+    Public ReadOnly Property LayerTable As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>Opens the block editor: a page whose layer shows the block's own entities, and the Block tab.</summary>
+    Public Sub GenerateBlockEditor(ByVal yeni As Boolean)
+        blokOncekiSayfa = SeciliSayfa
+        If Sayfalar.ContainsKey(BlokEditorSayfasi) Then Sayfalar.Remove(BlokEditorSayfasi)
+        Dim sayfa = SayfaEkle(BlokEditorSayfasi)
+        sayfa.LayerCollection("0").CollectionEntities.AddRange(DefaultBlock.Objects)
+        Class1.BlockEditTabPageEkle(CType(Class1.ActiveMainform1, MainForm).MainTab)
+        ZoomExtents()
+    End Sub
+
+    ''' <summary>Marks the block's base point on the editor page with a small cross (not part of the block).</summary>
+    Public Sub AddBlockEditSymbol()
+        Dim d As Double = Math.Max(1, Math.Max(DefaultBlock.BBoxGen.X, DefaultBlock.BBoxGen.Y)) / 20
+        Dim sifir As Layers = Layers("0")
+        Dim l1 As New Line(New Vector(-d, 0), New Vector(d, 0), 0, GetGlID(), sifir, New AciColor(1), CurrentLinetype)
+        Dim l2 As New Line(New Vector(0, -d), New Vector(0, d), 0, GetGlID(), sifir, New AciColor(1), CurrentLinetype)
+        l1.regen()
+        l2.regen()
+    End Sub
+
+    ''' <summary>Redraws; "BlockEditClose1" (the Block tab's close button) also ends the block editor.</summary>
+    Public Sub Redraw(ByVal neden As String)
+        If neden = "BlockEditClose1" AndAlso BlockEditEnabled Then
+            BlockEditEnabled = False
+            Sayfalar.Remove(BlokEditorSayfasi)
+            SeciliSayfa = blokOncekiSayfa
+            DefaultBlock.Origin = BlockEditorOriginalDefaultBlockName
+            Dim ana = CType(Class1.ActiveMainform1, MainForm)
+            For Each pg As TabPage In ana.MainTab.TabPages
+                If pg.Name = "TabBlockEdit" Then
+                    ana.MainTab.TabPages.Remove(pg)
+                    Exit For
+                End If
+            Next
+            Regen()
+        End If
+        Redraw()
+    End Sub
+
+    ' ---- Attribute definitions (AttributeForm) ----
+
+    Public ReadOnly Property Objects As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property AttributeDefinitions As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    ''' <summary>The text styles an attribute can take.</summary>
+    Public ReadOnly Property AttributeBlocks As IEnumerable(Of TextStylesInfo)
+        Get
+            Return TextStyles.Values
+        End Get
+    End Property
+    Public Function GetTextStyle(ByVal ad As String) As TextStylesInfo
+        Return TextStyles(ad)
+    End Function
+    Public Function AttributeDefinitionExists(ByVal ad As String) As Boolean
+        Return Attributs.ContainsKey(ad)
+    End Function
+    Public Function GetAttributeDefinition(ByVal ad As String) As AttributeStructure
+        Return Attributs(ad)
+    End Function
+    ''' <summary>Puts the definition under its (possibly new) name.</summary>
+    Public Sub UpdateAttributeDefinition(ByVal eskiAd As String, ByVal tanim As AttributeStructure, ByVal yeniAd As String)
+        Attributs.Remove(eskiAd)
+        Attributs(yeniAd) = tanim
+    End Sub
+    Public Sub RegenerateModel(ByVal tumu As Boolean)
+        Regen()
+    End Sub
+    Public Sub UpdateDrawing()
+        Redraw()
+    End Sub
+    Public Sub UpdateCurrentView()
+        Redraw()
+    End Sub
+
 End Class

@@ -10,4 +10,14 @@ Partial Public Class KeyedTable(Of T)
         Return ContainsKey(key)
     End Function
 
+    ''' <summary>Whether an item stands under the name (BlockDefinition).</summary>
+    Public Function OneNameExist(ByVal key As String) As Boolean
+        Return ContainsKey(key)
+    End Function
+
+    ''' <summary>The item of that name (FontEdit: TextStyles.TextStyle(name)).</summary>
+    Public Function TextStyle(ByVal key As String) As T
+        Return Me(key)
+    End Function
+
 End Class
