@@ -647,4 +647,93 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
+    ' ---- Symbol palette (Semboller) ----
+
+    Public Sub SetFocusToDrawing()
+        View.Focus()
+    End Sub
+
+    ''' <summary>Inserts BlockInsertForm's block at the point picked next (a symbol clicked in the palette).</summary>
+    Public Sub EftInsertBlock()
+        InsertPoint()
+    End Sub
+
+    ' ---- Hatch (the hatch tab, Class1.HatchSecimisle) ----
+
+    ''' <summary>Whether the hatch tab lists raster pictures (True) or line patterns (False).</summary>
+    Public IsPattern As Boolean
+    ''' <summary>The current hatch: its pattern, angle and scale, and whether it is a raster picture.</summary>
+    Public PatternName As String = "SOLID"
+    Public HatchAngle As Double
+    Public HatchScale As Double = 1
+    Public RasterImage As Boolean
+    ''' <summary>How many boundaries the hatch being built has picked.</summary>
+    Public AllContoursSelected As Integer
+
+    Public Property CurrentHatchPaternType As String
+        Get
+            Return PatternName
+        End Get
+        Set(ByVal value As String)
+            PatternName = value
+        End Set
+    End Property
+    Public Property CurrentHatchAngle As Double
+        Get
+            Return HatchAngle
+        End Get
+        Set(ByVal value As Double)
+            HatchAngle = value
+        End Set
+    End Property
+    Public Property CurrentHatchScale As Double
+        Get
+            Return HatchScale
+        End Get
+        Set(ByVal value As Double)
+            HatchScale = value
+        End Set
+    End Property
+
+    ''' <summary>A message from a tab to the document: taken as a command name.</summary>
+    Public Sub SendMessage(ByVal mesaj As String)
+        cmd(mesaj)
+    End Sub
+
+    ' ---- Array (the array tab) ----
+
+    ''' <summary>The working plane the array tab names when it closes.</summary>
+    Public CalismaDuzlemi As String = ""
+
+    Public Sub CalismaDizlemi(ByVal ad As String)
+        CalismaDuzlemi = ad
+    End Sub
+    Public Sub zoom_all(ByVal hizli As Boolean)
+        ZoomExtents()
+    End Sub
+    Public Sub zoom_all_fast2(ByVal hizli As Boolean)
+        ZoomExtents()
+    End Sub
+    Public ReadOnly Property MainView As DrawingView
+        Get
+            Return View
+        End Get
+    End Property
+
+    ' ---- Images (ImageForm) ----
+
+    Public ReadOnly Property Images As KeyedTable(Of InstalledImageStructure)
+        Get
+            Return InstalledImages
+        End Get
+    End Property
+
+    ''' <summary>The picture mode the image form asks for next (the image is placed in it).</summary>
+    Public ActiveFileType As String = ""
+
+    Public Sub changeActiveFileType(ByVal tur As String)
+        ActiveFileType = tur
+        cmd(tur)
+    End Sub
+
 End Class

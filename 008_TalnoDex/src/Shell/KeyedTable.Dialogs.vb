@@ -20,4 +20,19 @@ Partial Public Class KeyedTable(Of T)
         Return Me(key)
     End Function
 
+    ''' <summary>Adds or removes an entry (ImageForm's image table).</summary>
+    Public Sub addImage(ByVal item As T, ByVal key As String)
+        Add(key, item)
+    End Sub
+    Public Sub deleteImage(ByVal key As String)
+        Remove(key)
+    End Sub
+
+    ''' <summary>The items (ImageForm walks the pages through Sayfalar.CK).</summary>
+    Public ReadOnly Property CK As ValueCollection
+        Get
+            Return Values
+        End Get
+    End Property
+
 End Class

@@ -387,6 +387,7 @@ Partial Class MainForm
     End Sub
 
     Private Sub TaramaButton_Click(sender As Object, e As EventArgs) Handles TaramaButton.Click
+        TaramaListeleriniDoldur()
         Class1.HatchTabPageAdd(MainTab)
         MainTab.SelectedTab = Class1.hatcform.TabHatch
     End Sub
@@ -488,6 +489,39 @@ Partial Class MainForm
     ''' <summary>Redraws the drawing view.</summary>
     Public Sub Cizdir()
         View.Invalidate()
+    End Sub
+
+    ''' <summary>The hatch patterns' swatches by pattern name, and the document's raster pictures (the hatch tab lists both).</summary>
+    Public Resimler As New ImageList With {.ImageSize = New Size(40, 40), .ColorDepth = ColorDepth.Depth24Bit}
+    Public Desenler1 As New ImageList With {.ImageSize = New Size(40, 40), .ColorDepth = ColorDepth.Depth24Bit}
+
+    ''' <summary>Loads the hatch table once and draws a swatch of each pattern: its line families at their angles.</summary>
+    Private Sub TaramaListeleriniDoldur()
+        If Class1.HatchPatternsCollection.Count = 0 Then Class1.OpenHatchTypes()
+        If Resimler.Images.Count = 0 Then
+            For Each tanim As HatcDefinitionStructure In Class1.HatchPatternsCollection
+                Dim bmp As New Bitmap(40, 40)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    If tanim.PatternName = "SOLID" Then
+                        g.FillRectangle(Brushes.Black, 1, 1, 38, 38)
+                    Else
+                        For Each satir As HatcDefinitionDetailStructure In tanim.PatternItems
+                            g.ResetTransform()
+                            g.TranslateTransform(20, 20)
+                            g.RotateTransform(-CSng(satir.angle))
+                            For y As Integer = -40 To 40 Step 6
+                                g.DrawLine(Pens.Black, -40, y, 40, y)
+                            Next
+                        Next
+                    End If
+                End Using
+                Resimler.Images.Add(tanim.PatternName, bmp)
+            Next
+        End If
+        For Each resim As InstalledImageStructure In _doc.InstalledImages.Values
+            If resim.image IsNot Nothing AndAlso Not Desenler1.Images.ContainsKey(resim.imageName) Then Desenler1.Images.Add(resim.imageName, resim.image)
+        Next
     End Sub
 
 End Class
