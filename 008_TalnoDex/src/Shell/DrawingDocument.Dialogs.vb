@@ -736,4 +736,52 @@ Partial Public Class DrawingDocument
         cmd(tur)
     End Sub
 
+    ' ---- Snap, grid and polar tracking (SnapGridSetting) ----
+
+    ''' <summary>Snap spacing in X and Y.</summary>
+    Public SnapGap As New Vector(10, 10)
+    ''' <summary>Grid spacing in X and Y; Z is every how many lines a bold one is drawn.</summary>
+    Public GridGap As New Vector(10, 10, 5)
+    Public SnapToGridNodes As Boolean
+    Public GridVisible As Boolean
+    Public GridType As Integer
+    Public SnapShape As Integer
+    Public SnapType As Integer
+    ''' <summary>The polar tracking angle increment, in degrees.</summary>
+    Public SnapAngle As Double = 90
+    Public PolarTrackingOn As Boolean
+    ''' <summary>0: polar angles absolute, 1: relative to the last segment.</summary>
+    Public PolarMeaure As Integer
+    Public PolarLimitTicks As Boolean
+    Public PolarLimit As Boolean
+    ''' <summary>The running object snaps.</summary>
+    Public Snaps As New ObjSnaps With {.Endpoint = True, .Midpoint = True, .Center = True, .Intersection = True}
+    ''' <summary>The additional polar angles.</summary>
+    Public ReadOnly polarProp As New KutupsalAcilar
+
+    Public Class KutupsalAcilar
+        Private ReadOnly acilar As New List(Of Double)
+
+        Default Public ReadOnly Property Item(ByVal i As Integer) As Double
+            Get
+                Return acilar(i)
+            End Get
+        End Property
+        Public ReadOnly Property PolarAngleInc As Integer
+            Get
+                Return acilar.Count
+            End Get
+        End Property
+        Public Sub addPolarAngle(ByVal aci As Double)
+            If Not acilar.Contains(aci) Then acilar.Add(aci)
+        End Sub
+        Public Sub removePolarAngle(ByVal aci As Double)
+            acilar.Remove(aci)
+        End Sub
+    End Class
+
+    Public Sub redrawall()
+        Redraw()
+    End Sub
+
 End Class

@@ -524,4 +524,9 @@ Partial Class MainForm
         Next
     End Sub
 
+    ''' <summary>Redraws after the snap and grid settings change (SnapGridSetting).</summary>
+    Public Sub RefershReflist()
+        View.Invalidate()
+    End Sub
+
 End Class
