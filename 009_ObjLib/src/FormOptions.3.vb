@@ -56,7 +56,7 @@ Partial Public Class FormOptions
     ''' <summary>
     ''' Custom colour strings, each stored under itself as key.
     ''' </summary>
-    Dim _ColorCollection As Collection
+    Dim _ColorCollection As New Collection
 
     Private Sub FormOptions_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load, Me.Closing
 
@@ -195,6 +195,8 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub LoadDataToForm(ByVal GlobalSettings As GlobalSettingsStructure)    'Load the GlobalSetting into Form text
+        ' The profile loaded is the working copy the colour rows show and edit.
+        newData = GlobalSettings
         'Display Tab
         CbColorTheme.SelectedIndex = GlobalSettings.Window_ColorScheme
 
@@ -593,7 +595,8 @@ exitloop:
         End If
     End Sub
     ''' <summary>
-    ''' Maps an item's Tag to a colour. The dialog entry and a Nothing tag return the empty colour.
+    ''' Maps an item's Tag to a colour. The dialog entry, the by-block and by-layer entries (no colour of
+    ''' their own) and a Nothing tag return the empty colour.
     ''' Any other tag must be "R,G,B" split on commas, or CInt throws.
     ''' </summary>
     Public Function GetItemColor(ByVal item As ListViewItem, ByVal index As Integer) As System.Drawing.Color
@@ -632,7 +635,7 @@ exitloop:
             Case conLayerColorBlack
                 GetItemColor = System.Drawing.Color.Black
 
-            Case conLayerColorFromDialog
+            Case conLayerColorFromDialog, conLayerColorByBlock, conLayerColorByLayer
 
             Case Else
                 If Not (item.Tag Is Nothing) Then

@@ -229,7 +229,7 @@ Partial Public Class FormOptions
     Private Sub UnusedEventHandler(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub ResetAllColorsToDefault(sender As Object, e As EventArgs)
+    Private Sub ResetAllColorsToDefault(sender As Object, e As EventArgs) Handles DisplayRestoreAll.Click
         RestoreColors(0)
         RestoreColors(1)
         RestoreColors(2)
@@ -303,7 +303,7 @@ Partial Public Class FormOptions
         End With
     End Sub
 
-    Private Sub ResetSelectedColorsToDefault(sender As Object, e As EventArgs)
+    Private Sub ResetSelectedColorsToDefault(sender As Object, e As EventArgs) Handles DisplayRestoreContext.Click
         ' With nothing selected the index is -1, so no colour is reset.
         RestoreColors(listboxContexts.SelectedIndex)
         listboxContextSelectedChanges(listboxContexts.SelectedIndex)

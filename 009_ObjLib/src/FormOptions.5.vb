@@ -31,7 +31,7 @@ Partial Public Class FormOptions
 
 
     End Sub
-    Private Sub Drop_Box1_Add_row_Click(sender As Object, e As EventArgs)
+    Private Sub Drop_Box1_Add_row_Click(sender As Object, e As EventArgs) Handles Drop_Box1_Add_row.Click
         Dim iext As Integer = 0
         Dim fadde As Boolean = False
         Do Until fadde = True
@@ -75,7 +75,7 @@ Partial Public Class FormOptions
         Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
         Me.LoadDataToForm(cbe)
     End Sub
-    Private Sub Drop_Box1_Rename_Click(sender As Object, e As EventArgs)
+    Private Sub Drop_Box1_Rename_Click(sender As Object, e As EventArgs) Handles Drop_Box1_Rename.Click
         ' The first profile can never be renamed.
         If GlobalSettings_Window.SelectedIndex = 0 Then
             Exit Sub
@@ -129,9 +129,15 @@ Partial Public Class FormOptions
 
     Private Sub FormOptions_LoadGlobalSettings(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        ' If the list is empty or a name has no key in the collection, the exception is swallowed.
-        ' The remaining steps are skipped without any message.
+        ' The profile list is filled from the profile set, as the delete handler refills it. If the
+        ' set is empty or a name has no key in it, the exception is swallowed and the remaining
+        ' steps are skipped without any message.
         Try
+            If GlobalSettings_Window.Items.Count = 0 Then
+                For Each ale As GlobalSettingsStructure In GlobalSettingsCollection
+                    GlobalSettings_Window.Items.Add(ale.Name)
+                Next
+            End If
             If GlobalSettings_Window.SelectedItem Is Nothing Then
                 GlobalSettings_Window.SelectedItem = GlobalSettings_Window.Items(0)
             End If
@@ -154,7 +160,7 @@ Partial Public Class FormOptions
         CallByName(ActiveDoc1, TextKeys.ClosingDocumentMethod, CallType.Method)
     End Sub
 
-    Private Sub Drop_Box1_Delete_Click(sender As Object, e As EventArgs)
+    Private Sub Drop_Box1_Delete_Click(sender As Object, e As EventArgs) Handles Drop_Box1_Delete.Click
         ' The first profile can never be deleted, so the list cannot become empty here and
         ' Items(0) below always exists.
         If GlobalSettings_Window.SelectedIndex = 0 Then

@@ -82,6 +82,7 @@ Partial Public Class FormOptions
         ' WithEvents fields are Nothing, so any code that reads or sets a control has to come
         ' after this call.
         Me.InitializeComponent()
+        Me.InitializeOptionPages()
     End Sub
 
     'Form overrides dispose to clean up the component list.

@@ -784,4 +784,11 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
+    ' ---- Options (FormOptions) ----
+
+    ''' <summary>Applies the options profile made active (ActiveGlobalSettings) by redrawing with it.</summary>
+    Public Sub Call_ModifySetting()
+        Redraw()
+    End Sub
+
 End Class

@@ -452,6 +452,11 @@ Partial Class MainForm
     End Sub
 
     Private Sub SeceneklerButton_Click(sender As Object, e As EventArgs) Handles SeceneklerButton.Click
+        ' The profile set starts as the factory profile, the one FormOptions falls back to.
+        If Class1.GlobalSettingsCollection Is Nothing Then
+            Class1.ActiveGlobalSettings = Class1.GetDefaultProfileData()
+            Class1.GlobalSettingsCollection = New Collection From {{Class1.ActiveGlobalSettings, Class1.ActiveGlobalSettings.Name}}
+        End If
         Class1.ShowGeneralSettingForm()
     End Sub
 
