@@ -222,7 +222,8 @@ devam1:
     Sub PurgeLinetype()
         Dim lst As New List(Of String)
         Dim ly As Dictionary(Of String, Layers) = ActiveDoc1.Layers.Items
-        Dim lt As Collection = ActiveDoc1.LineTypes
+        ' The document's tables are read late-bound (For Each, Remove by name), whatever their type.
+        Dim lt As Object = ActiveDoc1.LineTypes
         For Each ds As CizgiTipi In lt
             ' These three linetype names are never offered for removal.
             If ds.name <> "PLOT_" And ds.name <> "CONTINUOUS" And ds.name <> "BYLAYER" Then
@@ -268,7 +269,7 @@ devam1:
     Sub PurgeTextstyle()
         Dim lst As New List(Of String)
         Dim ly As Dictionary(Of String, Layers) = ActiveDoc1.Layers.Items
-        Dim mlstyle As Collection = ActiveDoc1.MultilineStyle
+        Dim mlstyle As Object = ActiveDoc1.MultilineStyle
         For Each ds As MultilineStructure In mlstyle
             If ds.Name <> "Standard" Then
                 Dim ok As Boolean = True

@@ -791,4 +791,43 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
+    ' ---- Purge (PurgeForm) and select similar (Select_Similar_Setting) ----
+
+    Public ReadOnly Property MultilineStyle As KeyedTable(Of MultilineStructure)
+        Get
+            Return MultiLineStyles
+        End Get
+    End Property
+    ''' <summary>The attribute definitions as a list (PurgeForm keeps the text styles they use).</summary>
+    Public ReadOnly Property attdeflist As IEnumerable(Of AttributeStructure)
+        Get
+            Return Attributs.Values
+        End Get
+    End Property
+    ''' <summary>The document under the name select similar reads the layers through (Project.Layers).</summary>
+    Public ReadOnly Property Project As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+
+    Public Sub Regen(ByVal tumSayfalar As Boolean)
+        Regen()
+    End Sub
+
+    ''' <summary>Puts back the entries every document holds, should a purge have taken them: line type CONTINUOUS and the multiline style MyMLStyle.</summary>
+    Public Sub DefaultConfiguration()
+        If Not CizgiTipleri.ContainsKey(ContinuousName) Then CizgiTipleri.Add(New CizgiTipi With {.name = ContinuousName, .description = "Solid line", .LineTypeScale = 1, .id = 1}, ContinuousName)
+        If Not MultiLineStyles.ContainsKey(VarsayilanCokluCizgi) Then DialogVarsayilanlari()
+    End Sub
+
+    ''' <summary>Entities whose line type is no longer in the table take the document's own entry of that name, else CONTINUOUS.</summary>
+    Public Sub CleanLinetypes()
+        For Each h As IntPtr In Entities.Tumu()
+            Dim ent = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
+            If ent Is Nothing OrElse ent.MyLineType Is Nothing Then Continue For
+            If Not CizgiTipleri.ContainsKey(ent.MyLineType.name) Then ent.MyLineType = CizgiTipleri(ContinuousName)
+        Next
+    End Sub
+
 End Class

@@ -35,4 +35,21 @@ Partial Public Class KeyedTable(Of T)
         End Get
     End Property
 
+    ''' <summary>The table itself under the name PurgeForm reads it by (Layers.Items).</summary>
+    Public ReadOnly Property Items As KeyedTable(Of T)
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>The current layer, for the layer table (PurgeForm: Layers.Current).</summary>
+    Public Property Current As Layers
+        Get
+            Return CType(Class1.ActiveDoc1, DrawingDocument).CurrentLayer
+        End Get
+        Set(ByVal value As Layers)
+            CType(Class1.ActiveDoc1, DrawingDocument).CurrentLayer = value
+        End Set
+    End Property
+
 End Class

@@ -32,6 +32,7 @@ Partial Class MainForm
     Friend WithEvents BlokYoneticisiButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents SembollerButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents TasarimMerkeziButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DxfBlokButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents YaziButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents CokSatirliYaziButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents TaramaButton As System.Windows.Forms.ToolStripButton
@@ -43,6 +44,7 @@ Partial Class MainForm
     Friend WithEvents OzelliklerButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents HizliSecimButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents BenzerSecButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BenzerAyarButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents TemizleButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents KenetIzgaraButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents SeceneklerButton As System.Windows.Forms.ToolStripButton
@@ -149,6 +151,7 @@ Partial Class MainForm
         Me.BlokYoneticisiButton = New System.Windows.Forms.ToolStripButton() With {.Name = "BlokYoneticisiButton", .Text = "Blok Yöneticisi", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.SembollerButton = New System.Windows.Forms.ToolStripButton() With {.Name = "SembollerButton", .Text = "Semboller", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.TasarimMerkeziButton = New System.Windows.Forms.ToolStripButton() With {.Name = "TasarimMerkeziButton", .Text = "Tasarım Merkezi", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
+        Me.DxfBlokButton = New System.Windows.Forms.ToolStripButton() With {.Name = "DxfBlokButton", .Text = "Dosyadan Blok Al", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.YaziButton = New System.Windows.Forms.ToolStripButton() With {.Name = "YaziButton", .Text = "Yazı", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.CokSatirliYaziButton = New System.Windows.Forms.ToolStripButton() With {.Name = "CokSatirliYaziButton", .Text = "Çok Satırlı Yazı", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.TaramaButton = New System.Windows.Forms.ToolStripButton() With {.Name = "TaramaButton", .Text = "Tarama", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
@@ -160,6 +163,7 @@ Partial Class MainForm
         Me.OzelliklerButton = New System.Windows.Forms.ToolStripButton() With {.Name = "OzelliklerButton", .Text = "Özellikler", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.HizliSecimButton = New System.Windows.Forms.ToolStripButton() With {.Name = "HizliSecimButton", .Text = "Hızlı Seçim", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.BenzerSecButton = New System.Windows.Forms.ToolStripButton() With {.Name = "BenzerSecButton", .Text = "Benzerini Seç", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
+        Me.BenzerAyarButton = New System.Windows.Forms.ToolStripButton() With {.Name = "BenzerAyarButton", .Text = "Benzer Seçim Ayarları", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.TemizleButton = New System.Windows.Forms.ToolStripButton() With {.Name = "TemizleButton", .Text = "Temizle", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.KenetIzgaraButton = New System.Windows.Forms.ToolStripButton() With {.Name = "KenetIzgaraButton", .Text = "Kenetleme ve Izgara", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
         Me.SeceneklerButton = New System.Windows.Forms.ToolStripButton() With {.Name = "SeceneklerButton", .Text = "Seçenekler", .DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text}
@@ -257,7 +261,7 @@ Partial Class MainForm
         Me.BicimPage.Controls.Add(Me.BicimToolStrip)
         Me.MainTab.TabPages.Add(Me.BicimPage)
         Me.BlokToolStrip = New System.Windows.Forms.ToolStrip() With {.Name = "BlokToolStrip", .LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow, .Dock = System.Windows.Forms.DockStyle.Fill}
-        Me.BlokToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BlokTanimlaButton, Me.BlokEkleButton, Me.OznitelikButton, Me.BlokYoneticisiButton, Me.SembollerButton, Me.TasarimMerkeziButton})
+        Me.BlokToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BlokTanimlaButton, Me.BlokEkleButton, Me.OznitelikButton, Me.BlokYoneticisiButton, Me.SembollerButton, Me.TasarimMerkeziButton, Me.DxfBlokButton})
         Me.BlokPage = New System.Windows.Forms.TabPage() With {.Name = "BlokPage", .Text = "Blok", .UseVisualStyleBackColor = True}
         Me.BlokPage.Controls.Add(Me.BlokToolStrip)
         Me.MainTab.TabPages.Add(Me.BlokPage)
@@ -287,7 +291,7 @@ Partial Class MainForm
         Me.DigerPage.Controls.Add(Me.DigerToolStrip)
         Me.MainTab.TabPages.Add(Me.DigerPage)
         Me.CizimToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.YaziButton, Me.CokSatirliYaziButton, Me.TaramaButton, Me.DiziButton, Me.CokgenButton, Me.ResimButton})
-        Me.DuzenToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.YuvarlaButton, Me.PahButton, Me.OzelliklerButton, Me.HizliSecimButton, Me.BenzerSecButton, Me.TemizleButton})
+        Me.DuzenToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.YuvarlaButton, Me.PahButton, Me.OzelliklerButton, Me.HizliSecimButton, Me.BenzerSecButton, Me.BenzerAyarButton, Me.TemizleButton})
     End Sub
 
     ' ---- Biçim ----
@@ -375,6 +379,21 @@ Partial Class MainForm
         Class1.FormDesignCenter.Show(Me)
     End Sub
 
+    ''' <summary>Reads the blocks of a DXF file (ReadBlockList) and adds those the document lacks (BlocksManager).</summary>
+    Private Sub DxfBlokButton_Click(sender As Object, e As EventArgs) Handles DxfBlokButton.Click
+        Using dlg As New OpenFileDialog With {.Filter = "DXF|*.dxf|Tüm dosyalar|*.*"}
+            If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+            Dim yonetici As New BlocksManager
+            yonetici.BlockListOku(dlg.FileName)
+            yonetici.blockListelePrev()
+            For Each satir As ListViewItem In BlokListesi(yonetici).Items
+                satir.Checked = True
+            Next
+            yonetici.saveimportblocks()
+            yonetici.Dispose()
+        End Using
+    End Sub
+
     ' ---- Çizim ----
     Private Sub YaziButton_Click(sender As Object, e As EventArgs) Handles YaziButton.Click
         If Class1.FontEdit1.IsDisposed Then Class1.FontEdit1 = New FontEdit
@@ -439,6 +458,10 @@ Partial Class MainForm
     End Sub
 
     Private Sub BenzerSecButton_Click(sender As Object, e As EventArgs) Handles BenzerSecButton.Click
+        Class1.Select_Similar_Setting.selectsimilar()
+    End Sub
+
+    Private Sub BenzerAyarButton_Click(sender As Object, e As EventArgs) Handles BenzerAyarButton.Click
         Class1.Select_Similar_Setting.showd()
     End Sub
 
@@ -533,5 +556,15 @@ Partial Class MainForm
     Public Sub RefershReflist()
         View.Invalidate()
     End Sub
+
+    ''' <summary>The block list of a BlocksManager (its one ListView).</summary>
+    Private Shared Function BlokListesi(ByVal kap As Control) As ListView
+        For Each c As Control In kap.Controls
+            If TypeOf c Is ListView Then Return CType(c, ListView)
+            Dim ic = BlokListesi(c)
+            If ic IsNot Nothing Then Return ic
+        Next
+        Return Nothing
+    End Function
 
 End Class
