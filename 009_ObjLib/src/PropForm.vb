@@ -11,6 +11,10 @@ Public Class PropForm
 
     Sub New()
         InitializeComponent()
+        ' The object-type picker on the grid's tool strip; propDropDownChane filters the grid by it.
+        objectDropDown = New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+        formPropGrid.ToolStrip.Items.Add(objectDropDown)
+        AddHandler objectDropDown.SelectedIndexChanged, AddressOf propDropDownChane
     End Sub
 
     ''' <summary>

@@ -830,4 +830,31 @@ Partial Public Class DrawingDocument
         Next
     End Sub
 
+    ''' <summary>Redraws after the property window changed an entity.</summary>
+    Public Sub Invalidate(ByVal tumu As Boolean)
+        Redraw()
+    End Sub
+
+    ' ---- Entity properties shown in the property window (Line: Drawing.Coordinates.ZeroPoint) ----
+
+    Public ReadOnly Property Drawing As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property Coordinates As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    ''' <summary>The drawing's zero point: coordinates shown in the property window are measured from it.</summary>
+    Public ZeroPoint As New Vector(0, 0, 0)
+
+    Public Sub Reload()
+        Regen()
+    End Sub
+    Public Sub Render()
+        Redraw()
+    End Sub
+
 End Class

@@ -15,4 +15,13 @@ Partial Public Class DrawingView
         End Get
     End Property
 
+    ''' <summary>The view's geographic display options (the property window reads ShowGeoInfo for lengths).</summary>
+    Public ReadOnly Property GeoOptions As DrawingView
+        Get
+            Return Me
+        End Get
+    End Property
+    ''' <summary>Whether lengths are shown as distances on the earth (through the map's geo reference).</summary>
+    Public ShowGeoInfo As Boolean
+
 End Class
