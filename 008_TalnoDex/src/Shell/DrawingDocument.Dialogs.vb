@@ -857,4 +857,18 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
+    ' ---- Print (PrintPreview) ----
+
+    ''' <summary>The centre of the drawing's extents.</summary>
+    Public Function GetMinMax() As Vector
+        Dim kutu = Extents()
+        Return New Vector(kutu.X + kutu.Width / 2, kutu.Y + kutu.Height / 2, 0)
+    End Function
+
+    ''' <summary>The corners of the part of the drawing the view shows.</summary>
+    Public Sub InputPickBox(ByRef kose1 As Vector, ByRef kose2 As Vector)
+        kose1 = View.ScreenToWorld(New Point(0, View.ClientSize.Height))
+        kose2 = View.ScreenToWorld(New Point(View.ClientSize.Width, 0))
+    End Sub
+
 End Class

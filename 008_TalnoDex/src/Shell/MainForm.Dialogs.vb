@@ -489,6 +489,8 @@ Partial Class MainForm
     End Sub
 
     Private Sub KayitButton_Click(sender As Object, e As EventArgs) Handles KayitButton.Click
+        ' With no registration read yet, the form shows the unregistered record (RegisterForm's own reset).
+        If Class1.EvaluationStructureCollection.Count = 0 Then Class1.RegisterForm.RESETkeyDates()
         Class1.ShowRegisterForm()
     End Sub
 
@@ -566,5 +568,9 @@ Partial Class MainForm
         Next
         Return Nothing
     End Function
+
+    ''' <summary>The product name the registration form offers, and whether the licence was deactivated.</summary>
+    Public MellelixAppTitle1 As String = "TalnoDex"
+    Public Licencedeactived As Boolean
 
 End Class
