@@ -271,7 +271,7 @@ Public Class MTextEdit
             End Try
         End If
     End Sub
-    Private Sub FontBoyutGonder(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FontBoyutGonder(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox2.Leave
         If islemyapma = False Then
             Try
                 ActiveDoc1.MTextToolbarChange(1, ToolStripComboBox2.Text)

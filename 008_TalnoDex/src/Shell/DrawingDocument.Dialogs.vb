@@ -871,4 +871,62 @@ Partial Public Class DrawingDocument
         kose2 = View.ScreenToWorld(New Point(View.ClientSize.Width, 0))
     End Sub
 
+    ' ---- Text (FontEdit) and the multiline text toolbar (MTextEdit) ----
+
+    ''' <summary>The current text style's name (FontEdit).</summary>
+    Public Property TextStyle As String
+        Get
+            Return CurrentTextStyleName
+        End Get
+        Set(ByVal value As String)
+            CurrentTextStyleName = value
+        End Set
+    End Property
+
+    ''' <summary>The text FontEdit last asked for: its style, string, height and angle (the text command places it).</summary>
+    Public ReadOnly LastTextStyle As New SonYazi
+
+    Public Class SonYazi
+        Public StyID As TextStylesInfo
+        Public textStr As String = ""
+        Public FontSize As Double = 1
+        Public Angle As Double
+    End Class
+
+    ''' <summary>The document under the name the toolbar reads the current layer through (Data.CurrentLayer).</summary>
+    Public ReadOnly Property Data As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A change from the multiline text toolbar, applied to the selected multiline texts: 0 the font (the
+    ''' text style of that font, when the document has one), 1 the height, 6 the colour, 7 the attachment
+    ''' point. Bold, italic, underline and strike-out (2 to 5) are inline codes of the text and are not set here.
+    ''' </summary>
+    Public Sub MTextToolbarChange(ByVal tur As Integer, ByVal deger As Object)
+        For Each ent As Entity In SelectedObjects.Entities
+            Dim mt = TryCast(ent, Mtext)
+            If mt Is Nothing Then Continue For
+            Select Case tur
+                Case 0
+                    Dim stil = TextStyles.Values.FirstOrDefault(Function(s) String.Equals(s.FontName, CStr(deger), StringComparison.OrdinalIgnoreCase))
+                    If stil IsNot Nothing Then mt.TextStyle = stil
+                Case 1
+                    If IsNumeric(deger) AndAlso CDbl(deger) > 0 Then mt.FontSize = CSng(deger)
+                Case 6
+                    If TypeOf deger Is AciColor Then mt._Color = deger
+                Case 7
+                    mt.AttachmentPoint = CType(CInt(deger), AttachmentPointStyle)
+                Case Else
+                    Continue For
+            End Select
+            mt.RegenTextData()
+            mt.regen()
+            mt.BBoxupdate()
+        Next
+        Redraw()
+    End Sub
+
 End Class

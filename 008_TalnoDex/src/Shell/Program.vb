@@ -26,13 +26,15 @@ Public Module Program
 
     ''' <summary>
     ''' Text needs a font in Class1.FontCollections; the system's default font is imported as one
-    ''' (the glyph files go to Data\Fonts beside the program).
+    ''' (the glyph files go to Data\Fonts beside the program), also under "DefaultFont".
     ''' </summary>
     Public Sub VarsayilanYaziTipiniYukle()
         Dim ad As String = SystemFonts.DefaultFont.FontFamily.Name
         If Class1.FontCollections.Contains(ad) Then Return
         IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Data", "Fonts"))
         YeniFontimportClass.FontYukle(ad, New Label())
+        ' Multiline text draws with the font kept under "DefaultFont" (TextStylesInfo.getdefaultfont).
+        If Not Class1.FontCollections.Contains("DefaultFont") Then Class1.FontCollections.Add(Class1.FontCollections(ad), "DefaultFont")
     End Sub
 
 End Module

@@ -8,4 +8,12 @@ Partial Public Class TextStylesInfo
         If FontCollections.Contains("DefaultFont") Then Return "DefaultFont"
         Return "FallbackFont"
     End Function
+
+    ''' <summary>The style's name under the name FontEdit lists the styles by.</summary>
+    Public ReadOnly Property styname As String
+        Get
+            Return Name
+        End Get
+    End Property
+
 End Class
