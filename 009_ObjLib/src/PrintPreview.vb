@@ -292,7 +292,7 @@ Public Class PrintPreview
 
     End Sub
 
-    Private Sub RadioButtonPortrait_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonPortrait.CheckedChanged
+    Private Sub RadioButtonPortrait_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If SkipChangeScale = True Then Exit Sub
         ' 1142 hundredths of an inch is 1142 * 0.0254 ≈ 29.0 cm, a square custom sheet.
         PrintDocument1.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("自訂", 1142, 1142)

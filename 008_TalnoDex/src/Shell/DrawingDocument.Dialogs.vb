@@ -929,4 +929,78 @@ Partial Public Class DrawingDocument
         Redraw()
     End Sub
 
+    ' ---- Fillet and chamfer (the fillet and chamfer tabs set Class1's radius, lengths and modes) ----
+
+    ''' <summary>
+    ''' With the fillet or chamfer tab in front and two lines selected: joins them with an arc of
+    ''' Class1.FilletRadius (fillet) or a line cutting Class1.ChamferLenght1/2 off them (chamfer). Each
+    ''' line keeps its end away from the corner; in trim mode (0) its other end is moved to the joint. A
+    ''' radius or length of 0 meets the lines at their corner. Without "multiple" the tab closes after one.
+    ''' </summary>
+    Public Function KoseIsle(ByVal pah As Boolean) As Boolean
+        Dim cizgiler = SelectedObjects.Entities.OfType(Of Line)().ToList()
+        If cizgiler.Count <> 2 Then Return False
+        Dim a As Line = cizgiler(0), b As Line = cizgiler(1)
+        Dim kose As Vector
+        If Not CizgiKesisimi(a.StartPt, a.EndPt, b.StartPt, b.EndPt, kose) Then Return False
+        Dim uzakA As Vector = If((a.StartPt - kose).Lenght > (a.EndPt - kose).Lenght, a.StartPt, a.EndPt)
+        Dim uzakB As Vector = If((b.StartPt - kose).Lenght > (b.EndPt - kose).Lenght, b.StartPt, b.EndPt)
+        Dim u1 As Vector = (uzakA - kose) / (uzakA - kose).Lenght, u2 As Vector = (uzakB - kose) / (uzakB - kose).Lenght
+        Dim yari As Double = Math.Acos(Math.Max(-1, Math.Min(1, u1.X * u2.X + u1.Y * u2.Y))) / 2
+        If yari < 0.000001 Then Return False
+        Dim t1, t2 As Vector
+        OV.Add()
+        If pah Then
+            t1 = kose + u1 * ChamferLenght1
+            t2 = kose + u2 * ChamferLenght2
+            If (t1 - t2).Lenght > 0 Then Yerlestir(New Line(t1, t2, 0, GetGlID(), a._Layer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+        Else
+            Dim d As Double = FilletRadius / Math.Tan(yari)
+            t1 = kose + u1 * d
+            t2 = kose + u2 * d
+            If FilletRadius > 0 Then
+                Dim ortay As Vector = (u1 + u2) / (u1 + u2).Lenght
+                Dim merkez As Vector = kose + ortay * (FilletRadius / Math.Sin(yari))
+                Dim b1 As Double = AciBul(merkez, t1), b2 As Double = AciBul(merkez, t2)
+                ' The arc runs counter-clockwise the short way round, between the tangent points.
+                Dim fark As Double = b2 - b1
+                If fark < 0 Then fark += 2 * Math.PI
+                If fark > Math.PI Then
+                    Dim s As Double = b1 : b1 = b2 : b2 = s
+                End If
+                Yerlestir(New Arc(EntityType.Arc, GetGlID(), merkez, FilletRadius, b1, b2, a._Layer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
+            End If
+        End If
+        If If(pah, ChamferMode, FilletMode) = 0 Then
+            KoseyeKadar(a, uzakA, t1)
+            KoseyeKadar(b, uzakB, t2)
+        End If
+        ClearSelection(False)
+        Redraw()
+        Return True
+    End Function
+
+    ''' <summary>The line keeps its far end and gets the joint as its other end.</summary>
+    Private Sub KoseyeKadar(ByVal ln As Line, ByVal uzak As Vector, ByVal yeni As Vector)
+        If (ln.StartPt - uzak).Lenght < 0.000000001 Then
+            OV.Add(ln, yeni - ln.EndPt, Nothing, UndoRedoEvent.EndPt, OV.Sira)
+            ln.EndPt = yeni
+        Else
+            OV.Add(ln, yeni - ln.StartPt, Nothing, UndoRedoEvent.StartPt, OV.Sira)
+            ln.StartPt = yeni
+        End If
+        ln.regen()
+        ln.BBoxupdate()
+    End Sub
+
+    ''' <summary>Where the two lines, taken as unbounded, cross; False when they are parallel.</summary>
+    Public Shared Function CizgiKesisimi(ByVal p1 As Vector, ByVal p2 As Vector, ByVal q1 As Vector, ByVal q2 As Vector, ByRef kesisim As Vector) As Boolean
+        Dim d1 As Vector = p2 - p1, d2 As Vector = q2 - q1
+        Dim payda As Double = d1.X * d2.Y - d1.Y * d2.X
+        If Math.Abs(payda) < 0.000000001 Then Return False
+        Dim t As Double = ((q1.X - p1.X) * d2.Y - (q1.Y - p1.Y) * d2.X) / payda
+        kesisim = New Vector(p1.X + d1.X * t, p1.Y + d1.Y * t, 0)
+        Return True
+    End Function
+
 End Class

@@ -24,4 +24,20 @@ Partial Public Class DrawingView
     ''' <summary>Whether lengths are shown as distances on the earth (through the map's geo reference).</summary>
     Public ShowGeoInfo As Boolean
 
+    ''' <summary>
+    ''' After a pick, with the fillet or chamfer tab in front of the ribbon, the two lines picked are
+    ''' joined (DrawingDocument.KoseIsle); without "multiple" the tab is closed after one.
+    ''' </summary>
+    Private Sub KoseSekmesi_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseUp
+        If Document Is Nothing OrElse e.Button <> MouseButtons.Left Then Return
+        Dim ana = TryCast(ActiveMainform1, MainForm)
+        If ana Is Nothing OrElse ana.MainTab.SelectedTab Is Nothing Then Return
+        Dim sayfa As TabPage = ana.MainTab.SelectedTab
+        Dim pah As Boolean = sayfa.Name = "TabChamfer"
+        If Not pah AndAlso sayfa.Name <> "TabFillet" Then Return
+        If Document.KoseIsle(pah) AndAlso Not If(pah, ChamferMultiple, FilletMultiple) Then
+            If pah Then ChamferTabPageRemove(sayfa) Else FilletTabPageRemove(sayfa)
+        End If
+    End Sub
+
 End Class
