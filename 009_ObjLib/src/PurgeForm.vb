@@ -256,7 +256,7 @@ devam1:
             For Each ent1 As IntPtr In blok1.Objects
                 Dim en = GCHandle.FromIntPtr(ent1)
                 Dim e = en.Target
-                If lst.Contains(e.LineType.name) Then lst.Remove(e.LineType.name) : GoTo devam1
+                If lst.Contains(e.MyLineType.name) Then lst.Remove(e.MyLineType.name) : GoTo devam1
             Next
 devam1:
         Next

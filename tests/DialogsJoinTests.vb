@@ -1,0 +1,344 @@
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Imports TalnoDex
+
+''' <summary>ObjLib's dialogs opened from the main window's ribbon, and the rules their main actions rest on.</summary>
+Public Class DialogsJoinTests
+
+    Private Const Gizli As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase
+
+    ''' <summary>A control or field of a form (the designers declare them Friend).</summary>
+    Private Shared Function Kontrol(ByVal nesne As Object, ByVal ad As String) As Object
+        Dim pi = nesne.GetType().GetProperty(ad, Gizli)
+        If pi IsNot Nothing Then Return pi.GetValue(nesne)
+        Return nesne.GetType().GetField(ad, Gizli).GetValue(nesne)
+    End Function
+
+    Private Shared Sub Tikla(ByVal nesne As Object, ByVal ad As String)
+        Dim c = Kontrol(nesne, ad)
+        If TypeOf c Is ToolStripItem Then CType(c, ToolStripItem).PerformClick() Else CType(c, Button).PerformClick()
+    End Sub
+
+    ''' <summary>Clicks a ribbon button; a modal dialog it opens is handed to the action, then closed.</summary>
+    Private Shared Sub DugmeyeBas(ByVal ana As MainForm, ByVal dugme As String, Optional ByVal dialogda As Action(Of Form) = Nothing)
+        Dim onceki = Application.OpenForms.Cast(Of Form)().ToList()
+        Dim zamanlayici As New Timer With {.Interval = 100}
+        AddHandler zamanlayici.Tick, Sub()
+                                         Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not onceki.Contains(f))
+                                         If dlg Is Nothing Then Return
+                                         zamanlayici.Stop()
+                                         If dialogda IsNot Nothing Then dialogda(dlg)
+                                         If dlg.Visible Then dlg.Close()
+                                     End Sub
+        If dialogda IsNot Nothing Then zamanlayici.Start()
+        CType(Kontrol(ana, dugme), ToolStripItem).PerformClick()
+        zamanlayici.Dispose()
+    End Sub
+
+    Private Shared Function Cizgi(ByVal doc As DrawingDocument, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, Optional ByVal renk As Short = 1) As Line
+        Dim ln As New Line(New Vector(x1, y1), New Vector(x2, y2), 0, Class1.GetGlID(), doc.Layers("0"), New AciColor(renk), doc.LineTypes(1))
+        ln.regen()
+        ln.BBoxupdate()
+        Return ln
+    End Function
+
+    ''' <summary>The line type reader turns "." into "," before parsing, as on the Turkish systems the program is written for.</summary>
+    Private Shared ReadOnly TurkceKultur As New Globalization.CultureInfo("tr-TR")
+
+    Private Shared Function Nesneler(ByVal doc As DrawingDocument) As List(Of Entity)
+        Return doc.ObjIDs.Select(Function(h) CType(GCHandle.FromIntPtr(h).Target, Entity)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub LayerDialog_MakesTheChosenLayerCurrentAndHidesIt()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.Layers.Add("Kat1", New Layers("Kat1", New AciColor(1), False, False, True, doc.LineTypes(1), LineWeight.Default1))
+        DugmeyeBas(ana, "KatmanlarButton")
+        Dim lf = Class1.formag
+        Dim liste As ListView = Kontrol(lf, "Listview1")
+        liste.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Kat1").Selected = True
+        Tikla(lf, "ToolStripButtonCurrent")
+        Tikla(lf, "ToolStripShow")
+        Assert.Equal("Kat1", doc.CurrentLayer.Name)
+        Assert.False(doc.Layers("Kat1").IsVisible)
+        lf.Close()
+        ana.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LineTypeDialog_AddsTheTypesLoadedFromTheTable()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = TurkceKultur
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        DugmeyeBas(ana, "CizgiTipleriButton", Sub(lt)
+                                                   Dim yukle As New Timer With {.Interval = 100}
+                                                   AddHandler yukle.Tick, Sub()
+                                                                              Dim lff = Application.OpenForms.OfType(Of LineTypeFromFile)().FirstOrDefault()
+                                                                              If lff Is Nothing Then Return
+                                                                              yukle.Stop()
+                                                                              CType(Kontrol(lff, "ListView1"), ListView).Items(0).Selected = True
+                                                                              Tikla(lff, "ButtonOK")
+                                                                          End Sub
+                                                   yukle.Start()
+                                                   Tikla(lt, "ButtonAddFromFile")
+                                                   Tikla(lt, "ButtonOK")
+                                               End Sub)
+        Assert.Equal({"CONTINUOUS", "DASHED"}, doc.LineTypes.Keys.ToArray())
+        Assert.Equal({12.7, -6.35}, doc.LineTypes("DASHED").segments.Cast(Of CizgiTipiSegType)().Select(Function(s) s.length).ToArray())
+        Threading.Thread.CurrentThread.CurrentCulture = kultur
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>The .lin reader: a "*name,description" line and its "A," pattern line make a type; other lines and a file of another extension give nothing.</summary>
+    <Fact>
+    Public Sub LineTypeFile_ReadsHeaderAndPatternPairs()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = TurkceKultur
+        Dim ana = Program.Baslat()
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_tipler.lin")
+        IO.File.WriteAllText(dosya, ";yorum" & vbCrLf & "*KESIK,Kesik __ __" & vbCrLf & "A,5,-2.5" & vbCrLf & "*YARIM,pattern line missing" & vbCrLf & "*NOKTA,Noktalı" & vbCrLf & "A,0,-1" & vbCrLf)
+        Dim okuyucu As New LineTypeFromFile
+        Dim tipler = okuyucu.OpenLineTypes(dosya)
+        Assert.Equal({"KESIK"}, tipler.Cast(Of CizgiTipi)().Select(Function(t) t.name).ToArray())
+        Dim kesik As CizgiTipi = tipler("KESIK")
+        Assert.Equal("Kesik __ __", kesik.description)
+        Assert.Equal(7.5, kesik.Lenght, 9)
+        Assert.Equal(10000, kesik.id)
+        Dim baska = IO.Path.ChangeExtension(dosya, ".txt")
+        IO.File.Copy(dosya, baska, True)
+        Dim kutu As New Timer With {.Interval = 100}
+        AddHandler kutu.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
+                                      f.Close()
+                                  Next
+                              End Sub
+        kutu.Start()
+        Assert.Null(okuyucu.OpenLineTypes(baska))
+        kutu.Dispose()
+        Threading.Thread.CurrentThread.CurrentCulture = kultur
+        ana.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LineWeightDialog_SetsTheCurrentAndDefaultWeight()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        DugmeyeBas(ana, "CizgiKalinligiButton", Sub(lw)
+                                                     Dim lv As ListView = Kontrol(lw, "ListView1")
+                                                     lv.SelectedItems.Clear()
+                                                     lv.Items(12).Selected = True
+                                                     CType(Kontrol(lw, "ComboBox1"), ComboBox).SelectedIndex = 10
+                                                     Tikla(lw, "ButtonApply")
+                                                 End Sub)
+        Assert.Equal(LineWeight.W35, doc.CurrentLineWeight)
+        Assert.Equal(40, doc.DefaultLineWeight)
+        ana.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub StyleDialogs_WriteDimensionMultilineAndPointStyles()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        DugmeyeBas(ana, "OlcuStiliButton", Sub(d)
+                                                Tikla(d, "ButtonNew")
+                                                Tikla(d, "ButtonSetCurrent")
+                                                Tikla(d, "ButtonOK")
+                                            End Sub)
+        Assert.Equal({"Standard", "DimStyle2"}, doc.DimensionStyles.Keys.ToArray())
+        Assert.Equal("DimStyle2", doc.CurrentDimStyle.name)
+        DugmeyeBas(ana, "CokluCizgiStiliButton", Sub(d)
+                                                      CType(Kontrol(d, "ListBox1"), ListBox).SelectedIndex = 0
+                                                      CType(Kontrol(d, "CheckBox1"), CheckBox).Checked = True
+                                                      Tikla(d, "ButtonOK")
+                                                  End Sub)
+        Assert.True(doc.MultiLineStyles(DrawingDocument.VarsayilanCokluCizgi).Caps_Line_Start)
+        DugmeyeBas(ana, "NoktaStiliButton")
+        Dim ps = Class1.PointStylesForm
+        ps.GetType().GetField("SelectedPointIdx", Gizli).SetValue(ps, 4)
+        CType(Kontrol(ps, "TextBoxPointSize"), TextBox).Text = (2.5).ToString()
+        CType(Kontrol(ps, "RadioButtonAbsolute"), RadioButton).Checked = True
+        Tikla(ps, "Button1")
+        Assert.Equal(3, doc.NoktaTipi)
+        Assert.Equal(2.5, doc.NoktaBoyut)
+        ana.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BlockDialogs_DefineConvertInsertAndCountInserts()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.SelectedObjects.Add(Cizgi(doc, 0, 0, 10, 0))
+        doc.SelectedObjects.Add(Cizgi(doc, 0, 0, 0, 10))
+        DugmeyeBas(ana, "BlokTanimlaButton", Sub(d)
+                                                  CType(Kontrol(d, "ComboBlockName"), ComboBox).Text = "BLK1"
+                                                  CType(Kontrol(d, "RadioButtonConvertBlock"), RadioButton).Checked = True
+                                                  Tikla(d, "ButtonOK")
+                                              End Sub)
+        Assert.Equal(2, doc.Blocks("BLK1").Objects.Count)
+        Assert.Equal({GetType(BlockInsert)}, Nesneler(doc).Select(Function(e) e.GetType()).ToArray())
+        DugmeyeBas(ana, "BlokEkleButton")
+        Dim bif = Class1.InsertForm
+        CType(Kontrol(bif, "CheckBoxInsertScreen"), CheckBox).Checked = False
+        CType(Kontrol(bif, "TextBoxInsertX"), TextBox).Text = "30"
+        CType(Kontrol(bif, "LabelSelectedBlock"), Label).Text = "BLK1"
+        Tikla(bif, "ButtonOK")
+        Assert.Equal(2, doc.isignored("BLK1"))
+        Assert.Contains(Nesneler(doc).OfType(Of BlockInsert)(), Function(b) b.Origin.X = 30)
+        ana.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub HatchTab_SetsTheDocumentsHatchAndCloses()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        DugmeyeBas(ana, "TaramaButton")
+        Dim hf = Class1.hatcform
+        CType(Kontrol(hf, "ToolHatchHatchPattern"), ToolStripComboBox).Text = "ANSI31"
+        CType(Kontrol(hf, "ToolHatchHatchAngle"), ToolStripComboBox).Text = "45"
+        CType(Kontrol(hf, "ToolHatchHatchScale"), ToolStripComboBox).Text = "2"
+        Tikla(hf, "ToolHatchButtonPick")
+        Assert.Equal({"ANSI31", "45", "2"}, {doc.PatternName, CStr(doc.HatchAngle), CStr(doc.HatchScale)})
+        Tikla(hf, "ToolStripButtonClose")
+        Assert.DoesNotContain(CType(Kontrol(ana, "MainTab"), TabControl).TabPages.Cast(Of TabPage)(), Function(p) p.Name = "TabHatch")
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>The hatch table: each "*name" opens a pattern whose lines are "angle,x,y,dx,dy[,dashes]".</summary>
+    <Fact>
+    Public Sub HatchTable_ReadsPatternsWithTheirLineFamilies()
+        Class1.OpenHatchTypes()
+        Dim ad = Class1.HatchPatternsCollection.Cast(Of HatcDefinitionStructure)().Select(Function(h) h.PatternName).ToArray()
+        Assert.Equal({"SOLID", "ANSI31", "ANSI37", "DASH"}, ad)
+        Dim ansi37 As HatcDefinitionStructure = Class1.HatchPatternsCollection("ANSI37")
+        Assert.Equal({45.0, 135.0}, ansi37.PatternItems.Cast(Of HatcDefinitionDetailStructure)().Select(Function(i) i.angle).ToArray())
+        Dim tire As HatcDefinitionDetailStructure = CType(Class1.HatchPatternsCollection("DASH"), HatcDefinitionStructure).PatternItems(1)
+        Assert.Equal(0.125, tire.dy)
+        Assert.Equal({0.0625, -0.0625}, tire.dashes)
+    End Sub
+
+    <Fact>
+    Public Sub ArrayTab_CopiesTheSelectionInRowsAndColumns()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.SelectedObjects.Add(Cizgi(doc, 0, 0, 5, 0))
+        DugmeyeBas(ana, "DiziButton")
+        Dim af = Class1.Arrayform
+        CType(Kontrol(af, "ArrayToolStripTextBoxRow"), ToolStripTextBox).Text = "2"
+        CType(Kontrol(af, "ArrayToolStripTextBoxColumn"), ToolStripTextBox).Text = "3"
+        CType(Kontrol(af, "ArrayToolStripTextBoxRowOffset"), ToolStripTextBox).Text = "20"
+        CType(Kontrol(af, "ArrayToolStripTextBoxColumnOffset"), ToolStripTextBox).Text = "15"
+        Tikla(af, "ArrayToolStripButtonCreate")
+        Dim baslar = Nesneler(doc).OfType(Of Line)().Select(Function(l) (l.StartPt.X, l.StartPt.Y)).OrderBy(Function(p) p).ToArray()
+        Assert.Equal({(0.0, 0.0), (0.0, 15.0), (0.0, 30.0), (20.0, 0.0), (20.0, 15.0), (20.0, 30.0)}, baslar)
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>Fillet and chamfer: the lines keep their far ends; the joint is tangent at radius/tan(half angle) or cut at the two lengths.</summary>
+    <Fact>
+    Public Sub FilletAndChamfer_JoinTwoPickedLines()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Class1.FilletRadius = 10 : Class1.FilletMode = 0 : Class1.ChamferLenght1 = 4 : Class1.ChamferLenght2 = 6 : Class1.ChamferMode = 1
+        Dim a = Cizgi(doc, 0, 0, 20, 0), b = Cizgi(doc, 25, 5, 25, 30)
+        doc.SelectedObjects.Add(a) : doc.SelectedObjects.Add(b)
+        Assert.True(doc.KoseIsle(False))
+        Assert.Equal({15.0, 0.0, 25.0, 10.0}, {a.EndPt.X, a.EndPt.Y, b.StartPt.X, b.StartPt.Y}.Select(Function(v) Math.Round(v, 9)).ToArray())
+        Dim yay = Nesneler(doc).OfType(Of Arc)().Single()
+        Assert.Equal({15.0, 10.0, 10.0}, {yay.Center.X, yay.Center.Y, yay._Radius}.Select(Function(v) Math.Round(v, 9)).ToArray())
+        Dim c = Cizgi(doc, 0, 50, 20, 50), d = Cizgi(doc, 30, 60, 30, 80)
+        doc.SelectedObjects.Add(c) : doc.SelectedObjects.Add(d)
+        Assert.True(doc.KoseIsle(True))
+        Assert.Equal({20.0, 50.0}, {c.EndPt.X, c.EndPt.Y})
+        Dim pah = Nesneler(doc).OfType(Of Line)().Single(Function(l) l IsNot a AndAlso l IsNot b AndAlso l IsNot c AndAlso l IsNot d)
+        Assert.Equal({26.0, 50.0, 30.0, 56.0}, {pah.StartPt.X, pah.StartPt.Y, pah.EndPt.X, pah.EndPt.Y}.Select(Function(v) Math.Round(v, 9)).ToArray())
+        doc.SelectedObjects.Add(Cizgi(doc, 0, 100, 10, 100)) : doc.SelectedObjects.Add(Cizgi(doc, 0, 110, 10, 110))
+        Assert.False(doc.KoseIsle(False))
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>Purge takes out only what nothing uses: an empty layer (never "0"), a line type no entity draws with, a block nothing inserts.</summary>
+    <Fact>
+    Public Sub Purge_RemovesOnlyUnusedLayersLineTypesAndBlocks()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        For Each ad In {"Bos", "Dolu"}
+            doc.Layers.Add(ad, New Layers(ad, New AciColor(2), False, False, True, doc.LineTypes(1), LineWeight.Default1))
+        Next
+        Dim ln As New Line(New Vector(0, 0), New Vector(1, 1), 0, Class1.GetGlID(), doc.Layers("Dolu"), New AciColor(1), doc.LineTypes(1))
+        doc.LineTypes.Add(New CizgiTipi With {.name = "KESIK", .id = 5, .segments = New Collection}, "KESIK")
+        Dim kullanilan As New CizgiTipi With {.name = "KULLANILAN", .id = 6, .segments = New Collection}
+        doc.LineTypes.Add(kullanilan, "KULLANILAN")
+        ln.MyLineType = kullanilan
+        doc.Blocks.Add(New Block With {.Name = "BOSBLOK", .Scale = New Vector(1, 1, 1)}, "BOSBLOK")
+        Dim kare As New Block With {.Name = "KARE", .Scale = New Vector(1, 1, 1)}
+        kare.AddEntity(New Line(New Vector(0, 0), New Vector(1, 0), 0, 0, doc.Layers("0"), New AciColor(256), doc.LineTypes(1)), New Vector(0, 0))
+        doc.Blocks.Add(kare, "KARE")
+        Dim bi As New BlockInsert(New Vector(5, 5), New Vector(1, 1, 1), New Vector(0, 0, 0), "KARE", Class1.GetGlID(), doc.Layers("Dolu"), New AciColor(5), doc.LineTypes(1), LineWeight.ByLayer)
+        bi.regen()
+        doc.CurrentLayer = doc.Layers("Bos")
+        DugmeyeBas(ana, "TemizleButton", Sub(pf)
+                                              CType(Kontrol(pf, "CheckBoxAsk"), CheckBox).Checked = False
+                                              For Each kutu In {"CheckPurgeLayer", "CheckPurgeLinetype", "CheckPurgeBlock"}
+                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = True
+                                              Next
+                                              Dim mesaj As New Timer With {.Interval = 100}
+                                              AddHandler mesaj.Tick, Sub()
+                                                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x IsNot pf).ToArray()
+                                                                             f.Close()
+                                                                         Next
+                                                                     End Sub
+                                              mesaj.Start()
+                                              Tikla(pf, "ButtonPurge")
+                                              mesaj.Dispose()
+                                          End Sub)
+        Assert.Equal({"0", "Dolu"}, doc.Layers.Keys.ToArray())
+        Assert.Equal({"CONTINUOUS", "KULLANILAN"}, doc.LineTypes.Keys.ToArray())
+        Assert.Equal({"KARE"}, doc.Blocks.Keys.ToArray())
+        Assert.Equal("0", doc.CurrentLayer.Name)
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>Select similar adds the entities on the selection's layers that match it in every property the settings name.</summary>
+    <Fact>
+    Public Sub SelectSimilar_AddsEntitiesOfTheSameColour()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim kirmizi1 = Cizgi(doc, 0, 0, 10, 0, 1), kirmizi2 = Cizgi(doc, 0, 5, 10, 5, 1), mavi = Cizgi(doc, 0, 9, 10, 9, 5)
+        doc.SelectedObjects.Add(kirmizi1)
+        DugmeyeBas(ana, "BenzerAyarButton", Sub(s)
+                                                 CType(Kontrol(s, "CheckColor"), CheckBox).Checked = True
+                                                 CType(Kontrol(s, "CheckLayer"), CheckBox).Checked = False
+                                                 Tikla(s, "ButtonOK")
+                                             End Sub)
+        DugmeyeBas(ana, "BenzerSecButton")
+        Assert.True(kirmizi2.Selected)
+        Assert.False(mavi.Selected)
+        ana.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SnapGridAndOptions_WriteTheirSettings()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        DugmeyeBas(ana, "KenetIzgaraButton")
+        Dim sg = Class1.SnapGridSettingForm
+        CType(Kontrol(sg, "TextBox1"), TextBox).Text = (2.5).ToString()
+        CType(Kontrol(sg, "TextBox5"), TextBox).Text = "20"
+        CType(Kontrol(sg, "CheckBoxShowGrid"), CheckBox).Checked = True
+        CType(Kontrol(sg, "CheckNearest"), CheckBox).Checked = True
+        Tikla(sg, "ButtonOK")
+        Assert.Equal({2.5, 20.0}, {doc.SnapGap.X, doc.GridGap.Y})
+        Assert.True(doc.GridVisible AndAlso doc.Snaps.Nearest)
+        DugmeyeBas(ana, "SeceneklerButton", Sub(fo)
+                                                 CType(Kontrol(fo, "TextArcCreaseSeg"), TextBox).Text = "72"
+                                                 Tikla(fo, "ButtonOK")
+                                                 ' Closing runs a document method named by a hidden string, so the dialog stays open.
+                                                 fo.Dispose()
+                                             End Sub)
+        Assert.Equal(72, CType(Class1.GlobalSettingsCollection(1), GlobalSettingsStructure).Window_DisplayResArcSegment)
+        ana.Dispose()
+    End Sub
+
+End Class
