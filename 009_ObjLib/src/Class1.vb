@@ -191,8 +191,23 @@ Public Class Class1
     ''' </summary>
     Public Shared Function GetGlID() As Integer
         LastID = Gl.glGenLists(1)
+        ' Mesa hands out names above the highest one in use. Once a dimension arrow block is compiled
+        ' under its file code (-34009001 ..., a very high name unsigned) that comes out negative, and an
+        ' entity with an ID below 1 is not put on its layer; the lowest free positive name is taken then,
+        ' and made a list so that it stays taken.
+        If LastID < 0 Then
+            Gl.glDeleteLists(LastID, 1)
+            LastID = altGlID
+            Do While Gl.glIsList(LastID) <> 0
+                LastID += 1
+            Loop
+            Gl.glNewList(LastID, Gl.GL_COMPILE)
+            Gl.glEndList()
+            altGlID = LastID + 1
+        End If
         Return LastID
     End Function
+    Private Shared altGlID As Integer = 1
     ''' <summary>
     ''' Returns the next unique ID for tagged objects. While LastUniqID is below 2, it first scans
     ''' the drawing for the largest "UNIQUE ID" attribute, so new IDs continue after those already

@@ -294,6 +294,10 @@ Partial Class MainForm
         Me.DuzenToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.YuvarlaButton, Me.PahButton, Me.OzelliklerButton, Me.HizliSecimButton, Me.BenzerSecButton, Me.BenzerAyarButton, Me.TemizleButton})
     End Sub
 
+    ' The dialogs with a GL preview of their own (dimension styles, block insert and manager, symbols,
+    ' design center) make their context current; the drawing view's is made current again after them, so
+    ' the display lists of entities made next belong to the view.
+
     ' ---- Biçim ----
     Private Sub KatmanlarButton_Click(sender As Object, e As EventArgs) Handles KatmanlarButton.Click
         Class1.ShowLayer()
@@ -313,6 +317,7 @@ Partial Class MainForm
         Dim dlg As New DimentionOption
         dlg.StartPosition = FormStartPosition.CenterScreen
         dlg.ShowDialog(Me)
+        View.MakeCurrent()
         OlcuStilleriniListele()
     End Sub
 
@@ -359,6 +364,7 @@ Partial Class MainForm
 
     Private Sub BlokEkleButton_Click(sender As Object, e As EventArgs) Handles BlokEkleButton.Click
         Class1.ShowInsertForm()
+        View.MakeCurrent()
     End Sub
 
     Private Sub OznitelikButton_Click(sender As Object, e As EventArgs) Handles OznitelikButton.Click
@@ -367,16 +373,19 @@ Partial Class MainForm
 
     Private Sub BlokYoneticisiButton_Click(sender As Object, e As EventArgs) Handles BlokYoneticisiButton.Click
         Class1.ShowBlockManagerForm()
+        View.MakeCurrent()
     End Sub
 
     Private Sub SembollerButton_Click(sender As Object, e As EventArgs) Handles SembollerButton.Click
         Class1.ShowSembolForm()
         Class1.SembollerForm.Show(停靠管理面板, WeifenLuo.WinFormsUI.Docking.DockState.DockLeft)
+        View.MakeCurrent()
     End Sub
 
     Private Sub TasarimMerkezi_Click(sender As Object, e As EventArgs) Handles TasarimMerkeziButton.Click, SplitButtonDesign.ButtonClick
         Class1.ShowDesignCenter()
         Class1.FormDesignCenter.Show(Me)
+        View.MakeCurrent()
     End Sub
 
     ''' <summary>Reads the blocks of a DXF file (ReadBlockList) and adds those the document lacks (BlocksManager).</summary>
@@ -392,6 +401,7 @@ Partial Class MainForm
             yonetici.saveimportblocks()
             yonetici.Dispose()
         End Using
+        View.MakeCurrent()
     End Sub
 
     ' ---- Çizim ----
