@@ -1003,4 +1003,23 @@ Partial Public Class DrawingDocument
         Return True
     End Function
 
+    ''' <summary>The current page's layers as the entities' Layer property finds them (LayerTable.Items.cu(name)).</summary>
+    Public ReadOnly Property Items As KeyedTable(Of Layers)
+        Get
+            Return Layers
+        End Get
+    End Property
+
+    ''' <summary>The document under the name dimensions reach layers and the view through (CurrentDrawing).</summary>
+    Public ReadOnly Property CurrentDrawing As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property ActiveView As DrawingView
+        Get
+            Return View
+        End Get
+    End Property
+
 End Class

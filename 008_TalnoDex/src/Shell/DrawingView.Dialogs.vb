@@ -40,4 +40,11 @@ Partial Public Class DrawingView
         End If
     End Sub
 
+    ''' <summary>Pixels per drawing unit (a dimension hides its arrows when they would come out too small).</summary>
+    Public ReadOnly Property ZoomFactor As Vector
+        Get
+            Return Document.SeciliSayfa.activeViewPort.ScaleFactor
+        End Get
+    End Property
+
 End Class

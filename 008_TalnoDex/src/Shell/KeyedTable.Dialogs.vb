@@ -52,4 +52,9 @@ Partial Public Class KeyedTable(Of T)
         End Set
     End Property
 
+    ''' <summary>The item of that name (an entity's Layer property: LayerTable.Items.cu(name)).</summary>
+    Public Function cu(ByVal key As String) As T
+        Return Me(key)
+    End Function
+
 End Class
