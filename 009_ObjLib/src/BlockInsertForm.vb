@@ -158,7 +158,7 @@ Public Class BlockInsertForm
         blnInit = True
     End Sub
 
-    Private Sub OnPaint(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnPaint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Paint
         Try
             SimpleOpenGlControl1.Refresh()
         Catch ex As Exception

@@ -72,7 +72,7 @@ Public Class Semboller
         SimpleOpenGlV_Loaded = True
 
     End Sub
-    Private Sub ListView1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListView1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.MouseHover
 
 
     End Sub

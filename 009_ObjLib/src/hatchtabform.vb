@@ -430,11 +430,11 @@ Public Class HatchTabForm
         _islemyap = False
     End Sub
 
-    Private Sub ToolHatchButtonPick_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub ToolHatchButtonPick_MouseEnter(sender As Object, e As EventArgs) Handles ToolHatchButtonPick.MouseEnter
         _islemyap = True
     End Sub
 
-    Private Sub ToolHatchButtonPick_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub ToolHatchButtonPick_MouseLeave(sender As Object, e As EventArgs) Handles ToolHatchButtonPick.MouseLeave
         _islemyap = False
     End Sub
 
@@ -442,7 +442,7 @@ Public Class HatchTabForm
         _islemyap = True
     End Sub
 
-    Private Sub ToolHatchHatchPattern_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub ToolHatchHatchPattern_MouseLeave(sender As Object, e As EventArgs) Handles ToolHatchHatchPattern.MouseLeave
         _islemyap = False
     End Sub
 
