@@ -121,6 +121,44 @@ Public Class Layers
     ''' </summary>
     ''' <remarks></remarks>
     Public CollectionEntities As New List(Of IntPtr)
+    ''' <summary>The layer's entities under the names the dialogs walk them by (LineWeightForm, LineTypeForm, DimentionOption, MultiLineForm, BlockEditTabForm).</summary>
+    Public ReadOnly Property Childrens As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    Public ReadOnly Property Entities As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    Public ReadOnly Property EntTable As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    Public ReadOnly Property HandlersList As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    ''' <summary>IsVisible under the name DimentionOption reads.</summary>
+    Public ReadOnly Property Visible As Boolean
+        Get
+            Return IsVisible
+        End Get
+    End Property
+    Public ReadOnly Property Items As List(Of IntPtr)
+        Get
+            Return CollectionEntities
+        End Get
+    End Property
+    ''' <summary>isFrozen under the name MultiLineForm reads.</summary>
+    Public ReadOnly Property Frozen As Boolean
+        Get
+            Return isFrozen
+        End Get
+    End Property
     ''' <summary>
     ''' Handle Numarası
     ''' </summary>

@@ -4,7 +4,8 @@ Public Class MultiLineForm
     Private Const SLnLineByBlock As String = "BYBLOCK"
     ' Text constants whose value is not in the repository hold their own name.
     Private Const SLnLineNone As String = "SLnLineNone"
-    Private Const DefaultLayerName As String = "DefaultLayerName"
+    ' The layer every drawing has, whose colour a by-layer element shows.
+    Private Const DefaultLayerName As String = "0"
     ''' <summary>
     ''' While False, ComboBox1_SelectedIndexChanged writes nothing back. Getitem clears it while
     ''' loading a style's justification into ComboBox1.
@@ -759,7 +760,7 @@ Public Class MultiLineForm
     Private Sub MultiLineForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
-    Private Sub ComboBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ComboBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox2.KeyDown
         If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
     Private Sub ListBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListBox1.KeyDown

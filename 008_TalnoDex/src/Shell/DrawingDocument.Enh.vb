@@ -96,9 +96,6 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>How map points are marked (0: a dot) and the marker's size on screen (pixels).</summary>
-    Public NoktaTipi As Integer
-    Public NoktaBoyut As Double = 5
 
     ''' <summary>The obstacles (ground symbols) of the ENH project.</summary>
     Public MapEngelleri As New List(Of MapEngel)
@@ -179,24 +176,6 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>
-    ''' The document under the name the line-weight code reads the current weight through (the same
-    ''' two members as issue 9's DrawingDocument.Dialogs.vb, for the entities the ENH jobs create).
-    ''' </summary>
-    Public ReadOnly Property CurrentLineWeightStyle As DrawingDocument
-        Get
-            Return Me
-        End Get
-    End Property
-
-    Public Property LineWeight As LineWeight
-        Get
-            Return CurrentLineWeight
-        End Get
-        Set(ByVal value As LineWeight)
-            CurrentLineWeight = value
-        End Set
-    End Property
 
     ''' <summary>The line type scale under the name the conductor template reads it by.</summary>
     Public ReadOnly Property CizgiTipiOlcegi As Double
@@ -282,9 +261,10 @@ Partial Public Class DrawingDocument
             Return Me
         End Get
     End Property
-    Public ReadOnly Property Gorunum As DrawingDocument
+    ''' <summary>The current page (its ActiveViewPort is saved and put back around the profile commands).</summary>
+    Public ReadOnly Property Gorunum As SayfaStructure
         Get
-            Return Me
+            Return _seciliSayfa
         End Get
     End Property
     Public ReadOnly Property Fu As DrawingDocument
@@ -310,15 +290,6 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>The current page's viewport (saved and put back around the profile commands).</summary>
-    Public Property ActiveViewPort As ViewPortStructure
-        Get
-            Return _seciliSayfa.activeViewPort
-        End Get
-        Set(ByVal value As ViewPortStructure)
-            _seciliSayfa.activeViewPort = value
-        End Set
-    End Property
 
     ''' <summary>
     ''' The profile commands switch view updates off while they rebuild; the shell's view draws only

@@ -142,6 +142,16 @@ Public Class CizimAyarlari
         End Get
     End Property
 
+    ''' <summary>The text styles an attribute definition can take (AttributeForm: Objects.AttributeBlocks, Objects.GetTextStyle).</summary>
+    Public ReadOnly Property AttributeBlocks As IEnumerable(Of TextStylesInfo)
+        Get
+            Return _doc.AttributeBlocks
+        End Get
+    End Property
+    Public Function GetTextStyle(ByVal ad As String) As TextStylesInfo
+        Return _doc.GetTextStyle(ad)
+    End Function
+
     ''' <summary>The layer table as the route adds its layer to it.</summary>
     Public ReadOnly Property getLayers As CizimAyarlari
         Get

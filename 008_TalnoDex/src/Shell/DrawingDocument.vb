@@ -15,7 +15,6 @@ Public Class DrawingDocument
     Private _seciliSayfa As SayfaStructure
     Public CizgiTipleri As New KeyedTable(Of CizgiTipi)
     Public Blocks As New KeyedTable(Of Block)
-    Public DimensionStyles As New KeyedTable(Of DimensionStyle)
     Public MultiLineStyles As New KeyedTable(Of MultilineStructure)
     Public InstalledImages As New KeyedTable(Of InstalledImageStructure)
     Public Attributs As New KeyedTable(Of AttributeStructure)
@@ -59,6 +58,7 @@ Public Class DrawingDocument
         Dim ok As Block = DimArrows(DimentionModule.ok2)
         DimensionStyles.Add(StandardName, New DimensionStyle With {.name = StandardName, .LeaderArrow = ok, .DimArrow1 = ok, .DimArrow2 = ok, .TextStyle = TextStyles(StandardName)})
         SayfaEkle(ModelName)
+        DialogVarsayilanlari()
     End Sub
 
     ''' <summary>Adds a page with layer "0" and its four viewports and makes it the current page.</summary>

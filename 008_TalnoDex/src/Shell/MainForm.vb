@@ -19,6 +19,7 @@ Public Class MainForm
         EditOlustur()
         DxfOlustur()
         FontsOlustur()
+        DialogsOlustur()
         CizimPenceresi.Controls.Add(View)
         ' Docked before any handle exists, so the view's window (and its GL context) is made once,
         ' in its final place.
