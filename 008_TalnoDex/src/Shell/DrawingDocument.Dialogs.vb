@@ -175,42 +175,12 @@ Partial Public Class DrawingDocument
     End Property
 
     ''' <summary>The current line type and weight, as LineTypeForm reads and sets them (MainLayer).</summary>
-    Public ReadOnly Property MainLayer As GuncelCizgi
+    Public ReadOnly Property MainLayer As CizimAyarlari
         Get
-            Return New GuncelCizgi(Me)
+            Return Objects
         End Get
     End Property
 
-    Public Class GuncelCizgi
-        Public ReadOnly Parent As DrawingDocument
-
-        Public Sub New(ByVal doc As DrawingDocument)
-            Parent = doc
-        End Sub
-
-        ''' <summary>
-        ''' The current line type. LineTypeForm sets a line type, or for the list's first three entries
-        ''' their position as -1, 0 or 1, which stands for that entry.
-        ''' </summary>
-        Public Property LineType As Object
-            Get
-                Return Parent.CurrentLinetype
-            End Get
-            Set(ByVal value As Object)
-                If TypeOf value Is CizgiTipi Then
-                    Parent.CurrentLinetype = value
-                ElseIf CInt(value) + 2 <= Parent.CizgiTipleri.Count Then
-                    Parent.CurrentLinetype = Parent.CizgiTipleri(CInt(value) + 2)
-                End If
-            End Set
-        End Property
-
-        Public ReadOnly Property linewidth As LineWeight
-            Get
-                Return Parent.CurrentLineWeight
-            End Get
-        End Property
-    End Class
 
     ''' <summary>The drawing's settings (units, line type scale) under LineTypeForm's name.</summary>
     Public Property fileOptions As DrawingProperties

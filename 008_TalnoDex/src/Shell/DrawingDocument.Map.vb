@@ -97,7 +97,7 @@ End Class
 
 ''' <summary>
 ''' The document's current line type, colour, line weight and layer and its layer table, under the
-''' names the map code uses (Objects.*, getDatabase.*).
+''' names the map code (Objects.*, getDatabase.*) and LineTypeForm (MainLayer.*) use.
 ''' </summary>
 Public Class CizimAyarlari
 
@@ -106,6 +106,35 @@ Public Class CizimAyarlari
     Public Sub New(ByVal doc As DrawingDocument)
         _doc = doc
     End Sub
+
+    Public ReadOnly Property Parent As DrawingDocument
+        Get
+            Return _doc
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The current line type. LineTypeForm sets a line type, or for the list's first three entries
+    ''' their position as -1, 0 or 1, which stands for that entry.
+    ''' </summary>
+    Public Property LineType As Object
+        Get
+            Return _doc.CurrentLinetype
+        End Get
+        Set(ByVal value As Object)
+            If TypeOf value Is CizgiTipi Then
+                _doc.CurrentLinetype = value
+            ElseIf CInt(value) + 2 <= _doc.CizgiTipleri.Count Then
+                _doc.CurrentLinetype = _doc.CizgiTipleri(CInt(value) + 2)
+            End If
+        End Set
+    End Property
+
+    Public ReadOnly Property linewidth As LineWeight
+        Get
+            Return _doc.CurrentLineWeight
+        End Get
+    End Property
 
     Public ReadOnly Property CollectionLayers As KeyedTable(Of Layers)
         Get
