@@ -133,11 +133,9 @@ Partial Public Class DrawingDocument
 
     ''' <summary>Every entity on the current page, in layer order.</summary>
     Private Iterator Function Varliklar() As IEnumerable(Of Entity)
-        For Each lay As Layers In Layers.Values
-            For Each h As IntPtr In lay.CollectionEntities
-                Dim ent As Entity = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
-                If ent IsNot Nothing Then Yield ent
-            Next
+        For Each h As IntPtr In Entities.Tumu()
+            Dim ent As Entity = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
+            If ent IsNot Nothing Then Yield ent
         Next
     End Function
 

@@ -282,11 +282,7 @@ Partial Public Class DrawingDocument
     ''' <summary>The handles of every entity on the current page's layers.</summary>
     Public ReadOnly Property ITK As List(Of IntPtr)
         Get
-            Dim hepsi As New List(Of IntPtr)
-            For Each lay As Layers In Layers.Values
-                hepsi.AddRange(lay.CollectionEntities)
-            Next
-            Return hepsi
+            Return Entities.Tumu()
         End Get
     End Property
 
