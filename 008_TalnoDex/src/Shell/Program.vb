@@ -8,6 +8,8 @@ Public Module Program
     Public Sub Main()
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+        ' A handler that fails shows its message and the window goes on, as under Windows Forms.
+        AddHandler Application.ThreadException, Sub(s, e) MessageBox.Show(e.Exception.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Application.Run(Baslat())
     End Sub
 
