@@ -35,4 +35,26 @@ Public Class ShellTests
         Assert.True(anaForm.Document.Blocks.ContainsKey("KARE"))
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>A drawing saved and opened again takes layer "0" and CONTINUOUS as current: a line drawn on it lands there, and Katmanlar opens.</summary>
+    <Fact>
+    Public Sub NativeFile_OpenedDrawingTakesLayerZeroForNewLines()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_ac_ciz.bin")
+        IO.File.Delete(dosya)
+        anaForm.BelgeKaydet(dosya)
+        anaForm.BelgeAc(dosya)
+
+        Dim doc = anaForm.Document
+        doc.KomutBaslat(TalnoDex.DrawingDocument.Komut.Cizgi)
+        doc.NoktaTiklandi(New Vector(0, 0))
+        doc.NoktaTiklandi(New Vector(10, 5))
+        Dim ln = CType(GCHandle.FromIntPtr(doc.Layers("0").CollectionEntities.Single()).Target, Line)
+        Assert.Equal(New Vector(10, 5), ln.EndPt)
+        Assert.Equal(TalnoDex.DrawingDocument.ContinuousName, ln.MyLineType.name)
+        Class1.ShowLayer()
+        Assert.Equal("0", doc.layout.activeViewportDoc.Name)
+        Class1.formag.Close()
+        anaForm.Dispose()
+    End Sub
 End Class

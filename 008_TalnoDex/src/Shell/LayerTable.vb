@@ -12,6 +12,13 @@ Public Class LayerTable
         End Get
     End Property
 
+    ''' <summary>The layer at a 0-based position (LayerForm falls back on Values(0) when no layer is current).</summary>
+    Public Overloads ReadOnly Property Values(ByVal index As Integer) As Layers
+        Get
+            Return MyBase.Values.ElementAt(index)
+        End Get
+    End Property
+
     ''' <summary>The table itself, for callers that ask for its layer collection.</summary>
     Public ReadOnly Property CollectionLayers As LayerTable
         Get

@@ -62,6 +62,12 @@ Public Class MainForm
         View.MakeCurrent()
         Dim okuyucu As New SaveFileClass1()
         okuyucu.OpenFile(dosya, doc, ProgressBar1.ProgressBar)
+        ' The file keeps no current layer or line type: layer "0" and CONTINUOUS (else the first) become
+        ' current, as in a new document.
+        For Each sayfa As SayfaStructure In doc.Sayfalar.Values
+            sayfa.ActiveLayerIndex = If(sayfa.LayerCollection.ContainsKey("0"), sayfa.LayerCollection("0"), sayfa.LayerCollection.Values.FirstOrDefault())
+            sayfa.ActiveLineType = If(doc.CizgiTipleri.ContainsKey(DrawingDocument.ContinuousName), doc.CizgiTipleri(DrawingDocument.ContinuousName), doc.CizgiTipleri.Values.FirstOrDefault())
+        Next
         BelgeAta(doc)
         doc.ZoomExtents()
     End Sub
