@@ -182,10 +182,11 @@ Public Class DialogsJoinTests
         Dim bif = Class1.InsertForm
         CType(Kontrol(bif, "CheckBoxInsertScreen"), CheckBox).Checked = False
         CType(Kontrol(bif, "TextBoxInsertX"), TextBox).Text = "30"
+        CType(Kontrol(bif, "TextBoxRotationAngle"), TextBox).Text = "45"
         CType(Kontrol(bif, "LabelSelectedBlock"), Label).Text = "BLK1"
         Tikla(bif, "ButtonOK")
         Assert.Equal(2, doc.isignored("BLK1"))
-        Assert.Contains(Nesneler(doc).OfType(Of BlockInsert)(), Function(b) b.Origin.X = 30)
+        Assert.Contains(Nesneler(doc).OfType(Of BlockInsert)(), Function(b) b.Origin.X = 30 AndAlso b.Angle.Z = 45)
         ana.Dispose()
     End Sub
 

@@ -425,9 +425,9 @@ Partial Public Class DrawingDocument
         End If
     End Sub
 
-    ''' <summary>The block at the point, with BlockInsertForm's scale (its rotation is kept on the form instance, so none).</summary>
+    ''' <summary>The block at the point, with BlockInsertForm's scale and the rotation (degrees) kept on the shown form (Class1.InsertForm).</summary>
     Private Sub BlokYerlestir(ByVal pt As Vector)
-        Dim bi As New BlockInsert(pt, BlockInsertForm.mBlkScale, New Vector(0, 0, 0), BlockInsertForm.BlockName, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight)
+        Dim bi As New BlockInsert(pt, BlockInsertForm.mBlkScale, New Vector(0, 0, InsertForm.BlkAngle), BlockInsertForm.BlockName, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight)
         Yerlestir(bi)
         Redraw()
     End Sub
