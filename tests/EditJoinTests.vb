@@ -183,4 +183,21 @@ Public Class EditJoinTests
         anaForm.Dispose()
     End Sub
 
+    ''' <summary>An arc mirrored about x = 0 turns its angles too: centre (10,0), 0°-90° becomes centre (-10,0), 90°-180°.</summary>
+    <Fact>
+    Public Sub Mirror_TurnsTheArcsAngles()
+        Dim anaForm = Program.Baslat()
+        Dim doc = anaForm.Document
+        doc.KomutBaslat(DrawingDocument.Komut.Yay)
+        Tikla(doc, 15, 0, 10 + 5 * Math.Sqrt(0.5), 5 * Math.Sqrt(0.5), 10, 5)
+        Tikla(doc, 15, 0)
+        doc.KomutBaslat(DrawingDocument.Komut.Aynala)
+        Tikla(doc, 0, 0, 0, 10)
+        Dim a = Nesneler(doc).OfType(Of Arc).Single()
+        Assert.Equal(-10.0, a.Center.X, 6)
+        Assert.Equal(Math.PI / 2, a._StartAngle, 6)
+        Assert.Equal(Math.PI, a._EndAngle, 6)
+        anaForm.Dispose()
+    End Sub
+
 End Class

@@ -764,7 +764,7 @@ Public Class Arc
         Dim MidAngle As Double
         Dim NewAngle1, NewAngle2 As Double
 
-        If TypeAlt = 2 Then 'if arc
+        If TypeAlt = EntityType.Arc Then 'if arc
             startP.X = Center.X + _Radius * Math.Cos(_StartAngle)
             startP.Y = Center.Y + _Radius * Math.Sin(_StartAngle)
             If _StartAngle < _EndAngle Then
@@ -826,7 +826,7 @@ Public Class Arc
                 NewAngle2 = tempswap
             End If
         End If
-        ' For TypeAlt values other than 2, NewAngle1 and NewAngle2 stay 0, so DrawEkranda returns
+        ' For TypeAlt values other than EntityType.Arc, NewAngle1 and NewAngle2 stay 0, so DrawEkranda returns
         ' without drawing anything.
         DrawEkranda(newCenterPoint1, NewAngle1, NewAngle2)
 
@@ -844,7 +844,7 @@ Public Class Arc
         Dim NewAngle1, NewAngle2 As Double
 
 
-        If TypeAlt = 2 Then 'if arc
+        If TypeAlt = EntityType.Arc Then 'if arc
             startP.X = Center.X + _Radius * Math.Cos(_StartAngle)
             startP.Y = Center.Y + _Radius * Math.Sin(_StartAngle)
             If _StartAngle < _EndAngle Then
