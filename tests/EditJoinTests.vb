@@ -200,4 +200,21 @@ Public Class EditJoinTests
         anaForm.Dispose()
     End Sub
 
+    ''' <summary>A copied circle has a colour of its own: recolouring the copy leaves the original as it was.</summary>
+    <Fact>
+    Public Sub Copy_RecolouringTheCopyKeepsTheOriginalsColour()
+        Dim anaForm = Program.Baslat()
+        Dim doc = anaForm.Document
+        doc.KomutBaslat(DrawingDocument.Komut.Daire)
+        Tikla(doc, 0, 0, 2, 0)
+        Tikla(doc, 2, 0)
+        doc.KomutBaslat(DrawingDocument.Komut.Kopyala)
+        Tikla(doc, 0, 0, 10, 0)
+        Dim c = Nesneler(doc).OfType(Of Circle).ToList()
+        c(1).SetProperties(New ArrayList From {1, "*VARIES*", "*VARIES*", "*VARIES*", "*VARIES*"})
+        Assert.Equal(256S, c(0)._Color.Index)
+        Assert.Equal(1S, c(1)._Color.Index)
+        anaForm.Dispose()
+    End Sub
+
 End Class

@@ -947,10 +947,12 @@ Public Class Arc
     End Sub
     ''' <summary>
     ''' MemberwiseClone makes a shallow copy. Object fields such as _Fillcolor are shared with the
-    ''' copy, not duplicated.
+    ''' copy, not duplicated; the copy gets a colour of its own, since SetProperties changes the
+    ''' colour's index in place.
     ''' </summary>
     Public Overrides Sub Clone(ByRef Obj As Entity)
         Obj = CType(Me.MemberwiseClone(), Arc)
+        Obj._Color = If(_Color.UseTrueColor, New AciColor(_Color.R, _Color.G, _Color.B), New AciColor(_Color.Index))
     End Sub
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
     End Sub

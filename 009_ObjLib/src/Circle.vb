@@ -524,11 +524,13 @@ Public Class Circle
 
     End Sub
     ''' <summary>
-    ''' MemberwiseClone copies one level deep. _Fillcolor and _Color are shared with the copy, and
-    ''' the copy keeps the same ID, so both refer to the same display list number.
+    ''' MemberwiseClone copies one level deep. _Fillcolor is shared with the copy, and the copy keeps
+    ''' the same ID, so both refer to the same display list number. The copy gets a colour of its own,
+    ''' since SetProperties changes the colour's index in place.
     ''' </summary>
     Public Overrides Sub Clone(ByRef Obj As Entity)
         Obj = DirectCast(Me.MemberwiseClone, Circle)
+        Obj._Color = If(_Color.UseTrueColor, New AciColor(_Color.R, _Color.G, _Color.B), New AciColor(_Color.Index))
     End Sub
 
 
