@@ -341,4 +341,25 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>The print preview's page: the document's line drawn through Line.Print at PrintScale mm per unit about PrintCenter.</summary>
+    <Fact>
+    Public Sub PrintPage_DrawsTheDocumentsLine()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Cizgi(doc, 0, 0, 100, 0)
+        Dim pp As New PrintPreview With {.PrintCenter = doc.GetMinMax(), .PrintScale = 1}
+        Dim sayfa As New Bitmap(384, 384)
+        Dim g = Graphics.FromImage(sayfa)
+        g.Clear(Color.White)
+        Dim pd As Printing.PrintDocument = Kontrol(pp, "PrintDocument1")
+        GetType(Printing.PrintDocument).GetMethod("OnPrintPage", Gizli).Invoke(pd, {New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 400, 400), New Rectangle(0, 0, 400, 400), Nothing)})
+        g.Dispose()
+        ' A 4-inch page at 96 dpi: the line's middle (50, 0) at the centre pixel, its ends 50 mm (189 px) either side.
+        Assert.Contains(Enumerable.Range(189, 6), Function(y) sayfa.GetPixel(192, y).ToArgb() <> Color.White.ToArgb())
+        Assert.Equal(Color.White.ToArgb(), sayfa.GetPixel(192, 100).ToArgb())
+        Assert.Equal(Color.White.ToArgb(), sayfa.GetPixel(1, 192).ToArgb())
+        pp.Dispose()
+        ana.Dispose()
+    End Sub
+
 End Class

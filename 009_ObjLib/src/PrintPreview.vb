@@ -292,6 +292,37 @@ Public Class PrintPreview
 
     End Sub
 
+    ''' <summary>
+    ''' Draws the page: every entity of each visible, plotted layer through its own Print, in millimetres at
+    ''' PrintScale mm per drawing unit with PrintCenter at the middle of the page. The pen takes the
+    ''' entity's colour (its layer's when ByLayer; white, or every colour with "all black", prints black)
+    ''' and, with ScaleLineWeight, the weight in millimetres; otherwise the thinnest line.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim Gr As Graphics = e.Graphics
+        Gr.PageUnit = GraphicsUnit.Millimeter
+        ' PageBounds is in hundredths of an inch: 0.254 mm each.
+        Dim Panpt As New Vector(PrintCenter.X * PrintScale - e.PageBounds.Width * 0.254 / 2, PrintCenter.Y * PrintScale + e.PageBounds.Height * 0.254 / 2, 0)
+        Dim scale1 As New Vector(PrintScale, PrintScale, PrintScale)
+        For Each lay As Layers In ActiveDoc1.Layers.Values
+            If Not lay.IsVisible OrElse lay.isFrozen OrElse Not lay.Plot Then Continue For
+            For Each h As IntPtr In lay.CollectionEntities.ToArray()
+                Dim ent As Entity = TryCast(Runtime.InteropServices.GCHandle.FromIntPtr(h).Target, Entity)
+                If ent Is Nothing Then Continue For
+                Dim renk As AciColor = If(ent._Color Is Nothing OrElse ent._Color.Index = 256, lay.color, ent._Color)
+                Dim kalemRengi As Color = Color.FromArgb(renk.R, renk.G, renk.B)
+                If CheckBoxForceAllColorToBlack.Checked OrElse kalemRengi.ToArgb() = Color.White.ToArgb() Then kalemRengi = Color.Black
+                Dim pen1 As New Pen(kalemRengi, 0)
+                If ScaleLineWeight Then
+                    pen1.Width = CSng(GetPenWidthPrint(lay._LineWeight, New Pen(kalemRengi, 0.25F)))
+                    pen1.Width = CSng(GetPenWidthPrint(ent._LineWeight, pen1))
+                End If
+                ent.Print(Gr, pen1, Panpt, scale1)
+            Next
+        Next
+        e.HasMorePages = False
+    End Sub
+
     Private Sub RadioButtonPortrait_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If SkipChangeScale = True Then Exit Sub
         ' 1142 hundredths of an inch is 1142 * 0.0254 ≈ 29.0 cm, a square custom sheet.
