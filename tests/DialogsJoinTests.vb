@@ -341,6 +341,54 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>Snap 0,5 on: a line's clicked points go to the grid nodes, and the end snap catches a line's end before the grid.</summary>
+    <Fact>
+    Public Sub SnapGrid_ClickedPointsSnapToGridAndLineEnds()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Cizgi(doc, 0, 0, 1.2, 1.7)
+        DugmeyeBas(ana, "KenetIzgaraButton")
+        Dim sg = Class1.SnapGridSettingForm
+        CType(Kontrol(sg, "TextBox1"), TextBox).Text = (0.5).ToString()
+        CType(Kontrol(sg, "TextBox2"), TextBox).Text = (0.5).ToString()
+        CType(Kontrol(sg, "CheckBoxSnapToGridNodes"), CheckBox).Checked = True
+        Tikla(sg, "ButtonOK")
+        DugmeyeBas(ana, "CizgiButton")
+        doc.NoktaTiklandi(New Vector(3.3, 4.4))
+        doc.NoktaTiklandi(New Vector(1.3, 1.6))
+        Dim yeni = Nesneler(doc).OfType(Of Line)().Last()
+        Assert.Equal(New Vector(3.5, 4.5), yeni.StartPt)
+        Assert.Equal(New Vector(1.2, 1.7), yeni.EndPt)
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>An attribute definition "specified on screen" lands at the next click as its text, is in attdeflist, and a block defined from it carries it.</summary>
+    <Fact>
+    Public Sub AttributeDefinition_LandsAtTheClickAndGoesIntoABlock()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        DugmeyeBas(ana, "OznitelikButton")
+        Dim af = Class1.AttributeForm
+        CType(Kontrol(af, "ComboAttributeName"), TextBox).Text = "NO"
+        CType(Kontrol(af, "AttributePrompt"), TextBox).Text = "Numara"
+        CType(Kontrol(af, "TextBoxHeight"), TextBox).Text = "2"
+        CType(Kontrol(af, "TextBoxRotation"), TextBox).Text = "0"
+        CType(Kontrol(af, "CheckBoxSpecifyOnScreen"), CheckBox).Checked = True
+        Tikla(af, "ButtonNew")
+        doc.NoktaTiklandi(New Vector(4, 6))
+        Dim tx = Nesneler(doc).OfType(Of TextObj)().Single()
+        Assert.Equal({"NO", "NO"}, {tx.AttributeName, tx.textStr})
+        Assert.Equal(New Vector(4, 6), tx.Origin)
+        Assert.Equal("Numara", doc.attdeflist.Single().Promt)
+        doc.SelectedObjects.Add(tx)
+        DugmeyeBas(ana, "BlokTanimlaButton", Sub(d)
+                                                  CType(Kontrol(d, "ComboBlockName"), ComboBox).Text = "NUMARA"
+                                                  Tikla(d, "ButtonOK")
+                                              End Sub)
+        Assert.Equal("NO", CType(GCHandle.FromIntPtr(doc.Blocks("NUMARA").Objects.Single()).Target, TextObj).AttributeName)
+        ana.Dispose()
+    End Sub
+
     ''' <summary>The print preview's page: the document's line drawn through Line.Print at PrintScale mm per unit about PrintCenter.</summary>
     <Fact>
     Public Sub PrintPage_DrawsTheDocumentsLine()

@@ -165,6 +165,8 @@ Public Class AttributeForm
             attributeListele()                              ' Fills the list of attributes from the selected object
         Else                                                ' If the attribute is not the selected object
             ' With no insert selected only the properties tab is left, which then becomes index 0.
+            ' The properties tab is selected first: Mono shows no page when the selected one is removed.
+            TabControl1.SelectedTab = TabPageProperties
             TabControl1.TabPages.Remove(TabPageAttributes)  ' hides the attributes tab
         End If
     End Sub

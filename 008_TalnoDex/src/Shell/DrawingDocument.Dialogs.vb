@@ -158,6 +158,7 @@ Partial Public Class DrawingDocument
             DefaultLineWeight = CInt(komut)
         Else
             EntityEditStop(Nothing, Nothing)
+            OznitelikModu()
         End If
     End Sub
 
@@ -582,6 +583,45 @@ Partial Public Class DrawingDocument
         Attributs.Remove(eskiAd)
         Attributs(yeniAd) = tanim
     End Sub
+
+    ''' <summary>
+    ''' After AttributeForm's OK (AttributeMode, then its escape through Execute): the definition is placed
+    ''' at the form's point, or, with "specify on screen", at the next click (NoktaTiklandi).
+    ''' </summary>
+    Private Sub OznitelikModu()
+        If Not ObjLib.AttributeForm.AttributeMode Then Return
+        If ObjLib.AttributeForm.SpecifyOnScreen Then
+            KomutIptal()
+            UserText("Öznitelik tanımının ekleme noktası: " & ObjLib.AttributeForm.AttributeName)
+        Else
+            OznitelikYerlestir(ObjLib.AttributeForm.InsertPt)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Places AttributeForm's definition at the point: into the document's definitions (attdeflist) and
+    ''' onto the current layer as the text showing its name with that AttributeName (what a block defined
+    ''' from it carries); then clears AttributeMode.
+    ''' </summary>
+    Public Sub OznitelikYerlestir(ByVal pt As Vector)
+        ObjLib.AttributeForm.AttributeMode = False
+        Dim tanim As New AttributeStructure With {.Name = ObjLib.AttributeForm.AttributeName, .Promt = ObjLib.AttributeForm.Promt,
+            .DefaultValue = ObjLib.AttributeForm.DefaultValue, .TextStyle = ObjLib.AttributeForm.TextStyle,
+            .TextJustification = CInt(Val(ObjLib.AttributeForm.TextJustification)), .TextHeight = ObjLib.AttributeForm.TextHeight,
+            .TextRotation = ObjLib.AttributeForm.TextRotation, .Invisible = ObjLib.AttributeForm.Invisible, .Verify = ObjLib.AttributeForm.Verify,
+            .Lock = ObjLib.AttributeForm.LockPosition, .Constant = ObjLib.AttributeForm.Constant, .InsertPt = pt,
+            .Type = ObjLib.AttributeForm.Type, .TypeValue = ObjLib.AttributeForm.TypeValue}
+        Attributs(tanim.Name) = tanim
+        OV.Add()
+        ' A definition without a height takes 2.5, as the block reader's do.
+        Dim yukseklik As Double = If(tanim.TextHeight > 0, tanim.TextHeight, 2.5)
+        Dim tx As New TextObj(pt, 0, GetGlID(), CurrentLayer, YeniRenk(), CurrentLinetype, CurrentLineWeight, tanim.TextStyle, CSng(yukseklik), tanim.Name, New Vector(0, 0, tanim.TextRotation), False)
+        tx.AttributeName = tanim.Name
+        Yerlestir(tx)
+        UserText("")
+        Redraw()
+    End Sub
+
     Public Sub RegenerateModel(ByVal tumu As Boolean)
         Regen()
     End Sub
@@ -703,6 +743,67 @@ Partial Public Class DrawingDocument
     Public Snaps As New ObjSnaps With {.Endpoint = True, .Midpoint = True, .Center = True, .Intersection = True}
     ''' <summary>The additional polar angles.</summary>
     Public ReadOnly polarProp As New KutupsalAcilar
+
+    ''' <summary>A clicked point as a running command (or a definition awaiting its point) takes it: ortho, then the snaps.</summary>
+    Private Function KomutNoktasi(ByVal pt As Vector) As Vector
+        pt = OrtoNokta(pt)
+        If (_komut = Komut.Yok OrElse secimBekleniyor) AndAlso Not ObjLib.AttributeForm.AttributeMode Then Return pt
+        Return KenetNokta(pt)
+    End Function
+
+    ''' <summary>
+    ''' A point given to a command as the snap settings take it: the nearest of the entities' own points
+    ''' of a kind the running object snaps turn on, within a few pixels; else, with SnapToGridNodes, the
+    ''' nearest snap node (SnapGap); else the point itself.
+    ''' </summary>
+    Public Function KenetNokta(ByVal pt As Vector) As Vector
+        Dim enKucuk As Double = Tolerans(8)
+        Dim yakalanan As Vector? = Nothing
+        For Each h As IntPtr In Entities.Tumu(True)
+            Dim ent As Entity = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
+            If ent Is Nothing Then Continue For
+            For Each k As Vector In KenetNoktalari(ent)
+                Dim d As Double = (k - pt).Lenght
+                If d <= enKucuk Then
+                    enKucuk = d
+                    yakalanan = k
+                End If
+            Next
+        Next
+        If yakalanan.HasValue Then Return yakalanan.Value
+        If Not SnapToGridNodes OrElse SnapGap.X <= 0 OrElse SnapGap.Y <= 0 Then Return pt
+        Return New Vector(Math.Round(pt.X / SnapGap.X) * SnapGap.X, Math.Round(pt.Y / SnapGap.Y) * SnapGap.Y, pt.Z)
+    End Function
+
+    ''' <summary>
+    ''' The entity's grip points of the kinds Snaps turns on: a line's ends and middle (its grips), an
+    ''' arc's ends, a polyline's vertices, a circle's or arc's centre, a text's or insert's insertion point.
+    ''' </summary>
+    Private Function KenetNoktalari(ByVal ent As Entity) As List(Of Vector)
+        Dim liste As New List(Of Vector)
+        If TypeOf ent Is Line Then
+            For Each t In Tutamaklar(ent)
+                If If(t.Key = 3, Snaps.Midpoint, Snaps.Endpoint) Then liste.Add(t.Value)
+            Next
+        ElseIf TypeOf ent Is Arc Then
+            Dim a = DirectCast(ent, Arc)
+            If Snaps.Center Then liste.Add(a.Center)
+            If Snaps.Endpoint Then
+                liste.Add(a.Center + New Vector(a._Radius * Math.Cos(a._StartAngle), a._Radius * Math.Sin(a._StartAngle)))
+                liste.Add(a.Center + New Vector(a._Radius * Math.Cos(a._EndAngle), a._Radius * Math.Sin(a._EndAngle)))
+            End If
+        ElseIf TypeOf ent Is Circle Then
+            If Snaps.Center Then liste.Add(DirectCast(ent, Circle).Center)
+        ElseIf TypeOf ent Is PolyLineObj Then
+            Dim pl = DirectCast(ent, PolyLineObj)
+            If Snaps.Endpoint AndAlso pl.Points IsNot Nothing Then liste.AddRange(pl.Points.Select(Function(v) v.Location))
+        ElseIf TypeOf ent Is TextObj Then
+            If Snaps.Insertion Then liste.Add(DirectCast(ent, TextObj).Origin)
+        ElseIf TypeOf ent Is BlockInsert Then
+            If Snaps.Insertion Then liste.Add(DirectCast(ent, BlockInsert).Origin)
+        End If
+        Return liste
+    End Function
 
     Public Class KutupsalAcilar
         Private ReadOnly acilar As New List(Of Double)

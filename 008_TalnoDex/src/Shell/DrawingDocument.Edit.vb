@@ -526,16 +526,21 @@ Partial Public Class DrawingDocument
     End Sub
 
     ''' <summary>
-    ''' A click in the view at a drawing point. The left button gives the running command its next point
-    ''' (or picks, or starts/ends a selection window, or takes a grip); the right button ends the input of
-    ''' the running command (or repeats the last drawing command). Shift with the left button takes a
-    ''' picked entity out of the selection.
+    ''' A click in the view at a drawing point. The left button gives the running command its next point,
+    ''' snapped as the snap settings say (KenetNokta), or places an attribute definition awaiting it (or
+    ''' picks, or starts/ends a selection window, or takes a grip); the right button ends the input of the
+    ''' running command (or repeats the last drawing command). Shift with the left button takes a picked
+    ''' entity out of the selection.
     ''' </summary>
     Public Sub NoktaTiklandi(ByVal pt As Vector, Optional ByVal sag As Boolean = False, Optional ByVal cikar As Boolean = False)
-        pt = OrtoNokta(pt)
+        pt = KomutNoktasi(pt)
         fareNoktasi = pt
         If sag Then
             GirisBitir()
+            Return
+        End If
+        If ObjLib.AttributeForm.AttributeMode Then
+            OznitelikYerlestir(pt)
             Return
         End If
         If _komut = Komut.Yok OrElse secimBekleniyor Then
@@ -560,7 +565,7 @@ Partial Public Class DrawingDocument
 
     ''' <summary>The mouse moved to a drawing point: the previews follow it.</summary>
     Public Sub FareHareket(ByVal pt As Vector)
-        fareNoktasi = OrtoNokta(pt)
+        fareNoktasi = KomutNoktasi(pt)
         If _komut <> Komut.Yok OrElse pencereBasi.HasValue Then Redraw()
     End Sub
 
@@ -587,9 +592,10 @@ Partial Public Class DrawingDocument
         Select Case tus
             Case Keys.Escape
                 If _komut = Komut.Yok AndAlso Not pencereBasi.HasValue Then ClearSelection(False)
-                ' Escape also ends a part's pick: its type and layer filters go.
+                ' Escape also ends a part's pick (its type and layer filters go) and a definition awaiting its point.
                 SelectionMode = 0
                 SelectOnlyCurrentLayer = False
+                ObjLib.AttributeForm.AttributeMode = False
                 KomutIptal()
             Case Keys.Enter, Keys.Space
                 GirisBitir()

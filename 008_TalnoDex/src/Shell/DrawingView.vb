@@ -97,6 +97,7 @@ Public Class DrawingView
         Gl.glClearColor(0, 0, 0, 1)
         Gl.glClear(Gl.GL_COLOR_BUFFER_BIT Or Gl.GL_DEPTH_BUFFER_BIT)
         HaritaCiz()
+        IzgaraCiz()
         For Each lay As Layers In Document.Layers.Values
             If Not lay.IsVisible OrElse lay.isFrozen Then Continue For
             For Each h As IntPtr In lay.CollectionEntities.ToArray()
