@@ -137,9 +137,9 @@ Public Class EdsJoinTests
     End Sub
 
     ''' <summary>
-    ''' Bulk load on a line (FormTopluYuk through edsClass.showLoadForm): the active power's decimal
-    ''' comma becomes a dot, a blank reactive power is stored as 100 and the diversity in percent is
-    ''' stored as a fraction.
+    ''' Bulk load on a line (FormTopluYuk through edsClass.showLoadForm), under the Turkish culture the
+    ''' program runs under: "12,5" kW is stored as 12.5, a blank reactive power as 100 and the
+    ''' diversity in percent as a fraction.
     ''' </summary>
     <Fact>
     Public Sub BulkLoad_StoresPowerDiversityAndDefaultReactivePowerOnTheLine()
@@ -152,14 +152,32 @@ Public Class EdsJoinTests
                           Denetim(Of Button)(f, "Button1").PerformClick()
                       End Sub
 
-            edsClass.showLoadForm(hatlar(1))
+            KulturIle("tr-TR", Sub() edsClass.showLoadForm(hatlar(1)))
             If hata IsNot Nothing Then Throw hata
 
             Dim yuk As EdsHatBagliBilgi = hatlar(1).Attributes("TopluYukTanim").DefaultValue
-            Assert.Equal("12.5", yuk.TopluYuk_P)
-            Assert.Equal("100", yuk.TopluYuk_R)
+            Assert.Equal(12.5, yuk.TopluYuk_P)
+            Assert.Equal(100.0, yuk.TopluYuk_R)
             Assert.Equal(0.8, yuk.TopluYuk_diversite, 9)
             Assert.False(hatlar(0).Attributes.ContainsKey("TopluYukTanim"))
+        Finally
+            Bitir()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The EDS menu ("Shp Layer") and the other drop-downs (the two point-reading and draw-mode
+    ''' menus, short circuit, coordinate lists) open without a box: their parents run no handler.
+    ''' </summary>
+    <Fact>
+    Public Sub EdsMenu_TheDropDownsOpenWithoutABox()
+        Baslat()
+        Try
+            For Each ad In {"ToolStripDropDownButton4", "ToolStripDropDownButton1", "ToolStripDropDownButton2", "ToolStripMenuItem5", "ToolStripMenuItem11"}
+                Oge(ad).PerformClick()
+            Next
+
+            Assert.Empty(mesajlar)
         Finally
             Bitir()
         End Try
@@ -243,6 +261,20 @@ Public Class EdsJoinTests
     Public Sub LoadFlow_NewtonRaphsonSolvesATwoBusFeederAndTheReportShowsTheFlow()
         Baslat()
         Try
+            ' The calculation strip, in its panel on the EDS page: "Ekle" opens the data dialog, and
+            ' closing it with transformer load profiles loaded enables the load-flow button (OpenDataForm).
+            edsClass.TrafoYukProfili = New Dictionary(Of String, YukProfili) From {{"TR2", New YukProfili With {.p = {1000.0}, .q = {500.0}, .p_uretim = {0.0}, .q_uretim = {0.0}}}}
+            anaForm.Show()
+            Ctl(Of TabControl)(anaForm, "MainTab").SelectedTab = DirectCast(edsClass.PanelEdsSettings.Parent, TabPage)
+            Dim ekle = Oge("btnAdd")
+            Assert.True(ekle.Visible AndAlso ekle.Enabled)
+            ekle.PerformClick()
+            Dim yukAkisi = Oge("btnJoin")
+            Assert.True(yukAkisi.Visible AndAlso yukAkisi.Enabled)
+            ' The load-flow elements below can't be drawn (their sheet scale is not given): the window
+            ' is not drawn again.
+            anaForm.Hide()
+
             Dim doc = anaForm.Document
             doc.TextStyles.Add("Sc", doc.TextStyles("Standard"))
             Dim katman = hatlar(0)._Layer
@@ -260,7 +292,8 @@ Public Class EdsJoinTests
             eleman(EntityType.ACLINE, New Vector(0, 102), New Vector(100, 102), New Dictionary(Of String, String) From {
                 {"bus1", "1"}, {"bus2", "2"}, {"Status", "True"}, {"R", "1"}, {"X", "2"}, {"B", "0"}, {"Ratio", "0"}})
             PowerAnaliz.Nodeler = New List(Of PlanlamaNodes) From {New PlanlamaNodes, New PlanlamaNodes With {.Bagli_tr_cbs_Kodlari = New List(Of String) From {"TR2"}}}
-            PowerAnaliz.TrafoYukProfili = New Dictionary(Of String, YukProfili) From {{"TR2", New YukProfili With {.p = {1000.0}, .q = {500.0}, .p_uretim = {0.0}, .q_uretim = {0.0}}}}
+            ' NetworkPlanner hands the profiles on to PowerAnaliz.
+            PowerAnaliz.TrafoYukProfili = edsClass.TrafoYukProfili
             PowerAnaliz.LossReport = New LossReport With {.MinMaxV = New Vector(0) {}, .LineLoss = New Vector(0) {}, .TrLoss = New Vector(0) {}}
             Dim pa As New PowerAnaliz With {.Trafolistesi = New List(Of BlockInsert)}
             edsClass.PowerFlowObj = pa
@@ -279,9 +312,7 @@ Public Class EdsJoinTests
             Dim akim = s.Magnitude / pa.Buss(2).V
             Assert.Equal(3 * akim ^ 2 * 1, Math.Abs(PowerAnaliz.LossReport.LineLoss(0).Y), 4)
 
-            ' The data dialog enables the button once load profiles are loaded (OpenDataForm).
-            Oge("btnJoin").Enabled = True
-            Oge("btnJoin").PerformClick()
+            yukAkisi.PerformClick()
             If hata IsNot Nothing Then Throw hata
             ' The report window shows PowerFlowResultSTR: the flow table of the solved hour, with the
             ' sending-end flow |V1·I| rounded to two decimals.

@@ -53,16 +53,6 @@ Public Class MapJoinTests
         Return lay.CollectionEntities.Select(Function(h) GCHandle.FromIntPtr(h).Target).ToList()
     End Function
 
-    Private Shared Sub KulturIle(ad As String, is1 As Action)
-        Dim eski = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(ad)
-        Try
-            is1()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = eski
-        End Try
-    End Sub
-
     ''' <summary>The start reads the providers; picking the map type makes that provider the map's.</summary>
     <Fact>
     Public Sub Start_LoadsProvidersAndMapTypeSelectsOne()

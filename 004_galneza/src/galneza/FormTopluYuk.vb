@@ -57,9 +57,9 @@ Public Class FormTopluYuk
 
                 hatbilgi.TopluYuk_tipi = ComboTipi.SelectedIndex
                 hatbilgi.TopluYuk_Faz = ComboFaz.SelectedIndex
-                ' The decimal comma is turned into a dot before storing.
-                hatbilgi.TopluYuk_P = TextAktifGuc.Text.Replace(",", ".")
-                hatbilgi.TopluYuk_R = TextReaktifGuc.Text.Replace(",", ".")
+                ' The decimal comma is turned into a dot and read with Val, whatever the culture.
+                hatbilgi.TopluYuk_P = Val(TextAktifGuc.Text.Replace(",", "."))
+                hatbilgi.TopluYuk_R = Val(TextReaktifGuc.Text.Replace(",", "."))
                 ' Diversity is stored as a fraction, e.g. "80" becomes 0.8. Val reads only the
                 ' leading number, so "Kendim gireceğim" stores 0.
                 hatbilgi.TopluYuk_diversite = (Val(ComboDiversite.Text.Replace(",", ".")) / 100)

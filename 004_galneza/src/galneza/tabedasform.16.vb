@@ -171,14 +171,14 @@ Partial Public Class tabedasform
 		lines = Nothing
 	End Sub
 
-	Private Sub ShowDemoWarning(sender As Object, e As EventArgs) Handles ButtonEighteenDropDown.Click
+	Private Sub ShowDemoWarning(sender As Object, e As EventArgs)
 		' The warning appears only when the main form's WR property converts to True.
 		If CBool(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.WR(), CallType.Get)) Then
 			DemoMessage()
 		End If
 	End Sub
 
-	Private Sub ShowDemoWarningAlt(sender As Object, e As EventArgs) Handles ToolStripDropDownButton1.Click
+	Private Sub ShowDemoWarningAlt(sender As Object, e As EventArgs)
 		If CBool(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.WR(), CallType.Get)) Then
 			DemoMessage()
 		End If
@@ -212,7 +212,7 @@ Partial Public Class tabedasform
 
 	End Sub
 
-	Private Sub ShowDemoWarningThird(sender As Object, e As EventArgs) Handles ShortCircuitCalcMenu1.Click
+	Private Sub ShowDemoWarningThird(sender As Object, e As EventArgs)
 		If CBool(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.WR(), CallType.Get)) Then
 			DemoMessage()
 		End If

@@ -9,11 +9,11 @@ Namespace galneza
 Partial Public Class tabedasform
     Inherits Form
 
-    Private Sub DemoCheckHandler(ByVal am As Object, ByVal an As EventArgs) Handles DirectCoordinateListMenuItem.Click
+    Private Sub DemoCheckHandler(ByVal am As Object, ByVal an As EventArgs)
         If ActiveDocumentHost.ActiveMainform1.heryer() Then DemoMessage()
     End Sub
 
-    Private Sub DemoCheckClickHandler(ByVal am As Object, ByVal an As EventArgs) Handles FourthDropDownButton.Click
+    Private Sub DemoCheckClickHandler(ByVal am As Object, ByVal an As EventArgs)
         If ActiveDocumentHost.ActiveMainform1.heryer() Then
             DemoMessage()
         End If

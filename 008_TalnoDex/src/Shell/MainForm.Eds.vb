@@ -11,8 +11,9 @@ Partial Public Class MainForm
     ''' settings, take-off and drawing toolstrips) and then hands it to MainTab through CallByName
     ''' with member names that are hidden strings, which MainTab does not have. The start then adds
     ''' the page itself, taken as the parent of the panels TabPageAdd put on it, and lays the panels
-    ''' out as TabPageAdd does next (Class1.panellerResize). What TabPageAdd does after that call is
-    ''' not reached: the palette load, the two saved numbering settings, a hidden main-window call.
+    ''' out as TabPageAdd does next (Class1.panellerResize); the calculation toolstrip, which TabPageAdd
+    ''' leaves without a panel, gets a fourth. What TabPageAdd does after that call is not reached:
+    ''' the palette load, the two saved numbering settings, a hidden main-window call.
     ''' </summary>
     Public Sub EdsSekmesiniEkle()
         If CheckBoxYapiSelectedItems.Items.Count = 0 Then CheckBoxYapiSelectedItems.Items.Add("", False)
@@ -29,9 +30,18 @@ Partial Public Class MainForm
         If sayfa IsNot Nothing AndAlso Not MainTab.TabPages.Contains(sayfa) Then
             MainTab.TabPages.Add(sayfa)
             Class1.panellerResize(sayfa)
+            ' TabPageAdd styles the calculation toolstrip (data, solve, load flow, losses, energy)
+            ' but gives it no panel, and the designer leaves it hidden and disabled: the start puts
+            ' it in a fourth panel as TabPageAdd does the other three.
+            Dim hesap As ToolStrip = edsClass.tabedasformNew.ToolStripCalc
+            Dim hesapPaneli As New CustomPanel
+            hesapPaneli.initialSize(hesap, 0, 97, "PanelEdsCalc", "", Nothing)
+            hesap.Visible = True
+            hesap.Enabled = True
+            sayfa.Controls.Add(hesapPaneli)
             ' panellerResize reads each panel's place from its tag, and the tags TabPageAdd gives are
             ' hidden strings it cannot read, so it leaves the panels on top of each other: the start
-            ' sets them side by side in the order TabPageAdd added them.
+            ' sets them side by side in the order they were added.
             Dim x As Integer = 0
             For Each panel As Control In sayfa.Controls
                 panel.Left = x
