@@ -254,8 +254,9 @@ Public Class EdsJoinTests
     ''' <summary>
     ''' Load flow: a 10 kV slack bus feeding a 1 MW + 0.5 Mvar load through a 1 + 2j Ω line, drawn as
     ''' load-flow elements (TransmissionObj bars and a line), solved by PowerAnaliz (PrepareData, then
-    ''' the Newton-Raphson iteration) and reported by the load-flow button. The load bus voltage
-    ''' satisfies V2 = V1 - Z·conj(S/V2), and the line loss is three times |S/V2|²·R.
+    ''' the Newton-Raphson iteration) and reported by the load-flow button of the calculation panel,
+    ''' which "Ekle" (the data dialog) enables. The load bus voltage satisfies V2 = V1 - Z·conj(S/V2),
+    ''' and the line loss is three times |S/V2|²·R.
     ''' </summary>
     <Fact>
     Public Sub LoadFlow_NewtonRaphsonSolvesATwoBusFeederAndTheReportShowsTheFlow()
