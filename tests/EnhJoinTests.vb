@@ -35,22 +35,43 @@ Public Class EnhJoinTests
         End Sub
     End Class
 
-    Private Shared Function Oge(ByVal sekme As EnhTab, ByVal ad As String) As ToolStripItem
+    Private Shared Function Oge(ByVal sekme As Object, ByVal ad As String) As ToolStripItem
         Return CType(sekme.GetType().GetProperty(ad, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase).GetValue(sekme), ToolStripItem)
     End Function
 
-    ''' <summary>
-    ''' Shows the main window, as the commands' dialogs need an open window to return to. The ENH
-    ''' reader's route line has no points (its route string is not readable), and an empty
-    ''' polyline cannot be drawn, so it leaves the drawing first.
-    ''' </summary>
+    ''' <summary>Shows the main window, as the commands' dialogs need an open window to return to.</summary>
     Private Shared Sub PencereyiAc(ByVal anaForm As TalnoDex.MainForm)
-        For Each lay As Layers In anaForm.Document.Layers.Values
-            lay.CollectionEntities.RemoveAll(Function(h) TypeOf GCHandle.FromIntPtr(h).Target Is PolyLineObj AndAlso CType(GCHandle.FromIntPtr(h).Target, PolyLineObj).Points.Length < 2)
-        Next
         anaForm.Show()
         Application.DoEvents()
     End Sub
+
+    ''' <summary>
+    ''' ENH > open as the user does it: the path typed in the menu's file dialog, then Return. The
+    ''' window is drawn after the file is read; an error in a handler or in drawing is returned.
+    ''' </summary>
+    Private Shared Function MenudenAc(ByVal anaForm As TalnoDex.MainForm, ByVal dosya As String) As Exception
+        Dim hata As Exception = Nothing
+        Dim yakala As Threading.ThreadExceptionEventHandler = Sub(s, e) hata = e.Exception
+        AddHandler Application.ThreadException, yakala
+        PencereyiAc(anaForm)
+        Dim onceki = Application.OpenForms.Cast(Of Form)().ToList()
+        Using zaman As New Timer With {.Interval = 100}
+            AddHandler zaman.Tick, Sub()
+                                       Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso Not onceki.Contains(f))
+                                       If dlg Is Nothing Then Return
+                                       zaman.Stop()
+                                       ' The name box has the focus; Return presses the accept button.
+                                       dlg.ActiveControl.Text = dosya
+                                       dlg.AcceptButton.PerformClick()
+                                   End Sub
+            zaman.Start()
+            Oge(anaForm, "EnhAcMenu").PerformClick()
+        End Using
+        anaForm.Refresh()
+        Application.DoEvents()
+        RemoveHandler Application.ThreadException, yakala
+        Return hata
+    End Function
 
     Private Shared Function CizimdekiDirekler(ByVal doc As TalnoDex.DrawingDocument) As List(Of Direk)
         Return doc.ITK.Select(Function(h) GCHandle.FromIntPtr(h).Target).OfType(Of Direk)().ToList()
@@ -64,6 +85,23 @@ Public Class EnhJoinTests
     ''' </summary>
     Private Shared Function KucukHat(ByVal anaForm As TalnoDex.MainForm, Optional ByVal direkSayisi As Integer = 4) As ENH_profil
         Dim doc = anaForm.Document
+        anaForm.EnhIslem.setcadenhac(KucukHatDosyasi(anaForm, direkSayisi))
+
+        ' The profile's constructor reads its line type scale through a hidden name, so the profile
+        ' is made empty and given what the constructor gives it.
+        Dim sifir As Layers = doc.Layers("0")
+        Dim profil As New ENH_profil With {.Type = 46, .ID = Class1.GetGlID(), ._Layer = sifir, ._Color = New AciColor(256), ._LineTypeScale = 1, ._LineWeight = LineWeight.ByLayer, .ProjeBilgi = New ProjeBilgiTip}
+        profil.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(profil))
+        sifir.CollectionEntities.Add(profil.Handle)
+        doc.Dr = profil
+        profil.KotPtler = doc.MapNoktalari.Values.OrderBy(Function(m) m.ID).Select(Function(m) New KotPtStructure With {.utm = New Vector(m.NoktaEnt._x, m.NoktaEnt._y, 0), .z = m.NoktaEnt._z, .label = m.NoktaEnt.label, .Kotmapid = m.NoktaEnt.ID}).ToArray()
+        profil.KotNoktalariniUTMyeCevir()
+        Return profil
+    End Function
+
+    ''' <summary>The small line's ENH project file (srid 0, or the coordinate system given), with its template in place.</summary>
+    Private Shared Function KucukHatDosyasi(ByVal anaForm As TalnoDex.MainForm, Optional ByVal direkSayisi As Integer = 4, Optional ByVal srid As Integer = 0) As String
+        Dim doc = anaForm.Document
         ' The point entity takes the solid line type by name; a new drawing holds only CONTINUOUS.
         doc.CizgiTipleri.Add(New CizgiTipi With {.name = "SOLID", .LineTypeScale = 1, .id = 2}, "SOLID")
         Dim sifir As Layers = doc.Layers("0")
@@ -73,7 +111,7 @@ Public Class EnhJoinTests
         anaForm.SablonPaneli.SablonListesi.SelectedIndex = 0
 
         Dim noktalar = {(0, 100), (80, 104), (170, 98), (260, 101)}
-        Dim xml As New Text.StringBuilder("<ENH><ProjeBilgileri><srid>0</srid><ProjeIDs>15</ProjeIDs><ProjeAdi>Deneme hatti</ProjeAdi></ProjeBilgileri><NoktaList>")
+        Dim xml As New Text.StringBuilder("<ENH><ProjeBilgileri><srid>" & srid & "</srid><ProjeIDs>15</ProjeIDs><ProjeAdi>Deneme hatti</ProjeAdi></ProjeBilgileri><NoktaList>")
         For i = 0 To noktalar.Length - 1
             xml.AppendFormat("<Nokta><ProjeID>N{0}</ProjeID><ID>{0}</ID><Tag>Direk</Tag><nDD_MapX>{1}</nDD_MapX><nDD_MapY>4400000</nDD_MapY><nDD_Alt>{2}</nDD_Alt><Srid_kaynak>0</Srid_kaynak><Srid_hedef>0</Srid_hedef></Nokta>", i + 1, 500000 + noktalar(i).Item1, noktalar(i).Item2)
         Next
@@ -84,17 +122,7 @@ Public Class EnhJoinTests
         xml.Append("</ENH>")
         Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "enh_kucuk_hat.xml")
         IO.File.WriteAllText(dosya, xml.ToString())
-        anaForm.EnhIslem.setcadenhac(dosya)
-
-        ' The profile's constructor reads its line type scale through a hidden name, so the profile
-        ' is made empty and given what the constructor gives it.
-        Dim profil As New ENH_profil With {.Type = 46, .ID = Class1.GetGlID(), ._Layer = sifir, ._Color = New AciColor(256), ._LineTypeScale = 1, ._LineWeight = LineWeight.ByLayer, .ProjeBilgi = New ProjeBilgiTip}
-        profil.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(profil))
-        sifir.CollectionEntities.Add(profil.Handle)
-        doc.Dr = profil
-        profil.KotPtler = doc.MapNoktalari.Values.OrderBy(Function(m) m.ID).Select(Function(m) New KotPtStructure With {.utm = New Vector(m.NoktaEnt._x, m.NoktaEnt._y, 0), .z = m.NoktaEnt._z, .label = m.NoktaEnt.label, .Kotmapid = m.NoktaEnt.ID}).ToArray()
-        profil.KotNoktalariniUTMyeCevir()
-        Return profil
+        Return dosya
     End Function
 
     ''' <summary>
@@ -124,6 +152,88 @@ Public Class EnhJoinTests
     End Sub
 
     ''' <summary>
+    ''' ENH > open through the menu: the file's points and poles are in the drawing and the window
+    ''' draws them (the file has no route, so no route line).
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_TheWindowDrawsWhatTheFileHolds()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim hata = MenudenAc(anaForm, KucukHatDosyasi(anaForm))
+        Assert.Null(hata)
+        Assert.Equal(4, anaForm.Document.MapNoktalari.Count)
+        Assert.Equal(4, CizimdekiDirekler(anaForm.Document).Count)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' ENH > open of a file in a coordinate system: the drawing takes it, the status line names it,
+    ''' and the grid (the snap/grid dialog's setting) is shown.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_AFileWithACoordinateSystemOpens()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim hata = MenudenAc(anaForm, KucukHatDosyasi(anaForm, srid:=32636))
+        Assert.Null(hata)
+        Dim doc = anaForm.Document
+        Assert.Equal(32636, doc.SRID)
+        Assert.True(doc.GridVisible)
+        Assert.NotEmpty(doc.defaultCRSShow)
+        Assert.Equal(doc.defaultCRSShow, anaForm.GL_RulerPanel.Items("KoordinatSistemiLabel").Text)
+        Assert.Equal(4, CizimdekiDirekler(doc).Count)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' ENH > conductor template: the dialog opens on the first pole and its template; OK gives the
+    ''' pole the crossarm arrangement chosen and closes the dialog.
+    ''' </summary>
+    <Fact>
+    Public Sub TemplateMenu_OpensOnAPoleAndItsTemplate_OkAppliesIt()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        anaForm.EnhIslem.setcadenhac(KucukHatDosyasi(anaForm))
+        PencereyiAc(anaForm)
+        Oge(anaForm, "EnhSablonMenu").PerformClick()
+        Dim pencere = Application.OpenForms.OfType(Of FormSablon)().Single()
+        Dim direk = CizimdekiDirekler(anaForm.Document).First()
+        Assert.Same(direk, pencere.MyDirek)
+        Assert.Same(direk.SablonEgrisi, pencere.SablonObject)
+        Assert.Equal("Swallow", pencere.Controls.Find("Combo_iletken_kesit", True).Single().Text)
+        CType(pencere.Controls.Find("ComboTraversTesis", True).Single(), ComboBox).SelectedIndex = 2
+        CType(pencere.Controls.Find("ButtonOK", True).Single(), Button).PerformClick()
+        Assert.Equal(2, direk.Direk_iletken_Tesis_Durumu)
+        Assert.False(pencere.Visible)
+        Assert.Same(pencere, anaForm.FormSablon)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' "Move Up" runs no get-poles: unregistered, no path passes the demo gate, so the poles stay
+    ''' and nothing is asked.
+    ''' </summary>
+    <Fact>
+    Public Sub MoveUpButton_GetsNoPolesPastTheDemoGate()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        KucukHat(anaForm)
+        PencereyiAc(anaForm)
+        Using kapatici As New MesajKapatici
+            Oge(EnhProfil.EnhProfil.ENHTabForm, "ToolStripButton3").PerformClick()
+            Assert.Empty(kapatici.Metinler)
+        End Using
+        Assert.Equal(4, CizimdekiDirekler(anaForm.Document).Count)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>The ribbon shows the ENH page whole: its toolbar fits in the page MainTab gives it.</summary>
+    <Fact>
+    Public Sub MainTab_ShowsTheWholeEnhPage()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim arac = EnhProfil.EnhProfil.ENHTabForm.ToolstripEnh
+        Dim sayfalar = anaForm.Controls("MainTab").DisplayRectangle
+        Assert.True(arac.Bottom <= sayfalar.Height, arac.Bottom & " > " & sayfalar.Height)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' The Tn menu item: the template report window lists the conductor tensions of the template
     ''' (state-change equation) for its nine states.
     ''' </summary>
@@ -131,8 +241,8 @@ Public Class EnhJoinTests
     Public Sub TnMenu_ShowsTheTemplateTensionsInAWindow()
         Dim anaForm = TalnoDex.Program.Baslat()
         Dim profil = KucukHat(anaForm)
-        ' The profile orders its poles when it regenerates (the pass stops later, at the conductor
-        ' height the span drawing reads through a hidden name).
+        ' The profile orders its poles when it regenerates (the pass stops later, at the profile
+        ' scale the pole drawing reads through a hidden name).
         Try
             profil.regen()
         Catch ex As MissingMemberException
@@ -195,7 +305,7 @@ Public Class EnhJoinTests
         Dim anaForm = TalnoDex.Program.Baslat()
         Dim profil = KucukHat(anaForm, 6)
         ' The first pass collects the poles; the second keeps five. Each pass stops later, at the
-        ' conductor-height setting the span drawing reads through a hidden name.
+        ' profile scale the pole drawing reads through a hidden name.
         For i = 1 To 2
             Try
                 profil.regen()

@@ -352,12 +352,15 @@ Partial Public Class EnhProfil
             mapguzergah.myPtIDs(i1) = projePtObj.NoktaEnt.ID
             vertexListe.Add(newvertex)
         Next
-        Dim newGlIDPl = AppSession.GetGlID()
+        ' A route without points draws no line.
+        If vertexListe.Count > 0 Then
+            Dim newGlIDPl = AppSession.GetGlID()
 
-        Dim POLObj As PolyLineObj = New PolyLineObj(0, newGlIDPl, vertexListe.ToArray, False, yazi, New AciColor(1, 1, 0), False, cz, 70)
-        POLObj.TypeAlt = 765
-        POLObj.BBoxupdate()
-        POLObj.regen()
+            Dim POLObj As PolyLineObj = New PolyLineObj(0, newGlIDPl, vertexListe.ToArray, False, yazi, New AciColor(1, 1, 0), False, cz, 70)
+            POLObj.TypeAlt = 765
+            POLObj.BBoxupdate()
+            POLObj.regen()
+        End If
 
 
         nodeList = doc1.GetElementsByTagName("direkList") 'Yeni model

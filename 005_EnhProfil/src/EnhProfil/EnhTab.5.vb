@@ -221,7 +221,7 @@ Partial Public Class EnhTab
     ''' Resets like ResetFromPlanning, but asks for confirmation instead of checking for the demo
     ''' version.
     ''' </summary>
-    Private Sub ConfirmResetFromPlanning(ByVal v As Object, ByVal w As System.EventArgs) Handles ToolStripButton3.Click
+    Private Sub ConfirmResetFromPlanning(ByVal v As Object, ByVal w As System.EventArgs)
         If MsgBox(language.evet_istiyor_musunuz, vbYesNo + vbDefaultButton2, language.onayla) = vbNo Then
             Exit Sub
         End If

@@ -191,16 +191,21 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>The settings of layer "0" that the ENH reader gives its points and route.</summary>
+    ''' <summary>
+    ''' The settings of layer "0" that the ENH reader gives its points and route, and the grid and
+    ''' snap settings it turns on for a coordinate system.
+    ''' </summary>
     Public ReadOnly Property LayerZero As KatmanSifir
         Get
-            Return New KatmanSifir(Layers("0"))
+            Return New KatmanSifir(Layers("0"), Me)
         End Get
     End Property
     Public Class KatmanSifir
         Public ReadOnly Layer As Layers
-        Public Sub New(ByVal katman As Layers)
+        Public ReadOnly Grid As IzgaraAyari
+        Public Sub New(ByVal katman As Layers, ByVal belge As DrawingDocument)
             Layer = katman
+            Grid = New IzgaraAyari(belge)
         End Sub
         Public ReadOnly Property LType As CizgiTipi
             Get
@@ -218,6 +223,61 @@ Partial Public Class DrawingDocument
             End Get
         End Property
     End Class
+
+    ''' <summary>The document's grid and snap settings (those the snap/grid dialog writes) under the ENH reader's names.</summary>
+    Public Class IzgaraAyari
+        Private ReadOnly belge As DrawingDocument
+        Public Sub New(ByVal belge As DrawingDocument)
+            Me.belge = belge
+        End Sub
+        Public Property Visible As Boolean
+            Get
+                Return belge.GridVisible
+            End Get
+            Set(ByVal value As Boolean)
+                belge.GridVisible = value
+            End Set
+        End Property
+        Public Property SnapOn As Boolean
+            Get
+                Return belge.SnapToGridNodes
+            End Get
+            Set(ByVal value As Boolean)
+                belge.SnapToGridNodes = value
+            End Set
+        End Property
+        Public Property GridTip As Integer
+            Get
+                Return belge.GridType
+            End Get
+            Set(ByVal value As Integer)
+                belge.GridType = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>The active profile as the template dialog re-renders it (ESP.render()).</summary>
+    Public ReadOnly Property ESP As ProfilCizimi
+        Get
+            Return New ProfilCizimi(Me)
+        End Get
+    End Property
+    Public Class ProfilCizimi
+        Private ReadOnly belge As DrawingDocument
+        Public Sub New(ByVal belge As DrawingDocument)
+            Me.belge = belge
+        End Sub
+        ''' <summary>Rebuilds the active profile's drawing, when there is a profile.</summary>
+        Public Sub render()
+            If belge.Dr Is Nothing Then Return
+            belge.View.MakeCurrent()
+            belge.Dr.regen()
+        End Sub
+    End Class
+    ''' <summary>Draws the view at once.</summary>
+    Public Sub Update()
+        View.Refresh()
+    End Sub
 
     ' The document under the names the profile part reaches its settings, layer table, layout and
     ' views by.

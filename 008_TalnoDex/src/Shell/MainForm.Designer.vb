@@ -94,7 +94,7 @@ Partial Class MainForm
         Me.MainTab.Location = New System.Drawing.Point(0, 24)
         Me.MainTab.Name = "MainTab"
         Me.MainTab.SelectedIndex = 0
-        Me.MainTab.Size = New System.Drawing.Size(1024, 125)
+        Me.MainTab.Size = New System.Drawing.Size(1024, 182)
         '
         'CizimPage
         '

@@ -13,6 +13,7 @@ Partial Public Class MainForm
     Friend WithEvents EnhDosyaDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents EnhKayitDialog As System.Windows.Forms.SaveFileDialog
     Private EnhPaneli As WeifenLuo.WinFormsUI.Docking.DockContent
+    Private ReadOnly KoordinatSistemiLabel As New ToolStripStatusLabel With {.Name = "KoordinatSistemiLabel"}
 
     ''' <summary>The profile panel: scales, the pole library and the pole function being set.</summary>
     Public WithEvents ProfilPaneli As EnhProfilPaneli
@@ -90,6 +91,8 @@ Partial Public Class MainForm
         '
         Me.EnhKayitDialog.Filter = "ENH projesi (*.xml)|*.xml|Tüm dosyalar|*.*"
         Me.MenuStrip1.Items.Add(Me.EnhMenu)
+        ' The status line shows the coordinate system beside the pointer's coordinates.
+        Me.StatusStrip1.Items.Insert(1, Me.KoordinatSistemiLabel)
     End Sub
 
     Private Sub EnhAcMenu_Click(sender As Object, e As EventArgs) Handles EnhAcMenu.Click
@@ -106,11 +109,61 @@ Partial Public Class MainForm
         If EnhDosyaDialog.ShowDialog(Me) = DialogResult.OK Then EnhIslem.setcad_bpro_ac(EnhDosyaDialog.FileName)
     End Sub
 
-    ''' <summary>Opens the conductor-template dialog the part keeps in EnhProfil.sablonform.</summary>
+    ''' <summary>The conductor-template dialog last shown; the next one opens where it was closed.</summary>
+    Public FormSablon As EnhProfil.FormSablon
+
+    ''' <summary>
+    ''' Opens the conductor-template dialog the part keeps in EnhProfil.sablonform on the selected
+    ''' profile pole (or the first) and that pole's template.
+    ''' </summary>
     Private Sub EnhSablonMenu_Click(sender As Object, e As EventArgs) Handles EnhSablonMenu.Click
+        Dim direkler = Document.ITK.Select(Function(h) Runtime.InteropServices.GCHandle.FromIntPtr(h).Target).OfType(Of Direk)().Where(Function(d) d.SablonEgrisi IsNot Nothing).ToList()
+        If direkler.Count = 0 Then
+            MsgBox("Çizimde şablonu olan bir profil direği yok.")
+            Return
+        End If
+        Dim direk As Direk = If(direkler.FirstOrDefault(Function(d) d.Selected), direkler(0))
         EnhProfil.EnhProfil.showSablonProp()
-        EnhProfil.EnhProfil.sablonform.Show(Me)
+        Dim pencere = EnhProfil.EnhProfil.sablonform
+        If FormSablon IsNot Nothing Then pencere.Location = FormSablon.Location
+        FormSablon = pencere
+        ' The dialog reads its pole first, then its template.
+        pencere.MyDirek = direk
+        pencere.SablonObject = direk.SablonEgrisi
+        pencere.Show(Me)
     End Sub
+
+    ''' <summary>The coordinate status line: the pointer's coordinates and the coordinate system.</summary>
+    Public ReadOnly Property GL_RulerPanel As StatusStrip
+        Get
+            Return StatusStrip1
+        End Get
+    End Property
+
+    ''' <summary>Shows the name of the drawing's coordinate system in the status line.</summary>
+    Public Sub update_coord_system_labels(ByVal ad As String, ByVal secenek As Boolean)
+        KoordinatSistemiLabel.Text = ad
+    End Sub
+
+    ''' <summary>The grid and the ruler are drawn with the view: both redraw it.</summary>
+    Public Sub drawgrid()
+        View.Invalidate()
+    End Sub
+    Public Sub drawruler()
+        View.Invalidate()
+    End Sub
+
+    ' The window under the names the ENH reader updates the coordinate labels and redraws by.
+    Public ReadOnly Property Application1 As MainForm
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property Renderer As MainForm
+        Get
+            Return Me
+        End Get
+    End Property
 
     ''' <summary>
     ''' The demo (unregistered) state: True unless the part's licence check passes. The part's
@@ -240,18 +293,6 @@ Public Class EnhProfilAyarlari
         End Get
         Set(ByVal value As Double)
             If Profil IsNot Nothing Then Profil.DikeyOlcek = value
-        End Set
-    End Property
-    ''' <summary>
-    ''' The profile's scale as the template drawing divides heights by it (dj and dJ are one name
-    ''' in Visual Basic, so the horizontal reading gets the same value).
-    ''' </summary>
-    Public Property dj As Double
-        Get
-            Return Renk1
-        End Get
-        Set(ByVal value As Double)
-            Renk1 = value
         End Set
     End Property
     ' The pole entity scales heights by DrawingXscale and distances by DrawingYscale.
