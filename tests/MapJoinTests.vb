@@ -210,6 +210,27 @@ Public Class MapJoinTests
         End Try
     End Sub
 
+    ''' <summary>The same AG hat file imported twice: the second run draws its entities on the layer the first made.</summary>
+    <Fact>
+    Public Sub LowVoltageLines_SecondImportAddsToTheFilesLayer()
+        Dim anaForm = Baslat()
+        Try
+            Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "aghat_iki.txt")
+            Dim ara = String.Join(",", Enumerable.Range(2, 30).Select(Function(i) "-"))
+            IO.File.WriteAllLines(dosya, {"AGG,3066960000,3688590000,3067860000,3688690000",
+                                          "P,2," & ara & ",3066960000,3688590000,3067050000,3688700000"})
+
+            anaForm.HaritaIceAktar(Arac(anaForm, "AghatMenu"), dosya)
+            anaForm.HaritaIceAktar(Arac(anaForm, "AghatMenu"), dosya)
+
+            Dim gelen = Nesneler(anaForm.Document.Layers("aghat_iki"))
+            Assert.Equal(2, gelen.OfType(Of Line).Count())
+            Assert.Equal(2, gelen.OfType(Of PolyLineObj).Count())
+        Finally
+            anaForm.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>OG/AG trafo: each "TRS" record inserts the symbol at its UTM point less the importer's own shift.</summary>
     <Fact>
     Public Sub Transformers_InsertSymbolAtShiftedUtm()

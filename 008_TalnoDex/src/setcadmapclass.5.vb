@@ -32,6 +32,8 @@ Partial Public Class setcadmapclass
             ActiveDoc1.MaxLayerID += 1
             layer1.GlID = CInt(ActiveDoc1.MaxLayerID)
             ActiveDoc1.layers.addKeyValue(layer1, layer1.Name)
+        Else
+            layer1 = ActiveDoc1.layers.PickMapStringProvider(aad)
         End If
 
 
@@ -149,6 +151,8 @@ Partial Public Class setcadmapclass
             ActiveDoc1.MaxLayerID += 1
             layer1.GlID = CInt(ActiveDoc1.MaxLayerID)
             ActiveDoc1.layers.addKeyValue(layer1, layer1.Name)
+        Else
+            layer1 = ActiveDoc1.layers.PickMapStringProvider(aad)
         End If
 
 
