@@ -194,4 +194,23 @@ Public Class PlanlamaJoinTests
         Assert.Equal("DosyaYolu", anaForm.Document.Baslik)
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>The WGS84 point item opens the point form on the document's system (5254: the fourth entry); its drawing button reads "Çiz".</summary>
+    <Fact>
+    Public Sub Wgs84PointItem_OpensThePointFormOnTheDocumentsSystem()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        anaForm.Document.CoordinateSystem = 5254
+        Dim hedef As Integer = -1, ciz As String = Nothing
+        Using surucu As New PencereSurucu(Sub(f)
+                                             If Not TypeOf f Is FormNoktaEkle Then Return
+                                             hedef = CType(Uye(f, "YeniKoordinat"), ComboBox).SelectedIndex
+                                             ciz = CType(Uye(f, "Button1"), Button).Text
+                                             f.Close()
+                                         End Sub)
+            CType(Kontrol("Wgs84PointMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
+        Assert.Equal(3, hedef)
+        Assert.Equal("Çiz", ciz)
+        anaForm.Dispose()
+    End Sub
 End Class

@@ -55,7 +55,7 @@ Partial Class FormNoktaEkle
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(75, 23)
         Me.Button1.TabIndex = 7
-        Me.Button1.Text = "Vazgeç"
+        Me.Button1.Text = "Çiz"
         Me.Button1.UseVisualStyleBackColor = True
         '
         'Button2
@@ -64,7 +64,7 @@ Partial Class FormNoktaEkle
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(75, 23)
         Me.Button2.TabIndex = 8
-        Me.Button2.Text = "Çiz"
+        Me.Button2.Text = "Vazgeç"
         Me.Button2.UseVisualStyleBackColor = True
         '
         'YeniKoordinat

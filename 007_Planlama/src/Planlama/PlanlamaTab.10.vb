@@ -360,10 +360,19 @@ Partial Public Class PlanlamaTab
         ToolStrip3.Focus()
     End Sub
 
-    Private Sub OpenSettings(sender As Object, e As EventArgs) Handles DwgMenuItem.Click
+    Private Sub OpenSettings(sender As Object, e As EventArgs)
         Dim cls As New FormSettings
         cls.ShowDialog()
 
+    End Sub
+
+    ''' <summary>
+    ''' The WGS84 point item: pasted points in a chosen EPSG, converted to the document's system
+    ''' and added as labelled points (FormNoktaEkle).
+    ''' </summary>
+    Private Sub OpenPointForm(sender As Object, e As EventArgs) Handles Wgs84PointMenuItem.Click
+        Dim frm As New FormNoktaEkle
+        frm.ShowDialog()
     End Sub
 
 End Class

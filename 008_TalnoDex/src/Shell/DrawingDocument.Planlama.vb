@@ -16,6 +16,12 @@ Partial Public Class DrawingDocument
             CoordinateSystem = value
         End Set
     End Property
+    ''' <summary>The same code as the point form (FormNoktaEkle) reads it.</summary>
+    Public ReadOnly Property Prj_des As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+    End Property
 
     ''' <summary>The document's title, shown on the drawing window's tab.</summary>
     Public Baslik As String = ""
