@@ -213,4 +213,37 @@ Public Class PlanlamaJoinTests
         Assert.Equal("Çiz", ciz)
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>Clicks the tab's item and picks the file in the main window's dialog it opens (Mono's file name box and open/save button).</summary>
+    Private Shared Sub DosyaSecerekTikla(ByVal anaForm As Object, ByVal dialogAdi As String, ByVal dosya As String, ByVal oge As String)
+        Dim dialog = Uye(anaForm, dialogAdi)
+        Dim alan = Function(ad As String) GetType(FileDialog).GetField(ad, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+        Using surucu As New PencereSurucu(Sub(f)
+                                             If f IsNot alan("form") Then Return
+                                             CType(alan("fileNameComboBox"), ComboBox).Text = dosya
+                                             CType(alan("openSaveButton"), Button).PerformClick()
+                                         End Sub)
+            CType(Kontrol(oge), ToolStripMenuItem).PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The tab's DXF items go through the main window's DXF Al and DXF Ver: the import reads a file's
+    ''' line type scale, the export writes it in its header and stops, as DXF Ver does, at the VPORT
+    ''' table's hidden member.
+    ''' </summary>
+    <Fact>
+    Public Sub DxfItems_GoThroughTheMainWindowsDxf()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_planlama.dxf")
+        IO.File.WriteAllLines(dosya, {"  0", "SECTION", "  2", "HEADER", "  9", "$LTSCALE", " 40", "2", "  0", "ENDSEC", "  0", "EOF"})
+        DosyaSecerekTikla(anaForm, "DxfOpenFileDialog", dosya, "DxfMenuItem2")
+        Assert.Equal(2.0, anaForm.Document.Properties.DrawingUnits_LTscale)
+
+        Dim cikti = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_planlama_out.dxf")
+        IO.File.Delete(cikti)
+        Assert.Throws(Of MissingMemberException)(Sub() DosyaSecerekTikla(anaForm, "DxfSaveFileDialog", cikti, "DxfMenuItem"))
+        Assert.Equal("2", IO.File.ReadAllLines(cikti)(79))
+        anaForm.Dispose()
+    End Sub
 End Class

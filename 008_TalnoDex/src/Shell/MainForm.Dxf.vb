@@ -1,6 +1,7 @@
 ''' <summary>
 ''' File > Import DXF and File > Export DXF: DxfLib's reader (DxfMain.opendxf) reads a file into the
-''' active document, its writer (DxfSave2007.dxfSaveModule) writes the document.
+''' active document, its writer (DxfSave2007.dxfSaveModule) writes the document. The Planlama tab's
+''' DXF items run the same two.
 ''' </summary>
 Partial Public Class MainForm
 
@@ -59,6 +60,20 @@ Partial Public Class MainForm
         Dim toplam As Integer
         Dim yazici As New DxfLib.DxfSave2007()
         yazici.dxfSaveModule(dosya, Me, _doc, ProgressBar1, toplam, False, 0, 0, False)
+    End Sub
+
+    ''' <summary>
+    ''' The Planlama tab's DXF items, which the part gives no handler: its import item
+    ''' (DxfMenuItem2) runs DXF Al, its two export items (DxfMenuItem, DxfDrawingExchangeFormatMenuItem)
+    ''' DXF Ver. The items are found by their designer names in the tab's import strip, which
+    ''' CustomPanel.initialSize brings to the front of the import panel.
+    ''' </summary>
+    Private Sub PlanlamaDxfBagla()
+        Dim ogeler = Planlama.classplanlama.PanelPlanlamaImport.Controls.OfType(Of ToolStrip)().First().Items.OfType(Of ToolStripDropDownItem)().SelectMany(Function(d) d.DropDownItems.Cast(Of ToolStripItem)()).ToList()
+        AddHandler ogeler.Single(Function(o) o.Name = "DxfMenuItem2").Click, AddressOf DxfAlMenu_Click
+        For Each ad In {"DxfMenuItem", "DxfDrawingExchangeFormatMenuItem"}
+            AddHandler ogeler.Single(Function(o) o.Name = ad).Click, AddressOf DxfVerMenu_Click
+        Next
     End Sub
 
     Private Sub DxfAlMenu_Click(sender As Object, e As EventArgs) Handles DxfAlMenu.Click

@@ -25,6 +25,7 @@ Partial Public Class MainForm
             classplanlama.PanelPlanMetraj = New CustomPanel
         End If
         classplanlama.TabPageAdd(MainTab)
+        PlanlamaDxfBagla()
     End Sub
 
     ''' <summary>Set while a document is being opened; the map view command waits for it.</summary>
