@@ -246,4 +246,48 @@ Public Class PlanlamaJoinTests
         Assert.Equal("2", IO.File.ReadAllLines(cikti)(79))
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>A transformer item starts its cable: the "Kablolama" layer becomes current and the polyline drawn next lies on it.</summary>
+    <Fact>
+    Public Sub TransformerItem_DrawsItsCableOnTheCablingLayer()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        CType(Kontrol("Tr3304kvMenuItem"), ToolStripMenuItem).PerformClick()
+        Assert.Equal(EntityType.ModuleKablolar800, doc.CurrentStateType)
+
+        doc.NoktaTiklandi(New Vector(0, 0))
+        doc.NoktaTiklandi(New Vector(10, 5))
+        doc.NoktaTiklandi(New Vector(10, 5), sag:=True)
+        Dim kablo = Runtime.InteropServices.GCHandle.FromIntPtr(doc.Layers("Kablolama").CollectionEntities.Single()).Target
+        Assert.IsType(Of PolyLineObj)(kablo)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>A building item sets its drawing mode and colour object (770), then asks the document for Density, which it lacks.</summary>
+    <Fact>
+    Public Sub BuildingItem_SetsItsModesAndGoesOnToDensity()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim hata = Assert.Throws(Of MissingMemberException)(Sub() CType(Kontrol("Im38033kvMenuItem"), ToolStripMenuItem).PerformClick())
+        Assert.Contains("Density", hata.Message)
+        Assert.Equal(770, CInt(Class1.ActiveDoc1.ColorObject))
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>Opening the project folder window turns on the labels of the polylines on the visible layers.</summary>
+    <Fact>
+    Public Sub ProjectFolders_ShowThePolylineLabels()
+        Dim klasor = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_projeler")
+        IO.Directory.CreateDirectory(klasor)
+        SaveSetting("PLANLAMA", "DosyaYolu", "DosyaYolu", klasor)
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim pl As New PolyLineObj(EntityType.PolyLine, Class1.GetGlID(), {New PolylineVertex With {.Location = New Vector(0, 0)}, New PolylineVertex With {.Location = New Vector(5, 5)}}, False, doc.Layers("0"), New AciColor(256), False, doc.LineTypes(1))
+        anaForm.Show()
+        Using surucu As New PencereSurucu()
+            CType(Kontrol("FoldersMenuItem"), ToolStripMenuItem).PerformClick()
+            Application.DoEvents()
+        End Using
+        Assert.True(pl.ShowLabel)
+        anaForm.Dispose()
+    End Sub
 End Class

@@ -23,6 +23,17 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
+    ''' <summary>The entity type the building items set beside DrawingMode; only held, as the other mode members.</summary>
+    Public ColorObject As EntityType
+
+    ''' <summary>
+    ''' Makes the layer of that name current (the cable jobs' "Kablolama" before their polyline
+    ''' starts), added as the map's importers add one when the page has none (Objects.add).
+    ''' </summary>
+    Public Sub Akm(ByVal ad As String)
+        CurrentLayer = Objects.add(ad)
+    End Sub
+
     ''' <summary>The document's title, shown on the drawing window's tab.</summary>
     Public Baslik As String = ""
 

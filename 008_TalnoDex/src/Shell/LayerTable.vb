@@ -5,6 +5,21 @@
 Public Class LayerTable
     Inherits KeyedTable(Of Layers)
 
+    ''' <summary>The table itself, for callers that walk it as the layer dictionary.</summary>
+    Public ReadOnly Property LayerDictionary As LayerTable
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property GetAll As LayerTable
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ''' <summary>The selected special-line symbols (their handles) the metraj editor gathers.</summary>
+    Public ReadOnly OzelCizgiSembol As New List(Of IntPtr)
+
     ''' <summary>The layers in name order.</summary>
     Public ReadOnly Property SortLayer As List(Of Layers)
         Get

@@ -28,6 +28,18 @@ Partial Public Class MainForm
         PlanlamaDxfBagla()
     End Sub
 
+    ''' <summary>The drawing view, as the cable jobs start their polyline on it.</summary>
+    Public ReadOnly Property Canvas As DrawingView
+        Get
+            Return View
+        End Get
+    End Property
+
+    ''' <summary>The main window itself (the route and obstacle jobs ask for it).</summary>
+    Public Function GetForm() As MainForm
+        Return Me
+    End Function
+
     ''' <summary>Set while a document is being opened; the map view command waits for it.</summary>
     Public IsUnderOpeningWait As Boolean
 
