@@ -194,4 +194,100 @@ Public Class PlanlamaJoinTests
         Assert.Equal("DosyaYolu", anaForm.Document.Baslik)
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>The WGS84 point item opens the point form on the document's system (5254: the fourth entry); its drawing button reads "Çiz".</summary>
+    <Fact>
+    Public Sub Wgs84PointItem_OpensThePointFormOnTheDocumentsSystem()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        anaForm.Document.CoordinateSystem = 5254
+        Dim hedef As Integer = -1, ciz As String = Nothing
+        Using surucu As New PencereSurucu(Sub(f)
+                                             If Not TypeOf f Is FormNoktaEkle Then Return
+                                             hedef = CType(Uye(f, "YeniKoordinat"), ComboBox).SelectedIndex
+                                             ciz = CType(Uye(f, "Button1"), Button).Text
+                                             f.Close()
+                                         End Sub)
+            CType(Kontrol("Wgs84PointMenuItem"), ToolStripMenuItem).PerformClick()
+        End Using
+        Assert.Equal(3, hedef)
+        Assert.Equal("Çiz", ciz)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>Clicks the tab's item and picks the file in the main window's dialog it opens (Mono's file name box and open/save button).</summary>
+    Private Shared Sub DosyaSecerekTikla(ByVal anaForm As Object, ByVal dialogAdi As String, ByVal dosya As String, ByVal oge As String)
+        Dim dialog = Uye(anaForm, dialogAdi)
+        Dim alan = Function(ad As String) GetType(FileDialog).GetField(ad, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+        Using surucu As New PencereSurucu(Sub(f)
+                                             If f IsNot alan("form") Then Return
+                                             CType(alan("fileNameComboBox"), ComboBox).Text = dosya
+                                             CType(alan("openSaveButton"), Button).PerformClick()
+                                         End Sub)
+            CType(Kontrol(oge), ToolStripMenuItem).PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The tab's DXF items go through the main window's DXF Al and DXF Ver: the import reads a file's
+    ''' line type scale, the export writes it in its header and stops, as DXF Ver does, at the VPORT
+    ''' table's hidden member.
+    ''' </summary>
+    <Fact>
+    Public Sub DxfItems_GoThroughTheMainWindowsDxf()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_planlama.dxf")
+        IO.File.WriteAllLines(dosya, {"  0", "SECTION", "  2", "HEADER", "  9", "$LTSCALE", " 40", "2", "  0", "ENDSEC", "  0", "EOF"})
+        DosyaSecerekTikla(anaForm, "DxfOpenFileDialog", dosya, "DxfMenuItem2")
+        Assert.Equal(2.0, anaForm.Document.Properties.DrawingUnits_LTscale)
+
+        Dim cikti = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_planlama_out.dxf")
+        IO.File.Delete(cikti)
+        Assert.Throws(Of MissingMemberException)(Sub() DosyaSecerekTikla(anaForm, "DxfSaveFileDialog", cikti, "DxfMenuItem"))
+        Assert.Equal("2", IO.File.ReadAllLines(cikti)(79))
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>A transformer item starts its cable: the "Kablolama" layer becomes current and the polyline drawn next lies on it.</summary>
+    <Fact>
+    Public Sub TransformerItem_DrawsItsCableOnTheCablingLayer()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        CType(Kontrol("Tr3304kvMenuItem"), ToolStripMenuItem).PerformClick()
+        Assert.Equal(EntityType.ModuleKablolar800, doc.CurrentStateType)
+
+        doc.NoktaTiklandi(New Vector(0, 0))
+        doc.NoktaTiklandi(New Vector(10, 5))
+        doc.NoktaTiklandi(New Vector(10, 5), sag:=True)
+        Dim kablo = Runtime.InteropServices.GCHandle.FromIntPtr(doc.Layers("Kablolama").CollectionEntities.Single()).Target
+        Assert.IsType(Of PolyLineObj)(kablo)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>A building item sets its drawing mode and colour object (770), then asks the document for Density, which it lacks.</summary>
+    <Fact>
+    Public Sub BuildingItem_SetsItsModesAndGoesOnToDensity()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim hata = Assert.Throws(Of MissingMemberException)(Sub() CType(Kontrol("Im38033kvMenuItem"), ToolStripMenuItem).PerformClick())
+        Assert.Contains("Density", hata.Message)
+        Assert.Equal(770, CInt(Class1.ActiveDoc1.ColorObject))
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>Opening the project folder window turns on the labels of the polylines on the visible layers.</summary>
+    <Fact>
+    Public Sub ProjectFolders_ShowThePolylineLabels()
+        Dim klasor = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_projeler")
+        IO.Directory.CreateDirectory(klasor)
+        SaveSetting("PLANLAMA", "DosyaYolu", "DosyaYolu", klasor)
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim pl As New PolyLineObj(EntityType.PolyLine, Class1.GetGlID(), {New PolylineVertex With {.Location = New Vector(0, 0)}, New PolylineVertex With {.Location = New Vector(5, 5)}}, False, doc.Layers("0"), New AciColor(256), False, doc.LineTypes(1))
+        anaForm.Show()
+        Using surucu As New PencereSurucu()
+            CType(Kontrol("FoldersMenuItem"), ToolStripMenuItem).PerformClick()
+            Application.DoEvents()
+        End Using
+        Assert.True(pl.ShowLabel)
+        anaForm.Dispose()
+    End Sub
 End Class
