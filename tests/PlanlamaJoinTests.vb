@@ -65,6 +65,9 @@ Public Class PlanlamaJoinTests
         Assert.Contains(sayfa, mainTab.TabPages.Cast(Of TabPage)())
         Assert.Equal(4, sayfa.Controls.OfType(Of CustomPanel)().Count())
         Assert.DoesNotContain(classplanlama.PanelPlanEnhEngel, sayfa.Controls.Cast(Of Control)())
+        ' The panels stand side by side, so each one's buttons can be clicked.
+        Dim paneller = sayfa.Controls.OfType(Of CustomPanel)().ToList()
+        Assert.All(paneller.Skip(1), Sub(p) Assert.Equal(paneller(paneller.IndexOf(p) - 1).Right, p.Left))
 
         Dim og = classplanlama.Kablolar_katalog_og.Values.Single(Function(k) k.TipAdi = "NA2XSY" AndAlso k.KesitAdi = "3X95")
         Assert.Equal(95.0, og.Kesit)

@@ -39,15 +39,21 @@ Partial Public Class MainForm
             hesap.Visible = True
             hesap.Enabled = True
             sayfa.Controls.Add(hesapPaneli)
-            ' panellerResize reads each panel's place from its tag, and the tags TabPageAdd gives are
-            ' hidden strings it cannot read, so it leaves the panels on top of each other: the start
-            ' sets them side by side in the order they were added.
-            Dim x As Integer = 0
-            For Each panel As Control In sayfa.Controls
-                panel.Left = x
-                x += panel.Width
-            Next
+            PanelleriYanYanaDiz(sayfa)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' panellerResize reads each panel's place from its tag, and the tags the parts give
+    ''' (CustomPanel.PanelTagValidate) are hidden strings it cannot read, so it leaves the panels on top
+    ''' of each other: the start sets them side by side in the order they were added.
+    ''' </summary>
+    Private Shared Sub PanelleriYanYanaDiz(ByVal sayfa As TabPage)
+        Dim x As Integer = 0
+        For Each panel As Control In sayfa.Controls
+            panel.Left = x
+            x += panel.Width
+        Next
     End Sub
 
 

@@ -13,6 +13,7 @@ Partial Public Class MainForm
     ''' no document yet: the tab's layer set-up and price-book update run only with a document (the
     ''' part's own guards), and the price book is read when a job first needs it. The part keeps its
     ''' five panels in shared fields, which a closed main window disposes; a new window gets new ones.
+    ''' The panels are then set side by side, as on the EDS page.
     ''' </summary>
     Public Sub PlanlamaSekmesiniKur()
         Class1.ActiveDoc1 = Nothing
@@ -25,6 +26,7 @@ Partial Public Class MainForm
             classplanlama.PanelPlanMetraj = New CustomPanel
         End If
         classplanlama.TabPageAdd(MainTab)
+        PanelleriYanYanaDiz(classplanlama.PanelPlanlamaImport.Parent)
         PlanlamaDxfBagla()
     End Sub
 
