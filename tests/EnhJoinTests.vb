@@ -59,6 +59,12 @@ Public Class EnhJoinTests
             AddHandler zaman.Tick, Sub()
                                        Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso Not onceki.Contains(f))
                                        If dlg Is Nothing Then Return
+                                       ' Mono's file dialog first says when the folder it opens in is missing (a new machine's Desktop).
+                                       If dlg.GetType().Name = "MessageBoxForm" Then
+                                           onceki.Add(dlg)
+                                           dlg.Close()
+                                           Return
+                                       End If
                                        zaman.Stop()
                                        ' The name box has the focus; Return presses the accept button.
                                        dlg.ActiveControl.Text = dosya
