@@ -26,6 +26,11 @@ Public Class MainForm
         CizimPenceresi.Show(停靠管理面板, DockState.Document)
     End Sub
 
+    ''' <summary>A ribbon page wider than the window scrolls sideways, so its last items can be reached.</summary>
+    Private Sub MainTab_ControlAdded(sender As Object, e As ControlEventArgs) Handles MainTab.ControlAdded
+        CType(e.Control, TabPage).AutoScroll = True
+    End Sub
+
     Public ReadOnly Property ActiveViewport As DrawingView
         Get
             Return View
