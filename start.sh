@@ -3,6 +3,7 @@
 # it; the services stop when the program ends. Run after the build, under xvfb-run without a desktop.
 set -u
 cd "$(dirname "$0")"
+mkdir -p "$HOME/Desktop"  # Mono's file dialogs (Aç, Kaydet, DXF, ENH) save nothing while it is missing
 mono stubs/MapServer/bin/Debug/net48/MapServer.exe >/dev/null &
 sunucu=$!
 trap 'kill $sunucu 2>/dev/null' EXIT

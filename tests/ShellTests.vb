@@ -57,4 +57,26 @@ Public Class ShellTests
         Class1.formag.Close()
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>File > Open on a file that is not a drawing: the reader's error comes back, the drawing stays in place, the file is let go and the drawing is saved again.</summary>
+    <Fact>
+    Public Sub NativeFile_FailedOpenKeepsTheDrawing()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim ln As New Line(New Vector(0, 0), New Vector(10, 5), 0, Class1.GetGlID(), doc.Layers("0"), New AciColor(1), doc.LineTypes(1))
+        Dim metin = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_metin.txt")
+        IO.File.WriteAllText(metin, "Bu bir cizim degil." & vbCrLf)
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_ac_hata.bin")
+        IO.File.Delete(dosya)
+
+        Assert.Throws(Of IO.InvalidDataException)(Sub() anaForm.BelgeAc(metin))
+
+        Assert.Same(doc, anaForm.Document)
+        Assert.Same(doc, Class1.ActiveDoc1)
+        IO.File.WriteAllText(metin, "")
+        anaForm.BelgeKaydet(dosya)
+        anaForm.BelgeAc(dosya)
+        Assert.Single(anaForm.Document.Layers("0").CollectionEntities)
+        anaForm.Dispose()
+    End Sub
 End Class

@@ -34,8 +34,10 @@ Partial Public Class SaveFileClass1
         ' Arrays from ReDim x(n) hold n + 1 bytes, and Seek is the 1-based next position, so the
         ' upper bound plus one must not pass the bytes left. With LOF = 100 and Seek = 91, 10
         ' bytes remain and the largest allowed bound is 9. A bound of -1 means an empty array.
-        ' CLng keeps Integer.MaxValue + 1 from overflowing.
+        ' CLng keeps Integer.MaxValue + 1 from overflowing. A file that fails is closed here: the
+        ' header checks come before the Try whose end closes it.
         If upperBound < -1 OrElse CLng(upperBound) + 1 > LOF(Fileno) - Seek(Fileno) + 1 Then
+            FileClose(Fileno)
             Throw New System.IO.InvalidDataException()
         End If
     End Sub

@@ -57,11 +57,18 @@ Public Class MainForm
 
     ''' <summary>Reads a native drawing file into a new document (SaveFileClass1, the fuller reader).</summary>
     Public Sub BelgeAc(ByVal dosya As String)
+        Dim onceki As DrawingDocument = _doc
         Dim doc As New DrawingDocument(View) With {.FileName = dosya}
         BelgeAta(doc)
         View.MakeCurrent()
         Dim okuyucu As New SaveFileClass1()
-        okuyucu.OpenFile(dosya, doc, ProgressBar1.ProgressBar)
+        Try
+            okuyucu.OpenFile(dosya, doc, ProgressBar1.ProgressBar)
+        Catch
+            ' A file the reader refuses leaves the drawing that was open in place; its error goes on.
+            BelgeAta(onceki)
+            Throw
+        End Try
         ' The file keeps no current layer or line type: layer "0" and CONTINUOUS (else the first) become
         ' current, as in a new document.
         For Each sayfa As SayfaStructure In doc.Sayfalar.Values

@@ -10,7 +10,16 @@ Public Module Program
         Application.SetCompatibleTextRenderingDefault(False)
         ' A handler that fails shows its message and the window goes on, as under Windows Forms.
         AddHandler Application.ThreadException, Sub(s, e) MessageBox.Show(e.Exception.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        Application.Run(Baslat())
+        ' Under Mono a handler chosen with the keyboard throws out of the message loop, past ThreadException:
+        ' its message is shown the same way and the window runs on until it is closed.
+        Dim anaForm As MainForm = Baslat()
+        Do
+            Try
+                Application.Run(anaForm)
+            Catch ex As Exception
+                Application.OnThreadException(ex)
+            End Try
+        Loop Until anaForm.IsDisposed
     End Sub
 
     ''' <summary>
