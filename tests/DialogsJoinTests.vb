@@ -411,4 +411,27 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>The same page with a block insert: its member line printed through BlockInsert.Print, moved to the insert point.</summary>
+    <Fact>
+    Public Sub PrintPage_DrawsABlockInsertAtItsInsertPoint()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim blok As New Block With {.Name = "CUBUK", .Scale = New Vector(1, 1, 1)}
+        blok.AddEntity(New Line(New Vector(0, 0), New Vector(10, 0), 0, 0, doc.Layers("0"), New AciColor(1), doc.LineTypes(1)), New Vector(0, 0))
+        doc.Blocks.Add(blok, blok.Name)
+        Dim bi As New BlockInsert(New Vector(20, 10), New Vector(1, 1, 1), New Vector(0, 0, 0), "CUBUK", Class1.GetGlID(), doc.Layers("0"), New AciColor(256), doc.LineTypes(1), LineWeight.ByLayer)
+        Dim pp As New PrintPreview With {.PrintCenter = New Vector(0, 0, 0), .PrintScale = 1}
+        Dim sayfa As New Bitmap(384, 384)
+        Dim g = Graphics.FromImage(sayfa)
+        g.Clear(Color.White)
+        Dim pd As Printing.PrintDocument = Kontrol(pp, "PrintDocument1")
+        GetType(Printing.PrintDocument).GetMethod("OnPrintPage", Gizli).Invoke(pd, {New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 400, 400), New Rectangle(0, 0, 400, 400), Nothing)})
+        g.Dispose()
+        ' (0, 0) at the centre (50.8 mm): the member runs from 70.8 to 80.8 mm across, 40.8 mm down (268-305 px, 154 px).
+        Assert.Contains(Enumerable.Range(151, 6), Function(y) sayfa.GetPixel(286, y).ToArgb() = Color.Red.ToArgb())
+        Assert.Equal(Color.White.ToArgb(), sayfa.GetPixel(211, 192).ToArgb())
+        pp.Dispose()
+        ana.Dispose()
+    End Sub
+
 End Class

@@ -323,6 +323,37 @@ Public Class EdsJoinTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A panel of the EDS page pressed on its background and dragged 40 px down (CustomPanel's own mouse
+    ''' handlers, the cursor moved on the screen): the float preview shows while the button is held, and
+    ''' on release the panel's toolstrip floats in a window of its own below the panel.
+    ''' </summary>
+    <Fact>
+    Public Sub PanelDraggedDown_ItsToolstripFloatsInAWindow()
+        Baslat()
+        Try
+            anaForm.Show()
+            Dim panel = edsClass.PanelEdsSettings
+            Ctl(Of TabControl)(anaForm, "MainTab").SelectedTab = DirectCast(panel.Parent, TabPage)
+            Application.DoEvents()
+            Dim fare = Sub(olay As String, yer As Point)
+                           Cursor.Position = yer
+                           GetType(Control).GetMethod(olay, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(panel, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                       End Sub
+            Dim bas = panel.PointToScreen(New Point(20, panel.Height - 5))
+            fare("OnMouseDown", bas)
+            fare("OnMouseMove", bas + New Size(0, 40))
+            Assert.True(anaForm.pnlMenuHolder.Visible)
+            fare("OnMouseUp", bas + New Size(0, 40))
+            Dim pencere = TryCast(edsClass.tabedasformNew.ToolStripSetting.Parent, Form)
+            Assert.NotNull(pencere)
+            Assert.True(pencere.Visible AndAlso pencere.Top > bas.Y)
+            Assert.False(anaForm.pnlMenuHolder.Visible)
+        Finally
+            Bitir()
+        End Try
+    End Sub
+
     Private Shared Function Ctl(Of T)(o As Object, ad As String) As T
         Return CType(o.GetType().GetField("_" & ad, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o), T)
     End Function

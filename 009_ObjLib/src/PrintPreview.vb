@@ -296,7 +296,8 @@ Public Class PrintPreview
     ''' Draws the page: every entity of each visible, plotted layer through its own Print, in millimetres at
     ''' PrintScale mm per drawing unit with PrintCenter at the middle of the page. The pen takes the
     ''' entity's colour (its layer's when ByLayer; white, or every colour with "all black", prints black)
-    ''' and, with ScaleLineWeight, the weight in millimetres; otherwise the thinnest line.
+    ''' and, with ScaleLineWeight, the weight in millimetres; otherwise the thinnest line. A block insert
+    ''' is moved to its insert point and turned before its Print.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim Gr As Graphics = e.Graphics
@@ -304,6 +305,7 @@ Public Class PrintPreview
         ' PageBounds is in hundredths of an inch: 0.254 mm each.
         Dim Panpt As New Vector(PrintCenter.X * PrintScale - e.PageBounds.Width * 0.254 / 2, PrintCenter.Y * PrintScale + e.PageBounds.Height * 0.254 / 2, 0)
         Dim scale1 As New Vector(PrintScale, PrintScale, PrintScale)
+        ActiveDoc1.borlandc = Me
         For Each lay As Layers In ActiveDoc1.Layers.Values
             If Not lay.IsVisible OrElse lay.isFrozen OrElse Not lay.Plot Then Continue For
             For Each h As IntPtr In lay.CollectionEntities.ToArray()
@@ -317,11 +319,41 @@ Public Class PrintPreview
                     pen1.Width = CSng(GetPenWidthPrint(lay._LineWeight, New Pen(kalemRengi, 0.25F)))
                     pen1.Width = CSng(GetPenWidthPrint(ent._LineWeight, pen1))
                 End If
+                Dim ins = TryCast(ent, BlockInsert)
+                If ins IsNot Nothing Then
+                    ' An insert prints its block about the page's corner, so it is placed first, as
+                    ' BlockInsert.Print places the inserts nested in it.
+                    Gr.TranslateTransform(CSng(ins.Origin.X * scale1.X - Panpt.X), -CSng(ins.Origin.Y * scale1.Y - Panpt.Y))
+                    Gr.RotateTransform(-CSng(ins.Angle.Z))
+                End If
                 ent.Print(Gr, pen1, Panpt, scale1)
+                Gr.ResetTransform()
             Next
         Next
         e.HasMorePages = False
     End Sub
+
+    ''' <summary>
+    ''' The page's settings under the names a block insert reads them by (ActiveDoc1.borlandc, which the
+    ''' page handler points at this dialog): the print scale, in mm per drawing unit, that a fixed-scale
+    ''' insert divides by; the "all black" choice; and the page units per millimetre of line weight
+    ''' (the page is in millimetres: 1 with scaled line weights, else 0, the thinnest line).
+    ''' </summary>
+    Public ReadOnly Property AbsScale As Double
+        Get
+            Return PrintScale
+        End Get
+    End Property
+    Public ReadOnly Property SIYAHEKRAN As Boolean
+        Get
+            Return CheckBoxForceAllColorToBlack.Checked
+        End Get
+    End Property
+    Public ReadOnly Property WDPI As Double
+        Get
+            Return If(ScaleLineWeight, 1, 0)
+        End Get
+    End Property
 
     Private Sub RadioButtonPortrait_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If SkipChangeScale = True Then Exit Sub

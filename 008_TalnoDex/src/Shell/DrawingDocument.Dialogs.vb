@@ -905,6 +905,9 @@ Partial Public Class DrawingDocument
 
     ' ---- Print (PrintPreview) ----
 
+    ''' <summary>The print dialog whose page is being drawn (its PrintPage handler sets it); a block insert reads the page's settings through it.</summary>
+    Public borlandc As PrintPreview
+
     ''' <summary>The centre of the drawing's extents.</summary>
     Public Function GetMinMax() As Vector
         Dim kutu = Extents()
