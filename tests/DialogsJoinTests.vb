@@ -1,3 +1,4 @@
+Imports System.ComponentModel
 Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports TalnoDex
@@ -410,5 +411,72 @@ Public Class DialogsJoinTests
         pp.Dispose()
         ana.Dispose()
     End Sub
+
+    ''' <summary>Özellikler opened on a picked circle, then an arc picked: the grid's centre and start rows read the drawing's zero point.</summary>
+    <Fact>
+    Public Sub Properties_ShowTheCirclesAndArcsCoordinates()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.KomutBaslat(DrawingDocument.Komut.Daire)
+        doc.NoktaTiklandi(New Vector(30, 30)) : doc.NoktaTiklandi(New Vector(33, 34))
+        doc.KomutBaslat(DrawingDocument.Komut.Yay)
+        doc.NoktaTiklandi(New Vector(15, 0)) : doc.NoktaTiklandi(New Vector(10, 5)) : doc.NoktaTiklandi(New Vector(5, 0))
+        doc.KomutIptal()
+        doc.ZeroPoint = New Vector(100, 0, 0)
+        ana.Show()
+        doc.NoktaTiklandi(New Vector(35, 30))
+        DugmeyeBas(ana, "OzelliklerButton")
+        Dim grid As PropertyGrid = Kontrol(Class1.PropertyForm, "formPropGrid")
+        Dim satir = Function(ad As String)
+                        Dim kok = grid.SelectedGridItem
+                        While kok.Parent IsNot Nothing : kok = kok.Parent : End While
+                        Return kok.GridItems.Cast(Of GridItem)().SelectMany(Function(k) k.GridItems.Cast(Of GridItem)()).First(Function(g) g.Label = ad).Value
+                    End Function
+        Assert.Equal(130.0, satir("Center X"))
+        doc.ClearSelection()
+        doc.NoktaTiklandi(New Vector(10, 5))
+        Assert.Equal(115.0, satir("Start X"))
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>The colour row's drop-down (UITypeEditor_Layer_color over LayerColor) turns the selected circle red; its copy keeps its colour.</summary>
+    <Fact>
+    Public Sub ColourEditor_TurnsTheSelectedCircleRedNotItsCopy()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.KomutBaslat(DrawingDocument.Komut.Daire)
+        doc.NoktaTiklandi(New Vector(0, 0)) : doc.NoktaTiklandi(New Vector(2, 0))
+        doc.NoktaTiklandi(New Vector(2, 0))
+        doc.KomutBaslat(DrawingDocument.Komut.Kopyala)
+        doc.NoktaTiklandi(New Vector(0, 0)) : doc.NoktaTiklandi(New Vector(10, 0))
+        doc.ClearSelection()
+        doc.NoktaTiklandi(New Vector(2, 0))
+        Dim daire = doc.SelectedObjects.Entities.OfType(Of Circle)().Single()
+        Dim renk = TypeDescriptor.GetProperties(daire)("Color")
+        Dim editor As Drawing.Design.UITypeEditor = renk.GetEditor(GetType(Drawing.Design.UITypeEditor))
+        ' The grid's drop-down service: the list opens and its third row (colour 1) is clicked.
+        Dim liste As New AcilirListe With {.Sec = Sub(l) l.SelectedIndex = 2}
+        renk.SetValue(daire, editor.EditValue(Nothing, liste, renk.GetValue(daire)))
+        Assert.Equal(1S, daire._Color.Index)
+        Assert.Equal(256S, Nesneler(doc).OfType(Of Circle)().Single(Function(d) d IsNot daire)._Color.Index)
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>The property grid's drop-down host: hands the opened list to Sec.</summary>
+    Private Class AcilirListe
+        Implements IServiceProvider, Windows.Forms.Design.IWindowsFormsEditorService
+        Public Sec As Action(Of ListBox)
+        Public Function GetService(t As Type) As Object Implements IServiceProvider.GetService
+            Return Me
+        End Function
+        Public Sub DropDownControl(c As Control) Implements Windows.Forms.Design.IWindowsFormsEditorService.DropDownControl
+            Sec(CType(c, ListBox))
+        End Sub
+        Public Sub CloseDropDown() Implements Windows.Forms.Design.IWindowsFormsEditorService.CloseDropDown
+        End Sub
+        Public Function ShowDialog(f As Form) As DialogResult Implements Windows.Forms.Design.IWindowsFormsEditorService.ShowDialog
+            Return DialogResult.None
+        End Function
+    End Class
 
 End Class

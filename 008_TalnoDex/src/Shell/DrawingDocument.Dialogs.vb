@@ -896,6 +896,72 @@ Partial Public Class DrawingDocument
     ''' <summary>The drawing's zero point: coordinates shown in the property window are measured from it.</summary>
     Public ZeroPoint As New Vector(0, 0, 0)
 
+    ''' <summary>The zero point as the arc reads it (CD.CurrentUCS.OriginPoint).</summary>
+    Public ReadOnly Property CurrentUCS As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property OriginPoint As Vector
+        Get
+            Return ZeroPoint
+        End Get
+    End Property
+
+    ''' <summary>The zero point as the circle (Doc.Settings.aylakpt.Center_X/Y) and the point (Doc.Ayarlar.Orijin.Kısmi_x/y) read it.</summary>
+    Public ReadOnly Property aylakpt As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property Ayarlar As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property Orijin As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
+    Public ReadOnly Property Center_X As Double
+        Get
+            Return ZeroPoint.X
+        End Get
+    End Property
+    Public ReadOnly Property Center_Y As Double
+        Get
+            Return ZeroPoint.Y
+        End Get
+    End Property
+    Public ReadOnly Property Kısmi_x As Double
+        Get
+            Return ZeroPoint.X
+        End Get
+    End Property
+    Public ReadOnly Property Kısmi_y As Double
+        Get
+            Return ZeroPoint.Y
+        End Get
+    End Property
+
+    Private _renkler As Collection
+    ''' <summary>
+    ''' The colours the property window's colour list (LayerColor) offers, a row each after ByLayer:
+    ''' ByBlock (0) and the colours 1 to 9.
+    ''' </summary>
+    Public ReadOnly Property MyColors As Collection
+        Get
+            If _renkler Is Nothing Then
+                _renkler = New Collection
+                For i As Short = 0 To 9
+                    _renkler.Add(New AciColor(i))
+                Next
+            End If
+            Return _renkler
+        End Get
+    End Property
+
     Public Sub Reload()
         Regen()
     End Sub

@@ -461,6 +461,7 @@ Partial Class MainForm
     Private Sub Ozellikler_Click(sender As Object, e As EventArgs) Handles OzelliklerButton.Click, TreeNodeProp.Click
         Class1.ShowPropertyForm()
         Class1.PropertyForm.Show(停靠管理面板, WeifenLuo.WinFormsUI.Docking.DockState.DockRight)
+        _doc.SecimDegisti()
     End Sub
 
     Private Sub HizliSecim_Click(sender As Object, e As EventArgs) Handles HizliSecimButton.Click, btn_SelectBuilder.Click
@@ -517,6 +518,12 @@ Partial Class MainForm
 
     ''' <summary>The row of the property bar being edited (-1: none; LineWeightForm).</summary>
     Public EditItemIndex As Integer = -1
+
+    ''' <summary>
+    ''' The coordinate system a point's X and Y are shown in (Kaydirma, FalseEasting, CentralMeridian;
+    ''' PointEnt). None is set: points show their coordinates from the drawing's zero point.
+    ''' </summary>
+    Public krdnt_sstm_src As Object
 
     ''' <summary>
     ''' Sets the current properties the property bar shows: kind 2 is the line weight (the one value

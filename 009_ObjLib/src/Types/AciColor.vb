@@ -13,6 +13,23 @@ Public Class AciColor
     Public UseTrueColor As Boolean
     Private _index As Short = 7
 
+    ''' <summary>R, G and B under the names the colour list reads (LayerColor).</summary>
+    Public ReadOnly Property Red As Byte
+        Get
+            Return R
+        End Get
+    End Property
+    Public ReadOnly Property Green As Byte
+        Get
+            Return G
+        End Get
+    End Property
+    Public ReadOnly Property Blue As Byte
+        Get
+            Return B
+        End Get
+    End Property
+
     Public Sub New()
         Me.New(CShort(7))
     End Sub
