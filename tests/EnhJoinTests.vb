@@ -105,8 +105,8 @@ Public Class EnhJoinTests
         Return profil
     End Function
 
-    ''' <summary>The small line's ENH project file (srid 0, or the coordinate system given), with its template in place.</summary>
-    Private Shared Function KucukHatDosyasi(ByVal anaForm As TalnoDex.MainForm, Optional ByVal direkSayisi As Integer = 4, Optional ByVal srid As Integer = 0) As String
+    ''' <summary>The small line's ENH project file (srid 0, or the coordinate system given; points kept, or converted from kaynak to hedef), with its template in place.</summary>
+    Private Shared Function KucukHatDosyasi(ByVal anaForm As TalnoDex.MainForm, Optional ByVal direkSayisi As Integer = 4, Optional ByVal srid As Integer = 0, Optional ByVal kaynak As Integer = 0, Optional ByVal hedef As Integer = 0) As String
         Dim doc = anaForm.Document
         ' The point entity takes the solid line type by name; a new drawing holds only CONTINUOUS.
         doc.CizgiTipleri.Add(New CizgiTipi With {.name = "SOLID", .LineTypeScale = 1, .id = 2}, "SOLID")
@@ -119,7 +119,7 @@ Public Class EnhJoinTests
         Dim noktalar = {(0, 100), (80, 104), (170, 98), (260, 101)}
         Dim xml As New Text.StringBuilder("<ENH><ProjeBilgileri><srid>" & srid & "</srid><ProjeIDs>15</ProjeIDs><ProjeAdi>Deneme hatti</ProjeAdi></ProjeBilgileri><NoktaList>")
         For i = 0 To noktalar.Length - 1
-            xml.AppendFormat("<Nokta><ProjeID>N{0}</ProjeID><ID>{0}</ID><Tag>Direk</Tag><nDD_MapX>{1}</nDD_MapX><nDD_MapY>4400000</nDD_MapY><nDD_Alt>{2}</nDD_Alt><Srid_kaynak>0</Srid_kaynak><Srid_hedef>0</Srid_hedef></Nokta>", i + 1, 500000 + noktalar(i).Item1, noktalar(i).Item2)
+            xml.AppendFormat("<Nokta><ProjeID>N{0}</ProjeID><ID>{0}</ID><Tag>Direk</Tag><nDD_MapX>{1}</nDD_MapX><nDD_MapY>4400000</nDD_MapY><nDD_Alt>{2}</nDD_Alt><Srid_kaynak>{3}</Srid_kaynak><Srid_hedef>{4}</Srid_hedef></Nokta>", i + 1, 500000 + noktalar(i).Item1, noktalar(i).Item2, kaynak, hedef)
         Next
         xml.Append("</NoktaList>")
         For i = 0 To direkSayisi - 1
@@ -186,6 +186,64 @@ Public Class EnhJoinTests
         Assert.NotEmpty(doc.defaultCRSShow)
         Assert.Equal(doc.defaultCRSShow, anaForm.GL_RulerPanel.Items("KoordinatSistemiLabel").Text)
         Assert.Equal(4, CizimdekiDirekler(doc).Count)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' ENH > open of a file in EPSG 5254: Planlama's WGS84 point form converts to the drawing's
+    ''' system, so it opens on that system's entry (the fourth).
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_ThePlanlamaPointFormTakesTheFilesSystem()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, srid:=5254)))
+        Dim secilen As Integer = -1
+        Using zaman As New Timer With {.Interval = 100}
+            AddHandler zaman.Tick, Sub()
+                                       Dim f = Application.OpenForms.OfType(Of Planlama.FormNoktaEkle)().FirstOrDefault()
+                                       If f Is Nothing Then Return
+                                       secilen = CType(f.Controls.Find("YeniKoordinat", True).Single(), ComboBox).SelectedIndex
+                                       f.Close()
+                                   End Sub
+            zaman.Start()
+            Oge(Planlama.classplanlama.PlanlamaTab, "Wgs84PointMenuItem").PerformClick()
+        End Using
+        Assert.Equal(3, secilen)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' ENH > open of a file whose points go from EPSG 5254 to WGS 84: the points come in converted
+    ''' (in 1e-8 degrees, the map's origin 0 and scales 1) and keep their elevations.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_PointsToWgs84ComeInConverted()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, srid:=4326, kaynak:=5254, hedef:=4326)))
+        Dim noktalar = anaForm.Document.MapNoktalari.Values.OrderBy(Function(m) m.ID).Select(Function(m) m.NoktaEnt).ToList()
+        ' Easting 500000 lies on TM30's central meridian (30°E); northing 4400000 is near 39.7°N.
+        Assert.InRange(noktalar(0)._x, 3000000000.0 - 1, 3000000000.0 + 1)
+        Assert.InRange(noktalar(0)._y, 3900000000.0, 4000000000.0)
+        Assert.True(noktalar(1)._x > noktalar(0)._x)
+        Assert.Equal({100.0, 104.0, 98.0, 101.0}, noktalar.Select(Function(p) p._z).ToArray())
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>ENH > open of points without poles, then "Tümünü Göster": the view draws the points.</summary>
+    <Fact>
+    Public Sub EnhOpenMenu_TheViewDrawsThePoints()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, direkSayisi:=0)))
+        Oge(anaForm, "ZoomExtentsButton").PerformClick()
+        Dim gorunum = anaForm.View
+        gorunum.Refresh()
+        ' What the screen shows in the view: some pixel is not the black background.
+        Using ekran As New Bitmap(gorunum.ClientSize.Width, gorunum.ClientSize.Height)
+            Using g = Graphics.FromImage(ekran)
+                g.CopyFromScreen(gorunum.PointToScreen(Point.Empty), Point.Empty, ekran.Size)
+            End Using
+            Assert.True(Enumerable.Range(0, ekran.Width * ekran.Height).Any(Function(i) ekran.GetPixel(i Mod ekran.Width, i \ ekran.Width).ToArgb() <> Color.Black.ToArgb()))
+        End Using
         anaForm.Dispose()
     End Sub
 

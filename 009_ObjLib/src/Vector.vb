@@ -14,6 +14,28 @@ Imports System.Math
         Y = yy
         Z = zz
     End Sub
+    ''' <summary>
+    ''' The names the ENH reader reads a point converted to WGS 84 by (decimal degrees: X longitude,
+    ''' Y latitude) and puts its elevation back under (Z); they hold nothing of their own.
+    ''' </summary>
+    Public ReadOnly Property nDD_MapX As Double
+        Get
+            Return X
+        End Get
+    End Property
+    Public ReadOnly Property nDD_MapY As Double
+        Get
+            Return Y
+        End Get
+    End Property
+    Public Property yukseklik As Double
+        Get
+            Return Z
+        End Get
+        Set(ByVal value As Double)
+            Z = value
+        End Set
+    End Property
     Public Shared Operator -(ByVal vector1 As Vector, ByVal vector2 As Vector) As Vector
         Return New Vector(vector1.X - vector2.X, vector1.Y - vector2.Y, vector1.Z - vector2.Z)
     End Operator

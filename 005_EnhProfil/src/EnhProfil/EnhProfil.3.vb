@@ -289,8 +289,8 @@ Partial Public Class EnhProfil
 
                     ' The converted values, read back through nDD_MapX and nDD_MapY, are
                     ' multiplied by 1e8 before the origin is subtracted and each axis is scaled.
-                    ' For example, 32.5 becomes 3,250,000,000 at this step. Z is zeroed here and
-                    ' the altitude is kept in yukseklik instead.
+                    ' For example, 32.5 becomes 3,250,000,000 at this step. Z is zeroed for the
+                    ' scaling and the altitude put back through yukseklik (Z).
                     Dim obj = New Vector(CDbl(ptout.nDD_MapX), CDbl(ptout.nDD_MapY), 0) * 100000000.0
                     ptout = obj - CType(mapOrijin, Vector)
                     ptout.X *= ozelolcekx

@@ -110,8 +110,15 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>The EPSG code of the drawing's coordinates (0: none) and the name it is shown under.</summary>
-    Public SRID As Integer
+    ''' <summary>The EPSG code of the drawing's coordinates (0: none; held as CoordinateSystem) and the name it is shown under.</summary>
+    Public Property SRID As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+        Set(ByVal value As Integer)
+            CoordinateSystem = value
+        End Set
+    End Property
     Public defaultCRSShow As String
     Public ReadOnly Property Ll As Integer
         Get

@@ -22,6 +22,32 @@ Partial Public Class DrawingDocument
             Return CoordinateSystem
         End Get
     End Property
+    ''' <summary>The same code under the names the Planlama part's other jobs read it by.</summary>
+    Public ReadOnly Property velpsgkodu As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+    End Property
+    Public ReadOnly Property EPSGCode As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+    End Property
+    Public ReadOnly Property ActiveEPSG As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+    End Property
+    Public ReadOnly Property CrsId As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+    End Property
+    Public ReadOnly Property epsg_kod As Integer
+        Get
+            Return CoordinateSystem
+        End Get
+    End Property
 
     ''' <summary>The entity type the building items set beside DrawingMode; only held, as the other mode members.</summary>
     Public ColorObject As EntityType

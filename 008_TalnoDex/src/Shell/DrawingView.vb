@@ -87,6 +87,8 @@ Public Class DrawingView
         Dim vp = Gorunum
         vp.width = Math.Max(1, ClientSize.Width)
         vp.Height = Math.Max(1, ClientSize.Height)
+        ' The entities size their markers and labels by it (pixels per drawing unit), as setcadmapclass sets it for its view.
+        Class1.scaleFactor = vp.ScaleFactor.X
         vp.ScreenRect = New RectangleF(CSng(vp.PanPt.X), CSng(vp.PanPt.Y - vp.Height / vp.ScaleFactor.Y), CSng(vp.width / vp.ScaleFactor.X), CSng(vp.Height / vp.ScaleFactor.Y))
         Gl.glViewport(0, 0, CInt(vp.width), CInt(vp.Height))
         Gl.glMatrixMode(Gl.GL_PROJECTION)
