@@ -391,6 +391,17 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>Runs the dialog's PrintPage handler on a white 4-inch bitmap page (384 px at 96 dpi) and returns the page.</summary>
+    Private Function SayfayiBas(ByVal pp As PrintPreview) As Bitmap
+        Dim sayfa As New Bitmap(384, 384)
+        Dim g = Graphics.FromImage(sayfa)
+        g.Clear(Color.White)
+        Dim pd As Printing.PrintDocument = Kontrol(pp, "PrintDocument1")
+        GetType(Printing.PrintDocument).GetMethod("OnPrintPage", Gizli).Invoke(pd, {New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 400, 400), New Rectangle(0, 0, 400, 400), Nothing)})
+        g.Dispose()
+        Return sayfa
+    End Function
+
     ''' <summary>The print preview's page: the document's line drawn through Line.Print at PrintScale mm per unit about PrintCenter.</summary>
     <Fact>
     Public Sub PrintPage_DrawsTheDocumentsLine()
@@ -398,12 +409,7 @@ Public Class DialogsJoinTests
         Dim doc = ana.Document
         Cizgi(doc, 0, 0, 100, 0)
         Dim pp As New PrintPreview With {.PrintCenter = doc.GetMinMax(), .PrintScale = 1}
-        Dim sayfa As New Bitmap(384, 384)
-        Dim g = Graphics.FromImage(sayfa)
-        g.Clear(Color.White)
-        Dim pd As Printing.PrintDocument = Kontrol(pp, "PrintDocument1")
-        GetType(Printing.PrintDocument).GetMethod("OnPrintPage", Gizli).Invoke(pd, {New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 400, 400), New Rectangle(0, 0, 400, 400), Nothing)})
-        g.Dispose()
+        Dim sayfa = SayfayiBas(pp)
         ' A 4-inch page at 96 dpi: the line's middle (50, 0) at the centre pixel, its ends 50 mm (189 px) either side.
         Assert.Contains(Enumerable.Range(189, 6), Function(y) sayfa.GetPixel(192, y).ToArgb() <> Color.White.ToArgb())
         Assert.Equal(Color.White.ToArgb(), sayfa.GetPixel(192, 100).ToArgb())
@@ -422,12 +428,7 @@ Public Class DialogsJoinTests
         doc.Blocks.Add(blok, blok.Name)
         Dim bi As New BlockInsert(New Vector(20, 10), New Vector(1, 1, 1), New Vector(0, 0, 0), "CUBUK", Class1.GetGlID(), doc.Layers("0"), New AciColor(256), doc.LineTypes(1), LineWeight.ByLayer)
         Dim pp As New PrintPreview With {.PrintCenter = New Vector(0, 0, 0), .PrintScale = 1}
-        Dim sayfa As New Bitmap(384, 384)
-        Dim g = Graphics.FromImage(sayfa)
-        g.Clear(Color.White)
-        Dim pd As Printing.PrintDocument = Kontrol(pp, "PrintDocument1")
-        GetType(Printing.PrintDocument).GetMethod("OnPrintPage", Gizli).Invoke(pd, {New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 400, 400), New Rectangle(0, 0, 400, 400), Nothing)})
-        g.Dispose()
+        Dim sayfa = SayfayiBas(pp)
         ' (0, 0) at the centre (50.8 mm): the member runs from 70.8 to 80.8 mm across, 40.8 mm down (268-305 px, 154 px).
         Assert.Contains(Enumerable.Range(151, 6), Function(y) sayfa.GetPixel(286, y).ToArgb() = Color.Red.ToArgb())
         Assert.Equal(Color.White.ToArgb(), sayfa.GetPixel(211, 192).ToArgb())
