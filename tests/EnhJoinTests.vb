@@ -173,7 +173,7 @@ Public Class EnhJoinTests
 
     ''' <summary>
     ''' ENH > open of a file in a coordinate system: the drawing takes it, the status line names it,
-    ''' and the grid (the snap/grid dialog's setting) is shown.
+    ''' and the grid (the snap/grid dialog's setting) is shown; File > Yeni clears the status line's name.
     ''' </summary>
     <Fact>
     Public Sub EnhOpenMenu_AFileWithACoordinateSystemOpens()
@@ -186,6 +186,8 @@ Public Class EnhJoinTests
         Assert.NotEmpty(doc.defaultCRSShow)
         Assert.Equal(doc.defaultCRSShow, anaForm.GL_RulerPanel.Items("KoordinatSistemiLabel").Text)
         Assert.Equal(4, CizimdekiDirekler(doc).Count)
+        anaForm.YeniBelge()
+        Assert.True(String.IsNullOrEmpty(anaForm.GL_RulerPanel.Items("KoordinatSistemiLabel").Text))
         anaForm.Dispose()
     End Sub
 

@@ -84,7 +84,7 @@ Public Class ShellTests
         anaForm.Dispose()
     End Sub
 
-    ''' <summary>File > Open on a file that is not a drawing: the reader's error comes back, the drawing stays in place, the file is let go and the drawing is saved again.</summary>
+    ''' <summary>File > Open on a file that is not a drawing: the reader's error comes back, the drawing stays in place, the file is let go (emptied, it fails the same way twice) and the drawing is saved again.</summary>
     <Fact>
     Public Sub NativeFile_FailedOpenKeepsTheDrawing()
         Dim anaForm = TalnoDex.Program.Baslat()
@@ -100,6 +100,8 @@ Public Class ShellTests
         Assert.Same(doc, anaForm.Document)
         Assert.Same(doc, Class1.ActiveDoc1)
         IO.File.WriteAllText(metin, "")
+        Dim bosHata = Assert.ThrowsAny(Of Exception)(Sub() anaForm.BelgeAc(metin))
+        Assert.Equal(bosHata.Message, Assert.ThrowsAny(Of Exception)(Sub() anaForm.BelgeAc(metin)).Message)
         anaForm.BelgeKaydet(dosya)
         anaForm.BelgeAc(dosya)
         Assert.Single(anaForm.Document.Layers("0").CollectionEntities)

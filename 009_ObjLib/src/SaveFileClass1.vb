@@ -34,10 +34,8 @@ Partial Public Class SaveFileClass1
         ' Arrays from ReDim x(n) hold n + 1 bytes, and Seek is the 1-based next position, so the
         ' upper bound plus one must not pass the bytes left. With LOF = 100 and Seek = 91, 10
         ' bytes remain and the largest allowed bound is 9. A bound of -1 means an empty array.
-        ' CLng keeps Integer.MaxValue + 1 from overflowing. A file that fails is closed here: the
-        ' header checks come before the Try whose end closes it.
+        ' CLng keeps Integer.MaxValue + 1 from overflowing.
         If upperBound < -1 OrElse CLng(upperBound) + 1 > LOF(Fileno) - Seek(Fileno) + 1 Then
-            FileClose(Fileno)
             Throw New System.IO.InvalidDataException()
         End If
     End Sub
@@ -133,20 +131,25 @@ Partial Public Class SaveFileClass1
         Dim t As Integer = 0
         Dim yazilacaksayi As Integer = 0
         FileOpen(q, FileName, OpenMode.Binary)
-        Dim aa As Integer
-        ' Two length-prefixed blocks precede the first section tag. They are read only to move the
-        ' file position past them.
-        FileGet(q, aa)
-        Dim catinb() As Byte
-        EnsureBufferFits(q, aa)
-        ReDim catinb(aa)
-        FileGet(q, catinb, , False, False)
-        Dim readedVariableLenght As Integer
         Dim deserializedSayfa As Dictionary(Of String, SayfaStructure)
-        FileGet(q, readedVariableLenght)
-        EnsureBufferFits(q, readedVariableLenght)
-        Dim buffer(readedVariableLenght) As Byte
-        FileGet(q, buffer, , False, False)
+        Try
+            Dim aa As Integer
+            ' Two length-prefixed blocks precede the first section tag. They are read only to move the
+            ' file position past them. A file that fails on them is closed and its error goes on.
+            FileGet(q, aa)
+            Dim catinb() As Byte
+            EnsureBufferFits(q, aa)
+            ReDim catinb(aa)
+            FileGet(q, catinb, , False, False)
+            Dim readedVariableLenght As Integer
+            FileGet(q, readedVariableLenght)
+            EnsureBufferFits(q, readedVariableLenght)
+            Dim buffer(readedVariableLenght) As Byte
+            FileGet(q, buffer, , False, False)
+        Catch
+            FileClose(q)
+            Throw
+        End Try
         Try
             ' Each section starts with an Integer tag. An unknown tag ends reading, and tags 21
             ' and 22 consume nothing more. Any exception also ends reading, so whatever was loaded
@@ -261,17 +264,23 @@ Partial Public Class SaveFileClass1
         Dim t As Integer = 0
         Dim yazilacaksayi As Integer = 0
         FileOpen(q, FileName, OpenMode.Binary)
-        Dim aa As Integer
-        FileGet(q, aa)
-        Dim catinb() As Byte
-        EnsureBufferFits(q, aa)
-        ReDim catinb(aa)
-        FileGet(q, catinb, , False, False)
-        Dim readedVariableLenght As Integer
-        FileGet(q, readedVariableLenght)
-        EnsureBufferFits(q, readedVariableLenght)
-        Dim buffer(readedVariableLenght) As Byte
-        FileGet(q, buffer, , False, False)
+        ' A file that fails on the two leading length-prefixed blocks is closed and its error goes on.
+        Try
+            Dim aa As Integer
+            FileGet(q, aa)
+            Dim catinb() As Byte
+            EnsureBufferFits(q, aa)
+            ReDim catinb(aa)
+            FileGet(q, catinb, , False, False)
+            Dim readedVariableLenght As Integer
+            FileGet(q, readedVariableLenght)
+            EnsureBufferFits(q, readedVariableLenght)
+            Dim buffer(readedVariableLenght) As Byte
+            FileGet(q, buffer, , False, False)
+        Catch
+            FileClose(q)
+            Throw
+        End Try
 
         Try
             Do While Not EOF(q)

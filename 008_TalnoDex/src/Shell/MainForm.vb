@@ -56,6 +56,8 @@ Public Class MainForm
         View.Document = doc
         Class1.DegerAta(doc, Me, View, doc.CizgiTipleri.Values.ToArray())
         YaziStilleri.ObjeAta(doc)
+        ' The status line names the document's own coordinate system (none for a new drawing).
+        update_coord_system_labels(doc.defaultCRSShow, False)
         Text = "TalnoDex - " & If(doc.FileName = "", "Yeni", IO.Path.GetFileName(doc.FileName))
         View.Invalidate()
     End Sub
