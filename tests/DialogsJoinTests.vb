@@ -463,6 +463,19 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>Özellikler, closed with its pane's × (CloseActiveContent) and pressed again, opens again.</summary>
+    <Fact>
+    Public Sub Properties_OpensAgainAfterClosingWithItsX()
+        Dim ana = Program.Baslat()
+        ana.Show()
+        DugmeyeBas(ana, "OzelliklerButton")
+        Class1.PropertyForm.Pane.CloseActiveContent()
+        DugmeyeBas(ana, "OzelliklerButton")
+        Assert.False(Class1.PropertyForm.IsDisposed)
+        Assert.True(Class1.PropertyForm.Visible)
+        ana.Dispose()
+    End Sub
+
     ''' <summary>The colour row's drop-down (UITypeEditor_Layer_color over LayerColor) turns the selected circle red; its copy keeps its colour.</summary>
     <Fact>
     Public Sub ColourEditor_TurnsTheSelectedCircleRedNotItsCopy()

@@ -2177,21 +2177,22 @@ Public Class Class1
         Return Deger * 1.34
     End Function
     ''' <summary>
-    ''' This helper and the two below create their form on first call only and do not show it.
+    ''' This helper and the two below create their form on first call, and again once the last one
+    ''' was closed (and so disposed), and do not show it.
     ''' </summary>
     Public Shared Sub ShowPropertyForm()
-        If PropertyForm Is Nothing Then
+        If PropertyForm Is Nothing OrElse PropertyForm.IsDisposed Then
             PropertyForm = New PropForm
 
         End If
     End Sub
     Public Shared Sub ShowDesignCenter()
-        If FormDesignCenter Is Nothing Then
+        If FormDesignCenter Is Nothing OrElse FormDesignCenter.IsDisposed Then
             FormDesignCenter = New FormDesignCenter
         End If
     End Sub
     Public Shared Sub ShowSembolForm()
-        If SembollerForm Is Nothing Then
+        If SembollerForm Is Nothing OrElse SembollerForm.IsDisposed Then
             SembollerForm = New Semboller
         End If
     End Sub
