@@ -48,7 +48,8 @@ Partial Public Class MainForm
 
         Me.ProfilPaneli = New EnhProfilPaneli With {.Dock = DockStyle.Top}
         Me.SablonPaneli = New EnhSablonPaneli With {.Dock = DockStyle.Fill}
-        EnhPaneli = New WeifenLuo.WinFormsUI.Docking.DockContent With {.Text = "Profil", .CloseButtonVisible = False}
+        ' The part reads these panels' controls at any time: the panel can't be closed, also when floated.
+        EnhPaneli = New WeifenLuo.WinFormsUI.Docking.DockContent With {.Text = "Profil", .CloseButtonVisible = False, .CloseButton = False}
         EnhPaneli.Controls.Add(Me.SablonPaneli)
         EnhPaneli.Controls.Add(Me.ProfilPaneli)
         EnhPaneli.Show(停靠管理面板, WeifenLuo.WinFormsUI.Docking.DockState.DockRight)
