@@ -84,6 +84,34 @@ Public Class ShellTests
         anaForm.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The EDS and Planlama pages scrolled 40 px sideways (then left and shown again): a click on the
+    ''' first panel's background (its own mouse handlers, the cursor on the screen) leaves every panel
+    ''' where it is, with no error.
+    ''' </summary>
+    <Fact>
+    Public Sub MainTab_ClickOnAScrolledPageMovesNoPanel()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        anaForm.Show()
+        For Each panel As Control In {galneza.edsClass.PanelEdsSettings, Planlama.classplanlama.PanelPlanlamaImport}
+            Dim sayfa = CType(panel.Parent, TabPage)
+            Dim sekmeler = CType(sayfa.Parent, TabControl)
+            sekmeler.SelectedTab = sayfa
+            sayfa.AutoScrollPosition = New Point(40, 0)
+            ' To another page and back, as the user goes between pages.
+            sekmeler.SelectedIndex = 0
+            sekmeler.SelectedTab = sayfa
+            Application.DoEvents()
+            Dim yerler = sayfa.Controls.Cast(Of Control)().Select(Function(c) c.Left).ToList()
+            Cursor.Position = panel.PointToScreen(New Point(60, panel.Height - 5))
+            For Each olay In {"OnMouseDown", "OnMouseUp"}
+                GetType(Control).GetMethod(olay, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            Next
+            Assert.Equal(yerler, sayfa.Controls.Cast(Of Control)().Select(Function(c) c.Left).ToList())
+        Next
+        anaForm.Dispose()
+    End Sub
+
     ''' <summary>File > Open on a file that is not a drawing: the reader's error comes back, the drawing stays in place, the file is let go and the drawing is saved again.</summary>
     <Fact>
     Public Sub NativeFile_FailedOpenKeepsTheDrawing()

@@ -313,7 +313,9 @@ Public Class CustomPanel
                 verticalFormCreate(locX, locY)
                 MouseMoving = False
                 Exit Sub
-            ElseIf (MouseMoving And Math.Abs(StartPosition.X - System.Windows.Forms.Cursor.Position.X) > GAPSMALL) Or (Me.Left < 0) Then
+            ' The page's left edge is at 0 less its sideways scroll: where its padded DisplayRectangle starts,
+            ' less the padding.
+            ElseIf (MouseMoving And Math.Abs(StartPosition.X - System.Windows.Forms.Cursor.Position.X) > GAPSMALL) Or (Me.Left < Parent.DisplayRectangle.X - Parent.Padding.Left) Then
                 ' StartLocation is the drop point chosen during MouseMove; the panel lands 5 px
                 ' left of it.
                 Me.Left = StartLocation.X - 5
