@@ -106,7 +106,7 @@ Public Class EnhJoinTests
     End Function
 
     ''' <summary>The small line's ENH project file (srid 0, or the coordinate system given; points kept, or converted from kaynak to hedef), with its template in place.</summary>
-    Private Shared Function KucukHatDosyasi(ByVal anaForm As TalnoDex.MainForm, Optional ByVal direkSayisi As Integer = 4, Optional ByVal srid As Integer = 0, Optional ByVal kaynak As Integer = 0, Optional ByVal hedef As Integer = 0) As String
+    Private Shared Function KucukHatDosyasi(ByVal anaForm As TalnoDex.MainForm, Optional ByVal direkSayisi As Integer = 4, Optional ByVal srid As Integer = 0, Optional ByVal kaynak As Integer = 0, Optional ByVal hedef As Integer = 0, Optional ByVal aralik As Double = 1) As String
         Dim doc = anaForm.Document
         ' The point entity takes the solid line type by name; a new drawing holds only CONTINUOUS.
         doc.CizgiTipleri.Add(New CizgiTipi With {.name = "SOLID", .LineTypeScale = 1, .id = 2}, "SOLID")
@@ -119,7 +119,7 @@ Public Class EnhJoinTests
         Dim noktalar = {(0, 100), (80, 104), (170, 98), (260, 101)}
         Dim xml As New Text.StringBuilder("<ENH><ProjeBilgileri><srid>" & srid & "</srid><ProjeIDs>15</ProjeIDs><ProjeAdi>Deneme hatti</ProjeAdi></ProjeBilgileri><NoktaList>")
         For i = 0 To noktalar.Length - 1
-            xml.AppendFormat("<Nokta><ProjeID>N{0}</ProjeID><ID>{0}</ID><Tag>Direk</Tag><nDD_MapX>{1}</nDD_MapX><nDD_MapY>4400000</nDD_MapY><nDD_Alt>{2}</nDD_Alt><Srid_kaynak>{3}</Srid_kaynak><Srid_hedef>{4}</Srid_hedef></Nokta>", i + 1, 500000 + noktalar(i).Item1, noktalar(i).Item2, kaynak, hedef)
+            xml.AppendFormat("<Nokta><ProjeID>N{0}</ProjeID><ID>{0}</ID><Tag>Direk</Tag><nDD_MapX>{1}</nDD_MapX><nDD_MapY>4400000</nDD_MapY><nDD_Alt>{2}</nDD_Alt><Srid_kaynak>{3}</Srid_kaynak><Srid_hedef>{4}</Srid_hedef></Nokta>", i + 1, 500000 + aralik * noktalar(i).Item1, noktalar(i).Item2, kaynak, hedef)
         Next
         xml.Append("</NoktaList>")
         For i = 0 To direkSayisi - 1
@@ -243,6 +243,48 @@ Public Class EnhJoinTests
                 g.CopyFromScreen(gorunum.PointToScreen(Point.Empty), Point.Empty, ekran.Size)
             End Using
             Assert.True(Enumerable.Range(0, ekran.Width * ekran.Height).Any(Function(i) ekran.GetPixel(i Mod ekran.Width, i \ ekran.Width).ToArgb() <> Color.Black.ToArgb()))
+        End Using
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' ENH > open of points 16 to 18 units apart, zoomed with the wheel to 15 px per unit: the points'
+    ''' labels turn on and stop at their text style. The view draws the dots, shows the message once in the
+    ''' status line, and draws a line placed afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_PointLabelsThatFailLeaveTheViewDrawing()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, direkSayisi:=0, aralik:=0.2)))
+        Oge(anaForm, "ZoomExtentsButton").PerformClick()
+        Dim gorunum = anaForm.View, vp = anaForm.Document.SeciliSayfa.activeViewPort
+        Do While vp.ScaleFactor.X < 15
+            GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(gorunum, {New MouseEventArgs(MouseButtons.None, 0, gorunum.Width \ 2, gorunum.Height \ 2, 120)})
+        Loop
+        Dim mesajlar As New List(Of String), hata As Exception = Nothing
+        AddHandler gorunum.KomutMesaji, Sub(m) mesajlar.Add(m)
+        Dim yakala As Threading.ThreadExceptionEventHandler = Sub(s, e) hata = e.Exception
+        AddHandler Application.ThreadException, yakala
+        gorunum.Refresh()
+        gorunum.Refresh()
+        Assert.Null(hata)
+        Assert.Equal(mesajlar.Single(), Oge(anaForm, "KomutLabel").Text)
+        anaForm.Document.KomutBaslat(TalnoDex.DrawingDocument.Komut.Cizgi)
+        anaForm.Document.NoktaTiklandi(New Vector(500025, 4399995))
+        anaForm.Document.NoktaTiklandi(New Vector(500025, 4400005))
+        gorunum.Refresh()
+        Assert.Null(hata)
+        RemoveHandler Application.ThreadException, yakala
+        Assert.Single(mesajlar.Where(Function(m) m = mesajlar(0)))
+        ' What the screen shows: the dot at 500016 and the line at 500025.
+        Using ekran As New Bitmap(gorunum.ClientSize.Width, gorunum.ClientSize.Height)
+            Using g = Graphics.FromImage(ekran)
+                g.CopyFromScreen(gorunum.PointToScreen(Point.Empty), Point.Empty, ekran.Size)
+            End Using
+            For Each x In {500016, 500025}
+                Dim p = Point.Round(gorunum.WorldToScreen(New Vector(x, 4400000)))
+                Assert.True(Enumerable.Range(0, 9).Any(Function(i) ekran.GetPixel(p.X + i \ 3 - 1, p.Y + i Mod 3 - 1).ToArgb() <> Color.Black.ToArgb()))
+            Next
         End Using
         anaForm.Dispose()
     End Sub

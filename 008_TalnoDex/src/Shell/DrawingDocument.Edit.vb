@@ -915,7 +915,7 @@ Partial Public Class DrawingDocument
         Gl.glColor3f(1, 1, 0)
         Dim secililer = Secilenler()
         For Each ent In secililer
-            ent.Draw()
+            View.EntityCiz(ent)
         Next
         Gl.glDisable(Gl.GL_LINE_STIPPLE)
         Gl.glPointSize(7)

@@ -388,4 +388,11 @@ Public Class TextStyleTable
         End Get
     End Property
 
+    ''' <summary>The current style under the name a point's label reads it by.</summary>
+    Public ReadOnly Property Aktif As TextStylesInfo
+        Get
+            Return ActiveTextStyle
+        End Get
+    End Property
+
 End Class

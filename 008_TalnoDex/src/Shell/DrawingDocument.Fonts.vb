@@ -25,6 +25,13 @@ Partial Public Class DrawingDocument
         End Set
     End Property
 
+    ''' <summary>The text styles under the name a point's label reads them by (YaziStili.Aktif.Yukseklik).</summary>
+    Public ReadOnly Property YaziStili As TextStyleTable
+        Get
+            Return _textStyles
+        End Get
+    End Property
+
     ''' <summary>Redraws the view.</summary>
     Public Sub Refresh(ByVal tumu As Boolean)
         Redraw()

@@ -107,12 +107,27 @@ Public Class DrawingView
                 If ent Is Nothing Then Continue For
                 Dim renk As AciColor = If(ent._Color Is Nothing OrElse ent._Color.Index = 256, lay.color, ent._Color)
                 Gl.glColor3f(renk.gl_r, renk.gl_g, renk.gl_b)
-                ent.Draw()
+                EntityCiz(ent)
             Next
         Next
         EditCiz()
         SwapBuffers()
     End Sub
+
+    ''' <summary>
+    ''' Draws one entity (Draw). One that fails is left out and the others are drawn; its message goes to
+    ''' the status line once, not again while the same one repeats on every paint.
+    ''' </summary>
+    Friend Sub EntityCiz(ByVal ent As Entity)
+        Try
+            ent.Draw()
+        Catch ex As Exception
+            If ex.Message = sonCizimHatasi Then Return
+            sonCizimHatasi = ex.Message
+            KomutMesajiGoster(ex.Message)
+        End Try
+    End Sub
+    Private sonCizimHatasi As String
 
     Protected Overrides Sub OnResize(ByVal e As EventArgs)
         MyBase.OnResize(e)

@@ -9,6 +9,13 @@ Partial Public Class TextStylesInfo
         Return "FallbackFont"
     End Function
 
+    ''' <summary>The style's height (FontSize) under the name a point's label reads it by.</summary>
+    Public ReadOnly Property Yukseklik As Single
+        Get
+            Return FontSize
+        End Get
+    End Property
+
     ''' <summary>The style's name under the name FontEdit lists the styles by.</summary>
     Public ReadOnly Property styname As String
         Get
