@@ -30,6 +30,29 @@ Partial Public Class SaveFileClass1
     Dim ProjeBilgi As New ProjeBilgiTip()
     Public mlStyle As MultilineStructure
 
+    ''' <summary>
+    ''' Two length-prefixed blocks precede the first section tag. They are read only to move the
+    ''' file position past them. A file that fails on them is closed and its error goes on.
+    ''' </summary>
+    Private Sub BasBloklariniAtla(ByVal q As Integer)
+        Try
+            Dim aa As Integer
+            FileGet(q, aa)
+            Dim catinb() As Byte
+            EnsureBufferFits(q, aa)
+            ReDim catinb(aa)
+            FileGet(q, catinb, , False, False)
+            Dim readedVariableLenght As Integer
+            FileGet(q, readedVariableLenght)
+            EnsureBufferFits(q, readedVariableLenght)
+            Dim buffer(readedVariableLenght) As Byte
+            FileGet(q, buffer, , False, False)
+        Catch
+            FileClose(q)
+            Throw
+        End Try
+    End Sub
+
     Private Sub EnsureBufferFits(ByVal Fileno As Integer, ByVal upperBound As Integer)
         ' Arrays from ReDim x(n) hold n + 1 bytes, and Seek is the 1-based next position, so the
         ' upper bound plus one must not pass the bytes left. With LOF = 100 and Seek = 91, 10
@@ -132,24 +155,7 @@ Partial Public Class SaveFileClass1
         Dim yazilacaksayi As Integer = 0
         FileOpen(q, FileName, OpenMode.Binary)
         Dim deserializedSayfa As Dictionary(Of String, SayfaStructure)
-        Try
-            Dim aa As Integer
-            ' Two length-prefixed blocks precede the first section tag. They are read only to move the
-            ' file position past them. A file that fails on them is closed and its error goes on.
-            FileGet(q, aa)
-            Dim catinb() As Byte
-            EnsureBufferFits(q, aa)
-            ReDim catinb(aa)
-            FileGet(q, catinb, , False, False)
-            Dim readedVariableLenght As Integer
-            FileGet(q, readedVariableLenght)
-            EnsureBufferFits(q, readedVariableLenght)
-            Dim buffer(readedVariableLenght) As Byte
-            FileGet(q, buffer, , False, False)
-        Catch
-            FileClose(q)
-            Throw
-        End Try
+        BasBloklariniAtla(q)
         Try
             ' Each section starts with an Integer tag. An unknown tag ends reading, and tags 21
             ' and 22 consume nothing more. Any exception also ends reading, so whatever was loaded
@@ -264,23 +270,7 @@ Partial Public Class SaveFileClass1
         Dim t As Integer = 0
         Dim yazilacaksayi As Integer = 0
         FileOpen(q, FileName, OpenMode.Binary)
-        ' A file that fails on the two leading length-prefixed blocks is closed and its error goes on.
-        Try
-            Dim aa As Integer
-            FileGet(q, aa)
-            Dim catinb() As Byte
-            EnsureBufferFits(q, aa)
-            ReDim catinb(aa)
-            FileGet(q, catinb, , False, False)
-            Dim readedVariableLenght As Integer
-            FileGet(q, readedVariableLenght)
-            EnsureBufferFits(q, readedVariableLenght)
-            Dim buffer(readedVariableLenght) As Byte
-            FileGet(q, buffer, , False, False)
-        Catch
-            FileClose(q)
-            Throw
-        End Try
+        BasBloklariniAtla(q)
 
         Try
             Do While Not EOF(q)
