@@ -136,6 +136,8 @@ Partial Class MainForm
         '
         Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.KoordinatLabel, Me.ProgressBar1})
         Me.StatusStrip1.Name = "StatusStrip1"
+        Me.StatusStrip1.AutoSize = False
+        Me.StatusStrip1.Size = New System.Drawing.Size(1024, 22)
         '
         'KoordinatLabel
         '
