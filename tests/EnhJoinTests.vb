@@ -231,6 +231,15 @@ Public Class EnhJoinTests
         anaForm.Dispose()
     End Sub
 
+    ''' <summary>What the screen shows of the view (the GL frame is only on the screen).</summary>
+    Private Shared Function GorunumEkrani(ByVal gorunum As Control) As Bitmap
+        Dim ekran As New Bitmap(gorunum.ClientSize.Width, gorunum.ClientSize.Height)
+        Using g = Graphics.FromImage(ekran)
+            g.CopyFromScreen(gorunum.PointToScreen(Point.Empty), Point.Empty, ekran.Size)
+        End Using
+        Return ekran
+    End Function
+
     ''' <summary>ENH > open of points without poles, then "Tümünü Göster": the view draws the points.</summary>
     <Fact>
     Public Sub EnhOpenMenu_TheViewDrawsThePoints()
@@ -240,10 +249,7 @@ Public Class EnhJoinTests
         Dim gorunum = anaForm.View
         gorunum.Refresh()
         ' What the screen shows in the view: some pixel is not the black background.
-        Using ekran As New Bitmap(gorunum.ClientSize.Width, gorunum.ClientSize.Height)
-            Using g = Graphics.FromImage(ekran)
-                g.CopyFromScreen(gorunum.PointToScreen(Point.Empty), Point.Empty, ekran.Size)
-            End Using
+        Using ekran = GorunumEkrani(gorunum)
             Assert.True(Enumerable.Range(0, ekran.Width * ekran.Height).Any(Function(i) ekran.GetPixel(i Mod ekran.Width, i \ ekran.Width).ToArgb() <> Color.Black.ToArgb()))
         End Using
         anaForm.Dispose()
@@ -279,10 +285,7 @@ Public Class EnhJoinTests
         RemoveHandler Application.ThreadException, yakala
         Assert.Single(mesajlar.Where(Function(m) m = mesajlar(0)))
         ' What the screen shows: the dot at 500016 and the line at 500025.
-        Using ekran As New Bitmap(gorunum.ClientSize.Width, gorunum.ClientSize.Height)
-            Using g = Graphics.FromImage(ekran)
-                g.CopyFromScreen(gorunum.PointToScreen(Point.Empty), Point.Empty, ekran.Size)
-            End Using
+        Using ekran = GorunumEkrani(gorunum)
             For Each x In {500016, 500025}
                 Dim p = Point.Round(gorunum.WorldToScreen(New Vector(x, 4400000)))
                 Assert.True(Enumerable.Range(0, 9).Any(Function(i) ekran.GetPixel(p.X + i \ 3 - 1, p.Y + i Mod 3 - 1).ToArgb() <> Color.Black.ToArgb()))
