@@ -295,6 +295,35 @@ Public Class EnhJoinTests
     End Sub
 
     ''' <summary>
+    ''' The same file at 15 px per unit, the point at 500016 selected and Düzen > Taşı from it: the
+    ''' preview of the point, whose label fails, raises nothing, and the second click moves the point.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_MovingAPointWhoseLabelFails_PreviewsAndMovesIt()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, direkSayisi:=0, aralik:=0.2)))
+        Oge(anaForm, "ZoomExtentsButton").PerformClick()
+        Dim gorunum = anaForm.View, doc = anaForm.Document, vp = doc.SeciliSayfa.activeViewPort
+        Do While vp.ScaleFactor.X < 15
+            GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(gorunum, {New MouseEventArgs(MouseButtons.None, 0, gorunum.Width \ 2, gorunum.Height \ 2, 120)})
+        Loop
+        Dim nokta = doc.MapNoktalari.Values.Single(Function(m) m.ID = 2).NoktaEnt
+        Dim hata As Exception = Nothing
+        Dim yakala As Threading.ThreadExceptionEventHandler = Sub(s, e) hata = e.Exception
+        AddHandler Application.ThreadException, yakala
+        doc.NoktaTiklandi(New Vector(500016, 4400000))
+        doc.KomutBaslat(TalnoDex.DrawingDocument.Komut.Tasi)
+        doc.NoktaTiklandi(New Vector(500016, 4400000))
+        doc.FareHareket(New Vector(500020, 4400000))
+        gorunum.Refresh()
+        RemoveHandler Application.ThreadException, yakala
+        Assert.Null(hata)
+        doc.NoktaTiklandi(New Vector(500020, 4400000))
+        Assert.Equal(500020.0, nokta._x)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' ENH > conductor template: the dialog opens on the first pole and its template; OK gives the
     ''' pole the crossarm arrangement chosen and closes the dialog.
     ''' </summary>

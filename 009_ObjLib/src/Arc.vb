@@ -562,8 +562,11 @@ Public Class Arc
         Center.X += dx
         Center.Y += dy
         Center.Z += dz
-        drawalt()
-        Center = tempCenter
+        Try
+            drawalt()
+        Finally
+            Center = tempCenter
+        End Try
     End Sub
     ''' <summary>
     ''' Only the centre is changed here. Nothing in this method rebuilds the box or the display

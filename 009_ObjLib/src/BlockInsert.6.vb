@@ -241,13 +241,16 @@ Partial Public Class BlockInsert
         Gl.glRotated(Me.Angle.X, 1.0, 0.0, 0.0)
         Gl.glRotated(Me.Angle.Y, 0.0, 1.0, 0.0)
         Gl.glRotated(Me.Angle.Z, 0.0, 0.0, 1.0)
-        Me.Draw()
-
-        Gl.glPopMatrix()
-        ' The rotation above is only a preview. Origin and Angle are put back to their copies so
-        ' the block stays unchanged until RotateEnd applies the same rotation.
-        Me.Origin = Origin1
-        Me.Angle = Angle1
+        Try
+            Me.Draw()
+        Finally
+            Gl.glPopMatrix()
+            ' The rotation above is only a preview. Origin and Angle are put back to their copies
+            ' (also when Draw fails) so the block stays unchanged until RotateEnd applies the same
+            ' rotation.
+            Me.Origin = Origin1
+            Me.Angle = Angle1
+        End Try
     End Sub
 
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)

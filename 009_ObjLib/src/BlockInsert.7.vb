@@ -73,12 +73,15 @@ Partial Public Class BlockInsert
         Gl.glRotated(Angle.X, 1, 0, 0)
         Gl.glRotated(Angle.Y, 0, 1, 0)
         Gl.glRotated(Angle.Z, 0, 0, 1)
-        Me.drawalt()
-        Gl.glPopMatrix()
+        Try
+            Me.drawalt()
+        Finally
+            Gl.glPopMatrix()
 
-        Me.Origin = oldorigin
-        Me.Angle = oldangle
-        Me.Scale = oldscale
+            Me.Origin = oldorigin
+            Me.Angle = oldangle
+            Me.Scale = oldscale
+        End Try
 
     End Sub
     Public Overrides Sub MirrorEnd(ByVal p1 As Vector, ByVal p2 As Vector)

@@ -253,12 +253,15 @@ Partial Public Class BlockInsert
             End If
         End If
 
-        drawalt()
-        Gl.glPopMatrix()
+        Try
+            drawalt()
+        Finally
+            Gl.glPopMatrix()
 
-        ' Origin is shifted only while the preview is drawn and is restored here, so the entity
-        ' does not move until MoveEnd commits the same offsets.
-        Origin = tempOrigin
+            ' Origin is shifted only while the preview is drawn and is restored here, also when
+            ' drawalt fails, so the entity does not move until MoveEnd commits the same offsets.
+            Origin = tempOrigin
+        End Try
 
     End Sub
 

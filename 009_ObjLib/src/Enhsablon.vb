@@ -105,9 +105,12 @@ Public Class Enhsablon
     Public Overrides Sub Move(dx As Double, dy As Double, dz As Double)
         Origin.X += dx
         Origin.Y += dy
-        drawalt()
-        Origin.X -= dx
-        Origin.Y -= dy
+        Try
+            drawalt()
+        Finally
+            Origin.X -= dx
+            Origin.Y -= dy
+        End Try
     End Sub
 
     Public Overrides Sub MoveEnd(dx As Double, dy As Double, dz As Double)

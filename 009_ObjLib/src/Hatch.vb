@@ -1158,8 +1158,11 @@ Public Class Hatch
         Origin.X = Origin.X + dx
         Origin.Y = Origin.Y + dy
         Origin.Z = Origin.Z + dz
-        Draw()
-        Origin = bsp
+        Try
+            Draw()
+        Finally
+            Origin = bsp
+        End Try
     End Sub
 
 

@@ -107,8 +107,11 @@ Inherits Entity
         _origin.Z = _origin.Z + dz
         ' The preview is drawn in half-transparent white.
         Gl.glColor4f(1, 1, 1, 0.5)
-        Draw()
-        _origin = pntbasnew
+        Try
+            Draw()
+        Finally
+            _origin = pntbasnew
+        End Try
     End Sub
 
     Public Overrides Function GetList() As String
@@ -228,10 +231,12 @@ Inherits Entity
         Dim tp As Vector = _origin - p1
         tp = RotateVectorAxis(tp, EksenPt2, Aci)
         _origin = tp + p1
-        Draw()
-
-        _Rotation = olds
-        _origin = origin
+        Try
+            Draw()
+        Finally
+            _Rotation = olds
+            _origin = origin
+        End Try
     End Sub
     ''' <summary>
     ''' Commits the same change and rebuilds the box and display list.

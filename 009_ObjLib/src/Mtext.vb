@@ -1272,10 +1272,13 @@ ExitProc1:
         Me.Origin.Z += dz
         Dim temp As Boolean = Me.Selected
         Me.Selected = True
-        Me.drawalt()
-        Me.Selected = temp
-        Me.Origin = origin0
-        Me.Selected = tempselected
+        Try
+            Me.drawalt()
+        Finally
+            Me.Selected = temp
+            Me.Origin = origin0
+            Me.Selected = tempselected
+        End Try
         If Me.Selected And ActiveDoc1.ObjectSnapMode = 0 Then
             Dim labelpoints(3) As Vector
             Me.GetRealBoundingBox(labelpoints(0), labelpoints(1), labelpoints(2), labelpoints(3))
@@ -1493,13 +1496,16 @@ ExitProc1:
                 Me.MLineWidth = (dummypoints(1) - dummypoints(0)).Lenght
                 Me.RegenTextData()
                 Me.Selected = False
-                Me.drawalt()
+                Try
+                    Me.drawalt()
+                Finally
+                    Me.MLineWidth = lmwtemp
+                End Try
                 Dim p1, p2, p3, p4 As Vector
                 p1 = Me.Points(0) : p2 = Me.Points(1) : p3 = Me.Points(2) : p4 = Me.Points(3)
                 Me.Selected = False
                 Gl.glLineWidth(1.0!)
                 Me.Points(0) = p1 : Me.Points(1) = p2 : Me.Points(2) = p3 : Me.Points(3) = p4
-                Me.MLineWidth = lmwtemp
 
 
             Case 5, 6, 7, 8
@@ -1645,9 +1651,12 @@ ExitProc1:
         Me.Origin = pts
         Dim angle0 As Vector = New Vector(Me.Angle.X, Me.Angle.Y, Me.Angle.Z)
         Me.Angle.Z += Aci * 180.0 / Math.PI
-        Me.Draw()
-        Me.Origin = origin0
-        Me.Angle = angle0
+        Try
+            Me.Draw()
+        Finally
+            Me.Origin = origin0
+            Me.Angle = angle0
+        End Try
     End Sub
     Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim tempvektor As New Vector(1, 0, 0)
@@ -1727,10 +1736,13 @@ ExitProc1:
             Me.Origin -= br * Me.BOundingBox.Width
         End If
 
-        Me.Draw()
-        Me.Origin = origin0
-        Me.Angle = angle0
-        Me.Scale.Y = scale0
+        Try
+            Me.Draw()
+        Finally
+            Me.Origin = origin0
+            Me.Angle = angle0
+            Me.Scale.Y = scale0
+        End Try
     End Sub
     Overrides Sub MirrorEnd(ByVal p1 As Vector, ByVal p2 As Vector)
         Dim origin0 As New Vector(Me.Origin.X, Me.Origin.Y, Me.Origin.Z)

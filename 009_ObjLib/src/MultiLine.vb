@@ -670,8 +670,11 @@ Public Class MultiLine
         ' Preview only. Points stay unchanged and the shift is cleared right after drawing.
         ' MoveEnd applies the move.
         kaydirmaT = New Vector(dx, dy, dz)
-        Draw()
-        kaydirmaT = New Vector(0, 0, 0)
+        Try
+            Draw()
+        Finally
+            kaydirmaT = New Vector(0, 0, 0)
+        End Try
 
     End Sub
 

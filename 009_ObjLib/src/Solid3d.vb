@@ -433,8 +433,11 @@ Public Class Solid3d
 #Disable Warning BC42016 ' Olası yüzde kayıplı dönüştürme, 'double' değeri 'single' değerine dönüştürüldü.
         matrix(12) += dx : matrix(13) += dy : matrix(14) += dz
 #Enable Warning BC42016 ' Olası yüzde kayıplı dönüştürme, 'double' değeri 'single' değerine dönüştürüldü.
-        Draw()
-        matrix(12) = xx : matrix(13) = yy : matrix(14) = zz
+        Try
+            Draw()
+        Finally
+            matrix(12) = xx : matrix(13) = yy : matrix(14) = zz
+        End Try
     End Sub
     Public Overrides Function GetList() As String
         Return ""

@@ -963,11 +963,14 @@ Public Class TextObj : Inherits Entity
         Dim ts2 As Boolean = Selected
         Selected = True
 
-        Me.drawalt()
-        Selected = ts2
+        Try
+            Me.drawalt()
+        Finally
+            Selected = ts2
 
-        ' The restore relies on ts holding its own copy of the old Origin.
-        Origin = ts
+            ' The restore relies on ts holding its own copy of the old Origin.
+            Origin = ts
+        End Try
 
     End Sub
 
@@ -997,10 +1000,12 @@ Public Class TextObj : Inherits Entity
 
         Dim bbb2 As New Vector(Angle.X, Angle.Y, Angle.Z)
         Angle.Z += Aci * 180 / Math.PI
-        Draw()
-
-        Origin = bbb
-        Angle = bbb2
+        Try
+            Draw()
+        Finally
+            Origin = bbb
+            Angle = bbb2
+        End Try
     End Sub
 
 
@@ -1076,11 +1081,13 @@ Public Class TextObj : Inherits Entity
             Origin -= hhh2 * CDbl(BOundingBox.Width)
         End If
 
-        Draw()
-
-        Origin = aaassd
-        Angle = aaassd2
-        Scale.Y = aaassd3
+        Try
+            Draw()
+        Finally
+            Origin = aaassd
+            Angle = aaassd2
+            Scale.Y = aaassd3
+        End Try
 
     End Sub
 

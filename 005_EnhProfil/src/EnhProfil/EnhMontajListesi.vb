@@ -676,9 +676,12 @@ Public Class EnhMontajListesi
     Overrides Sub Move(ByVal dx As Double, ByVal dy As Double, ByVal dz As Double)
         _x += dx
         _y += dy
-        Draw()
-        _x -= dx
-        _y -= dy
+        Try
+            Draw()
+        Finally
+            _x -= dx
+            _y -= dy
+        End Try
     End Sub
 
     Overrides Sub MoveEnd(ByVal dx As Double, ByVal dy As Double, ByVal dz As Double)

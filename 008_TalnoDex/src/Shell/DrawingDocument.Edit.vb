@@ -939,24 +939,24 @@ Partial Public Class DrawingDocument
         Dim p = tiklananlar
         Select Case _komut
             Case Komut.Tutamak
-                tutamakEnt.MoveGrip(tutamakNo, tutamakNoktasi, fare)
+                View.EntityCiz(tutamakEnt, Sub() tutamakEnt.MoveGrip(tutamakNo, tutamakNoktasi, fare))
             Case Komut.Tasi, Komut.Kopyala
                 If p.Count = 1 Then
                     Dim d As Vector = fare - p(0)
                     For Each ent In secililer
-                        ent.Move(d.X, d.Y, d.Z)
+                        View.EntityCiz(ent, Sub() ent.Move(d.X, d.Y, d.Z))
                     Next
                 End If
             Case Komut.Dondur
                 If p.Count = 1 Then
                     For Each ent In secililer
-                        ent.Rotate(p(0), New Vector(0, 0, 1), AciBul(p(0), fare))
+                        View.EntityCiz(ent, Sub() ent.Rotate(p(0), New Vector(0, 0, 1), AciBul(p(0), fare)))
                     Next
                 End If
             Case Komut.Aynala
                 If p.Count = 1 AndAlso (fare - p(0)).Lenght > 0 Then
                     For Each ent In secililer
-                        ent.Mirror(p(0), fare)
+                        View.EntityCiz(ent, Sub() ent.Mirror(p(0), fare))
                     Next
                 End If
             Case Komut.Egri

@@ -115,12 +115,13 @@ Public Class DrawingView
     End Sub
 
     ''' <summary>
-    ''' Draws one entity (Draw). One that fails is left out and the others are drawn; its message goes to
-    ''' the status line once, not again while the same one repeats on every paint.
+    ''' Draws one entity (Draw), or with onizleme its command preview (Move, Rotate, Mirror, MoveGrip). One
+    ''' that fails is left out and the others are drawn; its message goes to the status line once, not again
+    ''' while the same one repeats on every paint.
     ''' </summary>
-    Friend Sub EntityCiz(ByVal ent As Entity)
+    Friend Sub EntityCiz(ByVal ent As Entity, Optional ByVal onizleme As Action = Nothing)
         Try
-            ent.Draw()
+            If onizleme Is Nothing Then ent.Draw() Else onizleme()
         Catch ex As Exception
             If ex.Message = sonCizimHatasi Then Return
             sonCizimHatasi = ex.Message
