@@ -85,6 +85,34 @@ Public Class ShellTests
     End Sub
 
     ''' <summary>
+    ''' The EDS, Planlama and ENH pages scrolled 40 px sideways, then left and shown again: each still
+    ''' scrolls to its end, where its last item comes into view.
+    ''' </summary>
+    <Fact>
+    Public Sub MainTab_PageShownAgainStillScrollsToItsEnd()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        anaForm.Show()
+        Dim enh = EnhProfil.EnhProfil.ENHTabForm.ToolstripEnh
+        Dim hesap = galneza.edsClass.tabedasformNew.ToolStripCalc
+        Dim metraj = Planlama.classplanlama.PanelPlanMetraj
+        Dim ogeler As New Dictionary(Of Control, Rectangle) From {
+            {hesap, hesap.ClientRectangle}, {metraj, metraj.ClientRectangle}, {enh, enh.Items(enh.Items.Count - 1).Bounds}}
+        For Each oge In ogeler
+            Dim sayfa = anaForm.Controls("MainTab").Controls.Cast(Of TabPage)().Single(Function(p) p.Contains(oge.Key))
+            Dim sekmeler = CType(sayfa.Parent, TabControl)
+            sekmeler.SelectedTab = sayfa
+            sayfa.AutoScrollPosition = New Point(40, 0)
+            sekmeler.SelectedIndex = 0
+            sekmeler.SelectedTab = sayfa
+            sayfa.AutoScrollPosition = New Point(sayfa.DisplayRectangle.Width, 0)
+            Application.DoEvents()
+            Dim yer = sayfa.RectangleToClient(oge.Key.RectangleToScreen(oge.Value))
+            Assert.True(yer.Left >= 0 AndAlso yer.Right <= sayfa.ClientSize.Width, sayfa.Text & ": " & yer.ToString())
+        Next
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' The EDS and Planlama pages scrolled 40 px sideways (then left and shown again): a click on the
     ''' first panel's background (its own mouse handlers, the cursor on the screen) leaves every panel
     ''' where it is, with no error.

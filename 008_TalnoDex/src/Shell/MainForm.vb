@@ -31,6 +31,15 @@ Public Class MainForm
         CType(e.Control, TabPage).AutoScroll = True
     End Sub
 
+    ''' <summary>
+    ''' A page shown again starts at its left end and is laid out anew: Mono keeps a hidden page's panels
+    ''' scrolled but its scroll bar at 0, and measures the page before its panels count as visible.
+    ''' </summary>
+    Private Sub MainTab_SelectedIndexChanged(sender As Object, e As EventArgs) Handles MainTab.SelectedIndexChanged
+        MainTab.SelectedTab.AutoScrollPosition = Point.Empty
+        MainTab.SelectedTab.PerformLayout()
+    End Sub
+
     Public ReadOnly Property ActiveViewport As DrawingView
         Get
             Return View
