@@ -61,35 +61,10 @@ Public Class ShellTests
     ''' <summary>
     ''' At the window's start size the EDS, Planlama and ENH pages are wider than the ribbon: each
     ''' scrolls, so its last items (the calculation panel, the Metraj panel, the Exit button) come
-    ''' into view, above the scroll bar.
+    ''' into view, above the scroll bar; also after the page was scrolled 40 px, left and shown again.
     ''' </summary>
     <Fact>
     Public Sub MainTab_WidePagesScrollToTheirLastItems()
-        Dim anaForm = TalnoDex.Program.Baslat()
-        anaForm.Show()
-        Dim enh = EnhProfil.EnhProfil.ENHTabForm.ToolstripEnh
-        Dim hesap = galneza.edsClass.tabedasformNew.ToolStripCalc
-        Dim metraj = Planlama.classplanlama.PanelPlanMetraj
-        Dim ogeler As New Dictionary(Of Control, Rectangle) From {
-            {hesap, hesap.ClientRectangle}, {metraj, metraj.ClientRectangle}, {enh, enh.Items(enh.Items.Count - 1).Bounds}}
-        For Each oge In ogeler
-            Dim sayfa = anaForm.Controls("MainTab").Controls.Cast(Of TabPage)().Single(Function(p) p.Contains(oge.Key))
-            CType(sayfa.Parent, TabControl).SelectedTab = sayfa
-            sayfa.AutoScrollPosition = New Point(sayfa.DisplayRectangle.Width, 0)
-            Application.DoEvents()
-            Dim yer = sayfa.RectangleToClient(oge.Key.RectangleToScreen(oge.Value))
-            Assert.True(yer.Left >= 0 AndAlso yer.Right <= sayfa.ClientSize.Width, sayfa.Text & ": " & yer.ToString())
-            Assert.True(yer.Bottom <= sayfa.ClientSize.Height - SystemInformation.HorizontalScrollBarHeight, sayfa.Text & ": " & yer.ToString())
-        Next
-        anaForm.Dispose()
-    End Sub
-
-    ''' <summary>
-    ''' The EDS, Planlama and ENH pages scrolled 40 px sideways, then left and shown again: each still
-    ''' scrolls to its end, where its last item comes into view.
-    ''' </summary>
-    <Fact>
-    Public Sub MainTab_PageShownAgainStillScrollsToItsEnd()
         Dim anaForm = TalnoDex.Program.Baslat()
         anaForm.Show()
         Dim enh = EnhProfil.EnhProfil.ENHTabForm.ToolstripEnh
@@ -108,6 +83,7 @@ Public Class ShellTests
             Application.DoEvents()
             Dim yer = sayfa.RectangleToClient(oge.Key.RectangleToScreen(oge.Value))
             Assert.True(yer.Left >= 0 AndAlso yer.Right <= sayfa.ClientSize.Width, sayfa.Text & ": " & yer.ToString())
+            Assert.True(yer.Bottom <= sayfa.ClientSize.Height - SystemInformation.HorizontalScrollBarHeight, sayfa.Text & ": " & yer.ToString())
         Next
         anaForm.Dispose()
     End Sub
