@@ -256,12 +256,10 @@ Public Class EnhJoinTests
     End Sub
 
     ''' <summary>
-    ''' ENH > open of points 16 to 18 units apart, zoomed with the wheel to 15 px per unit: the points'
-    ''' labels turn on and stop at their text style. The view draws the dots, shows the message once in the
-    ''' status line, and draws a line placed afterwards.
+    ''' ENH > open of points 16 to 18 units apart, "Tümünü Göster", then the wheel up to 15 px per unit
+    ''' (the points' labels turn on).
     ''' </summary>
-    <Fact>
-    Public Sub EnhOpenMenu_PointLabelsThatFailLeaveTheViewDrawing()
+    Private Shared Function YakindanAc() As TalnoDex.MainForm
         Dim anaForm = TalnoDex.Program.Baslat()
         Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, direkSayisi:=0, aralik:=0.2)))
         Oge(anaForm, "ZoomExtentsButton").PerformClick()
@@ -269,6 +267,17 @@ Public Class EnhJoinTests
         Do While vp.ScaleFactor.X < 15
             GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(gorunum, {New MouseEventArgs(MouseButtons.None, 0, gorunum.Width \ 2, gorunum.Height \ 2, 120)})
         Loop
+        Return anaForm
+    End Function
+
+    ''' <summary>
+    ''' ENH > open of points 16 to 18 units apart, zoomed with the wheel to 15 px per unit: the points'
+    ''' labels turn on and stop at their text style. The view draws the dots, shows the message once in the
+    ''' status line, and draws a line placed afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_PointLabelsThatFailLeaveTheViewDrawing()
+        Dim anaForm = YakindanAc(), gorunum = anaForm.View
         Dim mesajlar As New List(Of String), hata As Exception = Nothing
         AddHandler gorunum.KomutMesaji, Sub(m) mesajlar.Add(m)
         Dim yakala As Threading.ThreadExceptionEventHandler = Sub(s, e) hata = e.Exception
@@ -300,13 +309,7 @@ Public Class EnhJoinTests
     ''' </summary>
     <Fact>
     Public Sub EnhOpenMenu_MovingAPointWhoseLabelFails_PreviewsAndMovesIt()
-        Dim anaForm = TalnoDex.Program.Baslat()
-        Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, direkSayisi:=0, aralik:=0.2)))
-        Oge(anaForm, "ZoomExtentsButton").PerformClick()
-        Dim gorunum = anaForm.View, doc = anaForm.Document, vp = doc.SeciliSayfa.activeViewPort
-        Do While vp.ScaleFactor.X < 15
-            GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(gorunum, {New MouseEventArgs(MouseButtons.None, 0, gorunum.Width \ 2, gorunum.Height \ 2, 120)})
-        Loop
+        Dim anaForm = YakindanAc(), gorunum = anaForm.View, doc = anaForm.Document
         Dim nokta = doc.MapNoktalari.Values.Single(Function(m) m.ID = 2).NoktaEnt
         Dim hata As Exception = Nothing
         Dim yakala As Threading.ThreadExceptionEventHandler = Sub(s, e) hata = e.Exception
