@@ -327,6 +327,41 @@ Public Class EnhJoinTests
     End Sub
 
     ''' <summary>
+    ''' ENH > open of points at 500000, 500008, 500017 and 500026, a line drawn over them at y + 6, at
+    ''' the zoom "Tümünü Göster" gives: a click picks a point by its place, and a window takes a point
+    ''' whose place lies inside it; a click away from them opens a window.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhOpenMenu_PointsArePickedByTheirPlace()
+        Dim anaForm = TalnoDex.Program.Baslat(), doc = anaForm.Document
+        Assert.Null(MenudenAc(anaForm, KucukHatDosyasi(anaForm, direkSayisi:=0, aralik:=0.1)))
+        Oge(anaForm, "ZoomExtentsButton").PerformClick()
+        Dim p = doc.MapNoktalari.Values.OrderBy(Function(m) m.ID).Select(Function(m) m.NoktaEnt).ToArray()
+        doc.KomutBaslat(TalnoDex.DrawingDocument.Komut.Cizgi)
+        doc.NoktaTiklandi(New Vector(500000, 4400006))
+        doc.NoktaTiklandi(New Vector(500030, 4400006))
+        doc.KomutIptal()
+        Dim cizgi = doc.Layers("0").CollectionEntities.Select(Function(h) GCHandle.FromIntPtr(h).Target).OfType(Of Line)().Single()
+        Dim secilen = Function(x As Double, y As Double)
+                          doc.ClearSelection()
+                          doc.NoktaTiklandi(New Vector(x, y))
+                          Return doc.SelectedObjects.Entities.ToArray()
+                      End Function
+
+        Assert.Equal({p(1)}, secilen(500008, 4400000))
+        Assert.Equal({cizgi}, secilen(500012, 4400005.8))
+        ' Left to right over P2's place: the first click is on empty space and opens the window.
+        Assert.Empty(secilen(500006, 4399997))
+        doc.NoktaTiklandi(New Vector(500010, 4400003))
+        Assert.Equal({p(1)}, doc.SelectedObjects.Entities.ToArray())
+        ' Right to left between P2 and P3, touching nothing.
+        Assert.Empty(secilen(500014, 4399997))
+        doc.NoktaTiklandi(New Vector(500011, 4400003))
+        Assert.Empty(doc.SelectedObjects.Entities)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' ENH > conductor template: the dialog opens on the first pole and its template; OK gives the
     ''' pole the crossarm arrangement chosen and closes the dialog.
     ''' </summary>

@@ -184,7 +184,7 @@ Partial Public Class DrawingDocument
 
     ''' <summary>
     ''' Selects by window: left to right takes the entities whose box lies inside, right to left those
-    ''' whose box touches it.
+    ''' whose box touches it; a point is taken when its place lies inside, in both directions.
     ''' </summary>
     Public Sub PencereIleSec(ByVal p1 As Vector, ByVal p2 As Vector)
         Dim kutu As New RectangleF(CSng(Math.Min(p1.X, p2.X)), CSng(Math.Min(p1.Y, p2.Y)), CSng(Math.Abs(p2.X - p1.X)), CSng(Math.Abs(p2.Y - p1.Y)))
@@ -192,6 +192,11 @@ Partial Public Class DrawingDocument
         For Each h As IntPtr In Entities.Tumu(True)
             Dim ent As Entity = TryCast(GCHandle.FromIntPtr(h).Target, Entity)
             If Not Secilebilir(ent) Then Continue For
+            Dim nokta = TryCast(ent, PointEnt)
+            If nokta IsNot Nothing Then
+                If kutu.Contains(CSng(nokta._x), CSng(nokta._y)) Then SelectedObjects.Add(ent)
+                Continue For
+            End If
             ent.BBoxupdate()
             If If(icinde, kutu.Contains(ent.BOundingBox), kutu.IntersectsWith(ent.BOundingBox)) Then SelectedObjects.Add(ent)
         Next
@@ -206,7 +211,7 @@ Partial Public Class DrawingDocument
         Return Not SelectOnlyCurrentLayer OrElse ent._Layer Is CurrentLayer
     End Function
 
-    ''' <summary>Distance from the point to the entity's outline (to its box for kinds without one).</summary>
+    ''' <summary>Distance from the point to the entity's outline (to a point's place; to its box for kinds without one).</summary>
     Private Shared Function Uzaklik(ByVal ent As Entity, ByVal p As Vector) As Double
         If TypeOf ent Is Line Then
             Dim ln = DirectCast(ent, Line)
@@ -230,6 +235,9 @@ Partial Public Class DrawingDocument
             Return CizgiUzakligi(p, DirectCast(ent, Spline).vertexler, False)
         ElseIf TypeOf ent Is Ellipse Then
             Return CizgiUzakligi(p, DirectCast(ent, Ellipse).vertexler, False)
+        ElseIf TypeOf ent Is PointEnt Then
+            Dim n = DirectCast(ent, PointEnt)
+            Return (p - New Vector(n._x, n._y)).Lenght
         End If
         ent.BBoxupdate()
         Dim k As RectangleF = ent.BOundingBox
