@@ -890,7 +890,16 @@ namespace DrawingAids
 		[MethodImpl(MethodImplOptions.Synchronized)]
 		internal virtual void SetButton6(Button value)
 		{
+			EventHandler eventHandler = this.Button6_Click;
+			if (this._Button6 != null)
+			{
+				this._Button6.Click -= eventHandler;
+			}
 			this._Button6 = value;
+			if (this._Button6 != null)
+			{
+				this._Button6.Click += eventHandler;
+			}
 		}
 		public SnapGridSetting()
 		{
@@ -1755,6 +1764,7 @@ namespace DrawingAids
 			this.Name = "SnapGridSetting";
 			this.StartPosition = FormStartPosition.CenterScreen;
 			this.Text = "Workspace Setting";
+			this.CancelButton = this.GetButton6();
 			this.GetTabControl1().ResumeLayout(false);
 			this.GetTabPage1().ResumeLayout(false);
 			this.GetTabPage1().PerformLayout();
@@ -1829,6 +1839,11 @@ namespace DrawingAids
 				}
 				while (ObjectFlowControl.ForLoopControl.ForNextCheckObj(index, loopEnd, ref index));
 			}
+		}
+
+		private void Button6_Click(object sender, EventArgs e)
+		{
+			this.Close();
 		}
 
 		private void TabPage1_Click(object sender, EventArgs e)
