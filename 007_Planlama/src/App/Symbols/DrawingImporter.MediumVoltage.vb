@@ -52,7 +52,7 @@ Partial Module DrawingImporter
     Private Function ImportLayer(ByVal layerName As String, ByVal lineType As CizgiTipi) As Layers
         Dim layer As Layers
         If ActiveDoc1.Project.Data.LayerVarmi(layerName) = False Then
-            layer = New Layers(layerName, New AciColor(256), False, False, True, lineType, CType(-3, LineWeight), True)
+            layer = New Layers(layerName, New AciColor(256), False, False, True, lineType, LineWeight.Default1, True)
             ActiveDoc1.LastGlID += 1
             layer.GlID = ActiveDoc1.LastGlID
             layer.LineKalinlikAyarla(layer._LineWeight)
