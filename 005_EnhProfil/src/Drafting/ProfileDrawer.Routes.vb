@@ -60,7 +60,7 @@ Namespace Drafting
                 For Each pointId As Integer In route.myPtIDs
                     Dim mapPoint As MapNokta = CallByName(mapView, TextResources.PE(), CallType.Get, pointId)
                     If mapPoint Is Nothing Then Continue For
-                    PointsById(CType(mapPoint.NoktaEnt, Entity).ID) = mapPoint
+                    PointsById(mapPoint.NoktaEnt.ID) = mapPoint
                     PointsByName(mapPoint.NoktaEnt.label) = mapPoint
                 Next
             Next
