@@ -113,7 +113,7 @@ Public Class VeriimportForm
         If (OFD.ShowDialog(Me) = DialogResult.OK) Then
             For Each Dosya As String In OFD.FileNames
                 Directory.SetCurrentDirectory(System.IO.Path.GetDirectoryName(Dosya))
-                Select Case Strings.Right(Dosya.ToString.ToLower(), 3)
+                Select Case Strings.Right(Dosya.ToLower(), 3)
                     Case UiStrings.kmlformat
                         Call (New classplanlama).ddosya_aca_gonder_kml(Dosya, KaynakEpsg, HedefEpgs)
                     Case Else
