@@ -650,9 +650,9 @@ Partial Module EntityExporter
                                         Select Case HesaplaTipii
                                             Case ObjLib.HesaplaTipi.DemontajdanMontaj
                                                 AddPriceItems(BOrucc, AnaAciklama, BOrucAdedi, HesaplaTipii, Miktar, BirimFiyatTipi, DirektOzellikInteger)
-                                            ' Demontaj to 7 (dismantled, existing, later, other)
+                                            ' Demontaj to Diger (dismantled, existing, soon, later, other)
                                             ' adds no price items for the pole.
-                                            Case ObjLib.HesaplaTipi.Demontaj To 7
+                                            Case ObjLib.HesaplaTipi.Demontaj To ObjLib.HesaplaTipi.Diger
                                             Case Else
                                                 AddPriceItems(BOrucc, AnaAciklama, BOrucAdedi, HesaplaTipii, Miktar, BirimFiyatTipi, DirektOzellikInteger)
                                         End Select
