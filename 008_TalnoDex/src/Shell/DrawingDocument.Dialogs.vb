@@ -97,7 +97,7 @@ Partial Public Class DrawingDocument
         End Get
     End Property
 
-    ''' <summary>The names of the changes made, newest last (the smallest history; issue 8 owns undo).</summary>
+    ''' <summary>The names of the changes made, newest last (names only; undo goes through OV).</summary>
     Public ReadOnly History As New List(Of String)
 
     Public Sub EventAddToHistory(ByVal olay As String)
