@@ -1,3 +1,0 @@
-Partial Public Class FormOptions
-    Inherits System.Windows.Forms.Form
-End Class
