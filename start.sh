@@ -8,4 +8,4 @@ mono stubs/MapServer/bin/Debug/net48/MapServer.exe >/dev/null &
 sunucu=$!
 trap 'kill $sunucu 2>/dev/null' EXIT
 # The program reads numbers the Turkish way (comma decimals), as on the systems it was written for.
-LANG=tr_TR.UTF-8 MONO_IOMAP=all mono 008_TalnoDex/src/bin/Debug/net48/TalnoDex.exe "$@"
+LANG=tr_TR.UTF-8 MONO_IOMAP=all mono TalnoDex/src/bin/Debug/net48/TalnoDex.exe "$@"
