@@ -4,7 +4,7 @@ Imports galneza
 Imports TalnoDex
 
 ''' <summary>
-''' The EDS part (004 galneza) run from the main window on a small network drawn with the program's
+''' The EDS part (galneza) run from the main window on a small network drawn with the program's
 ''' own entities: a transformer and three poles (blocks of TypeAlt 761) joined by three lines
 ''' (polylines of TypeAlt 756).
 ''' </summary>

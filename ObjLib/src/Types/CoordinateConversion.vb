@@ -1,8 +1,8 @@
 Imports DotNetCoords
 
 ''' <summary>
-''' WGS84 latitude/longitude to and from UTM, through DotNetCoords (the 008 map code converts with
-''' it; 007 EntityExporter.3 creates one).
+''' WGS84 latitude/longitude to and from UTM, through DotNetCoords (TalnoDex's map code converts with
+''' it; Planlama's EntityExporter.ExternalFiles creates one).
 ''' </summary>
 Public Class CoordinateConversion
 

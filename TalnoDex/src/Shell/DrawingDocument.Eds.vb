@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' The document members that the EDS part's jobs (004 galneza) call, each under the name its
+''' The document members that the EDS part's jobs (galneza) call, each under the name its
 ''' caller uses; names for something the document already holds are thin members returning it.
 ''' </summary>
 Partial Public Class DrawingDocument

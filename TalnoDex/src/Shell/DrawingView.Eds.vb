@@ -1,5 +1,5 @@
 ''' <summary>
-''' The pick commands of the EDS part (004 galneza): while the document's WorkingMode is one of
+''' The pick commands of the EDS part (galneza): while the document's WorkingMode is one of
 ''' them, the next left click in the view hands its world point to the part and ends the command.
 ''' This is the smallest pick mode the part needs (the view's general command modes belong to the
 ''' drawing-and-editing work).

@@ -1,7 +1,7 @@
 Imports galneza
 
 ''' <summary>
-''' The EDS part (004 galneza) in the main window: its ribbon page and the members its jobs call on
+''' The EDS part (galneza) in the main window: its ribbon page and the members its jobs call on
 ''' the main window.
 ''' </summary>
 Partial Public Class MainForm
