@@ -16,7 +16,7 @@ Public Class Circle
     ' put on, and the marker of a property that differs across a multi-selection.
     Private Const FMS As String = "FMS"
     Private Const dp_CurrentLayer As String = "dp_CurrentLayer"
-    Private Const ListBos As String = "*VARIES*"
+    Private Const Multiple As String = "*VARIES*"
     Sub New()
         _Fillcolor = New AciColor
     End Sub
@@ -1474,21 +1474,21 @@ Public Class Circle
         Prop = temparray
     End Sub
     Public Overrides Sub SetProperties(ByVal Prop As ArrayList)
-        ' An entry equal to ListBos leaves that property as it is.
-        If Prop(0).ToString <> ListBos Then
+        ' An entry equal to Multiple leaves that property as it is.
+        If Prop(0).ToString <> Multiple Then
             _Color.Index = Prop(0)
         End If
-        If Prop(1).ToString <> ListBos Then
+        If Prop(1).ToString <> Multiple Then
             Me.Layer = Prop(1)
         End If
-        If Prop(2).ToString <> ListBos Then
+        If Prop(2).ToString <> Multiple Then
             Me.MyLineType = Prop(2)
         End If
 
-        If Prop(3).ToString <> ListBos Then
+        If Prop(3).ToString <> Multiple Then
             Me.LinetypeScale = Prop(3)
         End If
-        If Prop(4).ToString <> ListBos Then
+        If Prop(4).ToString <> Multiple Then
             _LineWeight = CInt(Prop(4))
         End If
 

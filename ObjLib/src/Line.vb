@@ -14,7 +14,7 @@ Public Class Line
     Private Const layerS As String = "layerS"
     Private Const virgul As String = ","
     Private Const derece As String = "°"
-    Private Const jenaryokS As String = "*VARIES*"
+    Private Const Multiple As String = "*VARIES*"
     Public Sub New()
 
     End Sub
@@ -459,12 +459,12 @@ Public Class Line
     End Sub
     Public Overrides Sub SetProperties(ByVal Prop As ArrayList)
         Dim value As Integer = CInt((Int(Prop(0))))
-        ' An entry equal to jenaryokS leaves that property unchanged.
-        If Prop(0).ToString <> jenaryokS Then _Color = New AciColor(CType(value, Short))
-        If Prop(1).ToString <> jenaryokS Then Layer = Prop(1)
-        If Prop(2).ToString <> jenaryokS Then MyLineType = Prop(2)
-        If Prop(3).ToString <> jenaryokS Then LinetypeScale = Prop(3)
-        If Prop(4).ToString <> jenaryokS Then _LineWeight = Prop(4)
+        ' An entry equal to Multiple leaves that property unchanged.
+        If Prop(0).ToString <> Multiple Then _Color = New AciColor(CType(value, Short))
+        If Prop(1).ToString <> Multiple Then Layer = Prop(1)
+        If Prop(2).ToString <> Multiple Then MyLineType = Prop(2)
+        If Prop(3).ToString <> Multiple Then LinetypeScale = Prop(3)
+        If Prop(4).ToString <> Multiple Then _LineWeight = Prop(4)
     End Sub
     ''' <summary>
     ''' This writes six doubles per array starting at tt, so both arrays need room up to tt+5.

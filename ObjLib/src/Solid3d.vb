@@ -8,7 +8,7 @@ Public Class Solid3d
     Inherits ObjLib.Entity
 #Region "Properties"
     ' Marker of a property that is not set or differs across a multi-selection.
-    Private Const lPro As String = "*VARIES*"
+    Private Const Multiple As String = "*VARIES*"
     Public pt() As Double
     Public n() As Double
     Public tri() As Integer
@@ -507,19 +507,19 @@ Public Class Solid3d
         Dim nprop As New ArrayList
         nprop.Add(_Color.Index)
         nprop.Add(Layer)
-        ' Slots 2 and 3 always hold lPro, so SetProperties skips them.
-        nprop.Add(lPro)
-        nprop.Add(lPro)
+        ' Slots 2 and 3 always hold Multiple, so SetProperties skips them.
+        nprop.Add(Multiple)
+        nprop.Add(Multiple)
         nprop.Add(_LineWeight)
         Prop = nprop
     End Sub
     Public Overrides Sub SetProperties(Prop As ArrayList)
         ' Properties are read by position, matching GetProperties: 0 is the colour index, 1 the
-        ' layer and 4 the line weight. Entries equal to lPro are left unchanged, and slots 2 and 3
+        ' layer and 4 the line weight. Entries equal to Multiple are left unchanged, and slots 2 and 3
         ' are never read back.
-        If Not Prop(0).ToString = lPro Then _Color.Index = Prop(0)
-        If Not Prop(1).ToString = lPro Then Layer = Prop(1)
-        If Not Prop(4).ToString = lPro Then _LineWeight = Prop(4)
+        If Not Prop(0).ToString = Multiple Then _Color.Index = Prop(0)
+        If Not Prop(1).ToString = Multiple Then Layer = Prop(1)
+        If Not Prop(4).ToString = Multiple Then _LineWeight = Prop(4)
     End Sub
     <CategoryAttribute("Image"), DefaultValue(""), DisplayName("Texture name"), TypeConverter(GetType(CizimImageList)), Description("Texture name")>
     Property TextureName As String

@@ -13,7 +13,7 @@ Public Class Spline
     ' that differs across a multi-selection.
     Private Const propBylayer As String = "ByLayer"
     Private Const Spline_getlist As String = "Spline_getlist"
-    Private Const [Property] As String = "*VARIES*"
+    Private Const Multiple As String = "*VARIES*"
     Public Polygon As Boolean
     ''' <summary>
     ''' Before the first regenVertex this holds one element, so the segment loops (0 To Count-2)
@@ -583,12 +583,12 @@ Public Class Spline
         Prop = EntityProperties
     End Sub
     Public Overrides Sub SetProperties(ByVal Prop As ArrayList)
-        ' An entry equal to [Property] is left unchanged.
-        If Prop(0).ToString <> [Property] Then _Color.Index = Prop(0)
-        If Prop(1).ToString <> [Property] Then Me.Layer = Prop(1)
-        If Prop(2).ToString <> [Property] Then MyLineType = Prop(2)
-        If Prop(3).ToString <> [Property] Then LinetypeScale = Prop(3)
-        If Prop(4).ToString <> [Property] Then _LineWeight = Prop(4)
+        ' An entry equal to Multiple is left unchanged.
+        If Prop(0).ToString <> Multiple Then _Color.Index = Prop(0)
+        If Prop(1).ToString <> Multiple Then Me.Layer = Prop(1)
+        If Prop(2).ToString <> Multiple Then MyLineType = Prop(2)
+        If Prop(3).ToString <> Multiple Then LinetypeScale = Prop(3)
+        If Prop(4).ToString <> Multiple Then _LineWeight = Prop(4)
     End Sub
     <System.ComponentModel.DisplayName("Closed")>
     <System.ComponentModel.Category("Misc")>
