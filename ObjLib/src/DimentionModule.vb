@@ -16,17 +16,17 @@ Public Module DimentionModule
     ''' </summary>
     Public Sub CreateDimArrows()
         ' Closed filled: a triangle one unit long and a third of a unit wide.
-        OkEkle(ok2, -34009001, New Vector() {New Vector(0, 0), New Vector(-1, -1 / 6), New Vector(-1, 1 / 6)})
+        OkEkle(ok2, SaveFileClass0.Ver1DimensionArrowStyle.Arrow, New Vector() {New Vector(0, 0), New Vector(-1, -1 / 6), New Vector(-1, 1 / 6)})
         ' Dot: a filled disc of diameter 1 around the tip.
         Dim daire(15) As Vector
         For i As Integer = 0 To 15
             daire(i) = New Vector(0.5 * Math.Cos(i * Math.PI / 8), 0.5 * Math.Sin(i * Math.PI / 8))
         Next
-        OkEkle(ok0, -34009004, daire)
+        OkEkle(ok0, SaveFileClass0.Ver1DimensionArrowStyle.Dot, daire)
         ' Slash: a heavy 45 degree tick through the tip.
-        OkEkle(ok1, -34009003, Cubuk(0.1))
+        OkEkle(ok1, SaveFileClass0.Ver1DimensionArrowStyle.Slash, Cubuk(0.1))
         ' Oblique: a thin 45 degree tick through the tip.
-        OkEkle(ok3, -34009002, Cubuk(0.025))
+        OkEkle(ok3, SaveFileClass0.Ver1DimensionArrowStyle.Oblique, Cubuk(0.025))
     End Sub
 
     ''' <summary>A bar from (-0.5, -0.5) to (0.5, 0.5), yari wide on each side.</summary>
@@ -46,7 +46,7 @@ Public Module DimentionModule
         Next
         ' The shape is not a drawing entity: it stays out of the layers and lives only in the block.
         Dim sekil As New PolyLineObj
-        sekil.Type = 3
+        sekil.Type = EntityType.PolyLine
         sekil.Points = kose
         sekil._Closed = True
         sekil._Filled = True
