@@ -89,8 +89,8 @@ Partial Public Class DxfMain
         End While
 
 
-        ' The code 74 value is passed as hall and the code 72 value as vall.
-        tattr.TextJustification = MapAttachmentPoint(just2, just1)
+        ' The code 72 value is passed as hall and the code 74 value as vall.
+        tattr.TextJustification = MapAttachmentPoint(just1, just2)
 
         Dim gl As Integer = GetGlID()
         Dim col1 As AciColor
