@@ -350,9 +350,9 @@ Partial Public Class DxfMain
                 End If
                 textstyles.Add(name, TextSty)
 
-                ' Collection.Add raises an error if this handle is already a key, such as two
-                ' styles that both lack code 5 and share the default handle.
-                TextStyleList.Add(TextSty, handle)
+                ' A handle that is already a key, such as two styles that both lack code 5 and
+                ' share the default handle, is not added again; the first style keeps it.
+                If Not TextStyleList.Contains(handle) Then TextStyleList.Add(TextSty, handle)
             End If
 
         End If
