@@ -119,7 +119,7 @@ Partial Public Class DxfMain
                     Case Else
                         ' Sections not listed here are skipped up to their ENDSEC without being
                         ' stored.
-                        Do While _recordValue <> "ENDSEC"
+                        Do While _recordValue IsNot Nothing AndAlso _recordValue <> "ENDSEC"
                             readRecord()
                         Loop
                 End Select
@@ -145,10 +145,10 @@ Partial Public Class DxfMain
         ' so a record already read can be handed back once. The flag is cleared on every call.
         If Not _handleSeen Then
             Dim ki As String = _reader.ReadLine
-            ' Lines equal to "0" are not taken as a group code. Up to three in a row are skipped,
-            ' and if a fourth follows, _groupCode keeps its previous value. A non-numeric line
-            ' here fails the conversion to Integer.
-            If ki <> "0" Then
+            ' The line read is taken as the group code, including "0". Further lines are read
+            ' only at the end of the stream. A non-numeric line here fails the conversion to
+            ' Integer.
+            If ki IsNot Nothing Then
                 _groupCode = ki
             Else
                 ki = _reader.ReadLine
@@ -194,7 +194,7 @@ Partial Public Class DxfMain
         'Başliğin kendisini okur.
         '---
 
-        While (_recordValue <> "ENDSEC")
+        While (_recordValue IsNot Nothing AndAlso _recordValue <> "ENDSEC")
             ' After a case reads its value, the current record is that value, so the next pass
             ' falls to Case Else, which moves on.
             Select Case _recordValue
@@ -386,7 +386,7 @@ Partial Public Class DxfMain
             header.LtScale = 1
         End If
 
-        DrawingProperties.DrawingUnits_LTscale = Double.Parse(Replace(header.LtScale, ".", ","))
+        DrawingProperties.DrawingUnits_LTscale = Val(header.LtScale)
         DrawingProperties.DrawingUnits_iso = header.Measurement
 
         Document.HeaderProperties = DrawingProperties
@@ -401,7 +401,7 @@ Partial Public Class DxfMain
     Public Sub readClasses()
 
         ' Class records are read and dropped, and nothing from this section is kept.
-        Do While _recordValue <> "ENDSEC"
+        Do While _recordValue IsNot Nothing AndAlso _recordValue <> "ENDSEC"
             'reading the actual "classes" section is a little tricky
 
             readRecord()
