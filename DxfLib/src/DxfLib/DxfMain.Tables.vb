@@ -274,6 +274,7 @@ Partial Public Class DxfMain
 
         ' Each pass reads before it tests, so the group 0 that ends the layer remains current for
         ' the caller.
+        Dim trueColorRead As Boolean = False
         While _groupCode <> 0
             readRecord()
 
@@ -295,14 +296,15 @@ Partial Public Class DxfMain
                         vs = Math.Abs(vs)
                     End If
 
-                    If _currentLayer.color.UseTrueColor = False Then
+                    ' The starting colour is itself a true colour, so only a group 420 already
+                    ' read keeps the index from being used.
+                    If trueColorRead = False Then
                         _currentLayer.color = ObjLib.AciColor.FromCadIndex(CShort(vs))
                     End If
                     If _currentLayer.color.IsByBlock = True Or _currentLayer.color.IsByLayer = True Then
                         _currentLayer.color = ObjLib.AciColor.Default
                     End If
 
-                    _currentLayer.color = ObjLib.AciColor.FromCadIndex(CShort(vs))
                 Case 70
 
                 Case 370
@@ -322,6 +324,7 @@ Partial Public Class DxfMain
                     ' Int32.MaxValue.
                     Dim color As Long = CLng(_recordValue)
                     _currentLayer.color = ObjLib.AciColor.FromTrueColor(CInt(color))
+                    trueColorRead = True
                 Case 1001
 
             End Select
@@ -562,9 +565,7 @@ Partial Public Class DxfMain
 
         While _groupCode <> 0
 
-            ' Each pass reads before testing, so the record after a group 1 is consumed without
-            ' being checked.
-            readRecord()
+            ' Each pass tests the current record and then reads the next one.
 
             Select Case _groupCode
                 Case 1
@@ -611,9 +612,13 @@ Partial Public Class DxfMain
     Public Shared Function IsBinary(ByVal stream As Stream) As Boolean
         ' Read the first 18 characters of the header
         Dim reader As BinaryReader = New BinaryReader(stream)
-        ' Chr maps each byte through the ANSI code page. A stream shorter than 18 bytes makes the
-        ' loop index past the returned array.
+        ' Chr maps each byte through the ANSI code page. A stream shorter than 18 bytes is not
+        ' treated as binary.
         Dim bytes() As Byte = reader.ReadBytes(22)
+        If bytes.Length < 18 Then
+            reader.BaseStream.Position = 0
+            Return False
+        End If
         Dim tmp As StringBuilder = New StringBuilder(18)
         For i As Integer = 0 To 17
             tmp.Append(Chr(bytes(i)))
