@@ -294,6 +294,10 @@ ReadDetails:
         Catch ex As Exception
 
             MsgBox(ex.Message)
+            ' The rest of the entity is skipped, so reading goes on at the next group code 0.
+            Do Until _groupCode = 0
+                ReadRecord()
+            Loop
         End Try
 
         'Program Entities Okumasını Bitir--------------------------------------------------------------
