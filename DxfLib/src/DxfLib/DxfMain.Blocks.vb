@@ -13,10 +13,12 @@ Partial Public Class DxfMain
     Public Function ReadAttribute(ByVal BlockAktif As Boolean) As AttributeStructure
         Dim attribute As New AttributeStructure
         readRecord()
-        While _groupCode <> 100
+        While _groupCode <> 100 AndAlso _groupCode <> 0
             readRecord()
         End While
-        readRecord()
+        If _groupCode = 100 Then
+            readRecord()
+        End If
         While _groupCode <> 0
             Select Case _groupCode
                 Case 1 'default value
@@ -43,9 +45,9 @@ Partial Public Class DxfMain
             Document.InstalledBlocks.Add(attribute, attribute.Name)
         End If
         Dim Attrib As AttributeStructure = CType(Document.InstalledBlocks.Get(attribute.Name), AttributeStructure)
-        Attrib.InsertPt = Attrib.InsertPt
-        Attrib.Type = Attrib.Type
-        Attrib.TypeValue = Attrib.TypeValue
+        ' Only the insert point is taken from this record; Type and TypeValue are not read from it,
+        ' so the stored entry keeps its own.
+        Attrib.InsertPt = attribute.InsertPt
 
         Document.InstalledBlocks.Remove(attribute.Name)
         Document.InstalledBlocks.Add(Attrib, attribute.Name)
