@@ -397,6 +397,7 @@ Partial Public Class DxfMain
             oHatch.Segments = CurrentHatch.Segments
             ' A zero scale falls back to 5.
             If CurrentHatch.HatchScale = 0 Then CurrentHatch.HatchScale = 5.0#
+            oHatch.HatchScale = CurrentHatch.HatchScale
             oHatch.HatchRegionBul(False)
 
             oHatch.HatchRegionSirala()
@@ -515,7 +516,7 @@ Partial Public Class DxfMain
 
             Dim p As Object
             If Pattern1.PatternItems.Count > 0 Then
-                For nm As Integer = 1 To Pattern1.PatternItems.Count - 1
+                For nm As Integer = 1 To Pattern1.PatternItems.Count
                     If CallByName(CallByName(Pattern1.PatternItems(nm), StringTable.GetString174(), CallType.Get), StringTable.GetString175(), CallType.Get) > 1 Then
                         For p = 0 To CallByName(CallByName(Pattern1.PatternItems(nm), StringTable.GetString174(), CallType.Get), StringTable.GetString176(), CallType.Get) - 1
                             Dim d = CallByName(CallByName(Collx, StringTable.GetString177(), CallType.Get, nm), StringTable.GetString174(), CallType.Get, p)
