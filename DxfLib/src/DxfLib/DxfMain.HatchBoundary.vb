@@ -98,8 +98,13 @@ Partial Public Class DxfMain
                 Dim Arc1 As New ObjLib.Arc
                 Arc1.Type = 44
                 Arc1.Center = New Vector(cX, cY, 0)
-                Arc1._StartAngle = sA * Math.PI / 180
-                Arc1._EndAngle = eA * Math.PI / 180
+                If ccw <> 0 Then
+                    Arc1._StartAngle = sA * Math.PI / 180
+                    Arc1._EndAngle = eA * Math.PI / 180
+                Else
+                    Arc1._StartAngle = 2 * Math.PI - (eA * Math.PI / 180)
+                    Arc1._EndAngle = 2 * Math.PI - (sA * Math.PI / 180)
+                End If
                 Arc1._Radius = rad
 
                 If Arc1._StartAngle > Arc1._EndAngle Then
@@ -366,6 +371,8 @@ Partial Public Class DxfMain
     Public Sub ReadEntity_3DFACE(ByVal Ent1 As ObjLib.Line, ByVal BlockAktif As Boolean)
         Dim p2 As ObjLib.Vector
         Dim p1 As ObjLib.Vector
+        Dim p3 As ObjLib.Vector
+        Dim p4 As ObjLib.Vector
         Try
             readRecord()
             Do While (_groupCode <> 0)
@@ -388,6 +395,24 @@ Partial Public Class DxfMain
                     Case 31
                         p2.Z = ParseDouble(_recordValue)
                         readRecord()
+                    Case 12
+                        p3.X = ParseDouble(_recordValue)
+                        readRecord()
+                    Case 22
+                        p3.Y = ParseDouble(_recordValue)
+                        readRecord()
+                    Case 32
+                        p3.Z = ParseDouble(_recordValue)
+                        readRecord()
+                    Case 13
+                        p4.X = ParseDouble(_recordValue)
+                        readRecord()
+                    Case 23
+                        p4.Y = ParseDouble(_recordValue)
+                        readRecord()
+                    Case 33
+                        p4.Z = ParseDouble(_recordValue)
+                        readRecord()
                     Case 39 ' Thickness (optional; default = 0)
                         Dim sz As Double = ParseDouble(_recordValue)
                         readRecord()
@@ -406,30 +431,36 @@ Partial Public Class DxfMain
             Loop
             Dim gid As Integer = ObjLib.DocumentHost.GetGlID()
             Dim clr As ObjLib.AciColor = Ent1._Color
-            If BlockAktif = False Or _useOffset = True Then
-                If Ent1.owner = _currentOwner Or _currentOwner = StringTable.GetString4() Then
-                    Dim line1 As New ObjLib.Line(p1, p2, 1, gid, Ent1._Layer, clr, Ent1.MyLineType, Ent1._LineWeight)
-                    line1._LineTypeScale = Ent1._LineTypeScale
-                End If
-            Else
-                Dim lin As New ObjLib.Line
-                lin.StartPt = p1
-                lin.EndPt = p2
-                lin._Layer = Ent1._Layer
-                lin.MyLineType = Ent1.MyLineType
-                lin._LineTypeScale = Ent1._LineTypeScale
-                lin._LineWeight = Ent1._LineWeight
-                lin._Color = clr
-                Dim ehandle As GCHandle = Nothing
-                ehandle = GCHandle.Alloc(lin)
-                lin.Handle = GCHandle.ToIntPtr(ehandle)
-                ehandle = Nothing
-                lin.Type = 1
-                lin.BBoxupdate()
+            Dim corners() As ObjLib.Vector = {p1, p2, p3, p4}
+            For k As Integer = 0 To 3
+                Dim pa As ObjLib.Vector = corners(k)
+                Dim pb As ObjLib.Vector = corners((k + 1) Mod 4)
+                If pa.X = pb.X AndAlso pa.Y = pb.Y AndAlso pa.Z = pb.Z Then Continue For
+                If BlockAktif = False Or _useOffset = True Then
+                    If Ent1.owner = _currentOwner Or _currentOwner = StringTable.GetString4() Then
+                        Dim line1 As New ObjLib.Line(pa, pb, 1, If(k = 0, gid, ObjLib.DocumentHost.GetGlID()), Ent1._Layer, clr, Ent1.MyLineType, Ent1._LineWeight)
+                        line1._LineTypeScale = Ent1._LineTypeScale
+                    End If
+                Else
+                    Dim lin As New ObjLib.Line
+                    lin.StartPt = pa
+                    lin.EndPt = pb
+                    lin._Layer = Ent1._Layer
+                    lin.MyLineType = Ent1.MyLineType
+                    lin._LineTypeScale = Ent1._LineTypeScale
+                    lin._LineWeight = Ent1._LineWeight
+                    lin._Color = clr
+                    Dim ehandle As GCHandle = Nothing
+                    ehandle = GCHandle.Alloc(lin)
+                    lin.Handle = GCHandle.ToIntPtr(ehandle)
+                    ehandle = Nothing
+                    lin.Type = 1
+                    lin.BBoxupdate()
 
-                _currentBlock.Objects.Add(lin.Handle)
-                lin = Nothing
-            End If
+                    _currentBlock.Objects.Add(lin.Handle)
+                    lin = Nothing
+                End If
+            Next
         Catch eqqwqw As Exception
             MsgBox(eqqwqw.Message)
         End Try
