@@ -80,12 +80,20 @@ Partial Public Class DxfMain
         Dim ilkPNG As Integer = -1
         Dim ilkTiff As Integer = -1
 
-        ' The bound Count - 4 keeps byteData(i + 1) in range. Fewer than four bytes means no scan,
+        ' The bound Count - 4 keeps byteData(i + 3) in range. Fewer than four bytes means no scan,
         ' so no picture. Only the first match is used.
         For i = 0 To byteData.Count - 4
-            If (byteData(i) = tanimlayiciBMP(0) AndAlso byteData(i + 1) = tanimlayiciBMP(1)) Then
+            If (ilkBMP = -1 AndAlso byteData(i) = tanimlayiciBMP(0) AndAlso byteData(i + 1) = tanimlayiciBMP(1)) Then
                 ilkBMP = i
-                Exit For
+            End If
+            If (ilkJPG = -1 AndAlso byteData(i) = tanimlayiciJPG(0) AndAlso byteData(i + 1) = tanimlayiciJPG(1) AndAlso byteData(i + 2) = tanimlayiciJPG(2)) Then
+                ilkJPG = i
+            End If
+            If (ilkPNG = -1 AndAlso byteData(i) = tanimlayiciPNG(0) AndAlso byteData(i + 1) = tanimlayiciPNG(1) AndAlso byteData(i + 2) = tanimlayiciPNG(2) AndAlso byteData(i + 3) = tanimlayiciPNG(3)) Then
+                ilkPNG = i
+            End If
+            If (ilkTiff = -1 AndAlso byteData(i) = tanimlayiciTIFF(0) AndAlso byteData(i + 1) = tanimlayiciTIFF(1) AndAlso byteData(i + 2) = tanimlayiciTIFF(2) AndAlso byteData(i + 3) = tanimlayiciTIFF(3)) Then
+                ilkTiff = i
             End If
         Next
 
@@ -114,7 +122,11 @@ Partial Public Class DxfMain
             ' The stream is not closed, because GDI+ may read from it for the bitmap's whole
             ' lifetime.
             Dim st As MemoryStream = New MemoryStream(resimBaytlari)
-            bmp = New Bitmap(st)
+            Try
+                bmp = New Bitmap(st)
+            Catch ex As ArgumentException
+                bmp = Nothing
+            End Try
         ElseIf (resimBaslangic > -1) Then
             'tanımayıcı tespit edildiyse ve bmp ise buna göre en ve boy bilgisi
             Dim en_pixel, boy_pixel As Integer
@@ -377,6 +389,7 @@ Partial Public Class DxfMain
                 Case 70
                     ' Only the exact value 1064 selects fit points. Every other value selects
                     ' control points.
+                    perioid = (CInt(Val(_recordValue)) And 3) <> 0
                     Select Case Val(_recordValue)
                         Case 8
                             Dereceleri = 1
