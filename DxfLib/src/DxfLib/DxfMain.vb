@@ -188,7 +188,7 @@ Partial Public Class DxfMain
                                 Continue While
                             ' Unknown sections are skipped up to the end-of-file marker.
                             Case Else
-                                Do While _recordValue <> strEOF
+                                Do While _recordValue IsNot Nothing AndAlso _recordValue <> strEOF
                                     readRecord()
                                 Loop
                         End Select
