@@ -349,17 +349,17 @@ End Sub
         Dim mamba As Double = er.Lenght
         er = er.norm
         ' q mirrors the second point through the first. For example, first (3,4) and second (0,0)
-        ' give length 5, unit (0.6,0.8), and q = (3,4) + (3,4) = (6,8).
-        Dim q As ObjLib.Vector = [dim].firstreferencepoint + (er * mamba)
-        ' m and e get the paper-space offset added here. q is computed above from the reference
-        ' points as stored.
+        ' give length 5, unit (0.6,0.8), and q = (3,4) + (3,4) = (6,8), before the offset.
+        Dim q As ObjLib.Vector = [dim].firstreferencepoint + (er * mamba) + OffsetPS
+        ' m and e get the paper-space offset added here, as q does above.
         Dim m As ObjLib.Vector = [dim].midTextPoint + OffsetPS
         Dim e As ObjLib.Vector = [dim].secondreferencepoint + OffsetPS
 
         'correct...once. An adjustment for OCS
         If SkipDocOffset = False Then
-            ' The projection acts on m and e only.
+            ' The projection acts on q, m and e.
             If CoordinateTransform.IsCustomProjection = True Then
+                q = CoordinateTransform.TransformCoordinate(q)
                 m = CoordinateTransform.TransformCoordinate(m)
                 e = CoordinateTransform.TransformCoordinate(e)
             End If
