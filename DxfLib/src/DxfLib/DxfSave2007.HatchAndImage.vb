@@ -26,13 +26,13 @@ DimensionALigned.MyDimStyle.name = StringTable.GetString49()
         '////////////////////////////////
         Dim midT As ObjLib.Vector = (DimensionALigned.firstreferencepoint + DimensionALigned.secondreferencepoint) / 2
 
-        ' The text offset is measured from the midpoint of the two reference points but applied
-        ' from the first one. With points (0,0) and (10,0) and text at (5,3), module1 is 3, the
-        ' direction is (0,1) and TextMidPt is (0,3) before the shift.
+        ' The text offset is measured from the midpoint of the two reference points and applied
+        ' from that midpoint. With points (0,0) and (10,0) and text at (5,3), module1 is 3, the
+        ' direction is (0,1) and TextMidPt is (5,3) before the shift.
         Dim module1 = (DimensionALigned.midTextPoint - midT).Lenght
         Dim midtextDir = (DimensionALigned.midTextPoint - midT).norm
 
-        Dim TextMidPt As ObjLib.Vector = DimensionALigned.firstreferencepoint + module1 * midtextDir + origin_shift
+        Dim TextMidPt As ObjLib.Vector = midT + module1 * midtextDir + origin_shift
         Dim extline1pt As ObjLib.Vector = DimensionALigned.firstreferencepoint + origin_shift
         Dim extline2pt As ObjLib.Vector = DimensionALigned.secondreferencepoint + origin_shift
 
