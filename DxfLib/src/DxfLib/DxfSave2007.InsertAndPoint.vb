@@ -127,14 +127,21 @@ Partial Public Class DxfSave2007
 
 
                         Dim inspt1 As Vector = att2.InsertPt
+                        Dim attPt As ObjLib.Vector = blkins1.Origin + inspt1 + modelviewTrans
+                        If SkipDocOffset = False Then
+                            If CoordinateTransform.IsCustomProjection Then
+                                attPt = CoordinateTransform.TransformCoordinate(attPt)
+                            End If
+                        End If
                         file.WriteLine(StringTable.GetString729())
 
-                        ' The attribute position is block origin plus attribute offset. No
-                        ' document offset, projection, scale or rotation is applied here.
-                        file.WriteLine(Replace((blkins1.Origin.X + inspt1.X).ToString, StringTable.GetString95(), StringTable.GetString94()))
+                        ' The attribute position is block origin plus attribute offset, with the
+                        ' same document offset and projection as the insert. No scale or
+                        ' rotation is applied here.
+                        file.WriteLine(Replace((attPt.X).ToString, StringTable.GetString95(), StringTable.GetString94()))
                         file.WriteLine(StringTable.GetString710())
 
-                        file.WriteLine(Replace((blkins1.Origin.Y + inspt1.Y).ToString, StringTable.GetString95(), StringTable.GetString94()))
+                        file.WriteLine(Replace((attPt.Y).ToString, StringTable.GetString95(), StringTable.GetString94()))
                         file.WriteLine(StringTable.GetString732())
                         file.WriteLine(StringTable.GetString226())
                         file.WriteLine(StringTable.GetString681())
