@@ -157,18 +157,20 @@ Partial Public Class DxfSave2007
                 file.WriteLine(StringTable.GetString610())
                 file.WriteLine(StringTable.GetString646())
                 file.WriteLine(StringTable.GetString612())
-                ' The count written here is segments.Count, and the loop below writes exactly four
-                ' lines per segment, so the declared count matches the number of groups that
-                ' follow.
-                file.WriteLine(StringTable.GetString659() & CStr(ltp.segments.Count))
+                ' The count written here is segments.Count (0 when there are no segments), and the
+                ' loop below writes exactly four lines per segment, so the declared count matches
+                ' the number of groups that follow.
+                file.WriteLine(StringTable.GetString659() & CStr(If(ltp.segments Is Nothing, 0, ltp.segments.Count)))
                 file.WriteLine(StringTable.GetString244())
                 file.WriteLine(Replace(ltp.Lenght.ToString, StringTable.GetString95(), StringTable.GetString94()))
-                For Each seg As ObjLib.CizgiTipiSegType In ltp.segments
-                    file.WriteLine(StringTable.GetString660())
-                    file.WriteLine(Replace(seg.length.ToString, StringTable.GetString95(), StringTable.GetString94()))
-                    file.WriteLine(StringTable.GetString613())
-                    file.WriteLine(StringTable.GetString238())
-                Next
+                If ltp.segments IsNot Nothing Then
+                    For Each seg As ObjLib.CizgiTipiSegType In ltp.segments
+                        file.WriteLine(StringTable.GetString660())
+                        file.WriteLine(Replace(seg.length.ToString, StringTable.GetString95(), StringTable.GetString94()))
+                        file.WriteLine(StringTable.GetString613())
+                        file.WriteLine(StringTable.GetString238())
+                    Next
+                End If
             End If
         Next
         file.WriteLine(StringTable.GetString207())
