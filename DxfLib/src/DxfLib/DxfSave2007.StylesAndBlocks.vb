@@ -222,6 +222,7 @@ Partial Public Class DxfSave2007
             Dim str_value As String = NextSequence() : file.WriteLine(StringTable.GetString207())
             file.WriteLine(StringTable.GetString163()) : file.WriteLine(StringTable.GetString365())
             file.WriteLine(str_value) 'block handle
+            Dim recordHandle = OH.Handledxf
             file.WriteLine(StringTable.GetString553()) : file.WriteLine(OH.Handledxf) 'Block handle ref
             OH.Handledxf = str_value
             file.WriteLine(StringTable.GetString554()) : file.WriteLine(StringTable.GetString711()) : file.WriteLine(StringTable.GetString580())
@@ -236,7 +237,7 @@ Partial Public Class DxfSave2007
             file.WriteLine(StringTable.GetString520())
             file.WriteLine(StringTable.GetString4())
             '  "Objects"  Start__________________________________________
-            _ownerHandle = OH.Handledxf
+            _ownerHandle = recordHandle
 
             ' This is True only between a block's entity loop and the line that clears it after
             ' the loop. The end-of-block record is written with it False.
@@ -309,7 +310,7 @@ Partial Public Class DxfSave2007
             ' sequence values here, plus whatever its entities consume.
             file.WriteLine(NextSequence())
             file.WriteLine(StringTable.GetString553()) 'Owner
-            file.WriteLine(OH.Handledxf)
+            file.WriteLine(recordHandle)
             file.WriteLine(StringTable.GetString554()) : file.WriteLine(StringTable.GetString711()) : file.WriteLine(StringTable.GetString580())
             file.WriteLine(StringTable.GetString20()) : file.WriteLine(StringTable.GetString554())
             file.WriteLine(StringTable.GetString714())
