@@ -81,7 +81,7 @@ Partial Public Class DxfSave2007
         file.WriteLine(StringTable.GetString554())
         file.WriteLine(StringTable.GetString826())
         file.WriteLine(StringTable.GetString225())
-        file.WriteLine(Replace(CDbl(origin.X.ToString) * -1, StringTable.GetString95(), StringTable.GetString94()))
+        file.WriteLine(Replace(origin.X.ToString, StringTable.GetString95(), StringTable.GetString94()))
         file.WriteLine(StringTable.GetString227())
         file.WriteLine(Replace(origin.Y.ToString, StringTable.GetString95(), StringTable.GetString94()))
         file.WriteLine(StringTable.GetString228())
@@ -294,7 +294,7 @@ Partial Public Class DxfSave2007
         Dim step1 As Integer = 32
         ' The step may be negative when end_ang is below start_ang; the loop then runs downward
         ' from start_ang.
-        Dim TwoPI As Double = (end_ang - start_ang) / step1
+        Dim TwoPI As Double = (end_ang - start_ang) / (step1 - 1)
 
         file.WriteLine(StringTable.GetString833())
         ' The count is one more than step1 because the center point is written first, before the
@@ -311,15 +311,16 @@ Partial Public Class DxfSave2007
         file.WriteLine(Replace(refp.Y.ToString, StringTable.GetString95(), StringTable.GetString94()))
 
         Dim counter As Integer = 0
-        For i = start_ang To end_ang Step TwoPI
+        For i = start_ang To end_ang + TwoPI / 2 Step TwoPI
             Dim ptemp As Vector = refp + New Vector(Math.Cos(i) * radius, Math.Sin(i) * radius, 0)
             file.WriteLine(StringTable.GetString225())
             file.WriteLine(Replace(ptemp.X.ToString, StringTable.GetString95(), StringTable.GetString94()))
             file.WriteLine(StringTable.GetString227())
             file.WriteLine(Replace(ptemp.Y.ToString, StringTable.GetString95(), StringTable.GetString94()))
             counter += 1
-            ' With start_ang = 0 and end_ang = π/2 the step is about 0.0491, which could give 33
-            ' loop values. The cap keeps the arc at 32 points, so the center plus these points
+            ' With start_ang = 0 and end_ang = π/2 the step is about 0.0507, and the bound lies half
+            ' a step past end_ang so the last point lands on end_ang. The cap keeps the arc at 32
+            ' points, so the center plus these points
             ' match the declared 33. When start_ang equals end_ang the step is zero and the For
             ' never advances on its own, so this cap is also what ends the loop.
             If counter = 32 Then Exit For
