@@ -40,7 +40,10 @@ Partial Public Class DxfSave2007
                     file.WriteLine(StringTable.GetString554())
 
                     file.WriteLine(StringTable.GetString873())
-                    Dim Mypt As Vector = MyText.Origin
+                    Dim AttrOffset As New Vector
+                    If SkipDocOffset = False Then AttrOffset = CallByName(CallByName(CallByName(DocumentHost.ActiveDoc1, StringTable.GetString45(), CallType.Get), StringTable.GetString166(), CallType.Get), StringTable.GetString47(), CallType.Get)
+                    Dim Mypt As Vector = MyText.Origin + AttrOffset
+                    If SkipDocOffset = False AndAlso CoordinateTransform.IsCustomProjection Then Mypt = CoordinateTransform.TransformCoordinate(Mypt)
                     file.WriteLine(StringTable.GetString729())
                     ' ToString follows the current culture. Every number in this file goes through
                     ' the same Replace, so a new numeric field should do the same to match.
@@ -171,6 +174,7 @@ Partial Public Class DxfSave2007
         file.WriteLine(StringTable.GetString520())
         Dim bString As String = Replace((MyText).textStr, "\n", vbNewLine)
         bString = Replace(bString, "\n", vbNewLine)
+        If bString Is Nothing Then bString = String.Empty
         ' These markers are removed only when the text before the first ";" contains no "|".
         If bString.Contains(StringTable.GetString879()) AndAlso bString.Split(";")(0).Split("|").Count = 1 Then
             bString = Replace(bString, StringTable.GetString879(), StringTable.GetString4())
@@ -178,6 +182,7 @@ Partial Public Class DxfSave2007
             bString = Replace(bString, "P\\P", StringTable.GetString4())
 
         End If
+        bString = Replace(bString, vbNewLine, "\P")
         file.WriteLine(bString)
 
         ' Rotation is in degrees. For example, 90 gives about (0, 1, 0) and 30 gives about (0.866,
