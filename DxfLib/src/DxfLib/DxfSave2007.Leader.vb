@@ -301,9 +301,8 @@ Partial Public Class DxfSave2007
             myOffset1 = CallByName(CallByName(CallByName(ActiveDoc1, StringTable.GetString45(), CallType.Get),
                 StringTable.GetString166(), CallType.Get), StringTable.GetString47(), CallType.Get)
         End If
-        ' The text origin is written as stored. Unlike the three leader points, it gets neither
-        ' the offset nor the projection.
-        Dim TextOrg1 As Vector = Ent.TextObj.Origin
+        ' The text origin gets the same offset and projection as the three leader points.
+        Dim TextOrg1 As Vector = Ent.TextObj.Origin + myOffset1
         Dim Cp11 As Vector = Ent.points(0).Location + myOffset1
         Dim Cp21 As Vector = Ent.points(1).Location + myOffset1
         Dim Cp31 As Vector = Ent.points(2).Location + myOffset1
@@ -316,6 +315,7 @@ Partial Public Class DxfSave2007
                 Cp11 = AppHelpers.CoordinateTransform.TransformCoordinate(Cp11)
                 Cp21 = AppHelpers.CoordinateTransform.TransformCoordinate(Cp21)
                 Cp31 = AppHelpers.CoordinateTransform.TransformCoordinate(Cp31)
+                TextOrg1 = AppHelpers.CoordinateTransform.TransformCoordinate(TextOrg1)
             End If
 
         End If
