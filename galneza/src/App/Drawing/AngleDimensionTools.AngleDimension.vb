@@ -187,7 +187,7 @@ Partial Module AngleDimensionTools
             End If
 
             Dim direkdeger As Object
-            If e.Attributes.ContainsKey(direkTip) Then
+            If e.Attributes.ContainsKey(direkTip) AndAlso e.Attributes.ContainsKey(modul_) Then
                 direkdeger = e.Attributes(modul_).DefaultValue
                 If direkdeger = modul_süt1 OrElse direkdeger = modul_süt2 Then
                     Dim clayer = e.Attributes(direkTip).DefaultValue
@@ -211,8 +211,8 @@ Partial Module AngleDimensionTools
             Dim bh As List(Of Vector) = ActiveDocumentHost.ActiveMainform1.direk_duzenle1.direk_bagOrta
 
 
-            Dim minx = 100000000.0
-            Dim miny = 100000000.0
+            Dim minx = 0.0
+            Dim miny = 0.0
             Dim maxx = 0.0
             Dim maxy = 0.0
 
@@ -241,7 +241,7 @@ Partial Module AngleDimensionTools
                 lenx.Add(vp1)
 
                 ' The maxima start at 0, so maxx and maxy are never negative. The minima start
-                ' high and can stay positive when every point lies on one side.
+                ' at 0, so minx and miny are never positive.
                 If maxx < xp Then maxx = xp
                 If maxy < yp Then maxy = yp
                 If minx > xp Then minx = xp
@@ -250,7 +250,7 @@ Partial Module AngleDimensionTools
             Next
 
             Dim bileske_y = e.BileskeVec.norm
-            Dim str_a As String = e.Attributes(art_m).DefaultValue
+            Dim str_a As String = If(e.Attributes.ContainsKey(art_m), e.Attributes(art_m).DefaultValue, String.Empty)
             Dim uzunluk As Double = 0
             Dim zuz As Double = 0
 
@@ -275,7 +275,7 @@ Partial Module AngleDimensionTools
                 Next
 
 
-            Else
+            ElseIf str_a.Contains("=") Then
                 uzunluk = str_a.Split("=")(1)
             End If
 
@@ -337,7 +337,7 @@ Partial Module AngleDimensionTools
             DrawOffsetLine(vpy + New Vector(0, 70 * sc, 0), sc, lay1, renk, kesikli, 0, 0, 0, -30)
 
             'sembol oluşturalım
-            Dim direnc As String = e.Attributes(direkTip).DefaultValue
+            Dim direnc As String = If(e.Attributes.ContainsKey(direkTip), e.Attributes(direkTip).DefaultValue, String.Empty)
 
             Dim Yildizb As BlockInsert = Nothing
 
