@@ -64,7 +64,7 @@ Partial Module AngleDimensionTools
         triangleObject.BBoxupdate()
     End Sub
     Public Sub DrawText(yazi As String, sc As Double, loc As Vector, GCCAKATMANI As Layers, GCCRENGI As AciColor, CizgiTipi As CizgiTipi, sty As TextStylesInfo)
-        Dim yaziObj As New TextObj(loc, 7, ActiveDocumentHost.GetGlID, GCCAKATMANI, New AciColor(1, 1, 1), CizgiTipi, LineWeight.ByLayer, sty, sc, yazi, New Vector(0, 0, 0), False)
+        Dim yaziObj As New TextObj(loc, 7, ActiveDocumentHost.GetGlID, GCCAKATMANI, GCCRENGI, CizgiTipi, LineWeight.ByLayer, sty, sc, yazi, New Vector(0, 0, 0), False)
         yaziObj.regen()
         yaziObj.BBoxupdate()
     End Sub
