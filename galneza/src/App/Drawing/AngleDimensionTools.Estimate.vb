@@ -282,9 +282,9 @@ Namespace App.Drawing
             Dim Pm_iz As Double = kutu.Attributes(g_str_vb_kisciltrafogucu).DefaultValue
             Dim Current_iz As Double = arzmalzemelerimatrix_degeri(24)
             Dim FinalTrafoPower As Double = 100
-            ' The size table is used only when the computed value is zero or in IZ_KullaniciGir
-            ' mode. Otherwise the stored Pm_iz is taken as is.
-            If Current_iz = 0 Or IzAppType = ObjLib.HesaplaTipi.IZ_KullaniciGir Then
+            ' The size table is used outside IZ_KullaniciGir mode. In that mode the stored Pm_iz
+            ' is taken as is.
+            If IzAppType <> ObjLib.HesaplaTipi.IZ_KullaniciGir Then
 
                 ' The less-than bounds move an exact boundary up one size: 63 selects 80, and 0
                 ' selects 25. Values of 1600 or more match no case and keep the starting 100.
