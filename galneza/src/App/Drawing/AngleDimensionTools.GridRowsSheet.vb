@@ -625,7 +625,7 @@ Partial Module AngleDimensionTools
         CallByName(rangeFont, AttributeKeys.abX(), CallType.Let, 0)
         ' Same font settings as above except size 7 instead of 10, for a range that starts at the
         ' summary row.
-        rng = CallByName(sheet, AttributeKeys.bM(), CallType.Get, AttributeKeys.bm() & CStr(summaryRow) & AttributeKeys.aDC() & CStr(summaryRow) & CStr(6))
+        rng = CallByName(sheet, AttributeKeys.bM(), CallType.Get, AttributeKeys.bm() & CStr(summaryRow) & AttributeKeys.aDC() & CStr(summaryRow + 6))
         rangeFont = CallByName(rng, AttributeKeys.Zy(), CallType.Get)
         CallByName(rangeFont, AttributeKeys.UD(), CallType.Let, AttributeKeys.abv())
         CallByName(rangeFont, AttributeKeys.zL(), CallType.Let, 7)
