@@ -860,7 +860,7 @@ Namespace App.Drawing
             CallByName(cellFont, AttributeKeys.zj(), CallType.Let, 0)
             CallByName(cellFont, AttributeKeys.abX(), CallType.Let, 0)
             ' This font block matches the one above except that zL is 7 instead of 10.
-            rng = CallByName(sheet, AttributeKeys.bM(), CallType.Get, AttributeKeys.bm() & footerRow & AttributeKeys.aDC() & footerRow & 6)
+            rng = CallByName(sheet, AttributeKeys.bM(), CallType.Get, AttributeKeys.bm() & footerRow & AttributeKeys.aDC() & (footerRow + 6))
             cellFont = CallByName(rng, AttributeKeys.Zy(), CallType.Get)
             CallByName(cellFont, AttributeKeys.UD(), CallType.Let, AttributeKeys.abv())
             CallByName(cellFont, AttributeKeys.zL(), CallType.Let, 7)
