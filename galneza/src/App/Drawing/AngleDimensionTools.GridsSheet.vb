@@ -29,12 +29,12 @@ Partial Module AngleDimensionTools
         Dim zw As Single
         Dim mw As Single
 
-        ' Each grid takes 24 sheet rows. Starting at -24 puts block j at a = 24*j: j=0 writes rows
-        ' 1-18 and j=1 writes rows 25-42.
-        Dim a = -24
+        ' Each grid takes 27 sheet rows. Starting at -27 puts block j at a = 27*j: j=0 writes rows
+        ' 1-18 and j=1 writes rows 28-45.
+        Dim a = -27
         For j = 0 To textoparair.Count - 1
 
-            a += 24
+            a += 27
             ' Merged title for the block, spanning columns 1 and 2 of row a+1. Its text is
             ' datos(0,1).
             TABLA_PRINCIPAL = CallByName(LIBRO, AttributeKeys.bM(), CallType.Get, CallByName(LIBRO, AttributeKeys.adA(), CallType.Get, a + 1, 1), CallByName(LIBRO, AttributeKeys.adA(), CallType.Get, a + 1, 2))
