@@ -24,7 +24,7 @@ Partial Module AngleDimensionTools
                         Dim ent = CType(gch.Target, ObjLib.Entity)
                         If ent.TypeAlt = ObjLib.EntityType.Insert Then
                             Dim tBlock As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
-                            Dim imalatYeri As String = tBlock.Attributes(AttributeImalatAlan).DefaultValue
+                            Dim imalatYeri As String = If(tBlock.Attributes.ContainsKey(AttributeImalatAlan), tBlock.Attributes(AttributeImalatAlan).DefaultValue, String.Empty)
                             If imalatYeri = SEPETYERLESIM_DIKEY OrElse imalatYeri = SEPETYERLESIM_YATAYSAG OrElse imalatYeri = SEPETYERLESIM_YATAYSOL OrElse imalatYeri = SEPETYERLESIM_DIGER Then
 
                                 If vectorcizgiyok Then
@@ -52,15 +52,15 @@ Partial Module AngleDimensionTools
         ' Appending the handle keeps entries with equal basket numbers distinct.
         Yatay_Allari.Sort()
 
-        ' This overwrites the shared scale setting itself, not a local copy.
-        If edsClass.VectorOlcek = "GOSTERILMEYECEK" Then edsClass.VectorOlcek = EDSVARSAYILANOLCEK
+        ' This replaces only the local copy of the scale, not the shared setting.
+        If Olcek = "GOSTERILMEYECEK" Then Olcek = EDSVARSAYILANOLCEK
 
 
         ' For "1/200", carpim = 1 / (200 * 0.1) = 0.05, so birakma = 1500 * 0.05 = 75. A scale
         ' without "/" or with a non-numeric denominator throws here.
-        Dim carpim As Double = 1 / (edsClass.VectorOlcek.Split("/")(1) * 0.1)
+        Dim carpim As Double = 1 / (Olcek.Split("/")(1) * 0.1)
 
-        If edsClass.VectorOlcek = GercekOlcek Then carpim = 1
+        If Olcek = GercekOlcek Then carpim = 1
 
         Dim birakma As Integer = 1500 * carpim
         Dim yaziList As New List(Of String)
@@ -70,7 +70,7 @@ Partial Module AngleDimensionTools
 
 
         ' Denominators other than 100–500 keep the default width of 200.
-        Select Case edsClass.VectorOlcek.Split("/")(1)
+        Select Case Olcek.Split("/")(1)
             Case 100
                 genislik = 400
             Case 200
