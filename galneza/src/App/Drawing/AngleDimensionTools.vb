@@ -17,7 +17,8 @@ Partial Module AngleDimensionTools
                     If vl = App2.AttributeKeys.TypeValue1() OrElse vl = App2.AttributeKeys.TypeValue2() OrElse vl = App2.AttributeKeys.TypeValue3() OrElse vl = App2.AttributeKeys.TypeValue4() Then
                         If ent.Attributes.ContainsKey(App2.AttributeKeys.LabelKey()) Then
                             s1 = ent.Attributes.Item(App2.AttributeKeys.LabelKey()).DefaultValue
-                            Dim s2 As String = ent.Attributes.Item(App2.AttributeKeys.DescriptionKey()).DefaultValue
+                            Dim s2 As String = App2.AttributeKeys.Blank()
+                            If ent.Attributes.ContainsKey(App2.AttributeKeys.DescriptionKey()) Then s2 = ent.Attributes.Item(App2.AttributeKeys.DescriptionKey()).DefaultValue
                             Dim h0 As Double = 0
                             Dim hm As Double = 1
                             Dim hx As Double = 0.8
