@@ -29,7 +29,7 @@ Namespace App.Drawing
 
             Dim allLines As New List(Of PolyLineObj)
 
-            If i <> 0 Then
+            If i = 0 Then
                 For Each layer As Layers In ActiveDocumentHost.ActiveDoc1.Document.Tables.Layers
                     If layer.IsVisible And layer.isFrozen = False Then
                         For Each ptr As IntPtr In layer.CollectionEntities
@@ -60,7 +60,7 @@ Namespace App.Drawing
                                             Dim AX2 As kablotipleri = X
                                             i3.Attributes.ContainsKey("e")
 
-                                            If AX2.D = 0.0# And e <> "olmayanhat" Then
+                                            If AX2 IsNot Nothing AndAlso AX2.D = 0.0# And e <> "olmayanhat" Then
                                                 ' The Contains test keeps each line in RISim at most
                                                 ' once.
                                                 If ActiveDocumentHost.ActiveMainform1.eDonent1.RISim.Contains(i3) = False Then
@@ -137,13 +137,13 @@ Namespace App.Drawing
                                                         If poly.Points(0).Location.X = otherPoly.Points(0).Location.X And poly.Points(0).Location.Y = otherPoly.Points(0).Location.Y Then
                                                             If poly.Points(lastIndex).Location.X = otherPoly.Points(otherLastIndex).Location.X And poly.Points(lastIndex).Location.Y = otherPoly.Points(otherLastIndex).Location.Y Then
                                                                 ' When both direction tests pass, for example with
-                                                                ' closed lines, otherPoly is added to b twice.
+                                                                ' closed lines, otherPoly is still added to b only once.
                                                                 b.Add(otherPoly)
                                                             End If
                                                         End If
                                                         If poly.Points(0).Location.X = otherPoly.Points(otherLastIndex).Location.X And poly.Points(0).Location.Y = otherPoly.Points(otherLastIndex).Location.Y Then
                                                             If poly.Points(lastIndex).Location.X = otherPoly.Points(0).Location.X And poly.Points(lastIndex).Location.Y = otherPoly.Points(0).Location.Y Then
-                                                                b.Add(otherPoly)
+                                                                If Not b.Contains(otherPoly) Then b.Add(otherPoly)
                                                             End If
                                                         End If
                                                     End If
@@ -190,7 +190,7 @@ Namespace App.Drawing
                                                     End If
                                                     If poly.Points(0).Location.X = otherPoly.Points(otherLastIndex).Location.X And poly.Points(0).Location.Y = otherPoly.Points(otherLastIndex).Location.Y Then
                                                         If poly.Points(lastIndex).Location.X = otherPoly.Points(0).Location.X And poly.Points(lastIndex).Location.Y = otherPoly.Points(0).Location.Y Then
-                                                            c.Add(otherPoly)
+                                                            If Not c.Contains(otherPoly) Then c.Add(otherPoly)
                                                         End If
                                                     End If
                                                 End If
