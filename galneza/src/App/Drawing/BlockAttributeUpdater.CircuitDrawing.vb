@@ -121,6 +121,7 @@ Duzelt:
             ' edsClass.mevcut_Class1_ActiveDoc1. The caller's document is saved first and put back
             ' before drawing, so every FindPolyLine and FindPoleAt call must stay between this
             ' swap and the restore.
+            Try
             ActiveDocumentHost.ActiveDoc1 = edsClass.mevcut_Class1_ActiveDoc1
             Dim ODb As BlockInsert = Lamba
             If ODb.Attributes IsNot Nothing Then
@@ -378,13 +379,13 @@ Duzelt:
                         ' Outgoing line caps are 250 for SS1 and 400 for the other sources.
                         Select Case tekAlan
                             Case 0
-                                tassigorta2 = AttributeKeys.Rating250
+                                Uzunluk = AttributeKeys.Rating250
                                 If Val(Siga.Replace(AttributeKeys.UnitSuffix, AttributeKeys.Empty)) > 250 Then
                                     Siga = CStr(250)
                                 End If
 
                             Case 1
-                                tassigorta2 = AttributeKeys.Rating400
+                                Uzunluk = AttributeKeys.Rating400
                                 If Val(Siga.Replace(AttributeKeys.UnitSuffix, AttributeKeys.Empty)) > 400 Then
                                     Siga = CStr(400)
                                 End If
@@ -412,6 +413,9 @@ Duzelt:
                 TasHatIc = Nothing
                 TasHat = Nothing
             End If
+            Finally
+                ActiveDocumentHost.ActiveDoc1 = c_ActiveDoc1
+            End Try
         End Sub
         Public Sub CreateTransformerDrawing(Yer As Vector, Lamba As BlockInsert)
             If ActiveDocumentHost.ActiveDoc1 Is Nothing Then
