@@ -854,7 +854,7 @@ Partial Module BlockAttributeUpdater
 
                                         yazi_noktasi = p_5_ + New Vector(-0.5, -7)
                                         ' Rounded to two decimals after dividing by 1000.
-                                        CreateText(CStr(Math.Round((seksavol + ikiside) / 1000, 2)), yazi_noktasi.X, yazi_noktasi.Y, 1.5, 0, katman, resim, cizgi_tipi__, yazi_stili_)
+                                        CreateText(CStr(Math.Round(ikiside / 1000, 2)), yazi_noktasi.X, yazi_noktasi.Y, 1.5, 0, katman, resim, cizgi_tipi__, yazi_stili_)
                                     End If
                                 End If
 
