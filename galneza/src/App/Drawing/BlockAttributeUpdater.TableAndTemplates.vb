@@ -175,7 +175,7 @@ Partial Module BlockAttributeUpdater
         ' Centres the text on origX by shifting it left by half its measured width. For example,
         ' width 10 at origX 50 gives origin X 45. The box is measured after the X scale is
         ' applied, and it is refreshed again after the move.
-        uui.Origin = New Vector(origX - CSng(uui.BOundingBox.Width / 2), origY, 0)
+        uui.Origin = New Vector(origX - CSng(uui.BOundingBox.Width / 2), origY, 0) + BasePoint
         uui.BBoxupdate()
         uui.regen()
     End Sub
