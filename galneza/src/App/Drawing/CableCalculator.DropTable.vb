@@ -154,13 +154,13 @@ Partial Module CableCalculator
                     End If
 
                     ' Only the first key containing the separator is parsed. A key with 4 fields
-                    ' sets hatminumrolmali from field 3. A key with more than 5 sets it from field
+                    ' sets hatminumrolmali from field 3. A key with more than 6 sets it from field
                     ' 6, or to 0 when field 6 contains Ol.bykOlcu, and sets cableQty from field 2.
                     For Each attcol As KeyValuePair(Of String, ObjLib.AttributeStructureShort) In ebobblok.Attributes
                         If attcol.Key.Contains(Ol.d_Separator) Then
                             Dim strw As String() = attcol.Key.Split("|"c)
                             If strw.Count = 4 Then hatminumrolmali = CType(strw(3), Integer)
-                            If strw.Count > 5 Then
+                            If strw.Count > 6 Then
                                 If strw(6).Contains(Ol.bykOlcu) Then
                                     hatminumrolmali = 0
                                 Else
@@ -224,10 +224,9 @@ Partial Module CableCalculator
                                 kacinci = kacinci + 1
                             End If
                         Next
-                        ' These are substring tests on the whole joined entry, block ID included,
-                        ' not per-field comparisons.
-                        If str.Contains(blebobsi) = False Then
-                            If str.Contains(blglsets) Then
+                        ' These compare the entry's cable ID fields one by one.
+                        If Array.IndexOf(s, CStr(blebobsi), 2) < 0 Then
+                            If Array.IndexOf(s, CStr(blglsets), 2) >= 0 Then
                                 If s(2) <> blglsets Then
                                     Dim polyline As ObjLib.PolyLineObj = FindPolyLine(CType(s(2), Integer))
                                     Dim v1 As New ObjLib.Vector
@@ -377,7 +376,7 @@ Partial Module CableCalculator
                     birikenUzunluk = birikenUzunluk + temp_carpwgey
                 End If
 
-                ' The last record gets its own row, with field 7 naming its own ID on both sides,
+                ' The last record gets its own row, with field 7 naming its own block ID on both sides,
                 ' when its label or field 8 differs from the last emitted row. Fields 4 and 5 are
                 ' always 0 here. Otherwise its pending length goes to that row. If it was emitted
                 ' above, birikenUzunluk is already 0 and the row is unchanged.
@@ -409,7 +408,7 @@ Partial Module CableCalculator
                             tempstrcoll(3) = ebob_Istisna_baslikbilgileri.Item(i)(3)
                             tempstrcoll(4) = ebob_Istisna_baslikbilgileri.Item(i)(4)
                             tempstrcoll(5) = ebob_Istisna_baslikbilgileri.Item(i)(5)
-                            tempstrcoll(7) = ebob_Istisna_baslikbilgileri.Item(i)(0) & Ol.aramaKey_kopukbas & ebob_Istisna_baslikbilgileri.Item(i)(0)
+                            tempstrcoll(7) = ebob_Istisna_baslikbilgileri.Item(i)(7).Split(";"c)(0) & Ol.aramaKey_kopukbas & ebob_Istisna_baslikbilgileri.Item(i)(7).Split(";"c)(0)
 
                             ebob_Istisna_baslikbilgileri_temp.Add(tempstrcoll)
                         Else
@@ -557,9 +556,9 @@ Partial Module CableCalculator
             Dim p_loss As Double = ranmak_st_m * ((k * toplam_uzunluk) ^ 2) * uzunlukStringOfKablo * 0.000000001
             teksilsizlik(14, indeks - 1) = Math.Round(p_loss, 2)
             ' Example: 0.06912 / 480 × 125 ≈ 0.018. When k × cumulative is 0, p_loss is also 0 and
-            ' this is 0/0, which is NaN in Double. toplamRulo then becomes NaN and the report
-            ' takes the d_max_asim branch.
-            Dim d_max As Double = p_loss / (k * toplam_uzunluk) * 125
+            ' d_max stays 0.
+            Dim d_max As Double = 0
+            If k * toplam_uzunluk <> 0 Then d_max = p_loss / (k * toplam_uzunluk) * 125
             teksilsizlik(15, indeks - 1) = Math.Round(d_max, 2)
             toplamRulo = toplamRulo + d_max
 
