@@ -147,7 +147,7 @@ Partial Module CableCalculator
                     b.Attributes.Add(edsAtt.direkNO, w)
                 End If
                 If b.Attributes.ContainsKey(edsAtt.EnerjiliDirekNo) Then
-                    dno = Val(b.Attributes(edsAtt.TrNo).DefaultValue)
+                    dno = Val(b.Attributes(edsAtt.EnerjiliDirekNo).DefaultValue)
                 End If
                 ' The HatGer0 and Hatger1 keys must exist; only a Nothing value falls back to the
                 ' defaults.
