@@ -57,7 +57,7 @@ Partial Module CableCalculator
                     sab.Attributes.Add(App2.AttributeKeys.FlagKey(), rtt5)
                 End If
                 If sab.Attributes.ContainsKey(App2.AttributeKeys.AltFlagKey()) Then
-                    lsil = Val(sab.Attributes(App2.AttributeKeys.DirectionKey()).DefaultValue)
+                    lsil = Val(sab.Attributes(App2.AttributeKeys.AltFlagKey()).DefaultValue)
                 End If
 
                 ' With a zero flag the pole keeps its earlier cable numbers untouched.
@@ -127,7 +127,7 @@ Partial Module CableCalculator
                                 ' that reach is listed twice, once per end.
                                 If df.Lenght() < sab.BOundingBox.Width / 2 Then
                                     uzaktaki_direk_cizgileri.Add(pll1)
-                                    Dim gir2 As Vector = pll1.Points(pll1.Points.Count - 1 - 1).Location
+                                    Dim gir2 As Vector = pll1.Points(1).Location
                                     ' The angle is measured against the +X axis, and uzaklar holds
                                     ' one angle per entry of uzaktaki_direk_cizgileri at the same
                                     ' index.
