@@ -330,7 +330,7 @@ Namespace App.Drawing
                     ' inside its text.
                     For Each yol In yollar
                         If yol <> orijinal_yol_sonbulunan Then
-                            If orijinal_yol_sonbulunan.Contains(yol) = False Then
+                            If (AttributeKeys.ayrac_ & orijinal_yol_sonbulunan & AttributeKeys.ayrac_).Contains(AttributeKeys.ayrac_ & yol & AttributeKeys.ayrac_) = False Then
                                 bulunanlar.Add(yol)
                             End If
                         End If
@@ -362,7 +362,7 @@ Namespace App.Drawing
 
                                         If bhatbilgi.EnerjiAldigiHatID = hatcizgi.ID Then
                                             'recursive olup olmadığı kontrol ediliyor burada
-                                            If orijinal_yol_sonbulunan.Contains(lhatcizgi.ID) = False Then
+                                            If orj.Contains(CStr(lhatcizgi.ID)) = False Then
                                                 bulunanlar_teklenmis_list.Add(lhatcizgi.ID)
                                             End If
                                         End If
@@ -376,7 +376,7 @@ Namespace App.Drawing
                                     ' Counts the side chains that pass through each of those
                                     ' branches.
                                     For h = 0 To bulunanlar.Count - 1
-                                        If bulunanlar(h).Contains(bteklenenid) Then
+                                        If bulunanlar(h).Split("|").Contains(CStr(bteklenenid)) Then
                                             yanındaki_dirktn_sayisi += 1
 
                                         End If
@@ -466,7 +466,7 @@ Namespace App.Drawing
                                 ' pole, its chain IDs are followed until a pole that already has a
                                 ' name is found. Each such pole is kept once, giving the named
                                 ' poles where unnumbered branches start.
-                                If sinifd <> AttributeKeys.BosIsaretDeger AndAlso sinifd.Contains(sin) Then
+                                If sinifd <> AttributeKeys.BosIsaretDeger AndAlso (AttributeKeys.ayrac_ & sinifd & AttributeKeys.ayrac_).Contains(AttributeKeys.ayrac_ & sin & AttributeKeys.ayrac_) Then
                                     Dim blc_find As BlockInsert = bk
                                     For Each blid In ReadPrimaryLabel(bk).Split("|")
                                         Dim blc_id As Integer = Val(blid)
@@ -505,9 +505,9 @@ Namespace App.Drawing
                             For Each ht In hts
 
                                 ' Wrapping the ID in separators stops 12 from matching inside 112.
-                                ' The route's first and last IDs have a separator on one side
-                                ' only, so they do not match this way.
-                                If orijinal_yol_sonbulunan.Contains(AttributeKeys.ayrac_ & ht.ID & AttributeKeys.ayrac_) = False Then
+                                ' The route is wrapped in separators too, so its first and last
+                                ' IDs match this way as well.
+                                If (AttributeKeys.ayrac_ & orijinal_yol_sonbulunan & AttributeKeys.ayrac_).Contains(AttributeKeys.ayrac_ & ht.ID & AttributeKeys.ayrac_) = False Then
 
                                     Dim hid = ht.ID
 
