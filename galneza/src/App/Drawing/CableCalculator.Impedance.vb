@@ -6,7 +6,7 @@ Partial Module CableCalculator
 
     ''' <summary>
     ''' Returns columns 7 and 8 of the first CableTable row whose column 0 matches cableName,
-    ''' ignoring case. If none matches, the name is reduced to a section and retried as a
+    ''' ignoring case. If none matches, the name without spaces is retried as a
     ''' "(MULTIBLOK)" name. When that also fails, a message box is shown and (0, 0, 0) is returned,
     ''' so callers get zeros rather than an error.
     ''' </summary>
@@ -17,6 +17,7 @@ Partial Module CableCalculator
                 Return New Vector(CableTable(row, 7), CableTable(row, 8), 0)
             End If
         Next
+        Dim baseName = cableName.Replace(ChrW(32), "").Trim
         cableName = cableName.Replace(ChrW(32), "").Trim '  boşlukları kaldır
         cableName = cableName.Replace("+", "")
         cableName = cableName.Replace("-", "")
@@ -34,7 +35,7 @@ Partial Module CableCalculator
         Else
             section = cableName.ToLower.Split("/")(0).Split("x")(1).Trim
         End If
-        Select Case section
+        Select Case baseName
             Case "1x10-Y-A"
                 suggestion = "1x10-Y-A(MULTIBLOK)"
             Case "1x16-Y-A"
@@ -63,7 +64,7 @@ Partial Module CableCalculator
                 suggestion = "1x400-K-A(MULTIBLOK)"
             Case Else
         End Select
-        If appendSuffix = True Then suggestion &= "(MULTIBLOK)"
+        If appendSuffix = True AndAlso suggestion = "" Then suggestion = baseName & "(MULTIBLOK)"
 
         If suggestion <> "" Then
             cableName = suggestion.ToUpper.Trim
@@ -95,6 +96,7 @@ Partial Module CableCalculator
         Dim crossSection As Double = 1 ' mm2
         CarryingCurrent = 0  ' toprak iletkeninde kullanılacak
         CarryingCurrent = 0  ' toprak iletkeninde kullanılacak
+        Dim airLaid As Boolean = cableName.Contains("(BEDA.)")
         If cableName.Contains("(BEDA.)") Then
             Dim resistance = cable.Direnc20_derece * lengthMeters / 1000
             CarryingCurrent = cable.AkimTasimaHava.X
@@ -112,8 +114,9 @@ Partial Module CableCalculator
 
 
         ' groupCount 1 takes AkimTasimaToprak.X and 2 takes Y. Any other value, including 0 or
-        ' negative, takes Z. This runs for every cable, so CarryingCurrent always ends as a ground
+        ' negative, takes Z. This runs only for cables not marked "(BEDA.)", which keep their air
         ' rating.
+        If Not airLaid Then
         Select Case groupCount
             Case 1
                 CarryingCurrent = cable.AkimTasimaToprak.X
@@ -122,6 +125,7 @@ Partial Module CableCalculator
             Case Else
                 CarryingCurrent = cable.AkimTasimaToprak.Z
         End Select
+        End If
         Dim voltage = 380
         Dim resistanceFactor As Double
         ' With voltage 380, conductivity 56 and 50 mm²: 100 / (144400 × 56 × 50) ≈ 2.47e-7.
