@@ -41,8 +41,8 @@ Partial Module BlockAttributeUpdater
         Next
 
         For Each J As Layers In ActiveDocumentHost.ActiveDoc1.Files.ModelSpace.Layers
-            ' Layers whose upper-cased name contains this text keep their pipe state.
-            If J.Name.ToUpper.Contains("EDS_GAZ_QREEL*") = False Then
+            ' Layers whose upper-cased name matches this pattern keep their pipe state.
+            If Not (J.Name.ToUpper Like "EDS_GAZ_QREEL*") Then
                 For Each l In J.CollectionEntities
                     Dim A1 As Entity = GCHandle.FromIntPtr(l).Target
                     If A1.Type = 9 Or A1.Type = 3 Then
