@@ -182,11 +182,12 @@ Namespace App.Drawing
             ' CellWidth and CellHeight hold the whole extent, not the size of one cell. The cell
             ' index is floor((x - GridOriginX) * 100 / CellWidth), which runs from 0 to 100 across
             ' the box. Example: origin 0 and extent 500 put x = 250 in cell 50 and x = 500 in cell
-            ' 100, the last one. If all endpoints share one X or one Y, the extent is 0. The
-            ' division then gives NaN or infinity, and the Integer conversion rejects it with an
-            ' OverflowException.
+            ' 100, the last one. If all endpoints share one X or one Y, the extent is 0 and is
+            ' replaced by 1, so every point falls in cell 0 on that axis.
             PlanningNodeLookup.CellWidth = maxX - PlanningNodeLookup.GridOriginX
             PlanningNodeLookup.CellHeight = maxY - PlanningNodeLookup.GridOriginY
+            If PlanningNodeLookup.CellWidth = 0 Then PlanningNodeLookup.CellWidth = 1
+            If PlanningNodeLookup.CellHeight = 0 Then PlanningNodeLookup.CellHeight = 1
 
             progress.Maximum = 100
             progress.Minimum = 0
@@ -613,7 +614,7 @@ Namespace App.Drawing
                         Dim entityObj = CType(entityHandle.Target, Entity)
                         If entityObj.Type = 9 AndAlso entityObj.TypeAlt = 761 Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
-                            If ((CType(blok.Attributes(AttributeKeys.df()).DefaultValue, Object) = edsClass.secilenID)) Then
+                            If blok.Attributes.ContainsKey(AttributeKeys.df()) AndAlso ((CType(blok.Attributes(AttributeKeys.df()).DefaultValue, Object) = edsClass.secilenID)) Then
                                 secilenBlok = blok
                                 ' Exit For leaves only the entity loop, so a match on a later
                                 ' layer replaces one found earlier.
@@ -1228,6 +1229,8 @@ Namespace App.Drawing
                             ogHat.TM_ID = ID
                             ogHat.FIDER_ID = T1BeslemeNoktasi.FiderID
                             ogHat.Enerjili = True
+                            Dim hatHandle = GCHandle.FromIntPtr(ogHat.ID)
+                            CType(hatHandle.Target, PolyLineObj)._Color = aColor
                         End If
                     Next
                 End If
@@ -1513,7 +1516,7 @@ Namespace App.Drawing
                     Dim fiderEntity As Entity = CType(fiderHandle.Target, Entity)
                     If Not fiderEntity Is Nothing Then
                         Dim PlObj As PolyLineObj = CType(fiderEntity, PolyLineObj)
-                        If (PlObj.Attributes(AttributeKeys.CQ()).DefaultValue <> AttributeKeys.Lo()) Then
+                        If (Not PlObj.Attributes.ContainsKey(AttributeKeys.CQ())) OrElse (PlObj.Attributes(AttributeKeys.CQ()).DefaultValue <> AttributeKeys.Lo()) Then
                             toplamuzunluk = toplamuzunluk + PlObj.Lenght
                         End If
                     End If
@@ -1572,6 +1575,7 @@ Namespace App.Drawing
                 If Not BeslemeNoktasibaraözellikleri.ContainsKey(tek1) And Not BeslemeNoktasibaraözellikleri.ContainsKey(tek2) Then
                     Dim kabloR1, kablox1, kabloc1 As Double
 
+                    If hatKesiti Is Nothing Then hatKesiti = AttributeKeys.ai()
                     Select Case hatKesiti.ToLower
                         Case AttributeKeys.QT()
                             ' Parameters are computed for a length of 1000 and scaled to the
