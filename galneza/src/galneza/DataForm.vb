@@ -13,6 +13,7 @@ Public Class DataForm
         NetworkPlanner.CollectSourceBlocks()
         NetworkPlanner.RunAnalysis(New ProgressBar)
         verioku()
+        If NetworkPlanner.WarningCount = 0 Then Exit Sub
         veriHazirla()
         tekhatyap()
 
@@ -27,7 +28,7 @@ Public Class DataForm
 
         ' The period counts both ends, so 9 to 11 January gives 2 + 1 = 3 days, and each hourly
         ' array holds 3 * 24 = 72 slots.
-        Dim donemgunsayisi As Integer = DateDiff(DateInterval.Day, NetworkPlanner.StartTime, NetworkPlanner.EndTime) + 1
+        Dim donemgunsayisi As Integer = DateDiff(DateInterval.Day, NetworkPlanner.StartTime.Date, NetworkPlanner.EndTime.Date) + 1
         'veritabani bilgileri sifirlaniyor
         AnalizorYukProfili.Clear()
         'yuke aktarilacak analizor seriNo bulunuyor
@@ -53,7 +54,7 @@ Public Class DataForm
 
         End Using
         ' Without a matching analyzer no readings are loaded. AnalizorYukProfili then stays empty,
-        ' and veriHazirla stops at its count check.
+        ' and the click handler stops before veriHazirla.
         If NetworkPlanner.WarningCount = 0 Then
             MsgBox(" analizor bulanmadi, işlem iptal...")
             Exit Sub
@@ -81,7 +82,7 @@ Public Class DataForm
                     Dim s1 As Double = Double.Parse(strArray(4))
                     Dim v As Double = Double.Parse(strArray(5))
 
-                    Dim gunnumarasi As Long = DateDiff(DateInterval.Day, NetworkPlanner.StartTime, cekilenaralik)
+                    Dim gunnumarasi As Long = DateDiff(DateInterval.Day, NetworkPlanner.StartTime.Date, cekilenaralik.Date)
 
 
                     ' Only rows of the analyzer found for this feeder are kept.
@@ -150,7 +151,7 @@ Public Class DataForm
                     Dim p As Double = Double.Parse(strArray(3))
                     Dim q As Double = Double.Parse(strArray(4))
                     Dim s1 As Double = Double.Parse(strArray(5))
-                    Dim gunnumarasi As Long = DateDiff(DateInterval.Day, NetworkPlanner.StartTime, cekilenaralik)
+                    Dim gunnumarasi As Long = DateDiff(DateInterval.Day, NetworkPlanner.StartTime.Date, cekilenaralik.Date)
 
 
                     If cekilenaralik.Date >= NetworkPlanner.StartTime.Date And cekilenaralik.Date <= NetworkPlanner.EndTime.Date Then
@@ -374,7 +375,7 @@ Public Class DataForm
             For Each ind As Integer In kvp.Value
                 Dim en_yakn_beslemeBencodSatrBara As PlanlamaNodes = Nothing
                 For Each bnd As PlanlamaNodes In NetworkPlanner.Nodes
-                    If bnd.ID = ind - 1 Then
+                    If bnd.ID = ind Then
                         en_yakn_beslemeBencodSatrBara = bnd
                         Exit For
                     End If
