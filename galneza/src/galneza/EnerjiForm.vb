@@ -55,7 +55,7 @@ Public Class EnerjiForm
             edsClass.SecilenTrafoAdi = e.Node.Text.Split("|")(0).Trim
             ' A transformer node's text must hold a "|" followed by the id, or index 1 throws.
             edsClass.secilenID = e.Node.Text.Split("|")(1).Trim
-            Label3.Text = edsClass.SecilenFiderAdi
+            Label3.Text = edsClass.SecilenTrafoAdi
         End If
         ' The drawing reads the selection fields set above, so it is rebuilt and repainted after
         ' they change.
@@ -212,13 +212,16 @@ Public Class EnerjiForm
                     ' values part holds only digits and signs.
                     Dim Query As String = Str_Enerji_InsertTable.Replace(strEnerji, "enerji_echadat") & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
                     connCBS.Open()
-                    Dim cmd As MySqlCommand
-                    cmd = New MySqlCommand(Query, connCBS)
-                    cmd.ExecuteNonQuery()
+                    Try
+                        Dim cmd As MySqlCommand
+                        cmd = New MySqlCommand(Query, connCBS)
+                        cmd.ExecuteNonQuery()
 
 
-                    cmd.Dispose()
-                    connCBS.Close()
+                        cmd.Dispose()
+                    Finally
+                        connCBS.Close()
+                    End Try
                 End If
             End If
         Next
@@ -251,11 +254,14 @@ Public Class EnerjiForm
 
                             Dim qry As String = SPOT_POWER.Replace(strEnerji, "enerji_aydinlatma") & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
                             connCBS.Open()
-                            Dim cmd As MySqlCommand
-                            cmd = New MySqlCommand(qry, connCBS)
-                            cmd.ExecuteNonQuery()
-                            cmd.Dispose()
-                            connCBS.Close()
+                            Try
+                                Dim cmd As MySqlCommand
+                                cmd = New MySqlCommand(qry, connCBS)
+                                cmd.ExecuteNonQuery()
+                                cmd.Dispose()
+                            Finally
+                                connCBS.Close()
+                            End Try
                         End If
                     End If
 
@@ -284,11 +290,14 @@ Public Class EnerjiForm
                         If TrafoIDM = 315087 Then
                             Dim qry As String = SPOT_POWER.Replace(strEnerji, A_PANO_lari) & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
                             connCBS.Open()
-                            Dim cmd As MySqlCommand
-                            cmd = New MySqlCommand(qry, connCBS)
-                            cmd.ExecuteNonQuery()
-                            cmd.Dispose()
-                            connCBS.Close()
+                            Try
+                                Dim cmd As MySqlCommand
+                                cmd = New MySqlCommand(qry, connCBS)
+                                cmd.ExecuteNonQuery()
+                                cmd.Dispose()
+                            Finally
+                                connCBS.Close()
+                            End Try
                         End If
                     End If
                 Next
@@ -313,11 +322,14 @@ Public Class EnerjiForm
                         If TrafoIDM = 315087 Then
                             Dim qry As String = SPOT_POWER.Replace(strEnerji, A_Dolap) & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
                             connCBS.Open()
-                            Dim cmd As MySqlCommand
-                            cmd = New MySqlCommand(qry, connCBS)
-                            cmd.ExecuteNonQuery()
-                            cmd.Dispose()
-                            connCBS.Close()
+                            Try
+                                Dim cmd As MySqlCommand
+                                cmd = New MySqlCommand(qry, connCBS)
+                                cmd.ExecuteNonQuery()
+                                cmd.Dispose()
+                            Finally
+                                connCBS.Close()
+                            End Try
                         End If
                     End If
                 Next
@@ -342,11 +354,14 @@ Public Class EnerjiForm
                         If TrafoIDM = 315087 Then
                             Dim qryb As String = SPOT_POWER.Replace(strEnerji, "enerji_bekci_kutusu") & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
                             connCBS.Open()
-                            Dim cmd As MySqlCommand
-                            cmd = New MySqlCommand(qryb, connCBS)
-                            cmd.ExecuteNonQuery()
-                            cmd.Dispose()
-                            connCBS.Close()
+                            Try
+                                Dim cmd As MySqlCommand
+                                cmd = New MySqlCommand(qryb, connCBS)
+                                cmd.ExecuteNonQuery()
+                                cmd.Dispose()
+                            Finally
+                                connCBS.Close()
+                            End Try
                         End If
                     End If
                 Next
