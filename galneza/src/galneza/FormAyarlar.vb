@@ -414,6 +414,7 @@ Public Class FormAyarlar
 
                             Select Case Entiss.TypeAlt
                                 Case ObjType.PolyLine, ObjType.BlockInsert
+                                    If Entiss.Attributes Is Nothing Then Continue For
                                     Dim num As Integer = Entiss.Attributes(My.Resources.mdlScriptstr02486).DefaultValue
                                     ' Every source of these types is collected here, and the full
                                     ' duplicate check below runs again after each one is added.
@@ -543,11 +544,12 @@ Public Class FormAyarlar
 
         Dim entityekleliste As New List(Of Entity)
 
-        ' The reverse direction copies from non-mdlScriptstr01116 layers. It uses the named-layer
-        ' lookups, does not renumber and does not lock the source layers.
+        ' The reverse direction copies from mdlScriptstr02485 layers that are not mdlScriptstr01116
+        ' layers. It uses the named-layer lookups, does not renumber and does not lock the source
+        ' layers.
         For Each item As Layers In ActiveDoc1.ActiveLayout.Layers.ci
             If item.IsVisible And item.isFrozen = False And item.IsLocked = False Then
-                If item.Name.Contains(My.Resources.mdlScriptstr01116) = False Then
+                If item.Name.Contains(My.Resources.mdlScriptstr01116) = False And item.Name.Contains(My.Resources.mdlScriptstr02485) Then
                     Dim LayerYeni As Layers = Nothing
                     Dim yenilayername = item.Name.Replace(My.Resources.mdlScriptstr02485, My.Resources.mdlScriptstr01116)
 
@@ -559,6 +561,7 @@ Public Class FormAyarlar
 
                             Select Case Entiss.TypeAlt
                                 Case ObjType.PolyLine, ObjType.BlockInsert
+                                    If Entiss.Attributes Is Nothing OrElse Entiss.Attributes.ContainsKey(My.Resources.mdlScriptstr02486) = False Then Continue For
                                     Dim num As Integer = Entiss.Attributes(My.Resources.mdlScriptstr02486).DefaultValue
                                     Dim degistir As Boolean = False
                                     Select Case Entiss.TypeAlt
