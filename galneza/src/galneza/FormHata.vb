@@ -52,6 +52,7 @@ Public Class FormHata
                         ' line's layer.
                         obj._Layer.CollectionEntities.Remove(objtext)
                     Next
+                    EraseObj.Clear()
                 End If
             Next
             If CntEraseObj > 0 Then
