@@ -188,7 +188,7 @@ Public Class FormJ
 
         End If
 
-        If RightComboBox.SelectedIndex > -1 Then
+        If RightComboBox.SelectedIndex > -1 AndAlso DoubleSidedCheckBox.Checked = False Then
 
             If RightComboBox.SelectedIndex > 0 Then
 
@@ -342,6 +342,7 @@ Public Class FormJ
             ' gives CInt(127.5) = 128. Values outside that range make FromArgb throw.
             Dim brush1 As New SolidBrush(Color.FromArgb(CInt(iletken.Color.X * 255), CInt(iletken.Color.Y * 255), CInt(iletken.Color.Z * 255)))
             e.Graphics.FillRectangle(brush1, e.Bounds.X + 1, e.Bounds.Y + 1, 10, 10)
+            brush1.Dispose()
             e.Graphics.DrawRectangle(System.Drawing.Pens.Black, e.Bounds.X + 1, e.Bounds.Y + 1, 10, 10)
 
             'category
@@ -395,6 +396,7 @@ Public Class FormJ
 
             Dim brush1 As New SolidBrush(Color.FromArgb(CInt(iletken.Color.X * 255), CInt(iletken.Color.Y * 255), CInt(iletken.Color.Z * 255)))
             e.Graphics.FillRectangle(brush1, e.Bounds.X + 1, e.Bounds.Y + 1, 10, 10)
+            brush1.Dispose()
             e.Graphics.DrawRectangle(System.Drawing.Pens.Black, e.Bounds.X + 1, e.Bounds.Y + 1, 10, 10)
 
             'category
