@@ -159,7 +159,7 @@ Partial Class FormTopluIslem
         Me.GroupBox1.Size = New System.Drawing.Size(336, 123)
         Me.GroupBox1.TabIndex = 9
         Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = My.Resources.dorvalix_lib_ok_PREDICTIVE
+        Me.GroupBox1.Text = My.Resources.dorvalix_lib_toplu_degistirme_PREDICTIVE
         '
         'Button2
         '
