@@ -53,7 +53,7 @@ Public Class FormTopluIslem
                     ' The kind list is locked here, so the user can change only the new value for
                     ' this kind.
                     Me.ComboAranan.Enabled = False
-                    ' With Int32, Button1 takes ComboAranan.SelectedIndex as the new value.
+                    ' With Int32, Button1 takes ComboYeniDeger.SelectedIndex as the new value.
                     Me.objectType = GetType(Int32)
                     Me.ComboYeniDeger.Items.Clear()
                     Me.ComboYeniDeger.Items.Add(My.Resources.DORVALIX_LIB_TUMUNDE_PREDICTIVE)
@@ -283,7 +283,7 @@ Public Class FormTopluIslem
         Select Case Me.objectType
             Case GetType(Int32)
                 yenideger = New Integer
-                yenideger = ComboAranan.SelectedIndex
+                yenideger = ComboYeniDeger.SelectedIndex
             Case GetType(String)
                 yenideger = ""
         End Select
