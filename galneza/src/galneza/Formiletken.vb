@@ -67,7 +67,7 @@ Public Class Formiletken
                     For Each attri1 In PL.Attributes.Values
                         Dim lsi = New ListViewItem
                         With lsi
-                            If .Text.Contains(donusturucuS2) Then
+                            If TypeOf attri1.DefaultValue Is String AndAlso attri1.DefaultValue.Contains(donusturucuS2) Then
                                 .Text = attri1.DefaultValue.Split(donusturucuS2)(0)
 
                                 .SubItems.Add(attri1.DefaultValue.Split(donusturucuS2)(1))
@@ -80,7 +80,7 @@ Public Class Formiletken
                     For Each attri2 In CD.Attributes.Values
                         Dim lsi2 = New ListViewItem
                         With lsi2
-                            If .Text.Contains(donusturucuS2) Then
+                            If TypeOf attri2.DefaultValue Is String AndAlso attri2.DefaultValue.Contains(donusturucuS2) Then
                                 .Text = attri2.DefaultValue.Split(donusturucuS2)(0)
 
                                 .SubItems.Add(attri2.DefaultValue.Split(donusturucuS2)(1))
