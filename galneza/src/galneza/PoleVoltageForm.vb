@@ -309,7 +309,7 @@ Partial Public Class PoleVoltageForm
                         End If
                         Dim trafonode As New TreeNode
 
-                        trafonode.Text = katagori & enerjiLayerAyrac & ag.ID & " Bağlı Eleman Listesi"
+                        trafonode.Text = katagori & enerjiLayerAyrac & ag.ID & "| Bağlı Eleman Listesi"
                         PoleTree.Nodes.Add(trafonode)
                     Else
                         alexc.Add(ag)
