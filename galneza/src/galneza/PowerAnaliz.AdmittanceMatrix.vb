@@ -52,12 +52,12 @@ Partial Public Class PowerAnaliz
                     ReDim Buss(li).PV(0)
                     ReDim Buss(li).S(0)
                 End If
-                Buss(li).S(0) = Buss(li).PV(0) - Buss(li).PQ(0) + (New Complex(Buss(li).G, Buss(li).B))
 
                 Buss(li).MaxVar = bs.xDataNew(Bus.Prp.MaxVar) / sbase
                 Buss(li).MinVar = bs.xDataNew(Bus.Prp.MinVar) / sbase
                 Buss(li).G = -bs.xDataNew(Bus.Prp.ShG) / sbase
                 Buss(li).B = bs.xDataNew(Bus.Prp.ShB) / sbase
+                Buss(li).S(0) = Buss(li).PV(0) - Buss(li).PQ(0) + (New Complex(Buss(li).G, Buss(li).B))
                 Buss(li).Theta = 0
                 Buss(li).V_iteration = New ArrayList
                 Buss(li).ConnectedLines = New ArrayList
@@ -172,8 +172,8 @@ Partial Public Class PowerAnaliz
 
             For iL = 1 To linecount
 
-                Dim Origin As Integer = PowerLine(iL).Bus1
-                Dim Destination As Integer = PowerLine(iL).Bus2
+                Dim Origin As Integer = BusIndex(PowerLine(iL).Bus1)
+                Dim Destination As Integer = BusIndex(PowerLine(iL).Bus2)
                 Dim TapOrani As Double = PowerLine(iL).TransformerTurnRatio
                 If (Origin <> Destination) Then
                     ' The off-diagonal term is the series admittance divided by the tap, with the
@@ -190,11 +190,11 @@ Partial Public Class PowerAnaliz
                     Dim Destination As Integer = PowerLine(iL).Bus2
                     Dim TapOrani As Double = PowerLine(iL).TransformerTurnRatio
 
-                    If Origin = bs Then
+                    If Origin = Buss(bs).Number Then
                         ' On the Bus1 side the series admittance is divided by the tap squared,
                         ' and half the line charging is added.
                         Ybus(i_get(bs, bs)) += SeriAdmitance(iL) / (TapOrani ^ 2) + New Complex(0, PowerLine(iL).B_half)
-                    ElseIf Destination = bs Then
+                    ElseIf Destination = Buss(bs).Number Then
                         Ybus(i_get(bs, bs)) += SeriAdmitance(iL) + New Complex(0, PowerLine(iL).B_half)
                     End If
                 Next
@@ -211,6 +211,13 @@ Partial Public Class PowerAnaliz
     ''' </summary>
     Function i_get(ByVal satir As Integer, ByVal kolon As Integer) As Integer
         i_get = (kolon - 1) * nodeCount + satir
+    End Function
+
+    Private Function BusIndex(ByVal number As Integer) As Integer
+        For d As Integer = 1 To nodeCount
+            If Buss(d).Number = number Then Return d
+        Next
+        Return 0
     End Function
 
 End Class
