@@ -218,7 +218,7 @@ Partial Public Class PowerAnaliz
                             Dim b0 As Object = Buss(b1).ConnectedBuses.Item(l)
                             If b1 = b2 Or b2 = b0 Then
                                 If b1 <> b0 Then
-                                    ppp += -Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b0).Theta + Buss(b1).Theta)
+                                    ppp += -Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
                                 Else
                                     ppp += -2 * Buss(b1).V * Ybus(i_get(b1, b1)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase)
                                 End If
@@ -269,7 +269,7 @@ Partial Public Class PowerAnaliz
                     Buss(bus).Maxv = maxV
                 Next
                 Dim mdp As Double = -1000000000000.0
-                For i = 1 To UBound(minmax)
+                For i = 0 To UBound(minmax)
                     If Abs(minmax(i, 0)) > mdp Then
                         mdp = Abs(minmax(i, 0))
                     End If
