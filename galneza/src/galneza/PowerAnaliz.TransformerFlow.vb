@@ -26,8 +26,8 @@ Partial Public Class PowerAnaliz
                         Dim trafokVA As Integer = Val(Trafo.Attributes(AttributeKeys.SulamalıGuc).DefaultValue)
 
 
-                        ' Transformers with no profile under their idkey add no loss.
-                        If TrafoYukProfili.ContainsKey(b) Then
+                        ' Transformers with no profile under their idkey, or with a zero rating, add no loss.
+                        If TrafoYukProfili.ContainsKey(b) AndAlso trafokVA <> 0 Then
 
                             Dim KayipK As Double
                             Dim KayipC As Double
@@ -100,11 +100,11 @@ Partial Public Class PowerAnaliz
                             End Select
 
 
-                            ' Example: p = 100 on a 160 kVA unit gives 100 * 2.55 / (160 * 0.65 *
-                            ' 0.95) = 255 / 98.8 ≈ 2.581. A rating of zero falls in the first case
-                            ' and divides by zero. The result is Infinity or NaN, with no
-                            ' exception, so trafokVA must be non-zero.
-                            Dim Pcu = TrafoYukProfili(b).p(saatindex) * KayipC / (trafokVA * 0.65 * Unoload)
+                            ' Example: p = 100 on a 160 kVA unit gives 2.55 * (100 / (160 * 0.65 *
+                            ' 0.95))^2 = 2.55 * (100 / 98.8)^2 ≈ 2.612. A rating of zero is
+                            ' skipped above, since it would divide by zero and give Infinity or
+                            ' NaN, with no exception.
+                            Dim Pcu = KayipC * (TrafoYukProfili(b).p(saatindex) / (trafokVA * 0.65 * Unoload)) ^ 2
 
                             Dim x = (KayipK + Pcu) / (trafokVA)
 
