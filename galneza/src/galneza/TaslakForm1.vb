@@ -284,7 +284,7 @@ Public Class TaslakForm1
                         .Constant = attx.Constant
                         .InsertPt = attx.InsertPt
                     End With
-                    ActiveDoc1.HeaderVariables.Add(attx, attx.Name)
+                    ActiveDoc1.HeaderVariables.Add(amav, attx.Name)
                 End If
             End With
 
@@ -580,10 +580,12 @@ Public Class TaslakForm1
 
                 ' The polyline lookup runs with ActiveDoc1 set to
                 ' edsClass.mevcut_Class1_ActiveDoc1, and the previous document is put back after
-                ' it. Nothing puts it back if the lookup or a parse in between throws.
+                ' it, also when the lookup or a parse in between throws.
                 Dim eski_doc As Object = ActiveDoc1
                 ActiveDoc1 = edsClass.mevcut_Class1_ActiveDoc1
-                Dim gObj_TR As PolyLineObj = CableCalculator.FindPolyLine(CInt(TR_TEKHAT_KABLO_METERSAY(sayac)))
+                Try
+                Dim gObj_TR As PolyLineObj = Nothing
+                If TR_TEKHAT_KABLO_METERSAY(sayac) <> AttributeKeys.ai() Then gObj_TR = CableCalculator.FindPolyLine(CInt(TR_TEKHAT_KABLO_METERSAY(sayac)))
                 If gObj_TR IsNot Nothing Then
                     ' Each CJ group needs at least three ';'-separated parts. Part 0 becomes the
                     ' cable section, and part 2 followed by re() becomes the feeder power.
@@ -625,7 +627,9 @@ Public Class TaslakForm1
                     ' each followed by rj().
                     TR_CIKIS_KABLO_METRE = Math.Round(kablo_toplam, 0) & AttributeKeys.rj()
                 End If
+                Finally
                 ActiveDoc1 = eski_doc
+                End Try
 
             End If
 
@@ -748,7 +752,7 @@ Public Class TaslakForm1
                         .Constant = attx.Constant
                         .InsertPt = attx.InsertPt
                     End With
-                    ActiveDoc1.HeaderVariables.Add(attx, attx.Name)
+                    ActiveDoc1.HeaderVariables.Add(amav, attx.Name)
                 End If
             End With
 
@@ -1028,7 +1032,9 @@ Public Class TaslakForm1
                 ' Create_TR_Tekhat_ToDrawing.
                 Dim eski_doc As Object = ActiveDoc1
                 ActiveDoc1 = edsClass.mevcut_Class1_ActiveDoc1
-                Dim gObj_TR As PolyLineObj = CableCalculator.FindPolyLine(CInt(TR_TEKHAT_KABLO_METERSAY(sayac)))
+                Try
+                Dim gObj_TR As PolyLineObj = Nothing
+                If TR_TEKHAT_KABLO_METERSAY(sayac) <> AttributeKeys.ai() Then gObj_TR = CableCalculator.FindPolyLine(CInt(TR_TEKHAT_KABLO_METERSAY(sayac)))
                 If gObj_TR IsNot Nothing Then
                     ' Same three-part group rule as in Create_TR_Tekhat_ToDrawing.
                     Dim TR_IC_CAP As String = kablo_olcus(sayac).Split(";")(0)
@@ -1064,7 +1070,9 @@ Public Class TaslakForm1
                     ' Banker's rounding as above: 2.5 shows as 2, 3.5 as 4.
                     TR_CIKIS_KABLO_METRE = Math.Round(kablo_toplam, 0) & AttributeKeys.rj()
                 End If
+                Finally
                 ActiveDoc1 = eski_doc
+                End Try
 
             End If
 
@@ -1131,7 +1139,7 @@ Public Class TaslakForm1
                         .Constant = attx.Constant
                         .InsertPt = attx.InsertPt
                     End With
-                    ActiveDoc1.HeaderVariables.Add(attx, attx.Name)
+                    ActiveDoc1.HeaderVariables.Add(amav, attx.Name)
                 End If
             End With
         Next
@@ -1234,7 +1242,7 @@ Public Class TaslakForm1
                         .Constant = attx.Constant
                         .InsertPt = attx.InsertPt
                     End With
-                    ActiveDoc1.HeaderVariables.Add(attx, attx.Name)
+                    ActiveDoc1.HeaderVariables.Add(amav, attx.Name)
                 End If
             End With
         Next
@@ -1347,7 +1355,7 @@ Public Class TaslakForm1
                         .Constant = attx.Constant
                         .InsertPt = attx.InsertPt
                     End With
-                    ActiveDoc1.HeaderVariables.Add(attx, attx.Name)
+                    ActiveDoc1.HeaderVariables.Add(amav, attx.Name)
                 End If
             End With
         Next
@@ -1494,7 +1502,7 @@ Public Class TaslakForm1
                         .Constant = attx.Constant
                         .InsertPt = attx.InsertPt
                     End With
-                    ActiveDoc1.HeaderVariables.Add(attx, attx.Name)
+                    ActiveDoc1.HeaderVariables.Add(amav, attx.Name)
                 End If
             End With
         Next
