@@ -211,7 +211,7 @@ Public Class TransmissionObj
         ' blkScale scales symbol sizes to the sheet. Example: PafdaBirOlcum 500 gives 0.002, so 20
         ' * blkScale is 0.04.
         Dim blkScale As Double = 1 / ActiveDocumentHost.ActiveDoc1.OrjinalDoc.Eskes32.OrtohanePaftasi.PafdaBirOlcum
-        If blkScale = 0 Then blkScale = 1
+        If Double.IsInfinity(blkScale) Then blkScale = 1
         Dim textsize As Double
         Select Case Me.TypeAlt
             Case 10 ' Avm baglantı
@@ -762,7 +762,7 @@ Public Class TransmissionObj
                     Dim Bn1No As Integer = 0
                     Dim Bn2No As Integer = 0
                     Dim blkScale As Double = 1 / ActiveDocumentHost.ActiveDoc1.OrjinalDoc.Eskes32.OrtohanePaftasi.PafdaBirOlcum
-                    If blkScale = 0 Then blkScale = 1
+                    If Double.IsInfinity(blkScale) Then blkScale = 1
 
                     Dim ptNType8 As ObjLib.Vector
                     Dim ptc As ObjLib.Vector
@@ -799,6 +799,8 @@ Public Class TransmissionObj
                         ' must convert to Integer.
                         If regionn.IsVisible(eleman1point) Then Bn1No = eleman1.xDataNew("Bagimsizlik_No")
                         If regionn.IsVisible(eleman2point) Then Bn2No = eleman1.xDataNew("Bagimsizlik_No")
+                        regionn.Dispose()
+                        gp2asd.Dispose()
                         gp2asd = Nothing
                     Next
 
@@ -855,6 +857,7 @@ Public Class TransmissionObj
                             If countPt - 1 <> 0 Then
                                 eleman.Points(countPt - 1).Location += New ObjLib.Vector(dx, 0, 0)
                             End If
+                            eleman.regenVertex()
                             eleman.BBoxupdate()
                             eleman.regen()
                         End If
@@ -865,6 +868,7 @@ Public Class TransmissionObj
                             If eleman.Points.Count <> 2 Then
                                 eleman.Points(1).Location += New ObjLib.Vector(dx, 0, 0)
                             End If
+                            eleman.regenVertex()
                             eleman.BBoxupdate()
                             eleman.regen()
                         End If
@@ -875,6 +879,7 @@ Public Class TransmissionObj
                             ' the whole line shifts.
                             eleman.Points(0).Location += New ObjLib.Vector(dx, dy, 0)
                             eleman.Points(1).Location += New ObjLib.Vector(dx, dy, 0)
+                            eleman.regenVertex()
                             eleman.BBoxupdate()
                             eleman.regen()
                         End If
@@ -882,11 +887,13 @@ Public Class TransmissionObj
                         Dim Bn2No As Integer = eleman.xDataNew("Bina2")
                         If Bn1No = Bina_No Then
                             eleman.Points(0).Location += New ObjLib.Vector(dx, dy, 0)
+                            eleman.regenVertex()
                             eleman.BBoxupdate()
                             eleman.regen()
                         End If
                         If Bn2No = Bina_No Then
                             eleman.Points(1).Location += New ObjLib.Vector(dx, dy, 0)
+                            eleman.regenVertex()
                             eleman.BBoxupdate()
                             eleman.regen()
                         End If
@@ -954,9 +961,11 @@ Public Class TransmissionObj
         Next
         ' xDataNew must be set here; the For Each cannot run over Nothing.
         copyObj.xDataNew = New Dictionary(Of String, String)
-        For Each kvp As KeyValuePair(Of String, String) In Me.xDataNew
-            copyObj.xDataNew.Add(kvp.Key, kvp.Value)
-        Next
+        If Not Me.xDataNew Is Nothing Then
+            For Each kvp As KeyValuePair(Of String, String) In Me.xDataNew
+                copyObj.xDataNew.Add(kvp.Key, kvp.Value)
+            Next
+        End If
 
         Select Case Me.TypeAlt
             Case 10
