@@ -20,12 +20,13 @@ Public Class VectorForm
 
             CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.Gr(), CallType.Set, CType(40004, DrawType))
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Return
         End Try
 
 
 
-        ' These values are stored even when the document calls above fail.
+        ' These values are stored only when the document calls above succeed.
         edsClass.VectorSeciliNesneler = Me.CheckSecili.Checked
         edsClass.VectorOlcek = Me.ComboOlcek.Text
         Me.Close()
