@@ -265,8 +265,11 @@ Public Class edsClass
     Public Shared Function GetToolStripImage(w As Integer, h As Integer) As Image
         Dim bmp As New Bitmap(w, h, PixelFormat.Format32bppArgb)
         Dim rect As New Rectangle(0, 0, w, h)
-        Dim brush As New LinearGradientBrush(rect, Color.FromArgb(240, 240, 240), Color.FromArgb(240, 240, 240), LinearGradientMode.Vertical)
-        Graphics.FromImage(bmp).FillRectangle(brush, rect)
+        Using brush As New LinearGradientBrush(rect, Color.FromArgb(240, 240, 240), Color.FromArgb(240, 240, 240), LinearGradientMode.Vertical)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.FillRectangle(brush, rect)
+            End Using
+        End Using
         Return bmp
     End Function
 
@@ -529,7 +532,7 @@ Public Class edsClass
                                         loadText = AttributeKeys.aJ()
                                     End If
                                     If Val(loadText) > 0 Then
-                                        loadFactor = CDbl(loadText)
+                                        loadFactor = Val(loadText)
                                         loadFactor = loadFactor / 100
                                         If loadFactor < 0 Then
                                             loadFactor = 1
@@ -798,7 +801,7 @@ Public Class edsClass
                                                         Return
                                                     End If
                                                     Dim cableType As ObjLib.kablotipleri = CType(downLine.Attributes(AttributeKeys.CT()).DefaultValue, ObjLib.kablotipleri)
-                                                    Dim loadSum As Double = loads.MinY + loads.MaxY + loads.MaxX + lineLoad
+                                                    Dim loadSum As Double = loads.MinX + loads.MaxY + loads.MaxX + lineLoad
                                                     Dim lineLength As Double = CDbl(downLine.Lenght)
                                                     Dim moment As Double = loadSum * lineLength * 0.0000001
                                                     Dim impedance As ObjLib.Vector
@@ -809,7 +812,7 @@ Public Class edsClass
                                                     End If
                                                     Dim resistance As Double = impedance.X * 10000000.0
                                                     Dim drop As Double = resistance * moment
-                                                    Dim current As Double = downInfo.TopluYuk.X / (Math.Sqrt(3) * 400 / 0.95)
+                                                    Dim current As Double = downInfo.TopluYuk.X / (Math.Sqrt(3) * 400 * 0.95)
                                                     downInfo.Gerilim = downInfo.Gerilim + drop
                                                     downInfo.Akim = current
                                                     downInfo.AkimTasima = CableCalculator.CarryingCurrent
