@@ -24,7 +24,7 @@ Partial Public Class tabedasform
         ' Excel is late-bound through Object, so its enums are not available. Their numeric values
         ' are declared here instead.
         Dim OrtalaHorizontal As Integer = -4108
-        Dim OrtalaVertical As Integer = -4107
+        Dim OrtalaVertical As Integer = -4108
         Dim xlContext As Integer = -5002
         Dim xlGeneral As Integer = 1
         Dim xlDiagonalDown As Integer = 5
@@ -66,9 +66,9 @@ Partial Public Class tabedasform
             .ReadingOrder = xlContext
             .MergeCells = False
         End With
-        ' B6 through L6 becomes one merged heading cell. Excel keeps only the upper-left value of
-        ' a merged range.
-        oExcel.Selection.Merge()
+        ' B6 through L6 stay separate heading cells, so every column keeps its own heading
+        ' value.
+        oExcel.Selection.UnMerge()
 
         'hücreler birleştirildi
         oSheet.Range("J6:K6").Select()
