@@ -114,9 +114,10 @@ Partial Public Class tabedasform
     Private Sub RunMainformCommand(sender As Object, e As EventArgs) Handles ButtonFourteen.Click
         Try
             ' Both the tools object and its export command are reached by name at run time. Any
-            ' failure is ignored and the panel stays open.
+            ' failure is shown to the user and the panel stays open.
             CallByName(CallByName(ObjLib.ActiveDocumentHost.ActiveMainform1, AttributeKeys.MainformTools(), CallType.Get), AttributeKeys.ExportImageCommand(), CallType.Method)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
