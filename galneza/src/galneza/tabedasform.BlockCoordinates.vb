@@ -163,8 +163,8 @@ Namespace galneza
             ' replaced by a new one.
             If edsClass.FormSaltYeni Is Nothing Then
                 edsClass.FormSaltYeni = New FormSalt
-            End If
-            If Not edsClass.FormSaltYeni.Visible Then
+            ElseIf Not edsClass.FormSaltYeni.Visible Then
+                edsClass.FormSaltYeni.Dispose()
                 edsClass.FormSaltYeni = Nothing
                 edsClass.FormSaltYeni = New FormSalt
             End If
