@@ -71,6 +71,8 @@ Partial Public Class tabedasform
             MsgBox(klasYapErr1)
             Exit Sub
         End If
+        Dim ki As String = InputBox(ActiveDocumentHost.GetStr(leadTekraryazi), klasYapErr2, vbStr)
+        If ki = "" Then Exit Sub
         Dim lay1 As Layers = Nothing
         Dim cl1 As CizgiTipi = ActiveDoc1.GetLtypeByName(1)
         If ActiveDoc1.aktifDocument.Tables.containsLayerName(LTVBavaname) = False Then
@@ -83,7 +85,6 @@ Partial Public Class tabedasform
             lay1 = ActiveDoc1.aktifDocument.Tables.getLayerByName(LTVBavaname)
         End If
         Dim txtstyl As TextStylesInfo = ActiveDoc1.TextStyles.getLayerByName(TextAdet)
-        Dim ki As String = InputBox(ActiveDocumentHost.GetStr(leadTekraryazi), klasYapErr2, vbStr)
         Dim result As Boolean = False
         Dim tekrar As Integer = 0
         Dim temp As String = ki
