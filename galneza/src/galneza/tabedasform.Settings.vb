@@ -14,8 +14,9 @@ Partial Public Class tabedasform
 
     Private Sub ShowSettingsAndRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles CheckFacilityStatusButton.Click
         ' ShowDialog blocks, so the refresh below runs only after the settings dialog closes.
-        Dim settingsForm As New FormAyarlar
-        settingsForm.ShowDialog()
+        Using settingsForm As New FormAyarlar
+            settingsForm.ShowDialog()
+        End Using
 
         ButtonNine.Enabled = True
         ButtonTen.Enabled = True
