@@ -61,8 +61,8 @@ Partial Public Class tabedasform
                 If abr.Handle.ToString = sonID Then blockref = abr : Exit For
             Next
             If blockref Is Nothing Then Continue For
-            ' The index is counted before the Try, so a block whose row fails still uses up a
-            ' number. If the third row throws, the exported indices run 1, 2, 4.
+            ' The index is counted before the Try and given back in the Catch when the row
+            ' fails, so the exported indices stay consecutive.
             satirsayisi = satirsayisi + 1
             Try
                 ' The listed flag is set before any other attribute is read. It stays set on a
@@ -305,23 +305,22 @@ Partial Public Class tabedasform
                                     onayliste13str = onayliste13str & vrparr2(3) & LineObjectSeparator & vrstr & CustomCharValue1
                                 End If
                             Case DataStrings.SayimGrubu01, DataStrings.SayimGrubu02, DataStrings.SayimGrubu03, DataStrings.SayimGrubu04, DataStrings.SayimGrubu05, DataStrings.SayimGrubu06, DataStrings.SayimGrubu07, DataStrings.SayimGrubu08, DataStrings.SayimGrubu09, DataStrings.SayimGrubu10, DataStrings.SayimGrubu11, DataStrings.SayimGrubu12
-                                ' The outer test upper-cases field 2, but the first five checks
-                                ' below do not. Text that matches only in another case keeps the
-                                ' SayimAnahtar01 default. Later checks override earlier ones.
+                                ' The outer test and the checks below upper-case field 2. Later
+                                ' checks override earlier ones.
                                 If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar01) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar02) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar03) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar04) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar05) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar06) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar07) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar08) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar09) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar10) Or vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar11) Then
                                     Dim sayimtipi As String = DataStrings.SayimAnahtar01
-                                    If vrparr2(2).Contains(DataStrings.SayimAnahtar01) Then sayimtipi = DataStrings.SayimTipi1
-                                    If vrparr2(2).Contains(DataStrings.SayimAnahtar02) Then sayimtipi = DataStrings.SayimTipi2
-                                    If vrparr2(2).Contains(DataStrings.SayimAnahtar03) Then sayimtipi = DataStrings.SayimAnahtar03
-                                    If vrparr2(2).Contains(DataStrings.SayimAnahtar04) Then sayimtipi = DataStrings.SayimAnahtar04
-                                    If vrparr2(2).Contains(DataStrings.SayimAnahtar05) Then sayimtipi = DataStrings.SayimAnahtar05
+                                    If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar01) Then sayimtipi = DataStrings.SayimTipi1
+                                    If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar02) Then sayimtipi = DataStrings.SayimTipi2
+                                    If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar03) Then sayimtipi = DataStrings.SayimAnahtar03
+                                    If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar04) Then sayimtipi = DataStrings.SayimAnahtar04
+                                    If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar05) Then sayimtipi = DataStrings.SayimAnahtar05
                                     If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar07) Then sayimtipi = DataStrings.SayimTipi3
                                     If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar09) Then sayimtipi = DataStrings.SayimTipi4
                                     If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar08) Then sayimtipi = DataStrings.SayimTipi3
                                     If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar10) Then sayimtipi = DataStrings.SayimTipi5
                                     If vrparr2(2).ToUpper.Contains(DataStrings.SayimAnahtar11) Then sayimtipi = DataStrings.SayimTipi6
                                     Dim mevcutsayi As Integer = 0
-                                    Dim mevcutsira As Integer = 0
+                                    Dim mevcutsira As Integer = -1
                                     Dim eklenecek As Integer
                                     For sj As Integer = 0 To listeSite.Count - 1
                                         If listeSite(sj)(0) = sayimtipi Then
@@ -333,10 +332,9 @@ Partial Public Class tabedasform
                                     ' The quantity text must convert with CInt. Otherwise it
                                     ' throws and the row is dropped.
                                     eklenecek = CInt(vrparr2(3))
-                                    ' A count of zero is read as "not found". An existing entry
-                                    ' whose count is 0 therefore gets a second entry of the same
-                                    ' type instead of an update.
-                                    If mevcutsayi = 0 Then
+                                    ' A new entry is added only when no entry of this type exists
+                                    ' yet; otherwise the existing entry is updated.
+                                    If mevcutsira = -1 Then
                                         listeSite.Add(New String() {sayimtipi, vrparr2(3)})
                                     Else
                                         ' The stored count is a String. VB's + with a String and
@@ -430,6 +428,7 @@ Partial Public Class tabedasform
                 ser1 += makinesuresistr
                 liste.Add(ser1)
             Catch ex As Exception
+                satirsayisi = satirsayisi - 1
                 MsgBox(CStr(blockref.ID) & DataStrings.BlokHataMesaji & ex.Message)
             End Try
         Next
