@@ -67,7 +67,7 @@ Partial Public Class tabedasform
                             enyakınhatlar.Add(polyline)
                             trafoMerkezi = CableCalculator.FindPoleAt(polyline.Points(0).Location)
                             ' A block can start several lines, so it is added once.
-                            If Not enyakınhatlar.Contains(trafoMerkezi) Then
+                            If trafoMerkezi IsNot Nothing AndAlso Not enyakınhatlar.Contains(trafoMerkezi) Then
                                 enyakınhatlar.Add(trafoMerkezi)
                             End If
                         Else
@@ -312,7 +312,7 @@ Partial Public Class tabedasform
 
                 Dim yenisatir As New List(Of String)
                 ' A connection-line row is joined with the next row when fields 0, 1 and 7 match.
-                ' Only field 6 is summed, and fields 3 and 4 stay those of the first row. The
+                ' Fields 3, 4 and 6 are summed. The
                 ' rebuilt row keeps only fields 0 to 7, and raising i skips the joined row, so at
                 ' most two rows join at a time.
                 For i As Integer = 0 To satir.Count - 1
@@ -325,6 +325,8 @@ Partial Public Class tabedasform
                                 Dim Tr0 As Double = hatStr(6)
                                 Dim Tr0_2 As Double = hatStr2(6)
                                 hatStr(6) = Tr0 + Tr0_2
+                                hatStr(3) = CDbl(hatStr(3)) + CDbl(hatStr2(3))
+                                hatStr(4) = CDbl(hatStr(4)) + CDbl(hatStr2(4))
 
                                 yenisatir.Add(hatStr(0) & dil.noktalıvirgul2 & hatStr(1) & dil.noktalıvirgul2 & hatStr(2) & dil.noktalıvirgul2 & hatStr(3) & dil.noktalıvirgul2 & hatStr(4) & dil.noktalıvirgul2 & hatStr(5) & dil.noktalıvirgul2 & hatStr(6) & dil.noktalıvirgul2 & hatStr(7))
                                 i = i + 1
@@ -625,7 +627,7 @@ Partial Public Class tabedasform
                 Next
                 txtrapor += Environment.NewLine
             Next
-            Clipboard.SetText(txtrapor)
+            If Not String.IsNullOrEmpty(txtrapor) Then Clipboard.SetText(txtrapor)
             Dim form As New Form
             form.StartPosition = FormStartPosition.CenterScreen
             form.FormBorderStyle = FormBorderStyle.SizableToolWindow
@@ -642,6 +644,7 @@ Partial Public Class tabedasform
             textbox.SelectionLength = 0
             form.Focus()
             form.ShowDialog()
+            form.Dispose()
         End If
         '------------------------------------
         excelRaporlari = Nothing
