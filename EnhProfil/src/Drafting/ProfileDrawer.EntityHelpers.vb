@@ -92,7 +92,7 @@ Partial Module ProfileDrawer
         Dim dir As Vector = (endpoint - drawpoint).norm
         Dim P As Vector = drawpoint
 
-        Dim l As Integer = 0 'current segment index
+        Dim l As Integer = 1 'current segment index (segments is a Collection, 1-based)
         Dim seg As CizgiTipiSegType
         Dim d As Double = 0
         Dim vlnght As Double = (strtpoint - endpoint).norm2
@@ -168,7 +168,7 @@ endr:   Gl.glEnd()
         ' Each later pass restarts at the start point and the first segment, so dots and text fall
         ' where the first pass placed them.
         If dash = True Then
-            l = 0
+            l = 1
             P = strtpoint
             Waste = 0
             ' Point size must be set before glBegin, because OpenGL ignores it between Begin and
@@ -230,7 +230,7 @@ endr2:      Gl.glEnd()
 
 
         If text = True Then
-            l = 0
+            l = 1
             P = strtpoint
             Waste = 0
             Gl.glPointSize(2)
