@@ -313,7 +313,7 @@ Module ProfileCalculator
             dtheta15 = 1 / (lx * IEs * K) * ZM08Tmaxp07plusW * p2_100sismik + station
         End If
 
-        Return New Vector(WI, dtheta15, 0)
+        Return New Vector(WA, dtheta15, 0)
     End Function
     ''' <summary>
     ''' Returns nine values, one per Wifirstarray entry, in array order. Get_Pn takes bolgeno - 1 as
