@@ -77,9 +77,9 @@ Partial Module ProfileDrawer
                 .DirekSolAgirlikX = Xeksen
                 ' 10^12 is a sentinel that any real curve point undercuts.
                 Dim lowestY# = 10 ^ 12, min1# = 0 ' lowest height - en düşük yükseklik
-                ' Vertex lies before the previous pole. The low-point mark is a separate polyline
+                ' Vertex lies at or before the previous pole. The low-point mark is a separate polyline
                 ' on lowPointLayer, and the span curve follows.
-                If Xeksen < 0 And Xeksen < spanX Then
+                If Xeksen <= 0 And Xeksen < spanX Then
                     Dim leftPos#
                     For leftPos = Xeksen To -1
                         min1 = curveFactor * leftPos * leftPos + baseY
@@ -179,9 +179,9 @@ Partial Module ProfileDrawer
                     spanLine.BBoxupdate()
                     vertices.Clear()
                 End If
-                ' Vertex lies past the current pole. The mark runs from the current pole's
+                ' Vertex lies at or past the current pole. The mark runs from the current pole's
                 ' position out to the vertex.
-                If Xeksen > spanX Then
+                If Xeksen >= spanX Then
                     Dim leftPos As Double
                     For leftPos = spanX - Xeksen To -1
                         min1 = curveFactor * leftPos * leftPos + baseY
@@ -221,8 +221,8 @@ Partial Module ProfileDrawer
                     spanLine.BBoxupdate()
                     vertices.Clear()
                 End If
-                ' When Xeksen is exactly 0 or equals spanX, no branch above runs and the 10^12
-                ' sentinel is stored here.
+                ' Exactly one branch above runs for any nonzero span, so lowestY holds a real
+                ' curve height here.
                 .DirekSolAgirlikY = lowestY
                 Dim groundClearance As Double = CallByName(CallByName(AppSession.ActiveMainform1, TextResources.GroundSettingsName(), CallType.Get), TextResources.GroundClearanceName(), CallType.Get)
                 Dim clearancePos As Double
