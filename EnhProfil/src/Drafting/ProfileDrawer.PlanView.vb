@@ -29,9 +29,10 @@ Namespace Drafting
 
             ' p0 keeps the first terrain point's Y and Z. Only its X is replaced below by the
             ' largest X of all terrain points.
-            Dim p0 As Vector = e.KotPtler(0).utm
+            Dim p0 As Vector = New Vector(0, 0, 0)
 
             If e.KotPtler.Count > 0 Then
+                p0 = e.KotPtler(0).utm
                 For i = 0 To e.KotPtler.Count - 1
                     If e.KotPtler(i).utm.X > p0.X Then p0.X = e.KotPtler(i).utm.X
                 Next
@@ -46,7 +47,7 @@ Namespace Drafting
             Dim aci As AciColor = New AciColor(256)
             Dim pointlist As New List(Of PolylineVertex)
             If e.KotPtler.Count - 1 >= 0 Then
-                For n = 0 To -1
+                For n = 0 To e.KotPtler.Count - 1
                     Dim pcir = (e.KotPtler(n).utm - p0)
                     Dim r = 0.4
                     Dim cir As New Circle(4, GetGlID, New Vector(pcir.X, pcir.Y, 0), r, Topo_profilNoktalari_layer, aci, dikeycizgitipo) With {._Filled = True, ._Fillcolor = New AciColor(1, 1, 1), ._Border = True}
@@ -104,7 +105,7 @@ Namespace Drafting
                 Dim kamulastirmaToplam As Double = 0
                 ' Gates the right-of-way strips, foundation outlines and the whole per-pole table,
                 ' including its header and frame.
-                Dim kamulastirmaCiz As Boolean = False
+                Dim kamulastirmaCiz As Boolean = True
                 For di = 0 To direkler.Count - 1
                     Dim direk = direkler(di)
                     Dim dp = direk.SomeNokta.utm
