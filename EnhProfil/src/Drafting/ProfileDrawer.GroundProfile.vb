@@ -300,7 +300,7 @@ Namespace Drafting
                     ' Two decimals, formatted with the current culture. The text is drawn rotated
                     ' 90 degrees, left of the pole near half the template height.
                     direkadi = FormatNumber(Math.Round(sablonuzunlugu, 2), 2)
-                    DrawScaledLabel(direkadi, directasarrow.StartPt.X - 1, directasarrow.StartPt.Y + sablonuzunlugu / 2 - 2, 1.5, 90, 1, DirekNotasyonGosterimGrubu, kotcolor, kotProfilicizgitipi, kotstyle)
+                    DrawScaledLabel(direkadi, directasarrow.StartPt.X - 1, directasarrow.StartPt.Y + sablonuzunlugu * DikeyOlcek / 2 - 2, 1.5, 90, 1, DirekNotasyonGosterimGrubu, kotcolor, kotProfilicizgitipi, kotstyle)
 
                     'direk ucu işareti
                     Dim direknoktasi_gostergrubu = CallByName(CallByName(CallByName(AppSession.ActiveDoc1, TextResources.LayerOwnerMember, CallType.Get), TextResources.LayerTableMember, CallType.Get), TextResources.NamedItemMember, CallType.Get, TextResources.OlusturulanEnhDirekNoktasiGosterimGrubu)
