@@ -25,6 +25,7 @@ Partial Module ProfileDrawer
         ' horizontal centre of the sheet.
         Dim p As Double = 10
         _horizontalScale = -400
+        Try
         Call DrawRectangle(p, New Vector(0, 0, 0), New Vector(21, 29.7, 0), wl, New ObjLib.AciColor(256), cizgitip) 'Paftayı çiz A4 paftasının boyutları kullanıldı
 
         'Ana çerçeve çizildi
@@ -69,7 +70,7 @@ Partial Module ProfileDrawer
         'Firma Adresini yaz
         If profile.ProjeBilgi.firmaAdresi.Length < 40 Then
             ' Addresses shorter than 40 characters are drawn on one line.
-            Call DrawLabel(profile.ProjeBilgi.firmaAdresi, 164.77, 140, 1.5, 0, wl, aci4, cizgitip, tstil)
+            Call DrawLabel(profile.ProjeBilgi.firmaAdresi, 140, 163, 1.5, 0, wl, aci4, cizgitip, tstil)
         Else
             ' Longer addresses are cut into 41-character pieces placed 3 units apart going down.
             ' Mid is 1-based, hence w * 41 + 1. Example: a 90-character address gives
@@ -135,9 +136,11 @@ Partial Module ProfileDrawer
 
         'Proje yapım tarihi
         Call DrawScaledLabel(profile.ProjeBilgi.ProjeTarih, 182, 21, 2.5, 0, 1, wl, aci4, cizgitip, tstil)
-        ' Reset so that later DrawRectangle and DrawLine calls are not shifted. If any draw call
-        ' above throws, the offset stays at -400.
+        Finally
+        ' Reset so that later DrawRectangle and DrawLine calls are not shifted, even if a draw
+        ' call above throws.
         _horizontalScale = 0
+        End Try
     End Sub
 
     ''' <summary>
