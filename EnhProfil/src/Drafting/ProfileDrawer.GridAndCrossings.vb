@@ -35,10 +35,10 @@ Partial Module ProfileDrawer
         'profil çerçevesi
         Dim templatePointReal As New Vector(-114, -141, 0) 'enh profil 0 kot noktasının proje template i üzerindeki gerçek yerleşim noktası
         ' The Double result is rounded into an Integer. For example, a last X of 200.6 gives 200.6
-        ' + 15 + 114 = 329.6, which becomes 330.
-        Dim maxX As Integer = kotpts(kotpts.Count - 1).Gercek_Coord.X + 15 - templatePointReal.X
-        ' With _gridOriginY 0 this is 0 + 20 + 141 = 161.
-        Dim maxY As Integer = _gridOriginY + 20 - templatePointReal.Y
+        ' + 15 = 215.6, which becomes 216.
+        Dim maxX As Integer = kotpts(kotpts.Count - 1).Gercek_Coord.X + 15
+        ' With _gridOriginY 0 this is 0 + 20 = 20.
+        Dim maxY As Integer = _gridOriginY + 20
         'grid ekleme
         Dim strokesLayer As Layers
         ' All four passes start at the template point, so every 50-step line coincides with a 10-,
@@ -62,8 +62,8 @@ Partial Module ProfileDrawer
                     gridstroke = 50
                     strokesLayer = B4
             End Select
-            ' The last line is the last step not past maxX. For example, with maxX 330 and step 50
-            ' the grid stops at -114 + 400 = 286.
+            ' The last line is the last step not past maxX. For example, with maxX 216 and step 50
+            ' the grid stops at -114 + 300 = 186.
             For i As Double = templatePointReal.X To maxX Step gridstroke
                 Dim p1 As New Vector(i, templatePointReal.Y, 0)
                 Dim p11 As New Vector(i, maxY, 0)
@@ -95,10 +95,9 @@ Partial Module ProfileDrawer
                 Dim kot As Double = es.Kot
                 Dim jUstLimitKotu As Double = e.TabiiZeminKotuBaslangic
                 Dim lines(1) As Vector, linesnoformation(1) As Vector
-                ' These are declared without initializers inside the loop body, so VB keeps their
-                ' values between symbols. If no segment matches, the level from the previous
-                ' symbol (already raised by its h) is reused; for the first symbol it is 0.
-                Dim ustlimidikeykotu, ustlimidikeykotu2, intpointz As Double
+                ' The two levels are set to 0 for each symbol, so if no segment matches the
+                ' level is 0.
+                Dim ustlimidikeykotu As Double = 0, ustlimidikeykotu2 As Double = 0, intpointz As Double
                 Dim intPoint As Vector, parralelExtrakt As Boolean
                 ' This is a vertical cutter at the symbol's start distance, 20000 units tall,
                 ' intersected with each ground segment.
@@ -305,7 +304,7 @@ Partial Module ProfileDrawer
                     f = New PolylineVertex
                     CallByName(f, TextResources.VertexLocation, CallType.Let, New Vector(isaretlproleveri(isaretlproleveri.Count - 2).X, isaretlproleveri(isaretlproleveri.Count - 2).Y, 0))
                     vertices.Add(CType(f, PolylineVertex))
-                    For k As Integer = (isaretlproleveri.Count - 2) To 2 Step -2
+                    For k As Integer = (isaretlproleveri.Count - 4) To 0 Step -2
                         f = New PolylineVertex
                         CallByName(f, TextResources.VertexLocation, CallType.Let, New Vector(isaretlproleveri(k).X, isaretlproleveri(k).Y, 0))
                         vertices.Add(CType(f, PolylineVertex))
