@@ -153,7 +153,7 @@ Namespace Drafting
                         ' Aci is the angle between the back and forward directions, 180 for a
                         ' straight line. The label shows the deviation 180 - Aci. Example: a
                         ' right-angle turn gives Aci 90 and a label of 90.
-                        Aci = Math.Acos(v1.dot_product(v1, v2)) * 180 / Math.PI
+                        Aci = Math.Acos(Math.Max(-1.0, Math.Min(1.0, v1.dot_product(v1, v2)))) * 180 / Math.PI
                     End If
 
                     DrawLabel(ProjectText.TextResources.fs & Math.Round(Math.Abs(180 - Aci), 1) & ProjectText.TextResources.fT, yenitril.polygonlist(dk).BastanMesafe * yatay_olcek, yenitril.polygonlist(dk).Gercek_Coord.Y + 70, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
