@@ -165,7 +165,7 @@ Partial Public Class TipProje_34_5_3AWG_Mesnet_1devre_demir
                                     Aeb_yanaciklik_tablo = 3.1
                                 Case 3
                                     Aeb_yanaciklik_tablo = 2
-                                Case 4
+                                Case 4, 5
                                     Aeb_yanaciklik_tablo = 1.22
                             End Select
                         Case Else
