@@ -117,7 +117,7 @@ Public Class BaslikForm
         ''kurum
         If CallByName(AppSession.ActiveMainform1, TextResources.DR(), CallType.Get) Is Nothing = False Then
             If CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get) Is Nothing = False Then
-                If CallByName(CallByName(CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get), TextResources.DS(), CallType.Get), TextResources.Ds(), CallType.Get) Is Nothing = False Then
+                If CallByName(CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get), TextResources.DS(), CallType.Get) Is Nothing = False AndAlso CallByName(CallByName(CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get), TextResources.DS(), CallType.Get), TextResources.Ds(), CallType.Get) Is Nothing = False Then
                     'kurum bilgileri yazdir
                     Dim projeKurumbilgi = CallByName(CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get), TextResources.DS(), CallType.Get)
                     ' The project type is set before the region template. Its SelectedIndexChanged
@@ -428,7 +428,7 @@ Public Class BaslikForm
     End Sub
 
     Private Sub BrowseLogoButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseLogoButton.Click
-        Dim dialog As New OpenFileDialog()
+        Using dialog As New OpenFileDialog()
         dialog.Filter = TextResources.dU()
         If dialog.ShowDialog() = DialogResult.Cancel Then
             Return
@@ -445,6 +445,7 @@ Public Class BaslikForm
         Catch ex As Exception
             MsgBox(TextResources.du())
         End Try
+        End Using
     End Sub
 
     ''' <summary>
