@@ -115,9 +115,9 @@ Partial Public Class ENH_profil
 
             Next
 
-            ' The loop stops one before the last tower because each tower needs the next one for
-            ' its direction. As a result, the last tower gets no point or number.
-            For i = 0 To Direkler.Count - 2
+            ' Each tower takes its direction from the next one; the last takes it from the one
+            ' before, and a lone tower uses an angle of zero.
+            For i = 0 To Direkler.Count - 1
                 Dim direk = Direkler(i)
                 Dim p3 As Vector = direk.SomeNokta.utm
                 Gl.glPointSize(9)
@@ -126,12 +126,20 @@ Partial Public Class ENH_profil
                 Gl.glEnd()
                 la.textyaz(direk.DirekNo, p3.X + 2, p3.Y - 4, 3, 0)
 
-                Dim p4 As Vector = Direkler(i + 1).SomeNokta.utm
+                Dim q3 As Vector = p3
+                Dim p4 As Vector = p3
+                If i < Direkler.Count - 1 Then
+                    p4 = Direkler(i + 1).SomeNokta.utm
+                ElseIf i > 0 Then
+                    q3 = Direkler(i - 1).SomeNokta.utm
+                End If
                 ' Z is zeroed so the angle is measured in plan only.
                 p3.Z = 0
+                q3.Z = 0
                 p4.Z = 0
                 ' This angle rotates the strip width labels to match the route direction.
-                Dim geh = AppSession.GetAngle(New Vector(1, 0, 0), (p4 - p3).norm)
+                Dim geh As Double = 0
+                If Direkler.Count > 1 Then geh = AppSession.GetAngle(New Vector(1, 0, 0), (p4 - q3).norm)
                 If CallByName(CallByName(AppSession.ActiveMainform1, ProjectText.TextResources.dV(), CallType.Get), ProjectText.TextResources.gL(), CallType.Get) = True Then
                     Gl.glEnable(Gl.GL_LINE_STIPPLE)
                     Gl.glLineStipple(2, 43690)
