@@ -85,6 +85,7 @@ Partial Public Class ENH_profil
                     ' A vertical line spanning ±10000 drawing units at the start distance is
                     ' crossed with each profile segment, and the first accepted hit gives the
                     ' start elevation.
+                    k1tabanZ = EnYakinKot(secilikotlar, mimimum_m) + gecused
                     _realt1(0) = New Vector(mimimum_m * ds3, 10000, 0)
                     _realt1(1) = New Vector(mimimum_m * ds3, -10000, 0)
                     For k01 As Integer = 0 To secilikotlar.Count - 2
@@ -103,6 +104,7 @@ Partial Public Class ENH_profil
                         End If
                     Next
 
+                    k2tabanZ = EnYakinKot(secilikotlar, maximum_m) + gecused
                     _realt1(0) = New Vector(maximum_m * ds3, 10000, 0)
                     _realt1(1) = New Vector(maximum_m * ds3, -10000, 0)
                     For k02 As Integer = 0 To secilikotlar.Count - 2
@@ -441,6 +443,18 @@ Partial Public Class ENH_profil
             If Not AppSession.ColorDrawing Then Gl.glColor3f(0.5, 0.5, 0.5)
         End If
     End Sub
+
+    Private Function EnYakinKot(kotlar As KotPtStructure(), mesafe As Double) As Double
+        Dim z As Double = TabiiZeminKotuBaslangic
+        Dim enKucuk As Double = Double.MaxValue
+        For Each k As KotPtStructure In kotlar
+            If Abs(k.BastanMesafe - mesafe) < enKucuk Then
+                enKucuk = Abs(k.BastanMesafe - mesafe)
+                z = k.z
+            End If
+        Next
+        Return z
+    End Function
 
 #End Region
 
