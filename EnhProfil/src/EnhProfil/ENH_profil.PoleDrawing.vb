@@ -12,9 +12,6 @@ Partial Public Class ENH_profil
         ' and Direkler(esasDirekNo) is the next one, so the last pole needs onlinedirek.
         If esasDirekNo = Nothing Then Exit Sub
         Dim sablonnoktaekleme As Boolean = False
-        ' Template points are recorded only while the list is empty, so repeated redraws do not
-        ' append duplicates.
-        If Direkk.ENHsablonDetayNokta.Count = 0 Then sablonnoktaekleme = True
         Dim yukseklikhesapla = CallByName(CallByName(AppSession.ActiveMainform1, ProjectText.TextResources.DR(), CallType.Get), ProjectText.TextResources.dj(), CallType.Get)
         Dim xhesapla = CallByName(CallByName(AppSession.ActiveMainform1, ProjectText.TextResources.DR(), CallType.Get), ProjectText.TextResources.dJ(), CallType.Get)
         Dim direk1 As Direk = Me.Direkler(esasDirekNo - 1)
@@ -38,6 +35,9 @@ Partial Public Class ENH_profil
         Else
             direk2 = onlinedirek
         End If
+        ' Template points are recorded only while the list is empty, so repeated redraws do not
+        ' append duplicates.
+        If direk2.ENHsablonDetayNokta.Count = 0 Then sablonnoktaekleme = True
 
         direkfark1 = direk2.SablonBoyu
 
