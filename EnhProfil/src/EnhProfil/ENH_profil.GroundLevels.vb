@@ -225,6 +225,7 @@ Partial Public Class ENH_profil
             y = KotPtler(i).Gercek_Coord.Y + (tmppozz) * Rf
 
 
+            Gl.glVertex3f(x, y, 0)
             If i < KotPtler.Count - 1 Then
                 ' An extra vertex at the same x makes a vertical jump in the strip at this point,
                 ' down to the bare offset when the next point has no value.
@@ -238,7 +239,6 @@ Partial Public Class ENH_profil
                     Gl.glVertex3f(x, KotPtler(i).Gercek_Coord.Y + (dummypoz) * Rf, 0)
                 End If
             End If
-            Gl.glVertex3f(x, y, 0)
         Next
         Gl.glEnd()
         Gl.glDisable(Gl.GL_LINE_STIPPLE)
