@@ -32,7 +32,7 @@ Partial Public Class ENH_profil
 
 
             Dim T As Double = 0
-            T = KotPtler(1).BastanMesafe
+            If KotPtler.Count > 1 Then T = KotPtler(1).BastanMesafe
             T = 0
 
             Dim A_YazarKen_Deger As String = AppSession.BAKMAYIN
@@ -198,7 +198,8 @@ Partial Public Class ENH_profil
                             ' so this is the angle between the spans. A straight run gives 180 and
                             ' a right-angle turn gives 90; the text prints 180 minus it, so 0 and
                             ' 90.
-                            AciDegeri = Math.Acos(V1.dot_product(V1, V2)) * 180 / Math.PI
+                            Dim Carpim As Double = Math.Max(-1.0#, Math.Min(1.0#, V1.dot_product(V1, V2)))
+                            If Not Double.IsNaN(Carpim) Then AciDegeri = Math.Acos(Carpim) * 180 / Math.PI
 
                         End If
 
