@@ -39,7 +39,7 @@ Partial Public Class ENH_profil
                 ' Deflection at this pole: the angle between the incoming and outgoing planar
                 ' directions, in radians from 0 to π. It stays 0 at the first pole and whenever
                 ' either pole has GevsekBag or YeraltiGecisi set.
-                If i > 0 Then BearingsAngle_Next = Math.Acos(aPt_pre.dot_product(aPt_pre.norm, aPt_next.norm))
+                If i > 0 Then BearingsAngle_Next = Math.Acos(Math.Max(-1.0, Math.Min(1.0, aPt_pre.dot_product(aPt_pre.norm, aPt_next.norm))))
                 If curdirek.GevsekBag = True Then BearingsAngle_Next = 0
                 If curdirek.YeraltiGecisi = True Then BearingsAngle_Next = 0
                 If nextdirek.GevsekBag = True Then BearingsAngle_Next = 0
@@ -295,13 +295,15 @@ Partial Public Class ENH_profil
                     Direkler(i - 1).regen()
                 End If
                 If i < Direkler.Count - 1 Then
+                    Dim nextWasComputed As Boolean = Direkler(i + 1).HesaplamaYapildi
                     Direkler(i + 1).HesaplamaYapildi = False
                     Direkler(i + 1).ENHsablonDetayNokta.Clear()
                     DirekCiz(Direkler(i + 1), Nothing) 'sonra direk şablon bulunabilir
                     Direkler(i + 1).regen()
-                    ' The next pole was just redrawn, so it is skipped. Its HesaplamaYapildi stays
-                    ' False, so the snapping loop below still visits it.
-                    i += 1
+                    ' The next pole was just redrawn, so it is skipped unless it was itself not yet
+                    ' computed. Its HesaplamaYapildi stays False, so the snapping loop below still
+                    ' visits it.
+                    If nextWasComputed Then i += 1
                 End If
             End If
         Next
@@ -501,7 +503,7 @@ Partial Public Class ENH_profil
         Direkler.Clear()
         ' The loop runs Count+1 times; the extra pass finds no unused pole and adds nothing.
         For ii = 0 To direklist.Count
-            Dim min As Long = 10000000000
+            Dim min As Double = 10000000000
             Dim direk As Direk = Nothing
             For Each d As Direk In direklist
                 ' kullanildi = 1 marks poles already placed, so each pole is added exactly once.
