@@ -159,6 +159,9 @@ Partial Public Class ENH_profil
                                     End If
 
                                 End If
+                                region1.Dispose()
+                                gp2.Dispose()
+                                gp.Dispose()
 
 
                             End If
