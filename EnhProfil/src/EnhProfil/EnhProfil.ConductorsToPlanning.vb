@@ -173,6 +173,7 @@ Partial Public Class EnhProfil
                 ' This is reset on every call so a previous pole's loose-bond setting does not
                 ' carry over.
                 ActiveMainform1.CheckGevsekBag_set = False
+                iletken_history.CheckGevsekBag = False
 
                 If direk1.GevsekBag = True Then
                     iletken_history.CheckGevsekBag = True
