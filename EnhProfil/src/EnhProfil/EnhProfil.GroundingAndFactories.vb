@@ -321,7 +321,7 @@ Partial Public Class EnhProfil
                                             If Abs(mesafeBas + mesafeSon - araMesafe) > 0.01 Then
                                                 Dim direkteVar As Boolean = False
                                                 For k As Integer = 0 To direkler.Count - 1
-                                                    If direkler(k).SomeNokta.Kotmapid = nokta1.NoktaEnt.ID Then
+                                                    If direkler(k).SomeNokta.Kotmapid = araNokta.NoktaEnt.ID Then
                                                         direkteVar = True
                                                         Exit For
                                                     End If
