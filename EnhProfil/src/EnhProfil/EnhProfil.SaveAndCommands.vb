@@ -41,8 +41,13 @@ Partial Public Class EnhProfil
 
         profiltemelvect = CallByName(CallByName(CallByName(AppSession.ActiveDoc1, TextResources.Fu, CallType.Get), TextResources.Li, CallType.Get), TextResources.LJ, CallType.Get)
 
+        ' parametreler is late-bound, so each property below is converted to a string at run time.
+        ' Numbers use current-culture formatting.
+        Dim parametreler = CallByName(AppSession.ActiveDoc1.nok, TextResources.DS, CallType.Get)
+
         'XmlDoc oluştur ve içine row ekle
         xlWrite = New XmlTextWriter(path1, System.Text.Encoding.UTF8)
+        Try
         ' True writes standalone="yes" in the XML declaration.
         xlWrite.WriteStartDocument(True)
         xlWrite.Formatting = Formatting.Indented
@@ -53,9 +58,6 @@ Partial Public Class EnhProfil
         xlWrite.WriteStartElement(TextResources.Lj)
 
         xlWrite.WriteStartElement(TextResources.LK)
-        ' parametreler is late-bound, so each property below is converted to a string at run time.
-        ' Numbers use current-culture formatting.
-        Dim parametreler = CallByName(AppSession.ActiveDoc1.nok, TextResources.DS, CallType.Get)
         xlWrite.WriteStartElement(TextResources.Lk)
         xlWrite.WriteString(TextResources.GC)
         xlWrite.WriteEndElement()
@@ -330,8 +332,10 @@ Partial Public Class EnhProfil
         End If
 
         xlWrite.WriteEndElement()
-        ' Close flushes the indented output and releases the file handle on path1.
-        xlWrite.Close()
+        Finally
+            ' Close flushes the indented output and releases the file handle on path1.
+            xlWrite.Close()
+        End Try
 
     End Sub
 
