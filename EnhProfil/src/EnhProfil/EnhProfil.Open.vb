@@ -22,16 +22,16 @@ Partial Public Class EnhProfil
 
         Komutlariaktiveet()
 
-        ' The route list is cleared before the file is opened. An import that stops at the missing
-        ' project ID check therefore still leaves no routes.
-        AppSession.ActiveDoc1.MapGuzergahlari.Clear()
-
         Dim doc1 As XmlDocument = New XmlDocument
         Dim nodeList As XmlNodeList
         Dim i As Integer
 
         Dim gelenfileInfo As System.IO.FileStream = New FileStream(path1, FileMode.Open, FileAccess.Read)
-        doc1.Load(gelenfileInfo)
+        Try
+            doc1.Load(gelenfileInfo)
+        Finally
+            gelenfileInfo.Dispose()
+        End Try
 
         Dim srid As Integer = 0
         Dim projeID As Integer = 0
@@ -151,8 +151,7 @@ Partial Public Class EnhProfil
             Next w1
         Next i
 
-        ' Exiting here leaves the previous project info, SRID and points in place. Only the route
-        ' list has been cleared by this point.
+        ' Exiting here leaves the previous project info, SRID, points and routes in place.
         If projeID = 0 Then
             MsgBox("Proje No bulunamadı.")
             doc1 = Nothing
@@ -160,6 +159,9 @@ Partial Public Class EnhProfil
             nodeList = Nothing
             Exit Sub
         End If
+
+        ' The route list is cleared only once the project ID check has passed.
+        AppSession.ActiveDoc1.MapGuzergahlari.Clear()
 
         ' This still shows the document's previous project info, because the new ProjeBilgiileri
         ' is assigned only at the end of this sub.
@@ -170,7 +172,7 @@ Partial Public Class EnhProfil
         AppSession.ActiveDoc1.SRID = srid
 
         If srid <> 0 Then
-            Select Case "KS-2"
+            Select Case srid
                 Case 0
                     AppSession.ActiveDoc1.defaultCRSShow = "KS-0"
                 Case 1
@@ -329,11 +331,11 @@ Partial Public Class EnhProfil
             Dim dizi1 As String = nodeList(i).ChildNodes(0).InnerText
             If dizi1.Contains("ExpDep") Then
                 Dim s() As String = dizi1.Split("|")
-                ' Every non-empty piece between the "|" separators goes through CInt, which throws
-                ' on text that is not numeric.
+                ' Every non-empty piece between the "|" separators that does not hold the marker
+                ' text goes through CInt, which throws on text that is not numeric.
                 For j2 = 0 To s.Count - 1
 
-                    If s(j2) <> "" Then
+                    If s(j2) <> "" AndAlso Not s(j2).Contains("ExpDep") Then
                         mapguzergah.myPtIDs.Add(CInt(s(j2)))
                     End If
                 Next
@@ -588,13 +590,13 @@ Partial Public Class EnhProfil
                                     If hedefEpsg = 4326 Then
                                         Dim mm = {x, y}, alt1 As Double() = {z}
                                         Dim pt2 = coord_ozel.ConvertCoord(kaynakEpsg, hedefEpsg, mm, alt1)
-                                        ptout = New Vector(pt2(0), pt2(1), alt)
+                                        ptout = New Vector(pt2(0), pt2(1), z)
 
                                         Dim obj = New Vector(CDbl(ptout.nDD_MapX), CDbl(ptout.nDD_MapY), 0) * 100000000.0
                                         ptout = obj - CType(mapOrijin, Vector)
                                         ptout.X *= ozelolcekx
                                         ptout.Y *= ozelolcekv
-                                        ptout.yukseklik = alt
+                                        ptout.yukseklik = z
                                     End If
                                     myptler.Add(CType(ptout, Vector))
                                 End If
