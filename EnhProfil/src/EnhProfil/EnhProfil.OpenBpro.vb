@@ -86,7 +86,7 @@ Namespace EnhProfil
                     Dim str2 As String = Lines.Item(k2)
 
 
-                    If str2 = TextResources.RATIO_ Then
+                    If str2.Contains(TextResources.RATIO_) AndAlso Not str2.Contains(TextResources.RATIO_H) Then
 
                         Dim rv1 As String = str2.Split("="c)(1).Trim
 
@@ -97,7 +97,7 @@ Namespace EnhProfil
 
                     End If
 
-                    If str2 = TextResources.RATIO_H Then
+                    If str2.Contains(TextResources.RATIO_H) Then
                         Dim rv1 As String = str2.Split("="c)(1).Trim
                         AppSession.ActiveMainform1.ProfilView.Hpoint = 1 / CDbl(rv1) * 1000
 
@@ -758,7 +758,7 @@ Namespace EnhProfil
             End If
 
             ' Runs whether or not the file was read.
-            If AppSession.ActiveDoc1.Guzergahlar.Count > 0 Then
+            If AppSession.ActiveDoc1.Guzergahlar.Count > 0 AndAlso AppSession.ActiveDoc1.ActiveGuzergah IsNot Nothing Then
 
                 Dim lastguzergah As MapGuzergah = AppSession.ActiveDoc1.Guzergahlar(0)
 
