@@ -119,7 +119,7 @@ Namespace EnhProfil
                                                 If enhTipProjeCollection.Contains(key) Then
                                                     myDirek.TipProje = enhTipProjeCollection(key)
                                                 Else
-                                                    MsgBox(direktasyonsuz.ToString & TextResources.lt)
+                                                    MsgBox(key & TextResources.lt)
                                                 End If
                                                 Dim BolgeNo As Integer = myIns.Attributes(TextResources.mL).DefaultValue
                                                 Dim ozelsablon As String = myIns.Attributes(TextResources.ml).DefaultValue
@@ -153,6 +153,7 @@ Namespace EnhProfil
                                                             Exit For
                                                         End If
                                                     Next
+                                                    If myDirek.SablonEgrisi IsNot Nothing Then
                                                     With myDirek.SablonEgrisi
                                                         .ozelSablon = son(0)
                                                         .ozel_sicaklik = son(1)
@@ -161,6 +162,7 @@ Namespace EnhProfil
                                                         .bolgeno = son(4)
                                                         .a_ort = son(5)
                                                     End With
+                                                    End If
                                                 End If
                                                 ' The message names the pole taken from the block so
                                                 ' the user can find the pole that has no template.
