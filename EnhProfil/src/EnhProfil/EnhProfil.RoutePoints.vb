@@ -85,11 +85,14 @@ Namespace EnhProfil
                                 Dim YatayOran = ((x_coord_direkx / (YatayOlcek)) - oncekiMesafe) / (sonrakiMesafe - oncekiMesafe)
 
                                 Dim kenar = ikinciNokta - ilkNokta
+                                kenar.Z = 0
                                 Dim normalisKenar = kenar.norm()
                                 ' The point is moved from ilkNokta along normalisKenar by
                                 ' YatayOran * aralik. In the example that is 0.5 * 50 = 25, the
                                 ' pole's distance past the previous point.
                                 paftayeri = ilkNokta + normalisKenar * YatayOran * aralik
+                                ' The elevation is interpolated between the two points by the same fraction.
+                                paftayeri.Z = ilkNokta.Z + (ikinciNokta.Z - ilkNokta.Z) * YatayOran
                                 Exit For
                             End If
 
@@ -136,7 +139,7 @@ Namespace EnhProfil
                                     ' The pole's StartPt.Y is passed as the elevation and is
                                     ' divided by DikeyOlcek there.
                                     GuzergahPtEkle_nokta(secilipolyline, kotpntEnt,
-                                                         CallByName(AppSession.ActiveDoc1, TextResources.PolesMember(), CallType.Get), CType(seciliDirek, Line).StartPt.Y)
+                                                         enhObj, CType(seciliDirek, Line).StartPt.Y)
 
                                     CallByName(CallByName(AppSession.ActiveDoc1, TextResources.RoutesMember(), CallType.Get), TextResources.FillRoutesMember(), CallType.Method)
                                     CallByName(CallByName(AppSession.ActiveDoc1, TextResources.RoutesMember(), CallType.Get), TextResources.AddMember(), CallType.Method, secilipolyline)
@@ -234,15 +237,15 @@ Namespace EnhProfil
                                         ProfileDrawer.RefreshProfile(CallByName(AppSession.ActiveDoc1, TextResources.PolesMember(), CallType.Get))
                                     End If
 
+                                    eklendi = True
                                 End If
                             End If
 
                         End If
 
-                        ' This is set even when no point could be placed, so the outer loop makes
-                        ' another pass.
-                        eklendi = True
-                        Exit For
+                        ' A placed point ends this pass, so the outer loop makes another pass;
+                        ' otherwise the scan goes on to later poles.
+                        If eklendi Then Exit For
                     End If
 
                 Next
