@@ -101,9 +101,9 @@ Partial Public Class EnhTab
         ToolStripComboSablon.Items.Clear()
         Drafting.ProfileDrawer.ApplyCommand(ToolStripComboTipProje.Text, ToolStripComboSablon)
         For Each it As String In ToolStripComboSablon.Items
-            ' Contains is a substring test: 4 followed by the separator also matches 14 followed
-            ' by the separator.
-            If it.Contains(currenttip & EnhSablon.sJ()) AndAlso ActiveMainform1.xproje.ayarlar.lH > 0 Then
+            ' Matches only where the number is not preceded by a digit, so 4 followed by the
+            ' separator does not match 14 followed by the separator.
+            If TipEslesir(it, currenttip & EnhSablon.sJ()) AndAlso ActiveMainform1.xproje.ayarlar.lH > 0 Then
                 ActiveDoc1.kk = ActiveMainform1.xproje.ayarlar.Fy(it)
                 Exit For
             End If
@@ -116,14 +116,14 @@ Partial Public Class EnhTab
         If ToolStripComboSablon.Items.Count > 0 Then
             If _currentIndex < ToolStripComboSablon.Items.Count Then
                 For i = 0 To ToolStripComboSablon.Items.Count - 1
-                    If ToolStripComboSablon.Items(i).Contains(CStr(dbh) & EnhSablon.sJ()) Then
+                    If TipEslesir(ToolStripComboSablon.Items(i), CStr(dbh) & EnhSablon.sJ()) Then
                         ToolStripComboSablon.SelectedIndex = i
                         Exit For
                     End If
                 Next
             Else
                 For i = 0 To ToolStripComboSablon.Items.Count - 1
-                    If ToolStripComboSablon.Items(i).Contains(CStr(dbh) & EnhSablon.sJ()) Then
+                    If TipEslesir(ToolStripComboSablon.Items(i), CStr(dbh) & EnhSablon.sJ()) Then
                         ToolStripComboSablon.SelectedIndex = i
                         Exit For
                     End If
@@ -179,6 +179,15 @@ Partial Public Class EnhTab
         ActiveDoc1.dJ()
 
     End Sub
+
+    Private Shared Function TipEslesir(it As String, anahtar As String) As Boolean
+        Dim p As Integer = it.IndexOf(anahtar, StringComparison.Ordinal)
+        While p >= 0
+            If p = 0 OrElse Not Char.IsDigit(it(p - 1)) Then Return True
+            p = it.IndexOf(anahtar, p + 1, StringComparison.Ordinal)
+        End While
+        Return False
+    End Function
 
 End Class
 
