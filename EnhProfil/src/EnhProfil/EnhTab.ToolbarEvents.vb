@@ -11,7 +11,7 @@ Partial Public Class EnhTab
 #Region "EnhTabs"
     Private Sub ApplyTemplateAndRefresh(v As Object, w As EventArgs) Handles ToolStripComboSablon.SelectedIndexChanged
         ' Any exception, including SelectedIndex = 0 on an empty function list, ends the handler
-        ' silently.
+        ' and its message is shown.
         Try
             ActiveDoc1.ld = ActiveMainform1.gh.jo.Fy(ToolStripComboSablon.SelectedItem)
 
@@ -23,9 +23,8 @@ Partial Public Class EnhTab
             Dim MyProjeBilgi As ProjeBilgiTip = ActiveDoc1.Dr.DS
 
             ActiveDoc1.Dr.DS = MyProjeBilgi
-            If Not ActiveMainform1.DR.dm Is Nothing Then
-                TipProjeRegen()
-            End If
+            If ActiveMainform1.DR.dm Is Nothing Then Exit Sub
+            TipProjeRegen()
 
             Dim myGorev As List(Of String) = ActiveMainform1.DR.dm.iJ
 
@@ -54,7 +53,7 @@ Partial Public Class EnhTab
             ToolStripFonksiyon.SelectedIndex = 0
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -185,6 +184,7 @@ Partial Public Class EnhTab
 
         Dim Newform As New BaslikForm
         Newform.ShowDialog()
+        Newform.Dispose()
         Dim MyProjeBilgi As ProjeBilgiTip = ActiveDoc1.Dr.DS
         EnhProfil.ENHTabForm.ToolStripComboTipProje.Text = MyProjeBilgi.TipProjeAdi
         For Each item In EnhProfil.ENHTabForm.ToolStripComboSablon.Items
