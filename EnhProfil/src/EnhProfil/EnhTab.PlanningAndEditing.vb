@@ -42,9 +42,10 @@ Partial Public Class EnhTab
             For i As Integer = 0 To direk_listesi.Count - 1
                 ToolStripDirekBoy.Items.Add(direk_listesi(i))
             Next
-            ToolStripDirekBoy.Text = "DirekBoyu"
-            If ToolStripDirekBoy.Items.Contains("DirekBoyu") Then
-                ToolStripDirekBoy.Text = "DirekBoyu"
+            Dim profil_boyu As String = CStr(ObjLib.AppSession.ActiveDoc1.activeProfil.DirekBoyu)
+            ToolStripDirekBoy.Text = profil_boyu
+            If ToolStripDirekBoy.Items.Contains(profil_boyu) Then
+                ToolStripDirekBoy.Text = profil_boyu
             Else
                 ' Throws when the library returns no lengths. The Catch below then shows the
                 ' message and leaves the length box empty.
