@@ -15,6 +15,7 @@ Partial Public Class EnhTab
     ''' </summary>
     Public Sub excel_direk_tevzi_listesi_yeni()
         Dim oExcel As Object = CreateObject(TextResources.dz, TextResources.dK)
+        Try
         ' The (1) index takes the first item; the automation collections used here count from 1.
         Dim oWS As Object = CallByName(CallByName(CallByName(oExcel, TextResources.EA, CallType.Get), TextResources.Ea, CallType.Get), TextResources.EB, CallType.Get)(1)
         Dim proje1 As ENH_profil = CallByName(AppSession.ActiveDoc1, TextResources.Dr, CallType.Get)
@@ -995,6 +996,11 @@ Partial Public Class EnhTab
         ' Clearing these drops only the .NET references held in this method.
         oWS = Nothing
         oExcel = Nothing
+        Catch
+            CallByName(oExcel, TextResources.Ew, CallType.Let, True)
+            CallByName(oExcel, TextResources.EX, CallType.Let, True)
+            Throw
+        End Try
 
     End Sub
 
