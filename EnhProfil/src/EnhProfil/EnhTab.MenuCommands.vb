@@ -12,7 +12,7 @@ Partial Public Class EnhTab
             list.iletken_hesapla_yeniden(ENH)
             list.Drawalt_explode(350, -262, ENH)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -21,7 +21,7 @@ Partial Public Class EnhTab
             Dim ENH As ENH_profil = AppSession.ActiveDoc1.Dr
             Drafting.ProfileDrawer.BuildDirectionRows(ENH)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -30,7 +30,7 @@ Partial Public Class EnhTab
             Dim ENH As ENH_profil = AppSession.ActiveDoc1.Dr
             Drafting.ProfileDrawer.BuildPoleRows(ENH)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
