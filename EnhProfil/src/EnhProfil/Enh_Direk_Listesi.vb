@@ -772,11 +772,11 @@ Public Class Enh_Direk_Listesi
     End Sub
 
     ''' <summary>
-    ''' Drag preview: redraws under a temporary x translation without changing the stored position.
+    ''' Drag preview: redraws under a temporary x and y translation without changing the stored position.
     ''' </summary>
     Public Overrides Sub Move(ByVal dx As Double, ByVal dy As Double, ByVal dz As Double)
         glPushMatrix()
-        glTranslatef(dx, 0, 0)
+        glTranslatef(dx, dy, 0)
         Draw()
         glPopMatrix()
     End Sub
