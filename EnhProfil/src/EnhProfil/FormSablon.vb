@@ -135,9 +135,13 @@ Public Class FormSablon
                 Case TextResources.Hn()
             End Select
 
-            ' Unlike the TextChanged handlers, this conversion has no Try around it.
-            MyEnhsablon.a_ort = TextAort.Text.Replace(TextResources.dW(), TextResources.fS())
-            MyEnhsablon.ozel_sicaklik = TextSicaklik.Text.Replace(TextResources.dW(), TextResources.fS())
+            ' Text that does not convert leaves the form open without rendering.
+            Try
+                MyEnhsablon.a_ort = TextAort.Text.Replace(TextResources.dW(), TextResources.fS())
+                MyEnhsablon.ozel_sicaklik = TextSicaklik.Text.Replace(TextResources.dW(), TextResources.fS())
+            Catch ex As Exception
+                Exit Sub
+            End Try
             MyEnhsablon.regen()
         End If
 
