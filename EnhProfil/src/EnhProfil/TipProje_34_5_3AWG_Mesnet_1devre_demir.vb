@@ -11,7 +11,7 @@ Partial Public Class TipProje_34_5_3AWG_Mesnet_1devre_demir
         If Direk1.Direktasiyicitip = direktasimatip.enhTerminal Then Return TextResources.dK
 
         ' A type outside the cases below, or a soil kind other than the three, leaves tablo
-        ' Nothing, which UBound does not accept.
+        ' Nothing, and dK is returned.
         Dim tablo As Double(,) = Nothing
 
         Select Case Direk1.Direktasiyicitip
@@ -62,6 +62,8 @@ Partial Public Class TipProje_34_5_3AWG_Mesnet_1devre_demir
 
 
         End Select
+
+        If tablo Is Nothing Then Return TextResources.dK
 
         For i = 0 To UBound(tablo, 1)
             Dim boy As Integer = tablo(i, 0)
