@@ -211,8 +211,8 @@ Partial Public Class FontImport
             Loop
 
             ' Only the font name, size, width factor and oblique angle come from the controls. A
-            ' value that does not parse throws, and the empty Catch drops the new style without a
-            ' message.
+            ' value that does not parse throws, and the Catch drops the new style and shows the
+            ' error message.
             Dim newTextStyle As New TextStylesInfo
             newTextStyle.FontName = ComboFontName.Text
             newTextStyle.FontSize = CSng(Double.Parse(TextBoxFontsize.Text))
@@ -247,6 +247,7 @@ Partial Public Class FontImport
 
             newTextStyle = Nothing
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -285,13 +286,13 @@ Partial Public Class FontImport
                 Dim en As Entity = CType(gc.Target, Entity)
                 If en.Type = EntityType.Text Then
                     Dim tx As TextObj = CType(en, TextObj)
-                    tx.TextStyle = FontBuilder.ActiveDocument.TextStyles(tx.TextStyle.Name)
+                    If Me.textStyles.ContainsKey(tx.TextStyle.Name) Then tx.TextStyle = Me.textStyles(tx.TextStyle.Name)
                     en.regen()
                     en.BBoxupdate()
                 End If
                 If en.Type = EntityType.MText Then
                     Dim mt As Mtext = CType(en, Mtext)
-                    mt.TextStyle = FontBuilder.ActiveDocument.TextStyles(mt.TextStyle.Name)
+                    If Me.textStyles.ContainsKey(mt.TextStyle.Name) Then mt.TextStyle = Me.textStyles(mt.TextStyle.Name)
                     en.regen()
                     en.BBoxupdate()
                 End If
@@ -340,6 +341,7 @@ Partial Public Class FontImport
             Dim selectedFam As Font = New Font(ComboFontName.Text, 1, pn, GraphicsUnit.Millimeter)
 
             Dim fam As Font = New Font(ComboFontName.Text, 1, pn, GraphicsUnit.Millimeter)
+            If FontBuilder.GlyphPath IsNot Nothing Then FontBuilder.GlyphPath.Dispose()
             FontBuilder.GlyphPath = Nothing
 
             FontBuilder.GlyphPath = New GraphicsPath()
@@ -347,6 +349,8 @@ Partial Public Class FontImport
             ' The string is added at em size 30. With the designer height of 79, the y origin is
             ' CInt(79 / 2 - 20), which equals CInt(19.5), which equals 20.
             FontBuilder.GlyphPath.AddString("ÖAaZz©ÇçÖö∂÷@#%^&()_-+=:;!>*", selectedFam.FontFamily, CInt(pn), 30, New Point(TextRenderer.MeasureText("ÖAaZz©ÇçÖö∂÷@#%^&()_-+=:;!>*", fam).Width, CInt(PicturePreview.Height / 2 - 20)), StringFormat.GenericTypographic)
+            selectedFam.Dispose()
+            fam.Dispose()
 
             e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
             e.Graphics.Clear(Color.White)
@@ -638,9 +642,8 @@ Partial Public Class FontImport
             If Not e.Label Is Nothing Then
                 FontBeforeEdit = e.Label
             End If
-            SelectedStyleBeforeCangeText.Name = FontBeforeEdit
-
             If FontBeforeEdit IsNot Nothing AndAlso SelectedStyleNameBeforCangeText IsNot Nothing AndAlso FontBeforeEdit <> SelectedStyleNameBeforCangeText AndAlso textStyles.ContainsKey(SelectedStyleNameBeforCangeText) AndAlso Not textStyles.ContainsKey(FontBeforeEdit) Then
+                SelectedStyleBeforeCangeText.Name = FontBeforeEdit
                 textStyles.Remove(SelectedStyleNameBeforCangeText)
                 textStyles.Add(FontBeforeEdit, SelectedStyleBeforeCangeText)
                 SelectedStyleNameBeforCangeText = FontBeforeEdit
