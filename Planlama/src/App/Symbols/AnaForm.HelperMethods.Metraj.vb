@@ -275,10 +275,8 @@ Partial Module EntityExporter
 
                                         Dim desc() As String = strtoplam(i).Split(";")
 
-                                        ' Fields 1 to 4 are read, so a row needs five fields. A
-                                        ' row with exactly four passes this test, throws on
-                                        ' desc(4), and the remaining rows of this entity are
-                                        ' skipped through the Catch.
+                                        ' Fields 1 to 3 are read; a four-field row has no field 4
+                                        ' and keeps the block's own HesaplaTipii.
                                         If desc.Count > 3 Then
 
                                             ' This is an Integer, so a fractional count is rounded
@@ -289,7 +287,7 @@ Partial Module EntityExporter
                                             Dim TopMiktar As Integer = desc(3)
                                             Dim TopSiyirmaA As String = desc(1)
                                             Dim TopSiyirmaG As String = desc(2)
-                                            Dim HesaplaTipiiTop As HesaplaTipi = CInt(desc(4))
+                                            Dim HesaplaTipiiTop As HesaplaTipi = If(desc.Count > 4, CInt(desc(4)), HesaplaTipii)
                                             ' When the selected book's DD equals Ck, codes without
                                             ' lo are translated from their bhc form to the first
                                             ' part of the matching bhD. For any other book the
@@ -675,14 +673,14 @@ Partial Module EntityExporter
 
                                 ' Accessory rows are read for every 761 block that has Hd, after
                                 ' its main item, whatever its block name.
+                                Dim BlokHesaplaTipii As HesaplaTipi = HesaplaTipii
                                 Dim strtoplam() As String = CallByName(ent.Attributes.Item(Localization.UiStrings.jn).DefaultValue, Localization.UiStrings.Gj, CallType.Get, Localization.UiStrings.GK)
                                 For i As Integer = 0 To strtoplam.Count - 2
 
                                     Dim desc() As String = strtoplam(i).Split(";")
 
-                                    ' Fields 1 to 4 are read, so a row needs five fields. A
-                                    ' four-field row passes this test, throws on desc(4), and ends
-                                    ' the remaining rows of this block through the Catch.
+                                    ' Fields 1 to 3 are read; a four-field row has no field 4
+                                    ' and keeps the block's own HesaplaTipii.
                                     If desc.Count > 3 Then
 
                                         Dim TopMiktar As Double = desc(3)
@@ -692,7 +690,7 @@ Partial Module EntityExporter
                                         ' The main block item was already added with the earlier
                                         ' value. Moving this loop ahead of the Select above would
                                         ' make the main item use the last row's value.
-                                        HesaplaTipii = CInt(desc(4))
+                                        HesaplaTipii = If(desc.Count > 4, CInt(desc(4)), BlokHesaplaTipii)
                                         Dim TopSiyirmaA As String = desc(1)
                                         Dim TopSiyirmaG As String = desc(2)
                                         If CallByName(classplanlama.SecilenBirimFiyatKitabi, Localization.UiStrings.DD, CallType.Get) = Localization.UiStrings.Ck Then
