@@ -62,7 +62,7 @@ Module CableTools
         Dim importedLayer As Object
 
         If UseActiveDoc Then
-            importedLayer = CallByName(CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.DocumentMember(), CallType.Get), Localization.UiStrings.LayerTableMember(), CallType.Get).LayerGet(fileName)
+            importedLayer = CallByName(CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.DocumentMember(), CallType.Get), Localization.UiStrings.LayerTableMember(), CallType.Get).LayerGet(System.IO.Path.GetFileNameWithoutExtension(fileName))
 
             ' Each stored pointer is turned back into a GCHandle and freed. A bad pointer throws
             ' and is skipped, so the remaining handles are still freed.
@@ -308,10 +308,10 @@ Module CableTools
                                 End If
                             End If
                         End If
-                        settingIndex += 1
                     Catch ex As Exception
 
                     End Try
+                    settingIndex += 1
                 Next
             End If
 
@@ -330,6 +330,7 @@ Module CableTools
     Public Function FindLayerByName(ByVal layeradi As String) As ObjLib.Layers
 
 
+        If ObjLib.DocumentHost.ActiveDoc1 Is Nothing Then Return Nothing
         ' The name is rewritten only when this option is 0 and some contour layer in the sheet
         ' list holds entities.
         If CallByName(ObjLib.DocumentHost.ActiveMainform1, Localization.UiStrings.MainOptionsMember(), CallType.Get).incekeski = 0 Then
@@ -396,6 +397,8 @@ Module CableTools
         AddHandler cellPicture.MouseUp, AddressOf OnPictureMouseUp
         AddHandler cellPicture.Paint, AddressOf OnPicturePaint
         pickerForm.ShowDialog()
+        pickerForm.Controls.Remove(cellPicture)
+        pickerForm.Dispose()
         ' HitTestCell reads pickerForm's size, so it must only run while the dialog is open.
         pickerForm = Nothing
 
@@ -469,9 +472,12 @@ Module CableTools
     Private Sub OnPicturePaint(ByVal sender As Object, ByVal e As PaintEventArgs)
         ' Alpha 70 keeps the image readable under the highlight. highlightRect is empty until the
         ' first hit, so nothing shows at first.
-        Dim fillBrush As SolidBrush = New SolidBrush(Color.FromArgb(70, 255, 255, 0))
-        e.Graphics.FillRectangle(fillBrush, highlightRect)
-        e.Graphics.DrawRectangle(New Pen(Color.Blue, 4), highlightRect)
+        Using fillBrush As SolidBrush = New SolidBrush(Color.FromArgb(70, 255, 255, 0))
+            e.Graphics.FillRectangle(fillBrush, highlightRect)
+        End Using
+        Using outlinePen As New Pen(Color.Blue, 4)
+            e.Graphics.DrawRectangle(outlinePen, highlightRect)
+        End Using
 
     End Sub
 
