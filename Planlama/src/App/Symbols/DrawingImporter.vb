@@ -183,6 +183,14 @@ Partial Module DrawingImporter
                         End If
                         previousId = recordId
                     Next
+                    If vertices.Count > 0 Then
+                        Dim gld As Integer = GetGlID()
+                        Dim bb As New PolyLineObj(3, gld, vertices.ToArray, False, layer, layerColor, False, lineType, LineWeight.ByLayer)
+                        vertices.Clear()
+                        bb.LineWeightUpdate()
+                        bb.BBoxupdate()
+                        bb.regen()
+                    End If
                 End If
                 reader.Dispose()
             End Using
@@ -246,6 +254,14 @@ Partial Module DrawingImporter
                         End If
                         previousId = recordId
                     Next
+                    If vertices.Count > 0 Then
+                        Dim gld As Integer = GetGlID()
+                        Dim bb As New PolyLineObj(3, gld, vertices.ToArray, False, layer, layerColor, False, lineType, LineWeight.ByLayer)
+                        vertices.Clear()
+                        bb.LineWeightUpdate()
+                        bb.BBoxupdate()
+                        bb.regen()
+                    End If
                 End If
                 reader.Dispose()
             End Using
@@ -327,6 +343,23 @@ Partial Module DrawingImporter
                         End If
                         previousId = recordId
                     Next
+                    If vertices.Count > 0 Then
+                        Dim gld As Integer = GetGlID()
+                        Dim bb As New PolyLineObj(3, gld, vertices.ToArray, True, layer, layerColor, True, lineType, LineWeight.ByLayer)
+                        vertices.Clear()
+                        bb.LineWeightUpdate()
+                        bb.BBoxupdate()
+                        bb._Border = True
+                        bb._Fillcolor = New AciColor(0.5, 0.5, 0.5)
+                        bb._alpha = 0.5
+                        bb.Filled = True
+                        bb.regen()
+                        Dim attrb As New AttributeStructureShort With {
+                            .Name = UiStrings.aLl,
+                            .DefaultValue = previousId
+                        }
+                        bb.AddAttribute(attrb)
+                    End If
                 End If
                 reader.Dispose()
             End Using
