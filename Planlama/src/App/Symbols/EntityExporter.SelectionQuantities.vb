@@ -535,11 +535,13 @@ Partial Module EntityExporter
                                     Dim j() = AltBlokAttributi(k).Split(";")
                                     If j.Count > 3 Then
                                         Dim jMiktar As Double = j(3)
-                                        ' Entries here need a fifth field (index 4) for the
-                                        ' calculation type. A four-field entry passes the Count
-                                        ' check, throws on j(4), and the Catch then drops the rest
-                                        ' of this block's entries.
-                                        ReturnRefresh = j(4)
+                                        ' A fifth field (index 4), when present, gives the
+                                        ' calculation type. A four-field entry keeps the block's
+                                        ' own calculation type.
+                                        Dim jRefresh As HesaplaTipi = ReturnRefresh
+                                        If j.Count > 4 Then
+                                            jRefresh = j(4)
+                                        End If
                                         Dim ist = j(1)
                                         Dim bul = j(2)
                                         If bul = ist Then
@@ -548,7 +550,7 @@ Partial Module EntityExporter
                                         If bul.Contains(UiStrings.cy()) Then
                                             bul = UiStrings.Bx()
                                         End If
-                                        ProcessPosition(ist, bul, jMiktar, 1, ReturnRefresh, BlokCinsi, _EklendiAYdinlat)
+                                        ProcessPosition(ist, bul, jMiktar, 1, jRefresh, BlokCinsi, _EklendiAYdinlat)
                                     End If
                                 Next
                             End If
