@@ -249,7 +249,7 @@ Partial Module EntityExporter
                             Case 10, 10.5
                                 positionCode = Localization.UiStrings.ConcretePosition3
                                 BetonAdi = Localization.UiStrings.ConcreteName3
-                            Case 11, 15.5
+                            Case 11, 11.5
                                 positionCode = Localization.UiStrings.ConcretePosition4
                                 BetonAdi = Localization.UiStrings.ConcreteName4
                             Case 12, 12.5
