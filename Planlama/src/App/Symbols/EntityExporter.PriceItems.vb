@@ -296,8 +296,8 @@ Partial Module EntityExporter
                                     normalizedName = normalizedName.Replace(Localization.UiStrings.La, Localization.UiStrings.bz)
                                     normalizedName = normalizedName.Replace(Localization.UiStrings.La, Localization.UiStrings.bz)
                                     normalizedName = normalizedName.Replace(Localization.UiStrings.La, Localization.UiStrings.bz)
-                                    ' nameParts(1) is indexed below, so a name without a comma
-                                    ' throws and the outer Catch ends the call.
+                                    ' nameParts(1) is indexed below only when the name has a
+                                    ' comma; other entries are skipped.
                                     Dim nameParts As String() = normalizedName.Split(New Char() {","c})
 
                                     Dim scaledValue As Double = sectionValue * 100
@@ -328,7 +328,7 @@ Partial Module EntityExporter
                                                 Exit For
                                             End If
                                         Else
-                                            If nameParts(1).Contains(scaledValue) Then
+                                            If nameParts.Count > 1 AndAlso nameParts(1).Contains(scaledValue) Then
                                                 Dim itemId As String = Localization.UiStrings.Bx
                                                 Select Case voltage
                                                     Case Localization.UiStrings.gI
