@@ -51,6 +51,7 @@ Partial Friend Module EntityExporter
             Dim sln As String = hesapla_ayar & "\" & yol(1).Trim.Split("-"c)(0) & "_" & yol(2).Trim.Replace("Ä°", "I").Replace("_", "i") & ".txt"
             If File.Exists(sln) Then
                 Dim gelen As StreamReader = My.Computer.FileSystem.OpenTextFileReader(sln, System.Text.Encoding.UTF8)
+                Try
 
                 ' Only the part of yol(1) before the first "-" is used. A value above 10 forces k
                 ' to 1000 for the whole file.
@@ -254,12 +255,14 @@ buraya:
                 End If
 
 buraya1:
-                ' Loops until the stream is exhausted. The reader is closed only on this path, so
-                ' an exception while reading leaves it open.
+                ' Loops until the stream is exhausted. The reader is closed in the Finally block,
+                ' including when an exception occurs while reading.
                 If gelen.Peek >= 0 Then
                     GoTo buraya
                 End If
+                Finally
                 gelen.Close()
+                End Try
             Else
                 MsgBox(sln & " dosyası bulunamadı")
             End If
