@@ -63,7 +63,7 @@ Partial Module EntityExporter
         If ara = Localization.UiStrings.Bjs Or ara = Localization.UiStrings.jX Or ara = Localization.UiStrings.BjV Or ara = Localization.UiStrings.jz Then
             For Each Mlz As ObjLib.malzeme In CallByName(Planlama.classplanlama.SecilenBirimFiyatKitabi, Localization.UiStrings.IY, CallType.Get)
                 If Mlz.pozno.Contains(ara) Then
-                    citabaslik.Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz)
+                    citabaslik = citabaslik.Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz)
                     PlanningState.AddMeasurementItems(citabaslik, ara, adet, False, False, cetveltipi, Localization.UiStrings.Bx, Localization.UiStrings.Bx, yazilacakOlcu)
                     Exit Sub
                 End If
@@ -73,7 +73,7 @@ Partial Module EntityExporter
         If ara = Localization.UiStrings.Bjt Or ara = Localization.UiStrings.bjx Or ara = Localization.UiStrings.Bjv Or ara = Localization.UiStrings.bIW Then
             For Each Mlz As ObjLib.malzeme In CallByName(Planlama.classplanlama.SecilenBirimFiyatKitabi, Localization.UiStrings.IY, CallType.Get)
                 If Mlz.pozno.Contains(ara) Then
-                    citabaslik.Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz)
+                    citabaslik = citabaslik.Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz).Replace(Localization.UiStrings.La, Localization.UiStrings.bz)
                     PlanningState.AddMeasurementItems(citabaslik, ara, adet, False, False, cetveltipi, Localization.UiStrings.Bx, Localization.UiStrings.Bx, yazilacakOlcu)
                     Exit Sub
                 End If
@@ -172,7 +172,7 @@ Partial Module EntityExporter
                             Mlz2 = Mlz
                             If Mlz2.pozno = ara Then
                                 PlanningState.AddMeasurementItems(zzAra, Mlz2.IDs, adet * uzunluk, False, True, cetveltipi, Mlz2.Malzemeadi2, Mlz2.poz2, yazilacakOlcu)
-                                GoTo TamamlandiDevam
+                                Exit Sub
                             End If
                         Next
                         Exit For
