@@ -171,12 +171,12 @@ Namespace App.Symbols
                 End If
             End If
             ' This loop reads a different layer member than the one above and applies no
-            ' visibility or frozen filter. k is used without a Nothing check.
+            ' visibility or frozen filter. Polylines are not tested when k is Nothing.
             For Each nLay As ObjLib.Layers In CallByName(CallByName(CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.DocumentMember(), CallType.Get), Localization.UiStrings.LayerTableMember(), CallType.Get), Localization.UiStrings.LayerItemsMember(), CallType.Get)
                 For Each nHandl As IntPtr In nLay.CollectionEntities
                     Dim nHndIc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(nHandl)
                     Dim nEnt1 As ObjLib.Entity = CType(nHndIc.Target, ObjLib.Entity)
-                    If nEnt1.Type = 3 Then
+                    If k IsNot Nothing AndAlso nEnt1.Type = 3 Then
                         If nEnt1.TypeAlt = 774 Then
                             Dim nPol As ObjLib.PolyLineObj = CType(nEnt1, ObjLib.PolyLineObj)
                             Dim nVert1 As ObjLib.Vector = nPol.Points(0).Location
