@@ -132,7 +132,7 @@ Partial Module EntityExporter
             ' Starts at 1 to skip the name child already read above.
             For a1 As Integer = 1 To liste2.Count - 1
                 Dim childNode As XmlNode = liste2(a1)
-                For Each b2 As XmlElement In childNode.ChildNodes
+                For Each b2 As XmlNode In childNode.ChildNodes
                     Dim bk As String = b2.Name
                     Select Case bk
                         Case Localization.UiStrings.BMR()
@@ -149,11 +149,11 @@ Partial Module EntityExporter
                                 Next
                             Next
                         Case Localization.UiStrings.bCX()
-                            ' Points are space-separated "x,y[,z]" groups, and only x and y are
-                            ' used. Doubled spaces or a group without a comma make the index below
+                            ' Points are whitespace-separated "x,y[,z]" groups, and only x and y are
+                            ' used. A group without a comma makes the index below
                             ' throw. Val returns 0 for text that is not numeric and always reads
                             ' "." as the decimal point.
-                            Dim txt() = b2.InnerText.Split(" ")
+                            Dim txt() = b2.InnerText.Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
                             ' A single point cannot form an outline, so it is skipped.
                             If txt.Count > 1 Then
                                 Dim record As BlockRecord = Nothing
@@ -287,26 +287,30 @@ Partial Module EntityExporter
         Dim fs2 As New FileStream(kmzPath, FileMode.Open)
 
 
-        Dim kmz As KmzFile = KmzFile.Open(fs2)
+        Dim kmz As KmzFile = Nothing
+        Try
+            kmz = KmzFile.Open(fs2)
 
 
-        ' Every file with the matching extension is loaded, and the last one read wins.
-        For Each dd7 As String In kmz.Files
+            ' Every file with the matching extension is loaded, and the last one read wins.
+            For Each dd7 As String In kmz.Files
 
-            If Path.GetExtension(dd7).ToLower = Localization.UiStrings.BmA() Then
+                If Path.GetExtension(dd7).ToLower = Localization.UiStrings.BmA() Then
 
-                dw = New XmlDocument
-                Dim fs As New System.IO.MemoryStream(kmz.ReadFile(dd7))
-                dw.Load(fs)
-                fs.Close()
+                    dw = New XmlDocument
+                    Dim fs As New System.IO.MemoryStream(kmz.ReadFile(dd7))
+                    dw.Load(fs)
+                    fs.Close()
 
-            End If
+                End If
 
-        Next
-        ' The archive stream is closed only after all reads, because ReadFile needs it open.
-        fs2.Close()
+            Next
+        Finally
+            ' The archive stream is closed only after all reads, because ReadFile needs it open.
+            fs2.Close()
 
-        kmz.Dispose()
+            If kmz IsNot Nothing Then kmz.Dispose()
+        End Try
 
         ' With no matching file inside the archive, no window opens.
         If Not dw Is Nothing Then
@@ -324,6 +328,7 @@ Partial Module EntityExporter
                 .onizlemekml(dw)
 
                 .ShowDialog()
+                .Dispose()
             End With
         End If
 
