@@ -35,13 +35,13 @@ Partial Module EntityExporter
         Dim Labels_classy As New List(Of String)
         Dim Coords_classy As New List(Of Vector)
 
+        Try
         Do While sr.Peek >= 0
             Dim curRow = sr.ReadLine()
             If curRow.Trim() <> "" Then
-                ' Spaces and tabs become commas so one Split handles all separators; runs of
-                ' separators are not merged, so two spaces give an empty field and shift later
-                ' columns.
-                curRow = curRow.Replace(" ", ",")
+                ' Spaces and tabs become commas so one Split handles all separators; each run of
+                ' spaces and tabs becomes a single comma.
+                curRow = System.Text.RegularExpressions.Regex.Replace(curRow, "[ \t]+", ",")
                 curRow = curRow.Replace(ChrW(9), ",")
                 curRow = curRow.Replace(vbTab, ",")
                 curRow = curRow.Replace(vbTab, ",")
@@ -61,11 +61,11 @@ Partial Module EntityExporter
                 ' Each non-blank row must hold at least label, x, y and z; a shorter row throws
                 ' here.
                 Labels_classy.Add(lineArray(0))
-                ' Dots become commas, so the implicit string-to-Double conversion below reads them
-                ' only under a culture whose decimal separator is a comma.
-                Dim koorx = lineArray(1).Replace(".", ",")
-                Dim koory = lineArray(2).Replace(".", ",")
-                Dim koorz = lineArray(3).Replace(".", ",")
+                ' Values are read with the invariant culture, so a dot is the decimal separator
+                ' under any current culture.
+                Dim koorx = Double.Parse(lineArray(1), System.Globalization.CultureInfo.InvariantCulture)
+                Dim koory = Double.Parse(lineArray(2), System.Globalization.CultureInfo.InvariantCulture)
+                Dim koorz = Double.Parse(lineArray(3), System.Globalization.CultureInfo.InvariantCulture)
                 Dim Coords_classy_array(1) As Double
                 Dim Coords_classy_Z_array(0) As Double
                 Coords_classy_array(0) = koorx
@@ -78,6 +78,10 @@ Partial Module EntityExporter
             End If
 
         Loop
+        Finally
+            sr.Close()
+            fs.Close()
+        End Try
 
         For i = 0 To Coords_classy.Count - 1
             Dim lstr = Labels_classy(i)
