@@ -34,9 +34,11 @@ Partial Module EntityExporter
                 ' Opened without appending, using the Windows-1254 code page. Characters that the
                 ' code page cannot represent are written as replacement characters.
                 Dim writer = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath, False, Encoding.GetEncoding(1254))
+                Dim writer2 As IO.StreamWriter = Nothing
+                Try
                 Dim xmlFilePath2 As String = dosyaYolu & AYM_SPLITTER & parcaAdi & CONST_AYM_XML_INFO2_FILE_FORMAT
                 If IO.File.Exists(xmlFilePath2) Then IO.File.Delete(xmlFilePath2)
-                Dim writer2 = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath2, False, Encoding.GetEncoding(1254))
+                writer2 = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath2, False, Encoding.GetEncoding(1254))
                 ' The header is a fixed sequence of lines, and coordinate entries follow directly
                 ' after it. XmlLine04, XmlLine13 and XmlLine15 appear more than once in this
                 ' sequence, so keep the order exactly as written.
@@ -234,8 +236,10 @@ Partial Module EntityExporter
                         Next
                     End If
                 Next
+                Finally
                 writer.Close()
-                writer2.Close()
+                If writer2 IsNot Nothing Then writer2.Close()
+                End Try
                 Return
 
             Case UiStrings.PolePartName
@@ -243,9 +247,11 @@ Partial Module EntityExporter
                 Dim xmlFilePath As String = dosyaYolu & AYM_SPLITTER & parcaAdi & CONST_AYM_XML_FILE_FORMAT
                 If IO.File.Exists(xmlFilePath) Then IO.File.Delete(xmlFilePath)
                 Dim writer = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath, False, Encoding.GetEncoding(1254))
+                Dim writer2 As IO.StreamWriter = Nothing
+                Try
                 Dim xmlFilePath2 As String = dosyaYolu & AYM_SPLITTER & parcaAdi & CONST_AYM_XML_INFO2_FILE_FORMAT
                 If IO.File.Exists(xmlFilePath2) Then IO.File.Delete(xmlFilePath2)
-                Dim writer2 = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath2, False, Encoding.GetEncoding(1254))
+                writer2 = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath2, False, Encoding.GetEncoding(1254))
                 writer.WriteLine(CONST_AYM_XML_FILE_SABIT_BASLANGIC)
                 writer.WriteLine(UiStrings.XmlLine01)
                 writer.WriteLine(CONST_AYM_XML_NAME_SPACE)
@@ -469,8 +475,10 @@ Partial Module EntityExporter
                         Next
                     End If
                 Next
+                Finally
                 writer.Close()
-                writer2.Close()
+                If writer2 IsNot Nothing Then writer2.Close()
+                End Try
                 Return
 
             Case UiStrings.LinePartName
@@ -478,9 +486,11 @@ Partial Module EntityExporter
                 Dim xmlFilePath As String = dosyaYolu & AYM_SPLITTER & parcaAdi & CONST_AYM_XML_FILE_FORMAT
                 If IO.File.Exists(xmlFilePath) Then IO.File.Delete(xmlFilePath)
                 Dim writer = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath, False, Encoding.GetEncoding(1254))
+                Dim writer2 As IO.StreamWriter = Nothing
+                Try
                 Dim xmlFilePath2 As String = dosyaYolu & AYM_SPLITTER & parcaAdi & CONST_AYM_XML_INFO2_FILE_FORMAT
                 If IO.File.Exists(xmlFilePath2) Then IO.File.Delete(xmlFilePath2)
-                Dim writer2 = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath2, False, Encoding.GetEncoding(1254))
+                writer2 = My.Computer.FileSystem.OpenTextFileWriter(xmlFilePath2, False, Encoding.GetEncoding(1254))
                 writer.WriteLine(CONST_AYM_XML_FILE_SABIT_BASLANGIC)
                 writer.WriteLine(UiStrings.XmlLine01)
                 writer.WriteLine(CONST_AYM_XML_NAME_SPACE)
@@ -716,8 +726,10 @@ Partial Module EntityExporter
                         Next
                     End If
                 Next
+                Finally
                 writer.Close()
-                writer2.Close()
+                If writer2 IsNot Nothing Then writer2.Close()
+                End Try
             ' The line branch falls through to here after closing its writers, so it ends the
             ' method the same way the other branches do.
             Case Else
