@@ -26,6 +26,7 @@ Partial Module EntityExporter
         ' Text is written in the Windows-1254 code page.
         Dim dosya As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(dosya_ismi, False, System.Text.Encoding.GetEncoding(1254))
         Dim sayi As Integer = 0
+        Try
 
         For Each katman As ObjLib.Layers In ActiveDoc1.cZ.cz.DA
             If katman.IsVisible = True And katman.isFrozen = False Then
@@ -62,7 +63,9 @@ Partial Module EntityExporter
             End If
         Next
 
-        dosya.Close()
+        Finally
+            dosya.Close()
+        End Try
 
         ' The file has already been written and closed; when it is empty, only this message tells
         ' the user.
