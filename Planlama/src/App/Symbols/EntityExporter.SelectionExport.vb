@@ -34,6 +34,7 @@ Namespace App.Symbols
             ' The file is written in Windows code page 1254, so text outside that code page cannot
             ' be stored as typed.
             Dim writer1 As StreamWriter = FileIO.FileSystem.OpenTextFileWriter(filePath, False, System.Text.Encoding.GetEncoding(1254))
+            Try
 
             writer1.WriteLine(UiStrings.beB())
             writer1.WriteLine(UiStrings.beb())
@@ -365,6 +366,9 @@ Namespace App.Symbols
             If counter = 0 Then
                 MsgBox(UiStrings.bFA())
             End If
+            Finally
+                writer1.Close()
+            End Try
         End Sub
 
     End Module
