@@ -103,7 +103,7 @@ Partial Module EntityExporter
                             SetBlockAttribute(PrjAttName.ENH_DIREK_TRAVERS_TIP_ORTA, direk.ENH_DIREK_TRAVERS_TIP_ORTA, blok)
                             SetBlockAttribute(PrjAttName.ENH_DIREK_TRAVERS_TIP_ALT, direk.ENH_DIREK_TRAVERS_TIP_ALT, blok)
                             SetBlockAttribute(PrjAttName.ENH_DIREK_IZOLATOR_TIP_SOL, direk.ENH_DIREK_IZOLATOR_TIP_SOL, blok)
-                            SetBlockAttribute(PrjAttName.ENH_DIREK_IZOLATOR_TIP_ORTA, direk.ENH_DIREK_TRAVERS_TIP_ORTA, blok)
+                            SetBlockAttribute(PrjAttName.ENH_DIREK_IZOLATOR_TIP_ORTA, direk.ENH_DIREK_IZOLATOR_TIP_ORTA, blok)
                             SetBlockAttribute(PrjAttName.ENH_DIREK_IZOLATOR_TIP_SAG, direk.ENH_DIREK_IZOLATOR_TIP_SAG, blok)
                             SetBlockAttribute(PrjAttName.ENH_DIREK_IZOLATOR_SOL, direk.ENH_DIREK_IZOLATOR_SOL, blok)
                             SetBlockAttribute(PrjAttName.ENH_DIREK_IZOLATOR_ORTA, direk.ENH_DIREK_IZOLATOR_ORTA, blok)
