@@ -219,9 +219,10 @@ Namespace App.Symbols
                     ' Loading from a TextReader means the text is already decoded with
                     ' fileEncoding. Any encoding named in the XML declaration does not change how
                     ' it is read.
-                    Dim reader As New StreamReader(fileName, fileEncoding)
-                    document.Load(reader)
-                    reader.Close()
+                    Using reader As New StreamReader(fileName, fileEncoding)
+                        document.Load(reader)
+                        reader.Close()
+                    End Using
                     ImportLayers(document, fileName, firstValue, secondValue, progress)
                 Case UiStrings.bCo()
                     ImportCoordinates(fileName, firstValue, secondValue)
