@@ -7,7 +7,7 @@ Namespace App.Symbols
             If value IsNot Nothing Then
                 For index As Integer = 0 To value.Length - 1
                     ' Each UTF-16 code unit is hashed as one step, not UTF-8 bytes.
-                    hash = (CUInt(AscW(value(index))) Xor hash) * &H1000193UI
+                    hash = CUInt(((CULng(AscW(value(index))) Xor hash) * &H1000193UL) And &HFFFFFFFFUL)
                 Next
             End If
             Return hash
