@@ -254,7 +254,7 @@ Public Class ArmaturForm
                             strCalisma = strCalisma & "Anten Yüksekliği: " & tesis & ";"
                     End Select
                 Case "Kapaklı"
-                    armatur1.BlockName = armatur1.BlockName.Replace("_ARMATUR", "_ARMATUR_KAP").Replace("_ARMATUR_APLIK", "_ARMATUR_KAP")
+                    armatur1.BlockName = armatur1.BlockName.Replace("_ARMATUR_KAP", "_ARMATUR").Replace("_ARMATUR_APLIK", "_ARMATUR").Replace("_ARMATUR", "_ARMATUR_KAP")
                     If DocumentHost.ActiveDoc1.Blocks.ContainsKey(armatur1.BlockName) Then armatur1.blok1 = DocumentHost.ActiveDoc1.Blocks.Item(armatur1.BlockName)
                     Select Case amperagec
                         Case 125
@@ -265,7 +265,7 @@ Public Class ArmaturForm
                             strCalisma = strCalisma & "Kapak Yüksekliği: " & tesis & ";"
                     End Select
                 Case "Aplik"
-                    armatur1.BlockName = armatur1.BlockName.Replace("_ARMATUR", "_ARMATUR_APLIK").Replace("_ARMATUR_KAP", "_ARMATUR_APLIK")
+                    armatur1.BlockName = armatur1.BlockName.Replace("_ARMATUR_KAP", "_ARMATUR").Replace("_ARMATUR_APLIK", "_ARMATUR").Replace("_ARMATUR", "_ARMATUR_APLIK")
                     If DocumentHost.ActiveDoc1.Blocks.ContainsKey(armatur1.BlockName) Then armatur1.blok1 = DocumentHost.ActiveDoc1.Blocks.Item(armatur1.BlockName)
                     Select Case amperagec
                         Case 1, 2, 3
