@@ -986,6 +986,7 @@ Public Class BirimFiyat_tedas_2021
                 End If
 
             Loop
+            fs.Close()
         End If
     End Sub
 
@@ -1098,6 +1099,7 @@ Public Class BirimFiyat_tedas_2021
                 End If
 
             Loop
+            fs.Close()
         End If
     End Sub
     ''' <summary>
@@ -1209,6 +1211,7 @@ Public Class BirimFiyat_tedas_2021
                 End If
 
             Loop
+            fs.Close()
         End If
     End Sub
     ''' <summary>
@@ -1323,6 +1326,7 @@ Public Class BirimFiyat_tedas_2021
                 End If
 
             Loop
+            fs.Close()
         End If
     End Sub
 
