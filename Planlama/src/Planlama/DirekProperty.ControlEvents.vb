@@ -64,10 +64,11 @@ Partial Public Class DirekProperty
 
             Case UiStrings.DirekTip_Pano()
 
-                ' Converting the text to Double happens outside any Try, so non-numeric text ends
-                ' the whole method at this point.
-                Dim trafo_G As Double = TextPanoTopluGuc.Text.Replace(UiStrings.VirguluNokta(), UiStrings.NoktayiVirgulYap())
-                Dim trafo_D As Double = TextPanoDiversite.Text.Replace(UiStrings.VirguluNokta(), UiStrings.NoktayiVirgulYap())
+                ' Empty or non-numeric text is read as 0.
+                Dim trafo_G As Double = 0
+                Double.TryParse(TextPanoTopluGuc.Text.Replace(UiStrings.VirguluNokta(), UiStrings.NoktayiVirgulYap()), trafo_G)
+                Dim trafo_D As Double = 0
+                Double.TryParse(TextPanoDiversite.Text.Replace(UiStrings.VirguluNokta(), UiStrings.NoktayiVirgulYap()), trafo_D)
 
                 ' A negative total power is stored as 0. Diversity must lie strictly between 0 and
                 ' 1; 0.8 is kept, while 0, 1.2 or -0.5 become 1.
@@ -382,6 +383,7 @@ Partial Public Class DirekProperty
         Dim malzuy As New FormTemplateletken With {.StartPosition = FormStartPosition.CenterParent}
 
         malzuy.ShowDialog()
+        malzuy.Dispose()
     End Sub
     Private Sub CollectSelectedMaterials(sender As Object, e As EventArgs) Handles Button1.Click
         classplanlama.secilenMalzemeList.Clear()
@@ -404,12 +406,12 @@ Partial Public Class DirekProperty
             Try
                 ' Removes every NoktaliVirgul and then prepends exactly one. Repeated pastes
                 ' therefore never stack the prefix.
-                yedeksonra.SubItems.Item(0).Text = yedeksonra.SubItems.Item(0).Text.Replace(UiStrings.NoktaliVirgul(), UiStrings.Bos())
-                yedeksonra.SubItems.Item(0).Text = UiStrings.NoktaliVirgul() & yedeksonra.SubItems.Item(0).Text
-                ' A ListViewItem that still belongs to a ListView cannot be added again, so Add
-                ' throws and the catch skips it. The prefix edit above has already been applied to
-                ' that item by then.
-                TraversListView.Items.Add(yedeksonra)
+                Dim yeni As ListViewItem = DirectCast(yedeksonra.Clone(), ListViewItem)
+                yeni.SubItems.Item(0).Text = yeni.SubItems.Item(0).Text.Replace(UiStrings.NoktaliVirgul(), UiStrings.Bos())
+                yeni.SubItems.Item(0).Text = UiStrings.NoktaliVirgul() & yeni.SubItems.Item(0).Text
+                ' A copy of the stored item is added, so rows still in the list can be pasted and
+                ' keep their own text.
+                TraversListView.Items.Add(yeni)
             Catch ex As Exception
             End Try
         Next
@@ -488,10 +490,8 @@ Partial Public Class DirekProperty
 
     Private Sub ShowContextMenuOnRightClick(sender As Object, e As MouseEventArgs) Handles TraversListView.MouseUp
         If e.Button = MouseButtons.Right Then
-            ' Screen point is the form origin plus the mouse point, shifted down by the menu
-            ' height. For example, a form at (100,200), a click at (10,20) and height 50 give
-            ' (110,270).
-            ContextMenuStrip1.Show(New Point(Me.Left + e.Location.X, Me.Top + e.Location.Y + ContextMenuStrip1.Height))
+            ' The menu opens at the mouse point, relative to the control that raised the event.
+            ContextMenuStrip1.Show(DirectCast(sender, Control), e.Location)
         End If
     End Sub
 
@@ -517,7 +517,7 @@ Partial Public Class DirekProperty
                 kimlik = Strings.Right(kimlik, kimlik.Length - 1)
             End If
             ' Implicit conversion of the cell text; a non-numeric quantity or type throws here.
-            Dim adet As Integer = TraversListView.SelectedItems(0).SubItems(3).Text
+            Dim adet As Double = TraversListView.SelectedItems(0).SubItems(3).Text
             Dim tesisat_tip As ObjLib.HesaplaTipi = TraversListView.SelectedItems(0).SubItems(4).Text
             ' Cleared before the dialog opens, so only what the dialog adds is read afterwards.
             classplanlama.MalzemeAttributeList.Clear()
@@ -530,6 +530,7 @@ Partial Public Class DirekProperty
             secilen_malzeme.ButtonGuncelle.Enabled = True
             secilen_malzeme.ButtonListeyeEkle.Enabled = False
             secilen_malzeme.ShowDialog()
+            secilen_malzeme.Dispose()
 
             Dim yaners As String = UiStrings.Bos()
             ' Only the first entry is used. Its form is code|name, and the name ends at the first
@@ -558,10 +559,10 @@ Partial Public Class DirekProperty
                 Dim egeri As ListViewItem = Nothing
 
                 ' Merges the edited row into an existing row with the same id, code and name. For
-                ' example, an existing quantity of 2 plus an edited 3 gives 5. Column 4 is not
-                ' compared, so rows with different installation types still merge.
+                ' example, an existing quantity of 2 plus an edited 3 gives 5. Column 4 is also
+                ' compared, so rows with different installation types stay separate.
                 For Each kay As ListViewItem In TraversListView.Items
-                    If kay.Text = kim.Text And kay.SubItems.Item(1).Text = kim.SubItems.Item(1).Text And kay.SubItems.Item(2).Text = kim.SubItems.Item(2).Text Then
+                    If kay.Text = kim.Text And kay.SubItems.Item(1).Text = kim.SubItems.Item(1).Text And kay.SubItems.Item(2).Text = kim.SubItems.Item(2).Text And kay.SubItems.Item(4).Text = kim.SubItems.Item(4).Text Then
 
 
                         toplam += kay.SubItems.Item(3).Text
