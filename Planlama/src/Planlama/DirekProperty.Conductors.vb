@@ -1,6 +1,7 @@
 Imports ObjLib
 Imports App.Symbols
 Imports Localization
+Imports System.Linq
 
 Namespace Planlama
     Partial Public Class DirekProperty
@@ -208,6 +209,7 @@ Namespace Planlama
             KabloKesitFormu.ShowDialog()
 
             Dim SecilenKesit As String = KabloKesitFormu.SecilenKesit
+            KabloKesitFormu.Dispose()
 
             ' Cancelling clears the label's Tag and text.
             If SecilenKesit = UiStrings.IPTAL_Issue_13711_ Then
@@ -239,7 +241,7 @@ Namespace Planlama
         End Sub
 
         Private Sub RebuildConductorControls(ByVal sender As Object, ByVal e As EventArgs) Handles ComboCikisSayisi.SelectedIndexChanged
-            For Each ct As Control In PanelCikisKablolari.Controls
+            For Each ct As Control In PanelCikisKablolari.Controls.Cast(Of Control)().ToArray()
                 ct.Dispose()
             Next
             PanelCikisKablolari.Controls.Clear()
