@@ -19,8 +19,7 @@ Partial Public Class DirekProperty
         SecilenSembol = direksembol
         Combobox22.Text = UiStrings.Bx
         Combobox22.Tag = Nothing
-        ' Raised before any control is filled. It is lowered only on the path through the Ne
-        ' branch.
+        ' Raised before any control is filled and lowered before the method returns.
         classplanlama.islemyapma = True
         ' ir, aLL and aLl are read without a ContainsKey check, so every symbol passed in must
         ' carry them.
@@ -37,6 +36,7 @@ Partial Public Class DirekProperty
             End If
             DirekTypeGroup.Height = 70
             KofreTextGuc.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aLM).DefaultValue
+            classplanlama.islemyapma = False
             Return
         End If
 
@@ -490,11 +490,7 @@ Partial Public Class DirekProperty
             End If
 
             If DirekTipCombo.Text = UiStrings.aD Then
-                ' gz and HA are read here before the defaults below are added, so the symbol must
-                ' already carry them.
-                classplanlama.secilenSembolProp.TrafoGerilim1 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gz).DefaultValue
-                classplanlama.secilenSembolProp.TrafoGerilim2 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue
-                trdoldurIM()
+                ' gz and HA are read after the defaults below are added.
                 If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.gU)) Then
                     Dim attr As ObjLib.AttributeStructureShort
                     attr = New ObjLib.AttributeStructureShort
@@ -518,6 +514,9 @@ Partial Public Class DirekProperty
                     deger.DefaultValue = UiStrings.Nj
                     direksembol.AddAttribute(deger)
                 End If
+                classplanlama.secilenSembolProp.TrafoGerilim1 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gz).DefaultValue
+                classplanlama.secilenSembolProp.TrafoGerilim2 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue
+                trdoldurIM()
                 ComboTrafoGerilim.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gz).DefaultValue
                 ComboTrafoGerilim2.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue
 
@@ -866,9 +865,9 @@ Partial Public Class DirekProperty
                     End If
                 Next
             End If
-            ' Lowers the flag raised at the start. This is reached only when Ne is present.
-            classplanlama.islemyapma = False
         End If
+        ' Lowers the flag raised at the start.
+        classplanlama.islemyapma = False
 
     End Sub
 
