@@ -497,12 +497,13 @@ Partial Public Class DirekProperty
                             ' file name.
                             If dosyalar.Contains(Localization.UiStrings.bq) Then
                                 Dim dsymi As String = IO.Path.GetFileNameWithoutExtension(dosyalar)
-                                ' CDbl throws InvalidCastException when the part before the first
-                                ' hyphen is not numeric, and nothing here catches it. For example,
+                                ' Files whose part before the first hyphen is not numeric are
+                                ' skipped. For example,
                                 ' with yayilan = 25 a file named "25-x.ext" is listed as "25-x".
                                 ' The extension is dropped and duplicates are not checked, so two
                                 ' files differing only in extension give two equal entries.
-                                If CDbl(dsymi.Split("-"c)(0)) = yayilan Then
+                                Dim onEk As Double
+                                If Double.TryParse(dsymi.Split("-"c)(0), onEk) AndAlso onEk = yayilan Then
                                     LengthCombo.Items.Add(dsymi)
                                 End If
                             End If
@@ -825,16 +826,16 @@ Partial Public Class DirekProperty
         LengthCombo.Items.Add(Localization.UiStrings.amw)
         ' Every branch that falls through reaches this step. Its assignment replaces any
         ' SelectedIndex set above, such as the third item in the eR branch or the fifth in the er
-        ' branch. Any exception, including an index past the end of the list, is swallowed here,
+        ' branch. Any exception is swallowed here,
         ' and the selection is then left as it was.
         Try
             ' The saved value is read from the per-user VB settings store, with one section per
-            ' voltage text and one key per material text. Val turns it into a number, and it is
-            ' kept as that number's text, so a missing setting gives "0". It is used as an index
-            ' only when the list holds an item with exactly that text. Otherwise the first item is
+            ' voltage text and one key per material text. Val turns it into a number, so a
+            ' missing setting gives 0. It is used as an index
+            ' only when it lies within the list. Otherwise the first item is
             ' selected.
-            Dim element As String = Val(GetSetting(Localization.UiStrings.bv, DirekTipCombo.Text, DirekKindCombo.Text & Localization.UiStrings.amY, 0))
-            If LengthCombo.Items.Contains(element) Then
+            Dim element As Integer = Val(GetSetting(Localization.UiStrings.bv, DirekTipCombo.Text, DirekKindCombo.Text & Localization.UiStrings.amY, 0))
+            If element >= 0 AndAlso element < LengthCombo.Items.Count Then
                 LengthCombo.SelectedIndex = element
             Else
                 LengthCombo.SelectedIndex = 0
