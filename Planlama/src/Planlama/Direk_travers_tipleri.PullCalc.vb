@@ -295,6 +295,8 @@ Partial Public Class Direk_travers_tipleri
                     If (ipoin2 - dkökeni).Lenght < (ipoin1 - dkökeni).Lenght Then
                         ipoin1 = ibagli.Points(ibagli.Points.Count - 1).Location
                         ipoin2 = ibagli.Points(0).Location
+                        ipoin1.Z = 0
+                        ipoin2.Z = 0
                     End If
 
                     Dim vekt1 As Vector = (ipoin2 - ipoin1)
@@ -306,7 +308,7 @@ Partial Public Class Direk_travers_tipleri
                     ' list order wins.
                     aci = DocumentHost.GetAngle(New Vector(1, 0, 0), vekt)
                     For Each ittera As Double In diregebagli_acilar
-                        If Math.Abs(aci - ittera) < 15 Then
+                        If Math.Abs(aci - ittera) < 15 Or Math.Abs(aci - ittera) > 345 Then
                             aci = ittera
 
                             Exit For
@@ -328,7 +330,7 @@ Partial Public Class Direk_travers_tipleri
                     Dim ignoreWb As Boolean = False
                     ' ignoreWb is set when the far end lies within one box width of the pole
                     ' origin.
-                    If (ibagli.Points(ibagli.Points.Count - 1).Location - worldbasepoint).Lenght < DirekSembol.BOundingBox.Width Then
+                    If (ipoin2 - dkökeni).Lenght < DirekSembol.BOundingBox.Width Then
                         ignoreWb = True
                     End If
                     ' Later steps split this record on ';' and read fields by position: 0 name, 1
@@ -469,10 +471,10 @@ Partial Public Class Direk_travers_tipleri
 
                 End If
             End If
-            ' For tipKomple, only an angle of exactly 0 counts as Normal. For other types, above
+            ' For tipKomple, above 179.9 is Normal and anything else is BasTasiOR. For other types, above
             ' 179.9 is Normal, above 120 is BasTasiOR, and anything else is a stop.
             If tip = tipKomple Then
-                If acideger = 0 Then
+                If acideger > 179.9 Then
                     direk_fonksiyonu = direktasimatip.Normal
                 Else
                     direk_fonksiyonu = direktasimatip.BasTasiOR
@@ -659,6 +661,12 @@ Partial Public Class Direk_travers_tipleri
                 If anahatiletkenler.Count > 1 Then
                     Dim akidik1 As Double = CDbl(anahatiletkenler(0).Split(";"c)(2))
                     Dim akidik2 As Double = CDbl(anahatiletkenler(1).Split(";"c)(2))
+                    For Each anahat In anahatiletkenler
+                        If CDbl(anahat.Split(";"c)(2)) <> akidik1 Then
+                            akidik2 = CDbl(anahat.Split(";"c)(2))
+                            Exit For
+                        End If
+                    Next
                     ' Wraps the difference to 0..180. For example, 10 and 350 degrees differ by
                     ' 340, which becomes 20. Only above 120 is the pole a stepped stop, with half
                     ' the difference as bisector.
@@ -701,8 +709,8 @@ Partial Public Class Direk_travers_tipleri
 
         End If
         ' When the function changes and an insulator attribute exists, the middle field of its
-        ' ';'-separated value is replaced to suit the function. The value needs at least three
-        ' fields. An empty value is first replaced by a default. Functions not listed keep
+        ' ';'-separated value is replaced to suit the function. With fewer than three fields, the
+        ' last field stands in for the third. An empty value is first replaced by a default. Functions not listed keep
         ' YEnerjiHattiIzolator.
         If DirekSembol.Attributes.ContainsKey(AlanIsmi.aliDirek_fonksiyonu) = False Then
             EntityExporter.AddAttributeToEntity(AlanIsmi.aliDirek_fonksiyonu, direk_fonksiyonu, DirekSembol)
@@ -729,7 +737,7 @@ Partial Public Class Direk_travers_tipleri
                         Case direktasimatip.Sureklitransferkesakiyeli
                             izolatortipi = BuzlanmaMV10
                     End Select
-                    Dim izolaeklenecek_gercek_malzeme = yazimalzemefarki(0) & ayrac_icinde_malzeme & izolatortipi & ayrac_icinde_malzeme & yazimalzemefarki(2)
+                    Dim izolaeklenecek_gercek_malzeme = yazimalzemefarki(0) & ayrac_icinde_malzeme & izolatortipi & ayrac_icinde_malzeme & yazimalzemefarki(Math.Min(2, yazimalzemefarki.Length - 1))
 
                     EntityExporter.SetBlockAttribute(AlanIsmi.Izolatortipi, izolaeklenecek_gercek_malzeme, DirekSembol)
 
