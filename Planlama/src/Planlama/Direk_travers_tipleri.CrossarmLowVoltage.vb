@@ -116,11 +116,10 @@ Partial Public Class Direk_travers_tipleri
 
                 Dim maxtraversIpsanSayisi_ = maxtraversIpsanSayisi_ToprakHatli
                 Dim drd_gos_travers_IpsanSayisi_ = 0
-                ' Earth pairs are worked out only when the second side has strictly more earth
-                ' conductors than the first; otherwise the deduction stays 0. The köşeDireği case
-                ' uses >= here.
-                If drd_gos_travers_IpsanSayisi_ToprakHatli > maxtraversIpsanSayisi_ToprakHatli Then
-                    maxtraversIpsanSayisi_ = drd_gos_travers_IpsanSayisi_ToprakHatli
+                ' Earth pairs are worked out from whichever side has more earth conductors; with no
+                ' earth conductors the deduction stays 0.
+                If maxtraversIpsanSayisi_ToprakHatli > 0 Or drd_gos_travers_IpsanSayisi_ToprakHatli > 0 Then
+                    If drd_gos_travers_IpsanSayisi_ToprakHatli > maxtraversIpsanSayisi_ToprakHatli Then maxtraversIpsanSayisi_ = drd_gos_travers_IpsanSayisi_ToprakHatli
                     ' Conductors map to pairs by rounding half up: 1–2 give 1, 3–4 give 2, up to
                     ' 11–12 giving 6. Counts above 12 leave the value unchanged.
                     Select Case maxtraversIpsanSayisi_
@@ -281,10 +280,10 @@ Partial Public Class Direk_travers_tipleri
                 End If
                 Dim maxtraversIpsanSayisi_ = maxtraversIpsanSayisi_ToprakHatli
                 Dim drd_gos_travers_IpsanSayisi_ = 0
-                ' Unlike the binecekdirek case, a tie in earth counts still computes earth pairs
-                ' from the second side.
-                If drd_gos_travers_IpsanSayisi_ToprakHatli >= maxtraversIpsanSayisi_ToprakHatli Then
-                    maxtraversIpsanSayisi_ = drd_gos_travers_IpsanSayisi_ToprakHatli
+                ' As in the binecekdirek case, earth pairs come from the side with more earth
+                ' conductors.
+                If maxtraversIpsanSayisi_ToprakHatli > 0 Or drd_gos_travers_IpsanSayisi_ToprakHatli > 0 Then
+                    If drd_gos_travers_IpsanSayisi_ToprakHatli > maxtraversIpsanSayisi_ToprakHatli Then maxtraversIpsanSayisi_ = drd_gos_travers_IpsanSayisi_ToprakHatli
                     Select Case maxtraversIpsanSayisi_
                         Case 1, 2
                             drd_gos_travers_IpsanSayisi_ = 1
@@ -737,7 +736,7 @@ Partial Public Class Direk_travers_tipleri
 
                     Dim ToprakIpsanSayisi_ = ToprakIpsanSayisi
                     Dim toprak_dk = 0
-                    If ToprakIpsanSayisi > ToprakIpsanSayisi Then
+                    If ToprakIpsanSayisi > 0 Then
                         ToprakIpsanSayisi_ = ToprakIpsanSayisi
                         Select Case ToprakIpsanSayisi_
                             Case 1, 2
