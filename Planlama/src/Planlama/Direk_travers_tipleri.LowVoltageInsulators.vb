@@ -141,7 +141,7 @@ Partial Public Class Direk_travers_tipleri
                         Dim aci As Double = 180
                         ' With fewer than two angles or a non-numeric one, the exception is
                         ' swallowed and aci stays at 180.
-                        If direkfonksiyonu = direktasimatip.NISHAYET_DIREK OrElse direkfonksiyonu = direktasimatip.TRAVERS_KOSE Then
+                        If direkfonksiyonu = direktasimatip.TASIYICI_DIREK OrElse direkfonksiyonu = direktasimatip.TEKNISYEN_ELEMANI_DIREK OrElse direkfonksiyonu = direktasimatip.KOSE_DIREK Then
                             Try
                                 Dim sayis0 = CDbl(classplanlama.diregebagli_acilar(0))
                                 Dim sayis1 = CDbl(classplanlama.diregebagli_acilar(1))
@@ -364,7 +364,7 @@ Partial Public Class Direk_travers_tipleri
                         '25.03.2021 mESAFE KISALTMAK ICIN EK OLARAK ACIYA BAKILDI
                         Dim IzolatorAg As Integer = 1
                         Dim aci As Double = 180
-                        If direkfonksiyonu = direktasimatip.NISHAYET_DIREK OrElse direkfonksiyonu = direktasimatip.TRAVERS_KOSE Then
+                        If direkfonksiyonu = direktasimatip.TASIYICI_DIREK OrElse direkfonksiyonu = direktasimatip.TEKNISYEN_ELEMANI_DIREK OrElse direkfonksiyonu = direktasimatip.KOSE_DIREK Then
                             Try
                                 Dim sayis0 = CDbl(classplanlama.diregebagli_acilar(0))
                                 Dim sayis1 = CDbl(classplanlama.diregebagli_acilar(1))
