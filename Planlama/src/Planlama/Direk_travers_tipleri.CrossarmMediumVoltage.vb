@@ -146,7 +146,7 @@ Partial Public Class Direk_travers_tipleri
                 If diregebagli_iletken_aciolanlar_og.Count > 1 Then
                     Dim birinciaci As Double = CDbl(diregebagli_iletken_aciolanlar_og(0))
                     birlesenaclar = Math.Abs(CDbl(diregebagli_iletken_aciolanlar_og(1)) - birinciaci)
-                    If birlesenaclar > 180 And birlesenaclar < 270 Then
+                    If birlesenaclar > 180 And birlesenaclar <= 270 Then
                         birlesenaclar = 360 - birlesenaclar
                     End If
                     If birlesenaclar > 270 And birlesenaclar < 360 Then
@@ -197,7 +197,7 @@ Partial Public Class Direk_travers_tipleri
                 If diregebagli_iletken_aciolanlar_og.Count > 1 Then
                     Dim birinciaci As Double = CDbl(diregebagli_iletken_aciolanlar_og(0))
                     birlesenaclar = Math.Abs(CDbl(diregebagli_iletken_aciolanlar_og(1)) - birinciaci)
-                    If birlesenaclar > 180 And birlesenaclar < 270 Then
+                    If birlesenaclar > 180 And birlesenaclar <= 270 Then
                         birlesenaclar = 360 - birlesenaclar
                     End If
                     If birlesenaclar > 270 And birlesenaclar < 360 Then
@@ -440,10 +440,12 @@ Partial Public Class Direk_travers_tipleri
 
             Case JJ(), jK()
                 Dim traversdenklik As Integer = 40
-                ' Entries 0 and 1 are read here, so at least two attached conductors must be
-                ' present for these types.
-                Dim agiletken1 As String = classplanlama.direge_bagli_iletkenlist(0).Etiket
-                Dim ailetken2 As String = classplanlama.direge_bagli_iletkenlist(1).Etiket
+                ' Entries 0 and 1 are read here when those attached conductors are
+                ' present.
+                Dim agiletken1 As String = Bx()
+                If classplanlama.direge_bagli_iletkenlist.Count > 0 Then agiletken1 = classplanlama.direge_bagli_iletkenlist(0).Etiket
+                Dim ailetken2 As String = Bx()
+                If classplanlama.direge_bagli_iletkenlist.Count > 1 Then ailetken2 = classplanlama.direge_bagli_iletkenlist(1).Etiket
                 If potansvar = False Then
                     ' The crossarm length depends on span and angle. For spans under 41, an angle
                     ' over 127 gives 50 and anything else gives 60. For longer spans, over 129
