@@ -93,6 +93,9 @@ Partial Public Class Direk_travers_tipleri
                                     deneme(4) = 0
                                     deneme(3) = 0
                                     deneme(2) = 0
+                                ElseIf deneme.Count = 5 Then
+                                    ReDim Preserve deneme(5)
+                                    deneme(5) = 0
                                 End If
                                 ' Voltage and region come from the most recent header line, not
                                 ' from the item line itself.
