@@ -189,7 +189,7 @@ Partial Public Class Direk_travers_tipleri
                 ' tip(1) is always read. Field 0 is the material kind, field 1 the insulator type
                 ' and field 2, when present, the support material kind.
                 Dim tip() As String = diregebagli_izolator.Split(";"c)
-                If tip(1).Contains(UiStrings.KisaTip1()) Or tip(0).Contains(UiStrings.KisaTip2()) Then
+                If tip(1).Contains(UiStrings.KisaTip1()) Or tip(1).Contains(UiStrings.KisaTip2()) Then
                     direk_izolator_mesnet = 1
                 End If
                 ' -1 means no insulator on that phase. Each case below sets only the phases it
@@ -487,7 +487,7 @@ Partial Public Class Direk_travers_tipleri
                     If Math.Abs(aci1 - aci2) > 180 Then
                         AciortayVec_Vec = AciortayVec_Vec + 180
                     End If
-                    Dim Aci_orta_vektor_orta As Vector = AciortayVec
+                    Dim Aci_orta_vektor_orta As Vector = New Vector(Math.Cos(AciortayVec_Vec * Math.PI / 180), Math.Sin(AciortayVec_Vec * Math.PI / 180), 0)
                     AciortayVec = Aci_orta_vektor_orta
                     ' The governing load is the larger of the height and depth components. The Z
                     ' component is checked separately against the weak axis during steel
@@ -618,7 +618,7 @@ Partial Public Class Direk_travers_tipleri
                     End If
 
                 Case direktasimatip.Nihayet
-                    derinlik_tevzi_Bransman = get_cer_nihayet()
+                    derinlik_tevzi_Bransman = get_cer_nihayet() + ConstantValue
                     AciortayVec = BileskeVec
                     cer_ozet_ozellik.DefaultValue =
                         UiStrings.CerEtiketi4() & Int(derinlik_tevzi_Bransman) & UiStrings.CerEtiketi3() & ConstantValue
@@ -976,7 +976,7 @@ Partial Public Class Direk_travers_tipleri
 
                             Dim secilitravers As String = DirekTraversTipiHesapla(DirekSembol, gerilimsec, direk_izolator_mesnet,
                                                                    save_Aci, direkTasimaMatipi,
-                                                                   save_Aci, direge_bagli_iletkenlist,
+                                                                   travers.ADI, direge_bagli_iletkenlist,
                                                                    ic_kisim_transformator_sayisi, potansDirekHesapVar,
                                                                    toprakVarliklicek, toprakDevresiTip, potansBoyu,
                                                         izolator_gergi_tip_r, izolator_gergi_tip_s,
