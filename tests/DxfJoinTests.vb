@@ -68,6 +68,24 @@ Public Class DxfJoinTests
     End Sub
 
     ''' <summary>
+    ''' Group code lines written without leading spaces (a bare "0"), as many writers do, and a
+    ''' fractional line type scale with a dot, read whatever the culture.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportDxf_ReadsUnpaddedGroupCodesAndAFractionalLtScale()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim dosya = Path.Combine(Path.GetTempPath(), "talnodex_unpadded.dxf")
+        File.WriteAllText(dosya, String.Join(vbCrLf, {"0", "SECTION", "2", "HEADER",
+            "9", "$ACADVER", "1", "AC1021", "9", "$LTSCALE", "40", "0.5",
+            "0", "ENDSEC", "0", "EOF"}) & vbCrLf)
+
+        Assert.Null(DxfAl(anaForm, dosya))
+        Assert.Equal("AC1021", anaForm.Document.HeaderVariables.AcadVer)
+        Assert.Equal(0.5, anaForm.Document.Properties.DrawingUnits_LTscale)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' The header section writes the document's line type scale (read from the DXF) as its one
     ''' value from the document, on the section's 80th line; a scale of 0 is written, and kept, as 1.
     ''' </summary>
