@@ -56,10 +56,10 @@ Partial Public Class PowerAnaliz
                 Buss(bus0).ConnectedBuses.Add(bus0)
                 For l = 0 To Buss(bus0).ConnectedLines.Count - 1
                     Dim j As Integer = Buss(bus0).ConnectedLines.Item(l)
-                    If PowerLine(j).Bus1 <> bus0 Then
-                        bus1 = PowerLine(j).Bus1
+                    If BusIndex(PowerLine(j).Bus1) <> bus0 Then
+                        bus1 = BusIndex(PowerLine(j).Bus1)
                     Else
-                        bus1 = PowerLine(j).Bus2
+                        bus1 = BusIndex(PowerLine(j).Bus2)
                     End If
                     If Not Buss(bus0).ConnectedBuses.Contains(bus1) Then
                         Buss(bus0).ConnectedBuses.Add(bus1)
@@ -298,8 +298,7 @@ Partial Public Class PowerAnaliz
             If PowerAnalizCancelled Then Exit Sub
             nodeCount = ActiveDoc1.KapasitorOlustur.LineEuCount
             YukAkisiText = dil.dilOku.Akimhesabidevamediyor
-            ' Both arrays are indexed by bus number from 1 to nodeCount, so every bus number must
-            ' be at most LineEuCount.
+            ' Both arrays are indexed by bus position in Buss, from 1 to nodeCount.
             Dim dS(,) As Complex = New Complex(nodeCount, nodeCount) {}
             ReDim LoadFlowS(nodeCount, nodeCount)
             Dim loadflowtotal As Double
@@ -309,10 +308,10 @@ Partial Public Class PowerAnaliz
                 For s As Integer = 0 To Buss(bar1).ConnectedLines.Count - 1
                     Dim j As Integer = Buss(bar1).ConnectedLines.Item(s)
                     Dim bar2 As Integer = 0
-                    If PowerLine(j).Bus1 <> bar1 Then
-                        bar2 = PowerLine(j).Bus1
+                    If BusIndex(PowerLine(j).Bus1) <> bar1 Then
+                        bar2 = BusIndex(PowerLine(j).Bus1)
                     Else
-                        bar2 = PowerLine(j).Bus2
+                        bar2 = BusIndex(PowerLine(j).Bus2)
                     End If
                     Dim VSender As New Complex(Buss(bar1).V * Cos(Buss(bar1).Theta), Buss(bar1).V * Sin(Buss(bar1).Theta))
                     Dim VReceiver As New Complex(Buss(bar2).V * Cos(Buss(bar2).Theta), Buss(bar2).V * Sin(Buss(bar2).Theta))
