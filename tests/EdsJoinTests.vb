@@ -10,6 +10,70 @@ Imports TalnoDex
 ''' </summary>
 Public Class EdsJoinTests
 
+    ''' <summary>
+    ''' Load flow with bus numbers that are not 1 to the bus count (slack bus 4, load bus 9): it
+    ''' solves to the same load bus voltage as the feeder numbered 1 and 2 in
+    ''' LoadFlow_NewtonRaphsonSolvesATwoBusFeederAndTheReportShowsTheFlow.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadFlow_BusNumbersOtherThanOneToNSolveTheSameFeeder()
+        Baslat()
+        Try
+            Dim doc = anaForm.Document
+            doc.TextStyles.Add("Sc", doc.TextStyles("Standard"))
+            Dim katman = hatlar(0)._Layer
+            Dim eleman = Sub(tip As Integer, a As Vector, b As Vector, veri As Dictionary(Of String, String))
+                             Dim t As New TransmissionObj(3, Class1.GetGlID(), {New PolylineVertex With {.Location = a}, New PolylineVertex With {.Location = b}}, False, katman, New AciColor(256), False, doc.LineTypes(1))
+                             t.TypeAlt = tip
+                             t.xDataNew = veri
+                         End Sub
+            Dim bara = Function(no As Integer, sira As Integer, tur As BusType) New Dictionary(Of String, String) From {
+                {"no", CStr(no)}, {"Name", dil.dilOku.SahHane & "-" & sira}, {"BusType", CStr(CInt(tur))}, {"FinalV", "0"}, {"FinalAngle", "0"},
+                {"MaxVar", "0"}, {"MinVar", "0"}, {"ShG", "0"}, {"ShB", "0"}}
+            eleman(10, New Vector(0, 100), New Vector(0, 104), bara(4, 1, BusType.Slack))
+            eleman(10, New Vector(100, 100), New Vector(100, 104), bara(9, 2, BusType.LoadBus))
+            eleman(EntityType.ACLINE, New Vector(0, 102), New Vector(100, 102), New Dictionary(Of String, String) From {
+                {"bus1", "4"}, {"bus2", "9"}, {"Status", "True"}, {"R", "1"}, {"X", "2"}, {"B", "0"}, {"Ratio", "0"}})
+            PowerAnaliz.Nodeler = New List(Of PlanlamaNodes) From {New PlanlamaNodes, New PlanlamaNodes With {.Bagli_tr_cbs_Kodlari = New List(Of String) From {"TR2"}}}
+            PowerAnaliz.TrafoYukProfili = New Dictionary(Of String, YukProfili) From {{"TR2", New YukProfili With {.p = {1000.0}, .q = {500.0}, .p_uretim = {0.0}, .q_uretim = {0.0}}}}
+            PowerAnaliz.LossReport = New LossReport With {.MinMaxV = New Vector(0) {}, .LineLoss = New Vector(0) {}, .TrLoss = New Vector(0) {}}
+            Dim pa As New PowerAnaliz With {.Trafolistesi = New List(Of BlockInsert)}
+
+            pa.PrepareData()
+            pa.newtonRaphson(0, 10, 1)
+
+            Assert.Empty(mesajlar)
+            Assert.Equal(9.7946, pa.Buss(2).V, 4)
+        Finally
+            Bitir()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Transformer loss of one hour: a 160 kVA unit (no-load 0.52 kW, copper 2.55 kW) carrying
+    ''' 100 kW, rated 160·0.65·0.95 = 98.8, loses 0.52 kW in the core and 2.55·(100 / 98.8)² kW in
+    ''' the copper.
+    ''' </summary>
+    <Fact>
+    Public Sub TransformerLoss_CopperLossGrowsWithTheSquareOfTheLoading()
+        Baslat()
+        Try
+            trafo.Attributes(App2.AttributeKeys.DeviceType) = Oznitelik(App2.AttributeKeys.DeviceType, App2.AttributeKeys.Enerjinakli)
+            trafo.Attributes(App2.AttributeKeys.idkey) = Oznitelik(App2.AttributeKeys.idkey, "TR2")
+            trafo.Attributes(App2.AttributeKeys.SulamalıGuc) = Oznitelik(App2.AttributeKeys.SulamalıGuc, "160")
+            PowerAnaliz.TrafoYukProfili = New Dictionary(Of String, YukProfili) From {{"TR2", New YukProfili With {.p = {100.0}, .q = {0.0}}}}
+            PowerAnaliz.LossReport = New LossReport With {.TrLoss = New Vector(0) {}}
+            Dim pa As New PowerAnaliz With {.Trafolistesi = New List(Of BlockInsert) From {trafo}}
+
+            pa.Yukakisi_trafo(0)
+
+            Assert.Equal(0.52, PowerAnaliz.LossReport.TrLoss(0).X, 6)
+            Assert.Equal(2.55 * (100 / 98.8) ^ 2, PowerAnaliz.LossReport.TrLoss(0).Y, 6)
+        Finally
+            Bitir()
+        End Try
+    End Sub
+
     Private anaForm As MainForm
     Private trafo As BlockInsert
     Private ReadOnly direkler As New List(Of BlockInsert)
