@@ -9,6 +9,57 @@ Imports EnhProfil
 ''' </summary>
 Public Class EnhJoinTests
 
+    ''' <summary>
+    ''' ENH > open of a file whose route string carries the ExpDep marker: the import goes through
+    ''' and the route holds the file's four points.
+    ''' </summary>
+    <Fact>
+    Public Sub EnhFile_RouteWithItsMarker_IsRead()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim dosya = KucukHatDosyasi(anaForm)
+        IO.File.WriteAllText(dosya, IO.File.ReadAllText(dosya).Replace("</ENH>", "<PajHatStr>ExpDep|1|2|3|4|</PajHatStr></ENH>"))
+        anaForm.EnhIslem.setcadenhac(dosya)
+        Assert.Equal(4, anaForm.Document.MapGuzergahlari.Single().myPtIDs.Count)
+        Assert.Equal(4, CizimdekiDirekler(anaForm.Document).Count)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>ENH > open of a file without a project number stops with its message and keeps the drawing's routes.</summary>
+    <Fact>
+    Public Sub EnhFile_WithoutProjectNumber_KeepsTheRoutes()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim dosya = KucukHatDosyasi(anaForm)
+        IO.File.WriteAllText(dosya, IO.File.ReadAllText(dosya).Replace("<ProjeIDs>15</ProjeIDs>", ""))
+        Dim guzergah As New MapGuzergah With {.myPtIDs = New List(Of Integer) From {1, 2}}
+        anaForm.Document.MapGuzergahlari.Add(guzergah)
+        PencereyiAc(anaForm)
+        Using kapatici As New MesajKapatici
+            anaForm.EnhIslem.setcadenhac(dosya)
+            Assert.Single(kapatici.Metinler)
+        End Using
+        Assert.Same(guzergah, anaForm.Document.MapGuzergahlari.Single())
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' ENH > conductor template with a custom template whose average span is not a number: OK raises
+    ''' nothing and leaves the dialog open.
+    ''' </summary>
+    <Fact>
+    Public Sub TemplateMenu_CustomSpanNotANumber_OkKeepsTheDialogOpen()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        anaForm.EnhIslem.setcadenhac(KucukHatDosyasi(anaForm))
+        PencereyiAc(anaForm)
+        Oge(anaForm, "EnhSablonMenu").PerformClick()
+        Dim pencere = Application.OpenForms.OfType(Of FormSablon)().Single()
+        CType(pencere.Controls.Find("CheckBox1", True).Single(), CheckBox).Checked = True
+        pencere.Controls.Find("TextAort", True).Single().Text = "abc"
+        CType(pencere.Controls.Find("ButtonOK", True).Single(), Button).PerformClick()
+        Assert.True(pencere.Visible)
+        pencere.Close()
+        anaForm.Dispose()
+    End Sub
+
     ''' <summary>Answers the part's message boxes (Yes or No) and keeps their texts.</summary>
     Private Class MesajKapatici
         Implements IDisposable
