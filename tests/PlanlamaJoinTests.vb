@@ -293,4 +293,29 @@ Public Class PlanlamaJoinTests
         Assert.True(pl.ShowLabel)
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>
+    ''' At start the conductor history menu is rebuilt from the nine saved slots (label, flags, count,
+    ''' ..., arrangement in field 8): a slot whose cable count will not read is left out, and the
+    ''' slots after it still give their items.
+    ''' </summary>
+    <Fact>
+    Public Sub ConductorHistory_SkipsAnUnreadableSlotAndReadsTheNextOnes()
+        Dim klasor = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_projeler")
+        IO.Directory.CreateDirectory(klasor)
+        SaveSetting(Localization.UiStrings.AppName, AppNames.BeklemeYeri, "ProjectFolder", klasor)
+        Dim uygulama = Localization.UiStrings.SettingsAppName, bolum = Localization.UiStrings.HistorySection, anahtar = Localization.UiStrings.HistoryKeyPrefix
+        For i = 0 To 9
+            SaveSetting(uygulama, bolum, anahtar & i, "")
+        Next
+        SaveSetting(uygulama, bolum, anahtar & 1, ";False;False;;Cu;iki;400;0;3x35;NYY;TT;Toprak;1")
+        SaveSetting(uygulama, bolum, anahtar & 2, ";False;False;;Cu;1;400;0;4x16;NYY;TT;Toprak;1")
+        classplanlama.iletken_history.Clear()
+
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim tertipler = classplanlama.PlanlamaTab.ToolStripButtonIletken.DropDownItems.OfType(Of ToolStripMenuItem)().
+            Where(Function(o) TypeOf o.Tag Is iletken_history_type).Select(Function(o) CType(o.Tag, iletken_history_type).ComboIletkenTertibi)
+        Assert.Equal({"4x16"}, tertipler.ToArray())
+        anaForm.Dispose()
+    End Sub
 End Class
