@@ -164,10 +164,10 @@ Partial Public Class Direk_travers_tipleri
 
                 Dim traverssembol_uzu As Double
                 ' Angle between the first two directions, folded so that reflex differences read
-                ' as their complement: 300 gives 60, 200 gives 160. Exactly 180 and exactly 270
-                ' are left as they are.
+                ' as their complement: 300 gives 60, 200 gives 160, 270 gives 90. Exactly 180 is
+                ' left as it is.
                 Dim travers_aci_fark As Double = Abs(CDbl(bagliacilist(1)) - traverssembol_aci_)
-                If travers_aci_fark > 180 And travers_aci_fark < 270 Then
+                If travers_aci_fark > 180 And travers_aci_fark <= 270 Then
                     travers_aci_fark = 360 - travers_aci_fark
                 End If
                 If travers_aci_fark > 270 And travers_aci_fark < 360 Then
@@ -323,7 +323,7 @@ Partial Public Class Direk_travers_tipleri
                 If bagliacilist.Count > 1 Then
                     Dim ilk_aci As Double = CDbl(bagliacilist(0))
                     traverssembol_aci_ = Abs(CDbl(bagliacilist(1)) - ilk_aci)
-                    If traverssembol_aci_ > 180 And traverssembol_aci_ < 270 Then
+                    If traverssembol_aci_ > 180 And traverssembol_aci_ <= 270 Then
                         traverssembol_aci_ = 360 - traverssembol_aci_
                     End If
                     If traverssembol_aci_ > 270 And traverssembol_aci_ < 360 Then
@@ -402,7 +402,7 @@ Partial Public Class Direk_travers_tipleri
                 ' Angle between the two main-line directions, folded the same way as in the other
                 ' cases.
                 Dim traverssembol_aci As Double = Abs(CDbl(ilk_dram_iletkeninin_acisi) - son_dram_acisi)
-                If traverssembol_aci > 180 And traverssembol_aci < 270 Then
+                If traverssembol_aci > 180 And traverssembol_aci <= 270 Then
                     traverssembol_aci = 360 - traverssembol_aci
                 End If
                 If traverssembol_aci > 270 And traverssembol_aci < 360 Then
@@ -668,7 +668,7 @@ Partial Public Class Direk_travers_tipleri
                 If bagliacilist.Count > 1 Then
                     Dim ilk_aci As Double = CDbl(bagliacilist(0))
                     traverssembol_aci_ = Abs(CDbl(bagliacilist(1)) - ilk_aci)
-                    If traverssembol_aci_ > 180 And traverssembol_aci_ < 270 Then
+                    If traverssembol_aci_ > 180 And traverssembol_aci_ <= 270 Then
                         traverssembol_aci_ = 360 - traverssembol_aci_
                     End If
                     If traverssembol_aci_ > 270 And traverssembol_aci_ < 360 Then
