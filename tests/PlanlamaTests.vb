@@ -2,6 +2,41 @@ Imports Planlama
 
 Public Class PlanlamaTests
     ''' <summary>
+    ''' A carrier pole whose two lines meet at 60 degrees, with a 3x70 aerial conductor, gets the
+    ''' large fitting pair (the angle rule), not the small set, when the over-50 switch is off.
+    ''' </summary>
+    <Fact>
+    Public Sub LowVoltageInsulators_SharpCarrierPoleWithLargeConductor_GetsThePair()
+        classplanlama.diregebagli_acilar.Clear()
+        classplanlama.diregebagli_acilar.AddRange({"0", "60"})
+        classplanlama.aer50uzeriK1 = 0
+        Try
+            Dim kayit As String = "A;1;0;800;1;0;" & Localization.UiStrings.BkF & " 3x70+54;40;10;0"
+            Dim etiket = Direk_travers_tipleri.getAgIzolator(Nothing, "", New List(Of String) From {kayit}, direktasimatip.TASIYICI_DIREK)
+            Assert.Contains(Localization.UiStrings.Lq, etiket)
+        Finally
+            classplanlama.aer50uzeriK1 = 1
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The low-voltage iron crossarm of a pole with a single attached conductor (an end pole) is
+    ''' sized without reading a second conductor: span 30 and a straight run give 50, raised to the
+    ''' end-pole minimum of 100.
+    ''' </summary>
+    <Fact>
+    Public Sub IronLowVoltageCrossarm_EndPoleWithOneConductor()
+        classplanlama.direge_bagli_iletkenlist.Clear()
+        classplanlama.direge_bagli_iletkenlist.Add(New PolyLineObj())
+        Try
+            Dim travers = Direk_travers_tipleri.Get_AG_Travers_tasiyici("", Localization.UiStrings.JJ, False, False, direktasimatip.baslangic, False, 0, 0, 30, 180, 2, "")
+            Assert.Equal(Localization.UiStrings.Bko & "2" & Localization.UiStrings.Bkq & "100", travers)
+        Finally
+            classplanlama.direge_bagli_iletkenlist.Clear()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A carrier pole on a corner takes twice the stronger side's tension times the cosine of half
     ''' the angle between the two sides (records: name;X;Y;tension;count;angle;...).
     ''' </summary>
