@@ -257,10 +257,10 @@ Namespace Planlama
                                 Dim eskidenlistedevarmi As ListViewItem = Nothing
 
                                 For Each devam1 As ListViewItem In TraversListView.Items
-                                    ' Same merge rule as after the dialog: text, name and price
-                                    ' must match, and the quantity is summed into the existing
-                                    ' row.
-                                    If devam1.Text = yenilistviitemm.Text And devam1.SubItems(1).Text = yenilistviitemm.SubItems(1).Text And devam1.SubItems(2).Text = yenilistviitemm.SubItems(2).Text Then
+                                    ' Same merge rule as after the dialog: text, name, price and
+                                    ' installation type must match, and the quantity is summed into
+                                    ' the existing row.
+                                    If devam1.Text = yenilistviitemm.Text And devam1.SubItems(1).Text = yenilistviitemm.SubItems(1).Text And devam1.SubItems(2).Text = yenilistviitemm.SubItems(2).Text And devam1.SubItems(4).Text = yenilistviitemm.SubItems(4).Text Then
                                         malzememiktariHali += CDbl(devam1.SubItems(3).Text)
                                         devam1.SubItems(3).Text = CStr(malzememiktariHali)
                                         eskidenlistedevarmi = devam1
