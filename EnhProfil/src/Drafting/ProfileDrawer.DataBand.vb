@@ -581,7 +581,7 @@ Namespace Drafting
                                 ' AciRad is the deflection between the incoming and outgoing
                                 ' directions, 0 on a straight run. Example: a 30 degree turn makes
                                 ' pX 210 or 150 degrees, labelled 233.33 or 166.67 grads.
-                                AciRad = Math.Acos(v1.dot_product(v1.norm, v2.norm))
+                                AciRad = Math.Acos(Math.Max(-1.0, Math.Min(1.0, v1.dot_product(v1.norm, v2.norm))))
                             End If
                             ' A loose span or underground crossing at this pole or the next one
                             ' flattens the arrow to horizontal. The label then reads 200 grads.
@@ -590,8 +590,8 @@ Namespace Drafting
 
                             If curdir.GevsekBag Then AciRad = 0
                             If curdir.YeraltiGecisi Then AciRad = 0
-                            ' Math.Acos returns NaN for arguments outside -1..1. In that case no
-                            ' arrow or label is drawn for this pole.
+                            ' A NaN angle (NaN coordinates) draws no arrow or label for this
+                            ' pole.
                             If Not Double.IsNaN(AciRad) Then
 
                                 Dim pX As Double = 180
