@@ -181,7 +181,7 @@ Partial Public Class ENH_profil
         Dim ymin As Double = 1000000000000
         Dim yvar As Double = 0
         'sablon basla
-        If Xm1sol < 0 And Xm1sol < x1sol Then
+        If Xm1sol <= 0 And Xm1sol < x1sol Then
             If AppSession.ColorDrawing = False Then glColor3f(0.5, 0.5, 1)
             glEnable(GL_LINE_STIPPLE)
             glBegin(GL_LINE_STRIP)
@@ -268,7 +268,7 @@ Partial Public Class ENH_profil
             If sablonnoktaekleme Then direk2.ENHsablonDetayNokta.Add(New Vector(x1 + nokta2 + Xm1sol, yvar, 0))
             glEnd()
         End If
-        If Xm1sol > x1sol Then
+        If Xm1sol >= x1sol Then
             If AppSession.ColorDrawing = False Then glColor3f(0.5, 0.5, 1)
             glEnable(GL_LINE_STIPPLE)
             glBegin(GL_LINE_STRIP)
