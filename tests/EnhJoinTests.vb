@@ -591,4 +591,26 @@ Public Class EnhJoinTests
         Assert.Equal(1.0, liste.solveequation(0, -7, 6, 0), 6)
     End Sub
 
+    ''' <summary>
+    ''' The profile orders its poles along the line by X: of two poles a fifth of a unit apart, the
+    ''' nearer one comes first, whichever the drawing holds first.
+    ''' </summary>
+    <Fact>
+    Public Sub PoleList_OrdersPolesCloserThanHalfAUnit()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim profil = KucukHat(anaForm)
+        Dim direkler = CizimdekiDirekler(anaForm.Document)
+        For i = 0 To direkler.Count - 1
+            direkler(i).HesaplamaYapildi = True
+            direkler(i).StartPt = New Vector(100 + 100 * i, 20, 0)
+        Next
+        direkler(0).StartPt = New Vector(60.3, 20, 0)
+        direkler(1).StartPt = New Vector(60.1, 20, 0)
+        profil.regen_direkListesi()
+        Assert.Same(direkler(1), profil.Direkler(0))
+        Assert.Same(direkler(0), profil.Direkler(1))
+        Assert.Equal(1, direkler(0).DirekNo)
+        anaForm.Dispose()
+    End Sub
+
 End Class
