@@ -2275,6 +2275,7 @@ Public Module ReadBlockList
                     ' Flag 8, and any value other than 1064, gives a cubic curve (1); only exactly
                     ' 1064 gives a linear one (0).
                     Dim splineflag As Double = Val(s_value)
+                    Propaties1 = (CInt(splineflag) And 3) <> 0
                     If splineflag = 8 Then
                         curve = 1 '  this the default setttings cubic
                     ElseIf splineflag = 1064 Then
