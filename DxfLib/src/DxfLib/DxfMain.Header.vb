@@ -145,34 +145,14 @@ Partial Public Class DxfMain
         ' so a record already read can be handed back once. The flag is cleared on every call.
         If Not _handleSeen Then
             Dim ki As String = _reader.ReadLine
-            ' The line read is taken as the group code, including "0". Further lines are read
-            ' only at the end of the stream. A non-numeric line here fails the conversion to
-            ' Integer.
-            If ki IsNot Nothing Then
-                _groupCode = ki
-            Else
-                ki = _reader.ReadLine
-
-                If ki <> "0" Then
-                    _groupCode = ki
-                Else
-                    ki = _reader.ReadLine
-
-                    If ki <> "0" Then
-                        _groupCode = ki
-                    Else
-                        ki = _reader.ReadLine
-                        If ki <> "0" Then
-                            _groupCode = ki
-                        End If
-                    End If
-                End If
-            End If
+            ' The line read is taken as the group code, including "0"; at the end of the stream
+            ' the code becomes 0. A non-numeric line here fails the conversion to Integer.
+            _groupCode = ki
 
             ' ReadLine returns Nothing at the end of the stream, which ends the main loop.
             _recordValue = _reader.ReadLine
-            ' Counts two lines per record, and skipped "0" lines are not counted. The main loop
-            ' stops when this count equals _lineLimit.
+            ' Counts the two lines of each record. The main loop stops when this count equals
+            ' _lineLimit.
             _lastHandle += 2
         End If
 

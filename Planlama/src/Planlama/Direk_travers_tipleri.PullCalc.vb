@@ -326,7 +326,6 @@ Partial Public Class Direk_travers_tipleri
                     If iletkenculacapsayisi < 0 Then
                         iletkenculacapsayisi = iletkenculacapsayisi * -1
                     End If
-                    Dim worldbasepoint As Vector = DirekSembol.Origin
                     Dim ignoreWb As Boolean = False
                     ' ignoreWb is set when the far end lies within one box width of the pole
                     ' origin.

@@ -221,7 +221,6 @@ Namespace App.Symbols
                     ' it is read.
                     Using reader As New StreamReader(fileName, fileEncoding)
                         document.Load(reader)
-                        reader.Close()
                     End Using
                     ImportLayers(document, fileName, firstValue, secondValue, progress)
                 Case UiStrings.bCo()

@@ -17,8 +17,8 @@ Partial Module CableCalculator
                 Return New Vector(CableTable(row, 7), CableTable(row, 8), 0)
             End If
         Next
-        Dim baseName = cableName.Replace(ChrW(32), "").Trim
         cableName = cableName.Replace(ChrW(32), "").Trim '  boşlukları kaldır
+        Dim baseName = cableName
         cableName = cableName.Replace("+", "")
         cableName = cableName.Replace("-", "")
         Dim section As String
@@ -97,7 +97,7 @@ Partial Module CableCalculator
         CarryingCurrent = 0  ' toprak iletkeninde kullanılacak
         CarryingCurrent = 0  ' toprak iletkeninde kullanılacak
         Dim airLaid As Boolean = cableName.Contains("(BEDA.)")
-        If cableName.Contains("(BEDA.)") Then
+        If airLaid Then
             Dim resistance = cable.Direnc20_derece * lengthMeters / 1000
             CarryingCurrent = cable.AkimTasimaHava.X
         End If
