@@ -26,12 +26,14 @@ Partial Public Class Direk_travers_tipleri
             ' agree.
             Dim d As String() = att.DefaultValue.ToString.Split("|")
             Dim TraversAttributeBoş As List(Of String) = New List(Of String)
+            Dim korunanNotlar As List(Of String) = New List(Of String)
             For Each note As String In d
                 If note <> UiStrings.NotSet() Then
                     If Left(note, 1) = UiStrings.NotPrefix() Or note.Contains(UiStrings.NotIsareti()) Then
                         ' Carried-over notes are placed after the merged records when the
                         ' attribute is rewritten.
                         traversmiktarlistesi.Add(note)
+                        korunanNotlar.Add(note)
                     End If
                 End If
             Next
@@ -493,10 +495,9 @@ Partial Public Class Direk_travers_tipleri
                 ' Fields are joined with AlanAyraci but split here, and in the loops below, on
                 ' ";". The two must stay the same character.
                 Dim malzemebilgi() As String = str.Split(";")
-                ' Only the first character decides whether a line is a note or a record. A kept
-                ' note that merely contains NotIsareti is grouped and summed here like a record,
-                ' and it is not appended again as a note.
-                If Left(malzemebilgi(0), 1) <> UiStrings.NotPrefix() Then
+                ' A line is a note when its first character is NotPrefix or when it is one of
+                ' the kept notes. Notes are not grouped here and are appended after the records.
+                If Left(malzemebilgi(0), 1) <> UiStrings.NotPrefix() And Not korunanNotlar.Contains(str) Then
                     If tarliktipilist.Contains(malzemebilgi(1) + UiStrings.AlanAyraci() + malzemebilgi(2)) = False Then tarliktipilist.Add(malzemebilgi(1) + UiStrings.AlanAyraci() + malzemebilgi(2))
                 End If
             Next
@@ -506,7 +507,7 @@ Partial Public Class Direk_travers_tipleri
                 Dim malzemesi As String = UiStrings.NotSet()
                 For Each yy As String In traversmiktarlistesi
                     Dim malzemebilgi() As String = yy.Split(";")
-                    If malzemebilgi(1) + UiStrings.AlanAyraci() + malzemebilgi(2) = ex And Left(malzemebilgi(0), 1) <> UiStrings.NotPrefix() Then
+                    If Not korunanNotlar.Contains(yy) AndAlso Left(malzemebilgi(0), 1) <> UiStrings.NotPrefix() AndAlso malzemebilgi(1) + UiStrings.AlanAyraci() + malzemebilgi(2) = ex Then
                         ' tarliktoplam is an Integer, so the sum is rounded back to a whole number
                         ' after every addition. Fractional quantities are therefore rounded per
                         ' record, not on the total.
@@ -536,7 +537,7 @@ Partial Public Class Direk_travers_tipleri
             Next
             For Each s2 As String In traversmiktarlistesi
                 Dim malzemebilgi() As String = s2.Split(";")
-                If Left(malzemebilgi(0), 1) = UiStrings.NotPrefix() Then att.DefaultValue &= s2 + UiStrings.KayitAyraci()
+                If Left(malzemebilgi(0), 1) = UiStrings.NotPrefix() Or korunanNotlar.Contains(s2) Then att.DefaultValue &= s2 + UiStrings.KayitAyraci()
             Next
 
 
