@@ -168,8 +168,8 @@ Partial Public Class Direk_travers_tipleri
                             PozNonoktalarla = UiStrings.Bx
                         End If
                         ' The first pass matches the current code. The second pass matches
-                        ' pozno_eski but still records the current code. An item that matches in
-                        ' both passes is added twice, and the merge below sums the two.
+                        ' pozno_eski but still records the current code. An item whose current
+                        ' code also matches is skipped in the second pass.
                         For Each ohs As malzeme In CallByName(SecilenBirimFiyatKitabi, UiStrings.IY, CallType.Get)
                             ' bz is removed from the item name before the comparison. A
                             ' PozNonoktalarla equal to Bx accepts any item under the prefix.
@@ -180,7 +180,7 @@ Partial Public Class Direk_travers_tipleri
                             End If
                         Next
                         For Each ohs As malzeme In CallByName(SecilenBirimFiyatKitabi, UiStrings.IY, CallType.Get)
-                            If Left(ohs.pozno_eski, PozNoFindstring.Length) = PozNoFindstring AndAlso (ohs.Malzemeadi.Replace(UiStrings.bz, UiStrings.Bx).ToLower.Contains(PozNonoktalarla.ToLower) Or PozNonoktalarla = UiStrings.Bx) Then
+                            If Left(ohs.pozno_eski, PozNoFindstring.Length) = PozNoFindstring AndAlso Left(ohs.pozno, PozNoFindstring.Length) <> PozNoFindstring AndAlso (ohs.Malzemeadi.Replace(UiStrings.bz, UiStrings.Bx).ToLower.Contains(PozNonoktalarla.ToLower) Or PozNonoktalarla = UiStrings.Bx) Then
                                 Dim pozlistesineklenecek As String = UiStrings.Bjj & ohs.pozno & UiStrings.GA & ohs.Malzemeadi.Trim & UiStrings.GA & adet & UiStrings.GA & HesaplamaTipi
                                 Listem.Add(pozlistesineklenecek)
                                 Exit For
@@ -292,7 +292,7 @@ Partial Public Class Direk_travers_tipleri
                             End If
                         Next
                         For Each ohs As malzeme In CallByName(SecilenBirimFiyatKitabi, UiStrings.IY, CallType.Get)
-                            If Left(ohs.pozno_eski, pozno.Length) = pozno AndAlso (ohs.Malzemeadi.Replace(UiStrings.bz, UiStrings.Bx).ToLower.Contains(txt2.ToLower) Or txt2 = UiStrings.Bx) Then
+                            If Left(ohs.pozno_eski, pozno.Length) = pozno AndAlso Left(ohs.pozno, pozno.Length) <> pozno AndAlso (ohs.Malzemeadi.Replace(UiStrings.bz, UiStrings.Bx).ToLower.Contains(txt2.ToLower) Or txt2 = UiStrings.Bx) Then
                                 Dim pozlistesineklenecek As String = UiStrings.BKP & ohs.pozno & UiStrings.GA & ohs.Malzemeadi.Trim & UiStrings.GA & adet & UiStrings.GA & HesaplamaTipi
                                 Listem.Add(pozlistesineklenecek)
                                 Exit For
