@@ -355,7 +355,7 @@ Partial Public Class Direk_travers_tipleri
             Dim dizi As String() = classplanlama.cer_ruzgar_kuvvetleri(index).Split("|")
 
 
-            If Str(2) <> maxfkuvvet_i_aci Then
+            If dizi(2) <> maxfkuvvet_i_aci Then
                 ikinci_maxfkuvvet_i = dizi(1)
             End If
 
@@ -617,9 +617,9 @@ Partial Public Class Direk_travers_tipleri
             filitcer = CerFilitli
         End If
         Dim cerr As Double = Math.Sqrt(MaxCer1 ^ 2 + MaxCer2 ^ 2)
-        classplanlama.vectorList.Add(New Vector(classplanlama.diregebagli_acilar(ikinci_maxfkuvvet_aci_index), cerr, 0))
+        classplanlama.vectorList.Add(New Vector(maxfkuvvet_i_aci, cerr, 0))
         ' The Z component carries that reduced magnitude for display, or 0.
-        classplanlama.vectorList.Add(New Vector(classplanlama.diregebagli_acilar(ikincif), fkuvvet_topucgen, filitcer))
+        classplanlama.vectorList.Add(New Vector(classplanlama.diregebagli_acilar(If(classplanlama.diregebagli_acilar(0) = maxfkuvvet_i_aci, 1, 0)), fkuvvet_topucgen, filitcer))
 
         ' The order is reversed from the calls: X holds the wind case, Y the unreduced case and Z
         ' the reduced case.
