@@ -95,7 +95,9 @@ Partial Public Class Direk_travers_tipleri
 
         Dim ttev As New List(Of Double)
         Dim kk As Integer = 0
-        Dim maxn As Integer = 0
+        Dim maxn As Double = 0
+        classplanlama.AciortayVec = New ObjLib.Vector(0, 0, 0)
+        classplanlama.BileskeVecHam = New ObjLib.Vector(0, 0, 0)
         For ii = 0 To ff.Count - 1
             Dim sosbunm As Double = 0
             Dim sobunm As Double = 0
@@ -144,7 +146,7 @@ Partial Public Class Direk_travers_tipleri
 
 
         classplanlama.vectorList.Clear()
-        For jj = 0 To ff(kk).Count - 1
+        For jj = 0 To If(ff.Count > 0, ff(kk).Count, 0) - 1
 
             Dim sosbunn = ff(kk)(jj).X
             Dim sobunn = ff(kk)(jj).Y
