@@ -90,7 +90,9 @@ Public Class FormCBS
 
         ' On a DropDownList, setting Text to an existing item selects it and fires
         ' ComboBox1_SelectedIndexChanged, which builds the mapping rows.
+        Dim oncekiIndex As Integer = ComboBox1.SelectedIndex
         ComboBox1.Text = tesistipi
+        If ComboBox1.SelectedIndex = oncekiIndex Then ComboBox1_SelectedIndexChanged(ComboBox1, EventArgs.Empty)
         ProgressBar1.Visible = True
         ProgressBar1.Maximum = KmlPlacemarkAdedi
 
@@ -646,44 +648,46 @@ Public Class FormCBS
 
         ' These shared flags are set before the import runs and restored after it below.
         System.Windows.Forms.Application.UseWaitCursor = True
+        Try
 
-        EntityExporter.UseAlternateFormat = True
-        EntityExporter.StatusText = ComboBox1.Text
-        If CheckEtiketVarYok.Checked Then
-            EntityExporter.IsRunning = True
-        Else
+            EntityExporter.UseAlternateFormat = True
+            EntityExporter.StatusText = ComboBox1.Text
+            If CheckEtiketVarYok.Checked Then
+                EntityExporter.IsRunning = True
+            Else
+                EntityExporter.IsRunning = False
+            End If
+
+            ' Any other extension goes to ImportPriceFile with the progress bar. This extension is
+            ' opened as a KMZ archive, and each embedded file with the wanted extension is imported in
+            ' turn.
+            If System.IO.Path.GetExtension(PATH1).ToLower <> Localization.UiStrings.BMz() Then
+                EntityExporter.ImportPriceFile(PATH1, KaynakEpsg, HedefEpgs, ProgressBar1)
+            Else
+                Using fs As New FileStream(PATH1, FileMode.Open, FileAccess.Read)
+                    Using file2 As SharpKml.Engine.KmzFile = SharpKml.Engine.KmzFile.Open(fs)
+                        For Each strName In file2.Files
+                            If System.IO.Path.GetExtension(strName).ToLower = Localization.UiStrings.BmA() Then
+                                Dim xmlKmlDoc As New Xml.XmlDocument
+                                Dim memStream As New MemoryStream(file2.ReadFile(strName))
+                                xmlKmlDoc.Load(memStream)
+                                memStream.Close()
+                                EntityExporter.ImportLayers(xmlKmlDoc, strName, KaynakEpsg, HedefEpgs, Nothing)
+                            End If
+                        Next
+                    End Using
+                End Using
+
+            End If
+
+
+        Finally
             EntityExporter.IsRunning = False
-        End If
+            System.Windows.Forms.Application.UseWaitCursor = False
 
-        ' Any other extension goes to ImportPriceFile with the progress bar. This extension is
-        ' opened as a KMZ archive, and each embedded file with the wanted extension is imported in
-        ' turn.
-        If System.IO.Path.GetExtension(PATH1).ToLower <> Localization.UiStrings.BMz() Then
-            EntityExporter.ImportPriceFile(PATH1, KaynakEpsg, HedefEpgs, ProgressBar1)
-        Else
-            Dim fs As New FileStream(PATH1, FileMode.Open)
-            Dim file2 As SharpKml.Engine.KmzFile = SharpKml.Engine.KmzFile.Open(fs)
-            For Each strName In file2.Files
-                If System.IO.Path.GetExtension(strName).ToLower = Localization.UiStrings.BmA() Then
-                    Dim xmlKmlDoc As New Xml.XmlDocument
-                    Dim memStream As New MemoryStream(file2.ReadFile(strName))
-                    xmlKmlDoc.Load(memStream)
-                    memStream.Close()
-                    EntityExporter.ImportLayers(xmlKmlDoc, strName, KaynakEpsg, HedefEpgs, Nothing)
-                End If
-            Next
-            fs.Close()
-            file2.Dispose()
-
-        End If
-
-
-
-        EntityExporter.IsRunning = False
-        System.Windows.Forms.Application.UseWaitCursor = False
-
-        EntityExporter.StatusText = Localization.UiStrings.Bx()
-        EntityExporter.UseAlternateFormat = False
+            EntityExporter.StatusText = Localization.UiStrings.Bx()
+            EntityExporter.UseAlternateFormat = False
+        End Try
         ProgressBar1.Value = 0
 
 
