@@ -1147,9 +1147,9 @@ Public Class FormDireki_letken
                 End Select
         End Select
 
-        ' This runs after every branch, so it replaces any index chosen inside the branches. The
-        ' Text assignments below can then replace it for kinds gI and gi.
-        If HeightCombo.Items.Count > 0 Then HeightCombo.SelectedIndex = 0
+        ' This runs after every branch and picks the first entry only when no branch chose an
+        ' index. The Text assignments below can then replace it for kinds gI and gi.
+        If HeightCombo.Items.Count > 0 AndAlso HeightCombo.SelectedIndex < 0 Then HeightCombo.SelectedIndex = 0
 
 
         If PoleKindCombo.Text = Localization.UiStrings.gI Then
@@ -1280,10 +1280,13 @@ Public Class FormDireki_letken
 
             label1.Text = newkablotipi.ComboIletkenTertibi & Localization.UiStrings.ari & newkablotipi.ComboSebekeTuru & Localization.UiStrings.arJ & newkablotipi.DosemeSekli & Localization.UiStrings.arJ & newkablotipi.ComboTesisDurumu.ToString & Localization.UiStrings.HM
 
-            ' A new row is added every time, including when this method is called from an existing
-            ' row's button. In that case the old row only gets new text; its Tag keeps the earlier
-            ' spec.
-            yeniiletkensatiriekle(newkablotipi)
+            ' A new row is added only when this method is called for ConductorLabel. When it is
+            ' called from an existing row's button, that row gets the new text and spec.
+            If label1 Is ConductorLabel Then
+                yeniiletkensatiriekle(newkablotipi)
+            Else
+                label1.Tag = newkablotipi
+            End If
 
         End If
 
@@ -1297,8 +1300,7 @@ Public Class FormDireki_letken
     ''' </summary>
     Public Sub yeniiletkensatiriekle(ByVal soniletken As ObjLib.iletken_history_type)
 
-        ' This repeats the check in Buttoniletken_Click, because iletkenformac can also reach here
-        ' from a row's own button.
+        ' This repeats the check in Buttoniletken_Click.
         If count > 7 Then
             MsgBox(Localization.UiStrings.arI)
             Exit Sub
@@ -1342,7 +1344,7 @@ Public Class FormDireki_letken
             End Sub
 
         ' A right-click removes the row's label and button and decrements count. The remaining
-        ' rows are not moved.
+        ' rows are moved up to close the gap.
         AddHandler Buttoniletkenmodify1.MouseDown,
             Sub(sender As Object, e As System.Windows.Forms.MouseEventArgs)
 
@@ -1359,6 +1361,11 @@ Public Class FormDireki_letken
                     Buttoniletkenmodify1 = Nothing
 
                     count -= 1
+
+                    For i As Integer = 0 To Label_iletken_list.Count - 1
+                        Label_iletken_list(i).Top = 22 + (i + 1) * 24
+                        Buttoniletkenmodify_list(i).Top = 20 + (i + 1) * 24
+                    Next
 
                 End If
             End Sub
