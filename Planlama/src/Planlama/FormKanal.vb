@@ -127,6 +127,13 @@ Public Class FormKanal
                 ' own suggestion. With kablo_geldi already False, a change of selection here shows
                 ' the stored type's figures.
                 ComboKanalTip.Text = typestr
+                If kanal_obj.Attributes.ContainsKey(UiStrings.BTl()) Then
+                    Dim boruBilgi = kanal_obj.Attributes.Item(UiStrings.BTl()).DefaultValue
+                    If boruBilgi <> UiStrings.Bx() Then
+                        ComboBoruPoz.Text = CallByName(boruBilgi, UiStrings.Gj(), CallType.Method, UiStrings.GK())(0)
+                        ComboBorumm.Text = CallByName(boruBilgi, UiStrings.Gj(), CallType.Method, UiStrings.GK())(1)
+                    End If
+                End If
 
 
             End If
