@@ -30,11 +30,11 @@ Public Class FormNoktaBul
                 ' Empty or whitespace-only input lists nothing.
                 If ara <> "" Then
 
-                    ' Case-sensitive prefix match on the untyped-trimmed text; Left returns the
+                    ' Case-sensitive prefix match on the trimmed text; Left returns the
                     ' whole label when it is shorter, which then cannot match a longer search.
-                    Dim adi As String = Microsoft.VisualBasic.Left(nk.NoktaEnt.label, SearchBox.Text.Length)
+                    Dim adi As String = Microsoft.VisualBasic.Left(nk.NoktaEnt.label, ara.Length)
 
-                    If adi = SearchBox.Text Then
+                    If adi = ara Then
                         Dim list As New ListViewItem()
 
                         list.Text = nk.NoktaEnt.label
@@ -116,11 +116,12 @@ Public Class FormNoktaBul
                         ActiveDoc1.Sahne.Cm.Merkez = vdif * -1
                     End If
                 End If
-                ' Any exception above, such as unparsable text, skips these steps silently.
+                ' Any exception above, such as unparsable text, skips these steps and is reported.
                 ActiveDoc1.BKDegistir(False)
                 ActiveDoc1.Redraw()
                 ActiveDoc1.ResetIMapModel()
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
             End Try
         Else
 
