@@ -111,7 +111,7 @@ Public Class FormYeralti
                 End Select
 
         End Select
-        If ComboKabloTipi.Items.Count > 0 Then
+        If ComboKabloTipi.Items.Count > 0 AndAlso ComboKabloTipi.SelectedIndex < 0 Then
             ComboKabloTipi.SelectedIndex = 0
         End If
 
@@ -328,7 +328,7 @@ Public Class FormYeralti
             ComboGerilim.Text = KABLO_GERILIM
             ComboCinsi.Text = KABLO_YALITIM_CINSI
 
-            ComboKabloTipi.SelectedText = KABLO_TURU
+            ComboKabloTipi.SelectedIndex = KABLO_TURU
             ' KABLO_KESIT_INDEX must be a valid index into the arrangement list rebuilt for the
             ' restored cable type. Otherwise this assignment throws.
             ComboIletkenTertibi.SelectedIndex = KABLO_KESIT_INDEX
