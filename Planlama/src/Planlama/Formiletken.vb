@@ -68,18 +68,22 @@ Public Class Formiletken
                     Dim polyline As PolyLineObj = SecilenEntity
                     For Each attribute As AttributeStructureShort In polyline.Attributes.Values
                         Dim textview As New ListViewItem
-                        If textview.Text.Contains(UiStrings.GK) Then
+                        If CStr(attribute.DefaultValue).Split(UiStrings.GK).Length > 2 Then
                             textview.Text = attribute.DefaultValue.Split(UiStrings.GK)(0)
                             textview.SubItems.Add(attribute.DefaultValue.Split(UiStrings.GK)(1))
+                            textview.SubItems.Add(attribute.DefaultValue.Split(UiStrings.GK)(2))
+                            ListViewTravers.Items.Add(textview)
                         End If
                     Next
                 Case Is = EntityType.IsBlock
                     Dim blockinsert As BlockInsert = SecilenEntity
                     For Each attribute As AttributeStructureShort In blockinsert.Attributes.Values
                         Dim textview As New ListViewItem
-                        If textview.Text.Contains(UiStrings.GK) Then
+                        If CStr(attribute.DefaultValue).Split(UiStrings.GK).Length > 2 Then
                             textview.Text = attribute.DefaultValue.Split(UiStrings.GK)(0)
                             textview.SubItems.Add(attribute.DefaultValue.Split(UiStrings.GK)(1))
+                            textview.SubItems.Add(attribute.DefaultValue.Split(UiStrings.GK)(2))
+                            ListViewTravers.Items.Add(textview)
                         End If
                     Next
             End Select
