@@ -186,18 +186,17 @@ Public Class MetrajPozTip
             End If
 
         End If
+        MetrajBirim = MetrajBirim1
+        ' The converted unit starts as the measured unit. MetrajdanMiktara replaces it with the
+        ' unit read from the name when the code carries one.
+        MetrajCevrilenBirim = MetrajBirim1
         ' This must run after MalzemeAdi is set, because some cases in MetrajdanMiktara read
-        ' MalzemeAdi instead of the full name. It also runs before MetrajBirim and the other
-        ' fields below are assigned.
+        ' MalzemeAdi instead of the full name. It runs after MetrajBirim is assigned and before
+        ' the other fields below are assigned.
         MetrajdanMiktara(miktar)
 
         CiftDirek = ciftdirek1
         MalzemePozu = Poz1
-        MetrajBirim = MetrajBirim1
-        ' This overwrites the converted unit that MetrajdanMiktara set a few lines earlier. Right
-        ' after construction the converted unit always equals the measured unit. Only later calls
-        ' through _Miktar keep the unit read from the name.
-        MetrajCevrilenBirim = MetrajBirim1
         HesaplamaYontemi = HesaplamaYontemi1
         ProjeTipi_Musterek_or_UzunAralikli = BuyukAralikli1
 
@@ -210,11 +209,12 @@ Public Class MetrajPozTip
     ''' </summary>
     Public Sub MetrajdanMiktara(ByVal miktar As Double)
         Dim TamAd As String = _TamAd
-        ' This is only assigned in the last two cases of the Select. Every other code leaves it at
-        ' the enum's default zero value, and that value is still written to MetrajCevrilenBirim.
-        Dim CevrilenBirim As ObjLib.olcutip
+        ' This is only reassigned in the last two cases of the Select. Every other code keeps the
+        ' measured unit, and that value is written to MetrajCevrilenBirim.
+        Dim CevrilenBirim As ObjLib.olcutip = MetrajBirim
 
         metrajMiktari_orjinal = miktar
+        Kilo_orjinal = 1
         Dim PozRef As String = _PozKisaAdi
 
         If classplanlama.SecilenBirimFiyatKitabi.SistemTipiMakro = Localization.UiStrings.Ck Then
