@@ -66,10 +66,10 @@ Partial Public Class PlanlamaKatmanForm
                         szLine = objReader.ReadLine()
                         ' Lines without the marker text are skipped.
                         If szLine.Contains(UiStrings.BZY()) Then
-                            ' The key is the text before the first '='. Only the segment after it
+                            ' The key is the text before the first '='. All the text after it
                             ' is used as the value, so a line with no '=' after the key throws
                             ' here.
-                            Dim parts() As String = szLine.Split("="c)
+                            Dim parts() As String = szLine.Split(New Char() {"="c}, 2)
                             Dim param0 As String = parts(0)
                             ' Each case maps one key to one control. Keep this list in step with
                             ' the WriteLine calls in SaveButton_Click.
