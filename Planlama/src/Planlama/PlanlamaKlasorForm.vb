@@ -175,7 +175,7 @@ Public Class PlanlamaKlasorForm
             If treenessted.ContainsKey(node.Name) Then
                 nodepos = treenessted.Item(node.Name)
                 node.Checked = nodepos.X
-                If nodepos.Y = -1 Then
+                If nodepos.Y = 1 Then
                     node.ExpandAll()
                 End If
             End If
@@ -183,7 +183,7 @@ Public Class PlanlamaKlasorForm
                 If treenessted.ContainsKey(node1.Name) Then
                     nodepos = treenessted.Item(node1.Name)
                     node1.Checked = nodepos.X
-                    If nodepos.Y = -1 Then
+                    If nodepos.Y = 1 Then
                         node1.ExpandAll()
                     End If
                 End If
@@ -191,7 +191,7 @@ Public Class PlanlamaKlasorForm
                     If treenessted.ContainsKey(node2.Name) Then
                         nodepos = treenessted.Item(node2.Name)
                         node2.Checked = nodepos.X
-                        If nodepos.Y = -1 Then
+                        If nodepos.Y = 1 Then
                             node2.ExpandAll()
                         End If
                     End If
@@ -199,7 +199,7 @@ Public Class PlanlamaKlasorForm
                         If treenessted.ContainsKey(node3.Name) Then
                             nodepos = treenessted.Item(node3.Name)
                             node3.Checked = nodepos.X
-                            If nodepos.Y = -1 Then
+                            If nodepos.Y = 1 Then
                                 node3.ExpandAll()
                             End If
                         End If
@@ -207,7 +207,7 @@ Public Class PlanlamaKlasorForm
                             If treenessted.ContainsKey(node4.Name) Then
                                 nodepos = treenessted.Item(node4.Name)
                                 node4.Checked = nodepos.X
-                                If nodepos.Y = -1 Then
+                                If nodepos.Y = 1 Then
                                     node4.ExpandAll()
                                 End If
                             End If
@@ -215,7 +215,7 @@ Public Class PlanlamaKlasorForm
                                 If treenessted.ContainsKey(node5.Name) Then
                                     nodepos = treenessted.Item(node5.Name)
                                     node5.Checked = nodepos.X
-                                    If nodepos.Y = -1 Then
+                                    If nodepos.Y = 1 Then
                                         node5.ExpandAll()
                                     End If
                                 End If
@@ -223,7 +223,7 @@ Public Class PlanlamaKlasorForm
                                     If treenessted.ContainsKey(node6.Name) Then
                                         nodepos = treenessted.Item(node6.Name)
                                         node6.Checked = nodepos.X
-                                        If nodepos.Y = -1 Then
+                                        If nodepos.Y = 1 Then
                                             node6.ExpandAll()
                                         End If
                                     End If
@@ -231,7 +231,7 @@ Public Class PlanlamaKlasorForm
                                         If treenessted.ContainsKey(node7.Name) Then
                                             nodepos = treenessted.Item(node7.Name)
                                             node7.Checked = nodepos.X
-                                            If nodepos.Y = -1 Then
+                                            If nodepos.Y = 1 Then
                                                 node7.ExpandAll()
                                             End If
                                         End If
@@ -239,7 +239,7 @@ Public Class PlanlamaKlasorForm
                                             If treenessted.ContainsKey(node8.Name) Then
                                                 nodepos = treenessted.Item(node8.Name)
                                                 node8.Checked = nodepos.X
-                                                If nodepos.Y = -1 Then
+                                                If nodepos.Y = 1 Then
                                                     node8.ExpandAll()
                                                 End If
                                             End If
@@ -247,7 +247,7 @@ Public Class PlanlamaKlasorForm
                                                 If treenessted.ContainsKey(node9.Name) Then
                                                     nodepos = treenessted.Item(node9.Name)
                                                     node9.Checked = nodepos.X
-                                                    If nodepos.Y = -1 Then
+                                                    If nodepos.Y = 1 Then
                                                         node9.ExpandAll()
                                                     End If
                                                 End If
@@ -255,7 +255,7 @@ Public Class PlanlamaKlasorForm
                                                     If treenessted.ContainsKey(node10.Name) Then
                                                         nodepos = treenessted.Item(node10.Name)
                                                         node10.Checked = nodepos.X
-                                                        If nodepos.Y = -1 Then
+                                                        If nodepos.Y = 1 Then
                                                             node10.ExpandAll()
                                                         End If
                                                     End If
@@ -494,7 +494,7 @@ Public Class PlanlamaKlasorForm
                         selectedtree.EndEdit(True)
                     End If
                 End If
-            Else
+            ElseIf e.Label IsNot Nothing Then
                 Dim layertable As Dictionary(Of String, Layers) = DocumentHost.ActiveDoc1.Layers.GetAll
                 If Not layertable Is Nothing Then
                     Dim layer_name As String = Path.GetFileNameWithoutExtension(selectedtree.Tag) & Localization.UiStrings.GK & selectedtree.Tag
@@ -665,10 +665,11 @@ Public Class PlanlamaKlasorForm
                 ' layer file is created but gets no tree node here.
                 add_files(selectnoder, newAddresstext & Localization.UiStrings.bqu, Localization.UiStrings.bqB)
 
-                ' Setting Checked raises AfterCheck. For a folder node, that handler re-checks all
-                ' of its children and runs nodealtcheck on each one, after the coordinate-system
-                ' test.
+                ' Setting Checked raises AfterCheck. multicheck is set around it, so that handler
+                ' neither re-checks the folder's children nor loads any of them.
+                multicheck = True
                 selectnoder.Checked = True
+                multicheck = False
 
                 Dim newLayermas As CizgiTipi = DirectCast(DocumentHost.ActiveDoc1.CizgiTipleri(1), CizgiTipi)
                 ' The layer name is the bare file name, GK, then the full file path with
@@ -1548,10 +1549,12 @@ Public Class PlanlamaKlasorForm
                                     p = CType(ent2, PolyLineObj)
                                     Dim executedrutbak As String = p.Etiket
 
-                                    ' Item throws when the Hf attribute is absent. The empty Catch
-                                    ' then ends the whole pass, so later entities keep their old
-                                    ' colour.
-                                    Dim projegrubu As Object = p.Attributes.Item(Localization.UiStrings.Hf).DefaultValue
+                                    ' A polyline without the Hf attribute keeps projegrubu as
+                                    ' Nothing and is treated as outside the HN group.
+                                    Dim projegrubu As Object = Nothing
+                                    If p.Attributes.ContainsKey(Localization.UiStrings.Hf) Then
+                                        projegrubu = p.Attributes.Item(Localization.UiStrings.Hf).DefaultValue
+                                    End If
 
                                     Select Case ToolStripRenkDuzeni.SelectedIndex
                                         Case 0
