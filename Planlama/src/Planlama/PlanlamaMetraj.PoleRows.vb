@@ -75,7 +75,7 @@ Partial Public Class PlanlamaMetraj
 
                     ' A caption-only export row with zero amounts comes before the second row's
                     ' material row, which keeps the spreadsheet order the same as the drawn order.
-                    metraj_excel_satir_ekle(MetrajPozTip1.HesaplamaYontemi, excelsatirbilgi.altaciklama, MontajPozu, yazi, 0, 0, 0, 0, 0, 0, 0, 0)
+                    metraj_excel_satir_ekle(MetrajPozTip1.HesaplamaYontemi, excelsatirbilgi.altaciklama, MontajPozu, MontajAciklama, 0, 0, 0, 0, 0, 0, 0, 0)
 
                 End If
             End If
@@ -157,7 +157,7 @@ Partial Public Class PlanlamaMetraj
         x_seviye += PlanningState.GroupIndex
         gr_kesif.DrawString(FormatNumber(miktar * bf, 2).ToString, PictureKesif.Font, Brushes.Black, New Point(x_seviye + 5, y_seviye), _textFormat)
         y_seviye += 20
-        metraj_excel_satir_ekle(PlanningState.CalculationMode, excelsatirbilgi.malzeme, nakliyepoz1.pozno, SatirAdi, miktar, UiStrings.UnitText, 0, 0, bf, miktar * bf, miktar * bf, 0)
+        metraj_excel_satir_ekle(PlanningState.CalculationMode, excelsatirbilgi.malzeme, nakliyepoz1.pozno, SatirAdi, miktar, If(Not SatirAdi.Contains(UiStrings.TransportExcludeMarker1) And Not SatirAdi.Contains(UiStrings.TransportExcludeMarker2), UiStrings.TransportUnitText, String.Empty), 0, 0, bf, miktar * bf, miktar * bf, 0)
     End Sub
 
     ''' <summary>
@@ -299,8 +299,15 @@ Partial Public Class PlanlamaMetraj
             If PictureKesif.Width = 0 Then PictureKesif.Width = 100
             If PictureKesif.Height = 0 Then PictureKesif.Height = 100
 
-            bitmap_kesif = New Bitmap(PictureKesif.Width, PictureKesif.Height)
-            gr_kesif = Graphics.FromImage(bitmap_kesif)
+            Dim yeniBitmap As New Bitmap(PictureKesif.Width, PictureKesif.Height)
+            Dim yeniGr As Graphics = Graphics.FromImage(yeniBitmap)
+            If gr_kesif IsNot Nothing Then gr_kesif.Dispose()
+            If bitmap_kesif IsNot Nothing Then
+                If PictureKesif.Image Is bitmap_kesif Then PictureKesif.Image = yeniBitmap
+                bitmap_kesif.Dispose()
+            End If
+            bitmap_kesif = yeniBitmap
+            gr_kesif = yeniGr
         Catch ex As Exception
         End Try
     End Sub
