@@ -10,7 +10,9 @@ Partial Public Class PlanlamaMetraj
         ' Every call is late-bound through CallByName, so property and method names are resolved
         ' only at run time. A wrong name fails when that line runs, not at compile time.
         obj_ex = CreateObject(UiStrings.bPf(), UiStrings.Bx())
-        Dim objBook As Object = CallByName(CallByName(obj_ex, UiStrings.bPG(), CallType.Get), UiStrings.bs(), CallType.Get)
+        Dim objBook As Object = Nothing
+        Try
+        objBook = CallByName(CallByName(obj_ex, UiStrings.bPG(), CallType.Get), UiStrings.bs(), CallType.Get)
         ' Index 1 takes the first item of the collection returned here.
         Dim obj_sheet As Object = CallByName(objBook, UiStrings.bPg(), CallType.Get)(1)
 
@@ -190,6 +192,10 @@ Partial Public Class PlanlamaMetraj
         hucreler = Nothing
         hucreler = Nothing
         obj_sheet = Nothing
+        Finally
+            If objBook IsNot Nothing Then CallByName(objBook, "Close", CallType.Method, False)
+            If obj_ex IsNot Nothing Then CallByName(obj_ex, "Quit", CallType.Method)
+        End Try
         objBook = Nothing
         obj_ex = Nothing
     End Sub
