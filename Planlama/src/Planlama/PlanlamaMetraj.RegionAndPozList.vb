@@ -233,10 +233,10 @@ Partial Public Class PlanlamaMetraj
          StartDateComboBox.Visible = True
          EndDateComboBox.Visible = True
          SecondSeparator.Visible = True
-         ' Both date combos go back to their first entry on every call. Setting index 0 on an
-         ' empty combo throws.
-         StartDateComboBox.SelectedIndex = 0
-         EndDateComboBox.SelectedIndex = 0
+         ' Each date combo goes to its first entry only when nothing is selected yet. Setting
+         ' index 0 on an empty combo throws.
+         If StartDateComboBox.SelectedIndex < 0 Then StartDateComboBox.SelectedIndex = 0
+         If EndDateComboBox.SelectedIndex < 0 Then EndDateComboBox.SelectedIndex = 0
       Else
          ComboBolge.Visible = True
          ComboBoxSehir.Visible = True
@@ -276,8 +276,13 @@ Partial Public Class PlanlamaMetraj
       End If
 
       ' A typed '.' becomes ',' so that "2.5" reads as 2,5 under a comma-decimal culture. Text
-      ' that is not a number throws FormatException.
-      Dim mikatr As Double = Double.Parse(TextBoxMetraj.Text.Replace(".", ","))
+      ' that is not a number is rejected with a message.
+      Dim mikatr As Double
+      If Not Double.TryParse(TextBoxMetraj.Text.Replace(".", ","), mikatr) Then
+         MsgBox("Miktar değeri geçersiz!")
+         TextBoxMetraj.Focus()
+         Exit Sub
+      End If
 
       Dim caprapor As Boolean
       ' Both options apply to one item only. They are unchecked once read, so the next added item
