@@ -17,7 +17,7 @@ Partial Public Class PlanlamaMetraj
         ' With no drawing surface the method leaves the list and the picture as they are.
         If gr_kesif Is Nothing Then Exit Sub
 
-        Dim sec_index As Integer = 0
+        Dim sec_index As Integer = -1
         If ListViewPozMalzemeler.Items.Count > 0 And ListViewPozMalzemeler.SelectedIndices.Count > 0 Then
             sec_index = ListViewPozMalzemeler.SelectedIndices(0)
         End If
@@ -49,7 +49,7 @@ Partial Public Class PlanlamaMetraj
         Next
 
 
-        If sec_index > 0 Then
+        If sec_index >= 0 AndAlso sec_index < ListViewPozMalzemeler.Items.Count Then
             ListViewPozMalzemeler.Items(sec_index).Selected = True
             ListViewPozMalzemeler.EnsureVisible(sec_index)
         End If
@@ -305,9 +305,9 @@ Partial Public Class PlanlamaMetraj
                             End If
                             If SonrakiPozu.Split("-").Count > 2 Then
                                 Dim diziA() As String = SonrakiPozu.Split("-")
-                                SonrakiPozu = UiStrings.DefaultText()
-                                For j1 As Integer = 0 To diziA.Count - 2
-                                    SonrakiPozu = SonrakiPozu & diziA(j1)
+                                SonrakiPozu = diziA(0)
+                                For j1 As Integer = 1 To diziA.Count - 2
+                                    SonrakiPozu = SonrakiPozu & UiStrings.CizgiTire() & diziA(j1)
                                 Next
 
                             End If
@@ -408,6 +408,7 @@ Partial Public Class PlanlamaMetraj
             ' is still drawn, and the picture is still sized and shown below.
             MsgBox(ex.Message)
         End Try
+        f.Dispose()
 
         ' The header is drawn after the rows, once the final y position is known.
         Metraj_kesif_baslik_ciz(Kagit_Genisligi)
