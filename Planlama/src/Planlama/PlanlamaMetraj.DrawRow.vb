@@ -547,7 +547,7 @@ Partial Public Class PlanlamaMetraj
                     sf.Alignment = StringAlignment.Near
                 Case UiStrings.Uzunaralikli, UiStrings.Musterek_direk, UiStrings.Lift, UiStrings.Ortak_direk
                     sotabirimid = metraj.metrajMiktari_orjinal & UiStrings.Tire & PlanningState.ItemTypeToName(metraj.MetrajBirim) &
-                                  UiStrings.Ve & metraj.Kilo_orjinal & UiStrings.Tire & PlanningState.ItemTypeToName(olcutip.metre) & UiStrings.KilogramDahildir
+                                  UiStrings.Ve & metraj.Kilo_orjinal & UiStrings.Tire & PlanningState.ItemTypeToName(olcutip.Kilogram) & UiStrings.KilogramDahildir
                     gr_kesif.DrawString(sotabirimid, PictureKesif.Font, Brushes.Black, New Point(x_seviye + PlanningState.PrimaryCount - 10, y_seviye), sf)
                     sf.Alignment = StringAlignment.Near
                 Case UiStrings.NET_Siev_Kap_NKR1, UiStrings.Elektrik_Pano_ASV, UiStrings.Elektrik_Pano_ASV_CheckList, UiStrings.Trafo_TD_Travers, UiStrings.SU1Nabiz, UiStrings.SU3Nabiz
@@ -739,7 +739,7 @@ Partial Public Class PlanlamaMetraj
                         PlanningState.HeightTotal += 2.3 * metraj.metrajMiktari_orjinal * metraj.Kilo_orjinal
                     End If
                 End If
-                If PlanningState.ShowDetails AndAlso (Not birimfiyatad_alternatif.Contains(UiStrings.Uzunaralikli) And Not birimfiyatad_alternatif.Contains(UiStrings.Lift) And Not birimfiyatad_alternatif.Contains(UiStrings.Musterek_direk) Or Not birimfiyatad_alternatif.Contains(UiStrings.Ortak_direk)) AndAlso birimfiyatad <> birimfiyatad_alternatif Then
+                If PlanningState.ShowDetails AndAlso (Not birimfiyatad_alternatif.Contains(UiStrings.Uzunaralikli) And Not birimfiyatad_alternatif.Contains(UiStrings.Lift) And Not birimfiyatad_alternatif.Contains(UiStrings.Musterek_direk) And Not birimfiyatad_alternatif.Contains(UiStrings.Ortak_direk)) AndAlso birimfiyatad <> birimfiyatad_alternatif Then
                     y_seviye += 15
                     ' After the steel-pole summary, WidthTotal and HeightTotal are reset so the
                     ' next run starts from zero.
