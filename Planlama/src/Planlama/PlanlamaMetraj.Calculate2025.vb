@@ -420,6 +420,7 @@ Partial Public Class PlanlamaMetraj
             ' After an error, the header is still drawn and the partly drawn image is still shown.
             MsgBox(ex.Message)
         End Try
+        sf_item.Dispose()
 
         ' The header is drawn after the rows, with the same band width.
         Metraj_kesif_baslik_ciz(band_toplam_genişlik)
