@@ -576,6 +576,7 @@ Partial Public Class PlanlamaMetraj
 
         ' The return value is the row amount plus any group total and transport amounts added
         ' above.
+        StringLeft.Dispose()
         Return direk_miktarı
     End Function
 
