@@ -153,12 +153,13 @@ Partial Public Class PlanlamaMetraj
                 y_seviye += 15
                 Dim nakliye As String = UiStrings.TraverseTransportText & FormatNumber(NakliyeyeEsasKilo * 0.001, 2).ToString & UiStrings.SeparatorText & FormatNumber(PlanningState.ScaleFactor, 0) & UiStrings.TransportSuffixText
                 metraj_betondirek_nakliye_yaz(Travers10cm, nakliye, PlanningState.ScaleFactor * NakliyeyeEsasKilo * 0.001, beton40mmemniyetdemiri)
-                toplamnakliyekilo += toplamdirek * beton40mmemniyetdemiri
+                toplamnakliyekilo += PlanningState.ScaleFactor * NakliyeyeEsasKilo * 0.001 * beton40mmemniyetdemiri
                 y_seviye += 5
 
             End If
         End If
 
+        Return toplamnakliyekilo
     End Function
 
 
