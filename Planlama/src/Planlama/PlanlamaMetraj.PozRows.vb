@@ -120,7 +120,7 @@ Partial Public Class PlanlamaMetraj
             If CallByName(classplanlama.SecilenBirimFiyatKitabi, UiStrings.Bsf, CallType.Get).PozNoGecerliMi(poznoAna) = False Then
                 If poznoAna = UiStrings.Kj Then
                     poznoAna = poznoAna & UiStrings.jw
-                Else
+                ElseIf poznoAna.Contains(".") Then
                     ' All parts but the last are rejoined, and the last part is appended after
                     ' UiStrings.bq.
                     Dim pozParca = poznoAna.Split(CChar("."))
