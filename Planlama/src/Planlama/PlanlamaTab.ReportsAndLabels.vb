@@ -110,7 +110,7 @@ Partial Public Class PlanlamaTab
 
                     ' Rounded to two decimals, so 12.3456 prints as 12.35.
                     Dim len As Double = System.Math.Round(uzunluk, 2)
-                    Dim texts = lay.Name & Space(50 - lay.Name.Length) & Localization.UiStrings.Ix() & len & Space(40 - len.ToString.Length) & System.Environment.NewLine
+                    Dim texts = lay.Name & Space(System.Math.Max(0, 50 - lay.Name.Length)) & Localization.UiStrings.Ix() & len & Space(40 - len.ToString.Length) & System.Environment.NewLine
                     textStr += texts
                     For Each itm In blok_isimleri
                         texts = Localization.UiStrings.bVM() & itm.Key & Localization.UiStrings.Ix() & itm.Value & System.Environment.NewLine
@@ -145,6 +145,7 @@ Partial Public Class PlanlamaTab
         ' last, so it fills the space below the menu instead of covering it.
         txt_son.BringToFront()
         textfrm.ShowDialog()
+        textfrm.Dispose()
     End Sub
 
     ''' <summary>
