@@ -183,6 +183,7 @@ Partial Public Class PlanlamaTab
                                 FormcsvForm.Label2.Text = locationofthePoints
                                 FormcsvForm.onizlemetab()
                                 FormcsvForm.ShowDialog()
+                                FormcsvForm.Dispose()
                         End Select
                     Next
             End Select
