@@ -113,6 +113,7 @@ Partial Public Class PlanlamaTab
         classplanlama.MalzemeAttributeList.Clear()
         ' This call is modal and returns only when the dialog closes.
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 
