@@ -177,7 +177,7 @@ Partial Public Class PlanlamaTab
                 MalzemeAttributeList.Add(strdizisi(i))
             Next
             If iletkenstr.AG2 <> UiStrings.Bos() Then
-                iletken_kesit_og_ag = CStr(UiStrings.Bos() = iletkenstr.AG2)
+                iletken_kesit_og_ag = iletkenstr.AG2
                 Dim strkesitaf() As String = pozlariayikla(iletkenstr.AG2, CStr(iletkenstr.ComboKabloAdedi), CStr(iletkenstr.ComboDevreAdedi_), iletkenstr.DosemeSekli, iletkenstr.ComboSebekeTuru).Split(Chr(9))
                 ' With no tab in the result there is only one piece, and nothing is added to the
                 ' list.
@@ -222,6 +222,7 @@ Partial Public Class PlanlamaTab
     Private Sub LoadLasFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles PointCloudMenuItem.Click
         Application.UseWaitCursor = True
         Dim dialog As New OpenFileDialog
+        Try
         dialog.Title = UiStrings.Las()
         dialog.InitialDirectory = Directory.GetCurrentDirectory
         dialog.Filter = UiStrings.LasDosyası()
@@ -229,6 +230,7 @@ Partial Public Class PlanlamaTab
             Las_reader_file_name = dialog.FileName
             DocumentHost.ActiveDoc1.IsLasImport = True
             Dim ok1 As New LasReader(Las_reader_file_name)
+            Try
 
             Dim pn As LasPoint
 
@@ -261,11 +263,15 @@ Partial Public Class PlanlamaTab
             ' loaded points.
             Las_reader_Center = New Vector((ok1.MinX + ok1.MaxX) / 2.0, (ok1.MinY + ok1.MaxY) / 2.0, (ok1.MinZ + ok1.MaxZ) / 2.0)
 
+            Finally
             ok1.Close()
+            End Try
 
         End If
 
+        Finally
         Application.UseWaitCursor = False
+        End Try
 
         dialog = Nothing
     End Sub
