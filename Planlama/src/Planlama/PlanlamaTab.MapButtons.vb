@@ -136,7 +136,7 @@ Partial Public Class PlanlamaTab
                 objWriter.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
                 objWriter.WriteLine("<kml xmlns=""http://earth.google.com/kml/2.1"">")
                 objWriter.WriteLine("<Document>")
-                objWriter.WriteLine("<name>" & d & ".kml" & "</name>")
+                objWriter.WriteLine("<name>" & System.Security.SecurityElement.Escape(d) & ".kml" & "</name>")
                 ' The normal and highlight pairs point to styles sn_ and sh_ defined below, with
                 ' icon scales 1.1 and 1.2.
                 objWriter.WriteLine("  " & "<StyleMap id=""msn_ylw-pushpin"">")
@@ -155,7 +155,7 @@ Partial Public Class PlanlamaTab
                 objWriter.WriteLine("    " & "</IconStyle>")
                 objWriter.WriteLine("  " & "</Style>")
                 objWriter.WriteLine("<Folder>")
-                objWriter.WriteLine("<name>" & d & "</name>")
+                objWriter.WriteLine("<name>" & System.Security.SecurityElement.Escape(d) & "</name>")
                 objWriter.WriteLine("<open>1</open>")
                 objWriter.WriteLine("  " & "<Style id=""sn_ylw-pushpin"">")
                 objWriter.WriteLine("    " & "<IconStyle>")
