@@ -202,6 +202,7 @@ Partial Public Class PlanlamaTab
         CallByName(CallByName(objSheet, Localization.UiStrings.RangeMember(), CallType.Get, Localization.UiStrings.ColumnA() & CStr(i)), Localization.UiStrings.ValueMember(), CallType.Let, Localization.UiStrings.PoleHeader())
         CallByName(CallByName(objSheet, Localization.UiStrings.RangeMember(), CallType.Get, Localization.UiStrings.ColumnB() & CStr(i)), Localization.UiStrings.ValueMember(), CallType.Let, Localization.UiStrings.CarriedHeader())
         CallByName(CallByName(objSheet, Localization.UiStrings.RangeMember(), CallType.Get, Localization.UiStrings.ColumnC() & CStr(i)), Localization.UiStrings.ValueMember(), CallType.Let, Localization.UiStrings.ReasonHeader())
+        i = i + 1
         For Each b As String In eklenenetiketler
             Dim parcax() As String = b.Split("|"c)
             ' Insulator entries need at least four fields. Field 2 goes to column A, field 1 to B
