@@ -34,9 +34,11 @@ Partial Public Class PlanlamaTab
         End If
 
         ' A zero or non-numeric entry cancels the load, since Val returns 0 for both.
+        Dim projEpsg As Integer = 5253
         If ObjLib.DocumentHost.ActiveDoc1.EPSGCode = 4326 Then
-            If Val(InputBox(ObjLib.DocumentHost.LanguageManager.GetLangResStr("InputTransformationEPSG"), _
-                             "", CStr(5253))) = 0 Then
+            projEpsg = CInt(Val(InputBox(ObjLib.DocumentHost.LanguageManager.GetLangResStr("InputTransformationEPSG"), _
+                             "", CStr(5253))))
+            If projEpsg = 0 Then
                 MsgBox(ObjLib.DocumentHost.LanguageManager.GetLangResStr("ImagesNotProjected"), vbOKOnly)
                 Exit Sub
             End If
@@ -76,15 +78,15 @@ Partial Public Class PlanlamaTab
         Orig = New Vector(pInfo.fOriginX - vecSculp.X, (pInfo.fOriginY + pInfo.nSizeY * pInfo.fCellIncrementY) - vecSculp.Y, 0)
         KFaces(0) = Orig
         KFaces(1) = Orig + New ObjLib.Vector(pInfo.nSizeX * pInfo.fCellIncrementX, 0, 0)
-        KFaces(2) = Orig + New ObjLib.Vector(pInfo.nSizeX * pInfo.fCellIncrementX, pInfo.nSizeY * pInfo.fCellIncrementY, 0)
-        KFaces(3) = Orig + New ObjLib.Vector(0, pInfo.nSizeY * pInfo.fCellIncrementY, 0)
+        KFaces(2) = Orig + New ObjLib.Vector(pInfo.nSizeX * pInfo.fCellIncrementX, -pInfo.nSizeY * pInfo.fCellIncrementY, 0)
+        KFaces(3) = Orig + New ObjLib.Vector(0, -pInfo.nSizeY * pInfo.fCellIncrementY, 0)
 
         ' transform to coordinates
         If ObjLib.DocumentHost.ActiveDoc1.EPSGCode = 4326 Then
             Dim _i As Integer
             For _i = 0 To 3
                 Dim _tmpVec As Double()
-                _tmpVec = ObjLib.coord_ozel.ConvertCoord(5253, 4326, New Double() {KFaces(_i).X, KFaces(_i).Y}, New Double(0) {})
+                _tmpVec = ObjLib.coord_ozel.ConvertCoord(projEpsg, 4326, New Double() {KFaces(_i).X, KFaces(_i).Y}, New Double(0) {})
                 KFaces(_i).X = _tmpVec(0)
                 KFaces(_i).Y = _tmpVec(1)
                 ' Uses the same 100000000 factor as SyncSelectionToMainform, then applies per-axis
