@@ -53,7 +53,7 @@ Partial Public Class PlanlamaTab
                 Dim cursorvector = ActiveDoc1.activeVTab.cursorMove.VectorGet
                 ActiveDoc1.activeVTab.cursorMove.VectorGet = New Vector(TargetPointArray(0), TargetPointArray(1), 0)
 
-                ActiveDoc1.iPRJEpsg = Coordx
+                ActiveDoc1.iPRJEpsg = TargetCoordinateSystemEpsg
                 ActiveDoc1.iPRJZone = CoordinateSystemIndex
 
 
@@ -129,6 +129,7 @@ Partial Public Class PlanlamaTab
     Private Sub SwitchToModeTwo(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click
         ActiveDoc1.griddurumu = 2
 
+        ActiveDoc1.gridchangeEvent()
         ActiveDoc1.ZoomExtends(False)
         ActiveDoc1.ActiveMap()
         ActiveDoc1.activLayer()
@@ -177,6 +178,7 @@ Partial Public Class PlanlamaTab
             .ButtonAcSakla.Text = Arasayfayikapatdeigigz
 
             .ShowDialog()
+            .Dispose()
         End With
 
 
@@ -203,6 +205,7 @@ Partial Public Class PlanlamaTab
             .ButtonAcSakla.Text = Arasayfayikapatdeigigz
 
             .ShowDialog()
+            .Dispose()
         End With
 
 
@@ -225,6 +228,7 @@ Partial Public Class PlanlamaTab
             .ButtonAcSakla.Text = Arasayfayikapatdeigigz
 
             .ShowDialog()
+            .Dispose()
         End With
 
 
