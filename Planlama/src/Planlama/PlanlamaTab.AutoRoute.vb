@@ -8,7 +8,7 @@ Partial Class PlanlamaTab
 
     Sub otomatik_guzergah_ciz()
 
-        If ActiveDoc1.Document.Layers().IsItemInList(layer_guzergah) = False Then
+        If Not ActiveDoc1 Is Nothing AndAlso ActiveDoc1.Document.Layers().IsItemInList(layer_guzergah) = False Then
             classplanlama.addLayer(layer_guzergah, New AciColor(1, 1, 0), LineWeight.W70,
                      ActiveDoc1.getTypeValue(1))
         End If
@@ -46,6 +46,7 @@ Partial Class PlanlamaTab
                         MsgBox("Sectiginiz yolda nokta bulunmamaktadir. ")
                         Exit Sub
                     End If
+                    seciliGuzergah.myPtIDs.Clear()
                 Else
                     seciliGuzergah = New MapGuzergah
                     seciliGuzergah.myPtIDs = New List(Of Integer)()
@@ -107,8 +108,9 @@ Partial Class PlanlamaTab
             GuzergahPtEkle_Bit(seciliGuzergah, secilinoktalarList) 'yol.
             seciliGuzergah_update(seciliGuzergah, seciliGuzergahEnt) 'cizgi
 
-            ' A count of one means no finish-labelled point was found.
-            If seciliGuzergah.myPtIDs.Count = 1 Then
+            ' The second ID must be a finish-labelled point, else no finish was found.
+            If seciliGuzergah.myPtIDs.Count < 2 OrElse
+                Not secilinoktalarList.Exists(Function(p) p.ID = seciliGuzergah.myPtIDs(1) AndAlso p.label.Contains("Bitir")) Then
                 MsgBox("Cizgilere bağlanarak sonu olusturmali.")
                 Exit Sub
             End If
@@ -135,7 +137,7 @@ Partial Class PlanlamaTab
     Sub guzergaha_yeni_pt_ekle(ByVal seciliGuzergahEnt As PolyLineObj, point1 As PointEnt)
 
 
-        If ActiveDoc1.Document.Layers().IsItemInList(layer_guzergah) = False Then
+        If Not ActiveDoc1 Is Nothing AndAlso ActiveDoc1.Document.Layers().IsItemInList(layer_guzergah) = False Then
             classplanlama.addLayer(layer_guzergah, New AciColor(1, 1, 0), LineWeight.W70,
                      ActiveDoc1.getTypeValue(1))
         End If
@@ -147,7 +149,7 @@ Partial Class PlanlamaTab
 
             Dim seciliGuzergah As MapGuzergah = Nothing
 
-            If ActiveDoc1.MapGuzergahs.Count > 0 Then
+            If Not ActiveDoc1.MapGuzergahs Is Nothing AndAlso ActiveDoc1.MapGuzergahs.Count > 0 Then
                 seciliGuzergah = ActiveDoc1.MapGuzergahs(0)
                 If seciliGuzergah.myPtIDs.Count = 0 Then
                     MsgBox("Sectiginiz yolda nokta bulunmamaktadir. ")
@@ -294,7 +296,9 @@ Partial Class PlanlamaTab
                     myID_list.Add(moving_pt.NoktaEnt.ID)
                 End If
             End If
-            If moving_pt Is Nothing Or moving_pt.NoktaEnt.hedef_epsg = 4326 Then
+            If moving_pt Is Nothing Then
+                Exit While
+            ElseIf moving_pt.NoktaEnt.hedef_epsg = 4326 Then
                 coord_xy_moving_pt = New Vector(moving_pt.NoktaEnt._x, moving_pt.NoktaEnt._y, 0)
             Else
                 coord_xy_moving_pt = New Vector(moving_pt.utmCoord.X, moving_pt.utmCoord.Y, 0)
