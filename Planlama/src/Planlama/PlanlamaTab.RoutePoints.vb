@@ -85,6 +85,10 @@ Partial Public Class PlanlamaTab
                             If Abs(dirLenght - (dirLenght1 + dirLenght2)) < 0.001 Then
                                 ' NoktaEnt keeps coordinates minus the configured offset, while
                                 ' utmCoord keeps the unshifted snapped position.
+                                If pt.NoktaEnt.hedef_epsg = 4326 Then
+                                    snx += confObj.Fd
+                                    sny += confObj.ZD
+                                End If
                                 pt.NoktaEnt._x = snx - confObj.Fd
                                 pt.NoktaEnt._y = sny - confObj.ZD
                                 pt.utmCoord.X = snx
@@ -98,6 +102,8 @@ Partial Public Class PlanlamaTab
 
                 Selectedindexes.Add(slindexes)
 
+            Else
+                Selectedindexes.Add(New List(Of MapNokta))
             End If
 
         Next
@@ -110,7 +116,7 @@ Partial Public Class PlanlamaTab
             Dim id1 = seciliGuzergah.myPtIDs.Item(jk)
             Dim pt1 = getPt(id1)
             jk += 1
-            alllistindex.Add(pt1.NoktaEnt.ID)
+            alllistindex.Add(id1)
             If Not pt1 Is Nothing Then
                 Dim ene = 0.0
                 ' This is a selection by distance from the segment start. Each pass takes the
@@ -273,7 +279,7 @@ Partial Public Class PlanlamaTab
     Function GetClosestSegment(ByVal seciliGuzergah As MapGuzergah, ByVal pt0 As Vector, ByRef intSecPt As Vector, ByRef enyakinindex As Integer, ByRef enyakin As Double, ByVal EnhObj As Object, ByVal BoundControl As Boolean) As Boolean
         Dim ww = ActiveDoc1.Config.TemelAyar.Vector3TanimsizAlanlandir
         ' Both the query point and the route points are shifted by the same offset, so the
-        ' returned intSecPt is in the shifted frame.
+        ' returned intSecPt is in the shifted frame. For 4326 routes neither is shifted.
         Dim pt01 = pt0 - CType(ww, Vector)
 
         enyakin = 100000000000.0
@@ -292,9 +298,11 @@ Partial Public Class PlanlamaTab
                 Dim p0 As Vector = New Vector(ptob1.utmCoord.X, ptob1.utmCoord.Y, 0) - CType(ww, Vector)
                 Dim p1 As Vector = New Vector(ptob2.utmCoord.X, ptob2.utmCoord.Y, 0) - CType(ww, Vector)
 
+                pt01 = pt0 - CType(ww, Vector)
                 If ptob1.NoktaEnt.hedef_epsg = 4326 Then
                     p0 = New Vector(ptob1.NoktaEnt._x, ptob1.NoktaEnt._y, 0)
                     p1 = New Vector(ptob2.NoktaEnt._x, ptob2.NoktaEnt._y, 0)
+                    pt01 = pt0
                 End If
 
                 Dim alpha As Double = ActiveMainform1.MapObjelerAyar.PointAlpha + 0.1
