@@ -209,7 +209,7 @@ Partial Public Class PlanlamaTab
         ElseIf ItemTag = ZeminSembolTip.area1_cyan Then
             type = ZeminSembolTip.area1_cyan
         ElseIf ItemTag = ZeminSembolTip.circle_a_blue Then
-            type = ZeminSembolTip.area1_blue
+            type = ZeminSembolTip.circle_a_blue
         ElseIf ItemTag = ZeminSembolTip.area1_gray Then
             type = ZeminSembolTip.area1_gray
         ElseIf ItemTag = ZeminSembolTip.circle_a_white Then
