@@ -1,4 +1,5 @@
 Imports System.Xml
+Imports System.Globalization
 Imports ObjLib
 Imports Localization
 
@@ -12,6 +13,7 @@ Partial Public Class PlanlamaTab
         Application.UseWaitCursor = True
 
         Dim dialog As New OpenFileDialog()
+        Try
 
         dialog.Title = UiStrings.Open
         dialog.InitialDirectory = System.IO.Directory.GetCurrentDirectory()
@@ -64,10 +66,9 @@ Partial Public Class PlanlamaTab
                                 ' node containing the name wins. A longer name that contains a
                                 ' shorter one can match too.
                                 If node.OuterXml.Contains(mesh_name) Then
-                                    ' Newlines become spaces before splitting on single spaces.
-                                    ' Doubled separators leave empty strings, which Double.Parse
-                                    ' rejects later.
-                                    Dim sx As String() = node.InnerText.Replace(UiStrings.ReturnN, UiStrings.Space).Split(Chr(32))
+                                    ' Newlines become spaces before splitting on whitespace.
+                                    ' Empty entries from doubled separators are dropped.
+                                    Dim sx As String() = node.InnerText.Replace(UiStrings.ReturnN, UiStrings.Space).Split(New Char() {Chr(32), Chr(9), Chr(13), Chr(10)}, StringSplitOptions.RemoveEmptyEntries)
 
                                     ' Dictionary.Add throws if the same mesh name is added twice.
                                     mesh_dic.Add(mesh_name, sx)
@@ -91,8 +92,8 @@ Partial Public Class PlanlamaTab
 
                     ' Get HDR0
                     For Each HDR As Object In materials
-                        ' HDR is typed Object, so layer and val are resolved at run time.
-                        Dim HDR0_name = HDR.layer(UiStrings.LayerKey).val()
+                        ' HDR is typed Object, so GetAttribute is resolved at run time.
+                        Dim HDR0_name = HDR.GetAttribute(UiStrings.LayerKey)
 
                         For Each x As Object In HDR
                             Dim p_name = x.InnerText
@@ -155,7 +156,7 @@ Partial Public Class PlanlamaTab
 
                         Dim XX() = mesh_dic(mesh_name)
 
-                        SolidYap(v, n, t, matrix, XX, dialog.FileName(), mesh_name)
+                        SolidYap(v, n, t, XX, matrix, dialog.FileName(), mesh_name)
 
 
                     Next
@@ -168,7 +169,9 @@ Partial Public Class PlanlamaTab
 
         End If
 
-        Application.UseWaitCursor = False
+        Finally
+            Application.UseWaitCursor = False
+        End Try
         dialog = Nothing
 
     End Sub
@@ -186,9 +189,9 @@ Partial Public Class PlanlamaTab
         ' values make two points; any other remainder overruns the array.
         Dim xyz1(v.Count - 1) As Double
         For i As Integer = 0 To v.Count - 1 Step 3
-            xyz1(i) = Double.Parse(v(i))
-            xyz1(i + 1) = Double.Parse(v(i + 1))
-            xyz1(i + 2) = Double.Parse(v(i + 2))
+            xyz1(i) = Double.Parse(v(i), CultureInfo.InvariantCulture)
+            xyz1(i + 1) = Double.Parse(v(i + 1), CultureInfo.InvariantCulture)
+            xyz1(i + 2) = Double.Parse(v(i + 2), CultureInfo.InvariantCulture)
         Next
 
         Dim xyz2(n.Count - 1) As Double
