@@ -21,6 +21,7 @@ Public Class SembolBox
         Dim FontElemanList As Font
 
         FontElemanList = New System.Drawing.Font(SymbolToolStrip.Font.FontFamily, 7)
+        AddHandler Me.Disposed, Sub(s As Object, ev As EventArgs) FontElemanList.Dispose()
 
         For i As Integer = 0 To SymbolImages.Images.Count - 1
             tbEsyaListesi = New ToolStripButton
