@@ -81,9 +81,8 @@ Public Class VeriimportForm
         If DocumentHost.ActiveDoc1.proje.config.vektoralanacik Then
             DocumentHost.ActiveDoc1.proje.config.vektoralankmlyap = vektoralancizildi
             DocumentHost.ActiveDoc1.proje.config.vektorkmldegiskenserit_deger = slidervalue
+            DocumentHost.ActiveDoc1.vektorkmldegiskenserit2_deger = slidervalue2
         End If
-        ' This runs whether or not vektoralanacik is set, so when it is off the value becomes 0.
-        DocumentHost.ActiveDoc1.vektorkmldegiskenserit2_deger = slidervalue2
 
         DocumentHost.ActiveDoc1.zoomfull(False)
         DocumentHost.ActiveDoc1.Refresh()
@@ -132,6 +131,8 @@ Public Class VeriimportForm
 
         Dim OFD As New SaveFileDialog
 
+        Try
+
         OFD.Title = UiStrings.saveproject
 
         OFD.InitialDirectory = Directory.GetCurrentDirectory
@@ -177,7 +178,9 @@ Public Class VeriimportForm
 
         End If
 
-        Application.UseWaitCursor = False
+        Finally
+            Application.UseWaitCursor = False
+        End Try
 
         OFD = Nothing
 
@@ -261,7 +264,7 @@ Public Class VeriimportForm
                     Exit Sub
                 End If
 
-                ' Any exception from here on is swallowed by the empty Catch. The action button is
+                ' Any exception from here on is reported by the Catch. The action button is
                 ' enabled only on the last line, so a failed lookup leaves it disabled.
                 kaynak_epsg_txt = coord_ozel.epsgCodeCollection(KaynakEpsg)
                 hedef_epsg_txt = coord_ozel.epsgCodeCollection(HedefEpgs)
@@ -296,7 +299,7 @@ Public Class VeriimportForm
             ButtonAcSakla.Enabled = True
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
