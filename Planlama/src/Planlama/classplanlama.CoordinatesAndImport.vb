@@ -137,7 +137,7 @@ Partial Public Class classplanlama
         ' Subtract screen_y from the screen size because screen coords
         ' start at the upper-left corner, NOT the lower-left corner.
         screenLoc.X = screen_x
-        screenLoc.Y = ActiveDoc1.全屏宽 - screen_y
+        screenLoc.Y = viewport(3) - screen_y
         'You can use the screen coords now 
         Return screenLoc
     End Function
