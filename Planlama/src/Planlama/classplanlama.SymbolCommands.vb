@@ -230,7 +230,7 @@ Partial Public Class classplanlama
             For Each entPtr In L1.CollectionEntities
                 Dim ent2GcH As GCHandle = GCHandle.FromIntPtr(entPtr)
                 Dim ent As ObjLib.Entity = ent2GcH.Target
-                ' Null targets are skipped here. The scans in MetrajYapTrafo have no such check.
+                ' Null targets are skipped here. The scans in MetrajYapTrafo skip them as well.
                 If ent Is Nothing Then Continue For
                 ' TypeAlt 762 to 766 are listed with empty bodies and are never collected. 769 is
                 ' taken only when it is a BlockInsert.
@@ -292,6 +292,7 @@ Partial Public Class classplanlama
             For Each entPtr In L1.CollectionEntities
                 Dim ent2GcH As GCHandle = GCHandle.FromIntPtr(entPtr)
                 Dim ent As ObjLib.Entity = ent2GcH.Target
+                If ent Is Nothing Then Continue For
                 If ent.Type = EntityType.PolylineAlt AndAlso ent.TypeAlt = 328 Then
                     Dim poly1 As ObjLib.PolyLineObj = ent
                     ' The label written onto the polyline becomes its dictionary key and combo
@@ -311,6 +312,7 @@ Partial Public Class classplanlama
                         For Each entPtr2 In L2.CollectionEntities
                             Dim ent2GcH2 As GCHandle = GCHandle.FromIntPtr(entPtr2)
                             Dim ent2 As ObjLib.Entity = ent2GcH2.Target
+                            If ent2 Is Nothing Then Continue For
                             ' The bounding-box test is only a cheap prefilter. The
                             ' point-in-polygon tests below make the final decision.
                             If poly1.BOundingBox.Contains(ent2.BOundingBox) Then
