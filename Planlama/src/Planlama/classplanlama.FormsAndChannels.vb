@@ -348,6 +348,8 @@ Partial Public Class classplanlama
                                                     End If
                                                 End If
                                             End If
+                                            reg.Dispose()
+                                            FullRegion1.Dispose()
                                         Next
                                     Next
                                     If listp.Count > 1 Then
@@ -365,9 +367,11 @@ Partial Public Class classplanlama
                                 Else
                                     ' The cable enters the trench on the segment from indexstart-1
                                     ' to indexstart, and only the part from the crossing to the
-                                    ' inside vertex is added. The tolerance here is 0.1, tighter
-                                    ' than the 0.3 used for cables that only pass through.
+                                    ' inside vertex is added, or the part between two crossings
+                                    ' when that vertex lies outside. The tolerance here is 0.1,
+                                    ' tighter than the 0.3 used for cables that only pass through.
                                     If indexstart > 0 Then
+                                        Dim giriskesisim As New List(Of Vector)
                                         For k = indexstart - 1 To indexstart - 1
                                             Dim p1 As Vector = poly.Points(k).Location
                                             Dim p2 As Vector = poly.Points(k + 1).Location
@@ -399,13 +403,22 @@ Partial Public Class classplanlama
                                                         Dim dif1 As Double = (p1 - inter).Lenght()
                                                         Dim dif2 As Double = (p2 - inter).Lenght()
                                                         If Math.Abs(dif1 + dif2 - dif) < 0.1 Then
-                                                            totalLenght += (p2 - inter).Lenght
+                                                            If RegFull.IsVisible(New PointF(p2.X, p2.Y)) Then
+                                                                totalLenght += (p2 - inter).Lenght
+                                                            Else
+                                                                giriskesisim.Add(inter)
+                                                            End If
                                                         End If
 
                                                     End If
                                                 End If
+                                                reg.Dispose()
+                                                FullRegion1.Dispose()
                                             Next
                                         Next
+                                        If giriskesisim.Count > 1 Then
+                                            totalLenght += (giriskesisim(0) - giriskesisim(1)).Lenght
+                                        End If
                                     End If
                                     ' The cable leaves on the segment from indexend to indexend+1,
                                     ' and the part from the inside vertex to the crossing is
@@ -448,6 +461,8 @@ Partial Public Class classplanlama
 
                                                     End If
                                                 End If
+                                                reg.Dispose()
+                                                FullRegion1.Dispose()
                                             Next
                                         Next
                                     End If
