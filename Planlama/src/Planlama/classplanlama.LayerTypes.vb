@@ -268,11 +268,10 @@ Partial Public Class classplanlama
                             Case ObjLib.HesaplaTipi.mevcut, ObjLib.HesaplaTipi.BOSHESAP
                                 layer = Localization.UiStrings.LayerG
                         End Select
-                    ' Here only mevcut is matched, not BOSHESAP. An empty calculation with this
-                    ' laying kind therefore falls back to DefaultLayerName.
+                    ' Here mevcut and BOSHESAP are matched, as with the other laying kind.
                     Case Localization.UiStrings.LayingKindB
                         Select Case tesisdurumu
-                            Case ObjLib.HesaplaTipi.mevcut
+                            Case ObjLib.HesaplaTipi.mevcut, ObjLib.HesaplaTipi.BOSHESAP
                                 layer = Localization.UiStrings.LayerG
                         End Select
                 End Select
