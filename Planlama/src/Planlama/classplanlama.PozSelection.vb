@@ -144,7 +144,7 @@ Partial Public Class classplanlama
             End If
         End If
 
-        Select Case TextKesit.ToUpper
+        Select Case TextKesit.ToLower
             Case "1x70al95"
                 Return "70al24" & ";" & "70al24" & ";" & 1 & ";"
             Case "170cu25"
@@ -153,7 +153,7 @@ Partial Public Class classplanlama
                 Return "70al120" & ";" & "70al120" & ";" & 1 & ";"
             Case "1x120al120"
                 Return "120al120" & ";" & "120al120" & ";" & 1 & ";"
-            Case "1x120NH00"
+            Case "1x120nh00"
                 Return "120NH00" & ";" & "120NH00" & ";" & 1 & ";"
             Case "3x150cu150"
                 Return "150Cu" & ";" & "150Cu" & ";" & 1 & ";"
