@@ -8,9 +8,10 @@ Imports ObjLib
 Namespace Planlama
 Partial Public Class classplanlama
     Public Shared Sub TaslakDirekIletkenBelirle()
-        ' Only the pole is reset here. The conductor list keeps its entries from earlier calls,
-        ' and a label gathered then also blocks the same label now.
+        ' The pole and the conductor list are both reset here, so labels gathered in
+        ' earlier calls do not carry over.
         TemplateTaslakdirek = Nothing
+        TemplateTaslakiletken = Nothing
         ' The layer collection is reached late-bound through member names from
         ' Localization.UiStrings. It must yield ObjLib.Layers items.
         For Each layer As ObjLib.Layers In CallByName(CallByName(CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.MemberPath1(), CallType.Get), Localization.UiStrings.MemberPath2(), CallType.Get), Localization.UiStrings.MemberPath3(), CallType.Get)
