@@ -246,6 +246,7 @@ Namespace Planlama
                             End If
                             If dir1.TraversTipiAlt <> UiStrings.Bx() Then
                                 bransmanTraversPozu = UiStrings.Bx()
+                                traversDemirPozu = UiStrings.Bx()
                                 Select Case dir1.TraversTipiAlt
                                     Case UiStrings.je()
                                         traversDemirPozu = UiStrings.jH()
@@ -357,15 +358,14 @@ Namespace Planlama
                 End Select
             Next
 
-            ' Types jp, jQ and jr are removed from the stored list by the filter above, but they
-            ' are missing from this list. After a run they are gone from the attribute and are not
-            ' written back.
+            ' The types removed from the stored list by the filter above are the types listed
+            ' here, so they are written back after a run.
             For Each malz As MetrajPozTip In MetrajPozItems
                 ' Items whose position contains jv are never written to the attribute.
                 If Not malz.MalzemePozu.Contains(UiStrings.jv()) Then
                     Select Case malz.MalzemeGenelTipi
-                        Case UiStrings.jO(), UiStrings.jo(), UiStrings.jP(),
-                             UiStrings.jq(), UiStrings.jR(), UiStrings.jS(), UiStrings.js(), UiStrings.jT(),
+                        Case UiStrings.jO(), UiStrings.jo(), UiStrings.jP(), UiStrings.jp(), UiStrings.jQ(),
+                             UiStrings.jq(), UiStrings.jR(), UiStrings.jr(), UiStrings.jS(), UiStrings.js(), UiStrings.jT(),
                              UiStrings.jt(), UiStrings.jU(), UiStrings.ju(), UiStrings.jV()
 
                             ' The text before the first '-' is kept and jw is appended. If there
