@@ -224,7 +224,7 @@ Partial Public Class classplanlama
                             EnhAddMalzeme_2025(4, altestekotomatikseri & Localization.UiStrings.jE(), 1, 1, , True, dir1.Direk_Tesis_Durumu)
                         End If
                         If dir1.TraversTipiAlt = Localization.UiStrings.Bx() = False Then
-                            travnorulik = Localization.UiStrings.Bx()
+                            altestekotomatikseri = Localization.UiStrings.Bx()
                             Select Case dir1.TraversTipiAlt
                                 Case Localization.UiStrings.je()
                                     altestekotomatikseri = Localization.UiStrings.jH()
@@ -358,6 +358,7 @@ Partial Public Class classplanlama
                     Case Localization.UiStrings.jO()
                     Case Localization.UiStrings.jo()
                     Case Localization.UiStrings.jP()
+                    Case Localization.UiStrings.jQ()
                     Case Localization.UiStrings.jq()
                     Case Localization.UiStrings.jR()
                     Case Localization.UiStrings.jS()
