@@ -120,7 +120,7 @@ Partial Public Class classplanlama
 
         Dim destinyol = kmkyol & "\" & kmkdosya
 
-        If destinyol = "LEVEL-0" Then destinyol = DocumentHost.CurrentDwgPath
+        If String.IsNullOrEmpty(kmkdosya) Then destinyol = DocumentHost.CurrentDwgPath
         bfGuncelle(destinyol)
 
         ' GetSetting returns a String, so this and the other numeric and Boolean reads depend on
