@@ -150,7 +150,7 @@ Partial Public Class classplanlama
                     If direk_pozno = Localization.UiStrings.Bx Then
 
                         MsgBox(MalzemeAdi & Localization.UiStrings.Kg)
-
+                        Exit Sub
                     End If
                     Dim mtmp2 As New MetrajPozTip(direk_pozadi, direk_pozno, metrajmiktari, ObjLib.olcutip.adet, CiftDirek, BuyukAralikli_, CType(HesaplamaYontemi, ObjLib.HesaplaTipi))
                     mtmp2.MalzemeGenelTipi = Localization.UiStrings.jp
@@ -304,13 +304,15 @@ Partial Public Class classplanlama
                                 ' repeats with the depth raised by 0.2, so 1.5 is retried as 1.7.
                                 ' Only this one step up is tried. The FB text is turned back into
                                 ' Fe first so that CDbl can parse it. The Double is then turned
-                                ' back into text by Contains under the current culture.
+                                ' back into text and rewritten to contain FB, as above.
                                 Dim derinlik_bir_fazlasi As Double = CDbl(derinlik.Replace(Localization.UiStrings.FB, Localization.UiStrings.Fe)) + 0.2
+                                Dim derinlik_bir_fazlasi_text As String = CStr(derinlik_bir_fazlasi).Replace(Localization.UiStrings.Fe, Localization.UiStrings.FB)
+                                If Not derinlik_bir_fazlasi_text.Contains(Localization.UiStrings.FB) Then derinlik_bir_fazlasi_text = derinlik_bir_fazlasi_text & Localization.UiStrings.FB
                                 For Each item As ObjLib.malzeme In bf_tedas_2021.publiccollection
 
                                     If item.pozno.Contains(elpoz_no_bf) Then
                                         Dim sp() As String = item.Malzemeadi.Split(",")
-                                        If item.Malzemeadi.Contains(derinlik_bir_fazlasi) = True Then
+                                        If item.Malzemeadi.Contains(derinlik_bir_fazlasi_text) = True Then
                                             malzemeid = item.IDs
                                             malzemeadi_bf = item.Malzemeadi
                                             Exit For
