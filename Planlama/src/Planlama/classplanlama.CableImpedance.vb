@@ -10,8 +10,9 @@ Partial Public Class classplanlama
 
     Public Shared Sub enhMetrajFormShow()
         ' ShowDialog is modal, so the caller blocks until the dialog closes.
-        Dim enhMetraj As New PlanlamaMetraj
-        enhMetraj.ShowDialog()
+        Using enhMetraj As New PlanlamaMetraj
+            enhMetraj.ShowDialog()
+        End Using
     End Sub
     ''' <summary>
     ''' Maps a pole equipment type and its group to a display label. Types not listed, and
@@ -396,7 +397,7 @@ Partial Public Class classplanlama
         Dim reaktans As Double = 0.001 * Uzunluk_Meter * 2 * PI * frekans * enduktansKm
         Dim yaricap As Double = iletkenCap / 1000 / 2
         Dim kapasitansKm As Double = 0.0242 / Log10(gmd / yaricap)
-        Dim kapasitans As Double = 0
+        Dim kapasitans As Double = 0.001 * Uzunluk_Meter * kapasitansKm
 
         Dim sonuc As New kablotipleri
         sonuc.Kesit = kesitAlan
