@@ -115,7 +115,7 @@ Partial Public Class classplanlama
             End If
 
 
-            If kablo.Count > 4 Then
+            If kablo.Count > 5 Then
                 KA_GERILIM = kablo(5)
             End If
             ' A type containing this marker forces the medium-voltage value, overriding any
