@@ -276,6 +276,7 @@ Partial Public Class classplanlama
         frm.secilenpozno = pozno
         frm.tesistipi = 0
         frm.ShowDialog()
+        frm.Dispose()
         Dim cikis = Localization.UiStrings.Bx()
         For Each atar In MalzemeAttributeList
             Dim tamlist = atar.Split("|"c)
