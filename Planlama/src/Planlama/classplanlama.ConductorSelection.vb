@@ -174,6 +174,8 @@ Partial Public Class classplanlama
             sectik = Nothing
         Else
             kabloLayer = SecilenKablo._Layer
+            SecilenKablo.Attributes.Remove(My.Resources.iletkentipi)
+            SecilenKablo.Attributes.Add(My.Resources.iletkentipi, iletken_attr)
         End If
 
 
