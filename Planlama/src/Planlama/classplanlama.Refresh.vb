@@ -41,9 +41,9 @@ Partial Public Class classplanlama
                                             ElseIf polyiletken._Layer.Name.Contains(DocumentHost.gerilim_BaraIletken_14_36) = True Then
                                                 yenigerilimyazisi = DocumentHost.gerilim_BaraIletken_14_36_2
                                             ElseIf polyiletken._Layer.Name.Contains(DocumentHost.Gerilimal_iletken_10) = True Then
-                                                yenigerilimyazisi = DocumentHost.gerilim_iletken_14_36
+                                                yenigerilimyazisi = DocumentHost.Gerilimal_iletken_10
                                             ElseIf polyiletken._Layer.Name.Contains(DocumentHost.Gerilimal_BaraIletken_10) = True Then
-                                                yenigerilimyazisi = DocumentHost.gerilim_BaraIletken_14_36
+                                                yenigerilimyazisi = DocumentHost.Gerilimal_BaraIletken_10
                                             ElseIf polyiletken._Layer.Name.Contains(DocumentHost.Gerilimorta) = True Then
                                                 yenigerilimyazisi = DocumentHost.Gerilimorta
                                             End If
