@@ -113,7 +113,7 @@ Partial Public Class classplanlama
             For Each cizi1 As Vector In ciziler1
                 ' For unit vectors, Acos of the dot product is the angle between them. The label
                 ' is only moved when it lies within 40 degrees of some connected line.
-                Dim derece1 As Double = Math.Acos(cizi1.dot_product(cizi1, yeniEtiketYönü)) * 180 / PI
+                Dim derece1 As Double = Math.Acos(Math.Max(-1.0, Math.Min(1.0, cizi1.dot_product(cizi1, yeniEtiketYönü)))) * 180 / PI
                 If derece1 < 40 Then
                     fonksiyon1 = True
                 End If
