@@ -510,10 +510,9 @@ Partial Public Class classplanlama
 
             Next
 
-            ' miktar is an Integer, so each merged total is rounded when assigned. A field-3 value
-            ' of 11.12 is stored as 11, and 2.5 plus 1.0 gives 3.5, stored as 4 under banker's
-            ' rounding.
-            Dim miktar As Integer
+            ' miktar is a Double, so each merged total keeps its fractional part. A field-3 value
+            ' of 11.12 is stored as 11.12, and 2.5 plus 1.0 gives 3.5.
+            Dim miktar As Double
             Dim strto_pozz As String
             Dim listto_pozz() As String
             Dim tr_final_list As New List(Of String)
@@ -542,6 +541,8 @@ Partial Public Class classplanlama
 
                     End If
                 Next
+
+                If strto_pozz = classyeniplanlama.Bosalt Then Continue For
 
                 listto_pozz = strto_pozz.Split(";"c)
                 listto_pozz(3) = miktar
