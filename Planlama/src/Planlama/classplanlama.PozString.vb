@@ -73,8 +73,9 @@ Partial Public Class classplanlama
                 For Each cmlz In SecilenBirimFiyatKitabi.pozlar
                     Dim ayirma() As String = cmlz.pozno.Split(".")
                     ' The third part is rounded down to its hundred, so "ANO.17.163" groups as
-                    ' "ANO.17.100". The code needs at least three dot-separated parts and a
-                    ' numeric third part.
+                    ' "ANO.17.100". Codes without at least three dot-separated parts and a
+                    ' numeric third part are skipped.
+                    If ayirma.Length < 3 OrElse Not IsNumeric(ayirma(2)) Then Continue For
                     Dim yedekpoz As Integer = Math.Round(Math.Floor(ayirma(2) / 100), 0) * 100
 
                     Dim ayirpn = cmlz.pozno.Split(".")
@@ -87,7 +88,7 @@ Partial Public Class classplanlama
                 Next
             End If
             For Each cmlz In SecilenBirimFiyatKitabi.pozlar
-                If Microsoft.VisualBasic.Left(cmlz.pozno_eski, arananpoz.Length) = arananpoz AndAlso (cmlz.Malzemeadi.ToLower.Contains(aranankesit.ToLower & "Y") Or aranankesit = "ğ") Then
+                If Microsoft.VisualBasic.Left(cmlz.pozno_eski, arananpoz.Length) = arananpoz AndAlso (cmlz.Malzemeadi.ToLower.Contains(aranankesit.ToLower) Or aranankesit = "ğ") Then
 
                     Return kategori & ";" & cmlz.pozno & ";" & malzemeadi & ";" & adet.ToString.Replace(".", ",") & ";" & tesistipi1
                 End If
@@ -95,7 +96,7 @@ Partial Public Class classplanlama
             ' Retries with only the part before the first "-".
             arananpoz = arananpoz.Split("-")(0)
             For Each cmlz In SecilenBirimFiyatKitabi.pozlar
-                If Microsoft.VisualBasic.Left(cmlz.pozno_eski, arananpoz.Length) = arananpoz AndAlso (cmlz.Malzemeadi.ToLower.Contains(aranankesit.ToLower & "Y") Or aranankesit = "ğ") Then
+                If Microsoft.VisualBasic.Left(cmlz.pozno_eski, arananpoz.Length) = arananpoz AndAlso (cmlz.Malzemeadi.ToLower.Contains(aranankesit.ToLower) Or aranankesit = "ğ") Then
 
                     Return kategori & ";" & cmlz.pozno & ";" & malzemeadi & ";" & adet.ToString.Replace(".", ",") & ";" & tesistipi1
                 End If
