@@ -145,6 +145,8 @@ Partial Public Class classplanlama
         Dim br As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(r, Drawing.Color.FromArgb(240, 240, 240), Drawing.Color.FromArgb(240, 240, 240), Drawing2D.LinearGradientMode.Vertical)
         Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
         g.FillRectangle(br, r)
+        g.Dispose()
+        br.Dispose()
         Return bitmap
 
     End Function
