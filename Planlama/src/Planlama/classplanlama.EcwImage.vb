@@ -77,8 +77,8 @@ Partial Public Class classplanlama
         Dim KoordinatsOrg As New Vector(newECW_info.fOriginX, newECW_info.fOriginY + newECW_info.nSizeY * newECW_info.fCellIncrementY)
         YeniKoordinats(0) = KoordinatsOrg
         YeniKoordinats(1) = KoordinatsOrg + New Vector(newECW_info.nSizeX * newECW_info.fCellIncrementX, 0)
-        YeniKoordinats(2) = KoordinatsOrg + New Vector(newECW_info.nSizeX * newECW_info.fCellIncrementX, newECW_info.nSizeY * newECW_info.fCellIncrementY)
-        YeniKoordinats(3) = KoordinatsOrg + New Vector(0, newECW_info.nSizeY * newECW_info.fCellIncrementY)
+        YeniKoordinats(2) = KoordinatsOrg + New Vector(newECW_info.nSizeX * newECW_info.fCellIncrementX, -newECW_info.nSizeY * newECW_info.fCellIncrementY)
+        YeniKoordinats(3) = KoordinatsOrg + New Vector(0, -newECW_info.nSizeY * newECW_info.fCellIncrementY)
         Dim aktifEPSG As Object = ActiveDoc1.ActiveEPSG
 
 
