@@ -72,13 +72,14 @@ Partial Public Class classplanlama
             End If
             Dim BuyuklukBolgesi As Integer = 1
             Dim yukseklik = dbl_arr(0).Z
-            ' Elevation bands map to zones: 0–600 is 1, 601–900 is 2, 901–1600 is 3, and anything
-            ' else, including negative or above 1600, is 4. For example, 750 gives zone 2.
+            ' Elevation bands map to zones: 0–600 is 1, above 600 up to 900 is 2, above 900 up to
+            ' 1600 is 3, and anything else, including negative or above 1600, is 4. For example,
+            ' 750 gives zone 2.
             If yukseklik >= 0 AndAlso yukseklik <= 600 Then
                 BuyuklukBolgesi = 1
-            ElseIf yukseklik >= 601 AndAlso yukseklik <= 900 Then
+            ElseIf yukseklik > 600 AndAlso yukseklik <= 900 Then
                 BuyuklukBolgesi = 2
-            ElseIf yukseklik >= 901 AndAlso yukseklik <= 1600 Then
+            ElseIf yukseklik > 900 AndAlso yukseklik <= 1600 Then
                 BuyuklukBolgesi = 3
             Else
                 BuyuklukBolgesi = 4
@@ -107,6 +108,7 @@ Partial Public Class classplanlama
         filestream1 = New System.IO.FileStream(PATH1, IO.FileMode.Open)
         ' Code page 1254 is Windows Turkish.
         streamreader1 = New System.IO.StreamReader(filestream1, System.Text.Encoding.GetEncoding(1254))
+        Try
 
         Dim a_arr() As String
         Dim aVal1 As Double
@@ -133,6 +135,7 @@ Partial Public Class classplanlama
 
             aVal1 = Val(a_arr(0))
             bVal1 = Val(a_arr(1))
+            cVal1 = 0
             If a_arr.Count > 2 Then
                 a_arr(2) = a_arr(2).Replace(Localization.UiStrings.FB(), Localization.UiStrings.Fe())
                 cVal1 = Val(a_arr(2))
@@ -150,8 +153,10 @@ Partial Public Class classplanlama
                                        is_nam2, cizgitipi1, weigth1)
         pl1.regen()
 
+        Finally
         filestream1.Close()
         streamreader1.Close()
+        End Try
 
     End Function
 
