@@ -103,7 +103,7 @@ Partial Public Class classplanlama
                         ' Only the first attribute is read, because Exit For always ends the loop
                         ' after one pass.
                         For i As Integer = 0 To biobj.Attributes.Count - 1
-                            Dim firstString() As String = biobj.Attributes(i).DefaultValue.Split(vbNewLine)
+                            Dim firstString() As String = biobj.Attributes(i).DefaultValue.Split(New String() {vbNewLine}, StringSplitOptions.None)
                             Dim firstStringProp As String = firstString(0)
 
                             ' A single-segment value leaves the name as the eight-space default.
@@ -115,7 +115,7 @@ Partial Public Class classplanlama
                         Next
                     End If
                     afile.WriteLine("<Placemark>")
-                    afile.WriteLine("   <name>" + a_name + "</name>")
+                    afile.WriteLine("   <name>" + System.Security.SecurityElement.Escape(a_name) + "</name>")
                     afile.WriteLine("   <LineString>")
                     afile.WriteLine("" + biobj.blok1.Name + "")
                     afile.WriteLine("")
