@@ -403,7 +403,7 @@ Partial Public Class classplanlama
 
         ' 4326 is the EPSG code of WGS 84 geographic coordinates.
         Dim fromEPSG_heightmap As Integer = 4326
-        Dim toCoordSys_heightmap As Integer = activeScale
+        Dim toCoordSys_heightmap As Integer = CInt(activeEPSG)
         ' Each corner is passed with its components swapped, Y first and X second.
         Dim fromCoordinates1_heightmap As Vector = New Vector(GeoCorner0.Y, GeoCorner0.X)
         Dim fromCoordinates2_heightmap As Vector = New Vector(GeoCorner1.Y, GeoCorner1.X)
