@@ -277,7 +277,6 @@ Partial Public Class classplanlama
     ''' </summary>
     Public Sub ObjeAta(Mainform1, activedoc)
         If ActiveDoc1 IsNot Nothing Then
-            CallByName(ActiveDoc1, UiStrings.bT(), CallType.Get).layoutislemleri.activelayoutindex = False
             If CallByName(ActiveDoc1, UiStrings.bT(), CallType.Get).layoutislemleri.activelayoutindex = True Then
                 PlanlamaTab.ToolHaritaCheckButton.Checked = True
             End If
