@@ -1412,9 +1412,9 @@ Namespace Planlama
         ''' mode, showing the form leaves update mode and clears the loose-connection box.
         ''' </summary>
         Private Sub iletkensecimi_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
-            iletkenloadsettings()
-
             ComboKabloAdedi.SelectedIndex = -1
+
+            iletkenloadsettings()
 
             If ButtonDraw.Text <> UiStrings.HD() Then
                 ButtonDraw.Text = UiStrings.mN()
