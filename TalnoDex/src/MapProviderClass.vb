@@ -75,7 +75,7 @@ Public Class MapProviderClass
                     ' This layout puts y before x.
                     GetTileString = urlbase & subdomainarray(SubDomain) & StringTable.CachedText19() & domain & StringTable.CachedText20() & zoom & StringTable.CachedText20() & y & StringTable.CachedText20() & x & StringTable.CachedText21()
                 Else
-                    GetTileString = urlbase & domain & zoom & StringTable.CachedText20() & y & StringTable.CachedText20() & x & StringTable.CachedText21()
+                    GetTileString = urlbase & domain & StringTable.CachedText20() & zoom & StringTable.CachedText20() & y & StringTable.CachedText20() & x & StringTable.CachedText21()
                 End If
             Case 3
                 Dim quadkey As String
