@@ -287,7 +287,9 @@ Partial Public Class setcadmapclass
         ' A failed download leaves Result as Nothing, so it adds nothing and triggers no redraw.
         If Not e.Result Is Nothing Then
 
-            map_add_texture(DirectCast(e.Result, Bitmap))
+            Using tileBitmap As Bitmap = DirectCast(e.Result, Bitmap)
+                map_add_texture(tileBitmap)
+            End Using
             Dim workcount As Integer = 0
 
             For Each localThread As BackgroundWorker In _tileWorkers
@@ -312,7 +314,7 @@ Partial Public Class setcadmapclass
 
         ' Any error, a non-image content type or another status code ends here with no result.
         Dim randomString() As String = DirectCast(e.Argument, String())
-        Dim resp As HttpWebResponse
+        Dim resp As HttpWebResponse = Nothing
         Try
 
             Dim req As HttpWebRequest = DirectCast(HttpWebRequest.Create(randomString(1)), HttpWebRequest)
@@ -346,6 +348,10 @@ Partial Public Class setcadmapclass
         Catch generatedExceptionName As Exception
             'generic error ( timeout, no connection, servers down )
             'so we exit silently like whatever happened, happens all the time
+        Finally
+            If resp IsNot Nothing Then
+                resp.Close()
+            End If
         End Try
 
     End Sub
