@@ -108,7 +108,6 @@ Partial Public Class setcadmapclass
                 End If
             Next
         Next
-        Gl.glEnd()
         Gl.glDisable(Gl.GL_TEXTURE_2D)
         Gl.glEndList()
 
