@@ -370,8 +370,8 @@ Partial Public Class setcadmapclass
     ''' <param name="tileX">Output parameter receiving the tile X coordinate.</param>
     ''' <param name="tileY">Output parameter receiving the tile Y coordinate.</param>
     Public Sub PixelXYToTileXY(pixelX As Integer, pixelY As Integer, ByRef tileX As Integer, ByRef tileY As Integer)
-        tileX = CInt((pixelX / TileSize))
-        tileY = CInt((pixelY / TileSize))
+        tileX = CInt(Math.Floor(pixelX / TileSize))
+        tileY = CInt(Math.Floor(pixelY / TileSize))
     End Sub
     ''' <summary>
     ''' Converts tile XY coordinates into pixel XY coordinates of the upper-left pixel
@@ -409,6 +409,7 @@ Partial Public Class setcadmapclass
         Dim fs As New IO.FileStream(PATH1, IO.FileMode.Open)
         ' The file is read in code page 1254.
         Dim rd As New IO.StreamReader(fs, Encoding.GetEncoding(1254))
+        Try
         While rd.Peek >= 0
             ' Field 0 selects the record type. Lines of any other type are ignored.
             readdata = Split(rd.ReadLine, StringTable.CachedText111())
@@ -471,8 +472,10 @@ Partial Public Class setcadmapclass
                 Case Else
             End Select
         End While
-        fs.Close()
-        rd.Close()
+        Finally
+            fs.Close()
+            rd.Close()
+        End Try
     End Sub
 
 End Class
