@@ -300,6 +300,7 @@ Partial Public Class setcadmapclass
         Dim points(0) As PolylineVertex
         Dim sayac = -1
         Dim enlen, boylam, irtifa As Double
+        Try
         While objectStream.Peek >= 0
 
             Dim oku() As String
@@ -343,8 +344,10 @@ Partial Public Class setcadmapclass
         End While
         Dim NewObject = New PolyLineObj(ObjectType.PolyLineObj, GetGlID(), points, Closed1, layer1, Color1, Csign, lt, lw1)
         NewObject.regen()
+        Finally
         objectFile.Close()
         objectStream.Close()
+        End Try
         ConvertMapCoordtoPolyline = Nothing
     End Function
 
