@@ -5,7 +5,7 @@ Partial Public Class setcadmapclass
 
     Public Shared Function mapsearchstart(searchyap As Boolean, searchtext As String) As String
 
-        Dim searchurl As String = Resources.StringTable.CachedText239() + searchtext.Replace(Resources.StringTable.CachedText240(), Resources.StringTable.CachedText12())
+        Dim searchurl As String = Resources.StringTable.CachedText239() + Uri.EscapeDataString(searchtext.Replace(Resources.StringTable.CachedText240(), Resources.StringTable.CachedText12()))
         Try
             ' The timeout is 1800 ms. A slower reply throws, and the caller gets the fallback
             ' value.
@@ -189,13 +189,13 @@ Partial Public Class setcadmapclass
         web_url = Resources.StringTable.CachedText256() & ix & Resources.StringTable.CachedText23() & iy & Resources.StringTable.CachedText24() & zoom2 & Resources.StringTable.CachedText12()
         Dim myHttpWebRequest As Net.HttpWebRequest = CType(Net.WebRequest.Create(web_url), Net.HttpWebRequest)
         myHttpWebRequest.UserAgent = Resources.StringTable.CachedText94()
-        Dim httpResponse As Net.HttpWebResponse = CType(myHttpWebRequest.GetResponse, Net.HttpWebResponse)
+        Using httpResponse As Net.HttpWebResponse = CType(myHttpWebRequest.GetResponse, Net.HttpWebResponse)
         If (httpResponse.StatusCode = Net.HttpStatusCode.OK OrElse httpResponse.StatusCode = Net.HttpStatusCode.MovedPermanently OrElse httpResponse.StatusCode = Net.HttpStatusCode.Found) Then
             'yönlenirse, yönlendirilmiş? yani moved permenantly, internal redirect code 301
 
             If (httpResponse.ContentType.StartsWith(Resources.StringTable.CachedText95(), StringComparison.OrdinalIgnoreCase)) Then
                 Using stream As IO.Stream = httpResponse.GetResponseStream
-                    Dim bitmap = New Drawing.Bitmap(stream)
+                    Using bitmap = New Drawing.Bitmap(stream)
                     Dim lockedBitmap As Imaging.BitmapData
                     ' The tile must be at least 256 by 256 pixels or LockBits throws. At 32 bits
                     ' per pixel, each row is 1024 bytes with no padding, so the upload reads 256 ×
@@ -221,9 +221,11 @@ Partial Public Class setcadmapclass
                     Tao.OpenGl.Gl.glDisable(Tao.OpenGl.Gl.GL_TEXTURE_2D)
                     lockedBitmap = Nothing
                     rect = Nothing
+                    End Using
                 End Using
             End If
         End If
+        End Using
     End Sub
 
 
