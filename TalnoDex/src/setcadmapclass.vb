@@ -179,8 +179,9 @@ Partial Public Class setcadmapclass
         MapProviderClassCollection.Clear()
         MapElevationClassCollection.Clear()
         Dim comProviders As New Collection
-        Dim fs As New FileStream(Application.StartupPath & "\MapProviders.ini", FileMode.Open)
+        Dim fs As New FileStream(Application.StartupPath & "\MapProviders.ini", FileMode.Open, FileAccess.Read)
         Dim filereader As New StreamReader(fs, System.Text.Encoding.GetEncoding(1254))
+        Try
 
         Dim mapprovider As MapProviderClass = Nothing
         Dim elevationprovider As MapElevationClass = Nothing
@@ -206,7 +207,8 @@ Partial Public Class setcadmapclass
                     Case "title"
                         mapprovider.Title = sonuc(1)
                     Case "urlformat"
-                        If sonuc.Count > 1 Then
+                        mapprovider.urlformat = sonuc(1)
+                        If sonuc.Count > 2 Then
                             mapprovider.urlformat = sonuc(1) & ":" & sonuc(2)
                         End If
                     Case "domain"
@@ -282,8 +284,10 @@ Partial Public Class setcadmapclass
 
         Loop
 
+        Finally
         filereader.Close()
         fs.Close()
+        End Try
 
 
     End Sub
@@ -416,6 +420,8 @@ Partial Public Class setcadmapclass
                 ActiveDoc1.Entities.DeselectAll(True)
 
                 ActiveDoc1.TileList.Remove(installedImage.imageName)
+                Gl.glDeleteTextures(1, installedImage.ID)
+                image.Dispose()
                 installedImage = Nothing
 
             End If
