@@ -151,17 +151,17 @@ Partial Public Class setcadmapclass_itrf
                                         End If
 
                                     Else ''Zoom out
-                                        Dim basePolKey As String = ActiveDoc1.xowner & "" & (z1) & "" & (z2) & "" & (zoom)
-                                        Dim altPolKey As String = ActiveDoc1.xowner & "" & (z1 + 1) & "" & (z2) & "" & (zoom)
-                                        Dim altPolKey1 As String = ActiveDoc1.xowner & "" & (z1) & "" & (z2 + 1) & "" & (zoom)
-                                        Dim altPolKey2 As String = ActiveDoc1.xowner & "" & (z1 + 1) & "" & (z2 + 1) & "" & (zoom)
-
                                         ' The four children one level finer start at (2ti, 2tj).
                                         ' Tile (3, 5) covers (6, 10), (7, 10), (6, 11) and (7,
                                         ' 11). This only matches when Zoom_prev is exactly zoom +
                                         ' 1.
                                         z1 = ti * 2
                                         z2 = tj * 2
+                                        Dim basePolKey As String = ActiveDoc1.xowner & "" & (z1) & "" & (z2) & "" & (Zoom_prev)
+                                        Dim altPolKey As String = ActiveDoc1.xowner & "" & (z1 + 1) & "" & (z2) & "" & (Zoom_prev)
+                                        Dim altPolKey1 As String = ActiveDoc1.xowner & "" & (z1) & "" & (z2 + 1) & "" & (Zoom_prev)
+                                        Dim altPolKey2 As String = ActiveDoc1.xowner & "" & (z1 + 1) & "" & (z2 + 1) & "" & (Zoom_prev)
+
                                         Dim altTexKey3 As String = ActiveDoc1.xowner & "" & MapProvider & "" & (z1) & "" & (z2) & "" & (Zoom_prev)
                                         Dim altTexKey5 As String = ActiveDoc1.xowner & "" & MapProvider & "" & (z1 + 1) & "" & (z2) & "" & (Zoom_prev)
                                         Dim altTexKey4 As String = ActiveDoc1.xowner & "" & MapProvider & "" & (z1) & "" & (z2 + 1) & "" & (Zoom_prev)
@@ -224,11 +224,11 @@ Partial Public Class setcadmapclass_itrf
                                                 gl.glTexCoord2f(0.0F, 1.0F)
                                                 gl.glVertex3f(firstTile(0).X, firstTile(0).Y, altitude)
                                                 gl.glTexCoord2f(1.0F, 1.0F)
-                                                gl.glVertex3f(firstTile(0).X, firstTile(0).Y, altitude)
+                                                gl.glVertex3f(firstTile(1).X, firstTile(1).Y, altitude)
                                                 gl.glTexCoord2f(1.0F, 0.0F)
-                                                gl.glVertex3f(firstTile(0).X, firstTile(0).Y, altitude)
+                                                gl.glVertex3f(firstTile(2).X, firstTile(2).Y, altitude)
                                                 gl.glTexCoord2f(0.0F, 0.0F)
-                                                gl.glVertex3f(firstTile(0).X, firstTile(0).Y, altitude)
+                                                gl.glVertex3f(firstTile(3).X, firstTile(3).Y, altitude)
                                                 gl.glEnd()
                                                 gl.glDisable(gl.GL_TEXTURE_2D)
                                             End If
@@ -236,6 +236,7 @@ Partial Public Class setcadmapclass_itrf
                                             ' corners is not drawn with the previous quarter's
                                             ' corners.
                                             firstTile = Nothing
+                                            mgInt = 0
 
                                         Next
 
@@ -247,7 +248,6 @@ Partial Public Class setcadmapclass_itrf
                     End If
                 Next
             Next
-            gl.glEnd()
             gl.glDisable(gl.GL_TEXTURE_2D)
             If ActiveMapProvider Is Nothing Then
                 MapTypeChange("Google Satellite", False)
