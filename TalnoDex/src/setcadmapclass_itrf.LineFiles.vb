@@ -22,10 +22,10 @@ Partial Public Class setcadmapclass_itrf
         ' y is exactly 0.5.
         Dim y As Double = 0.5 - Math.Log((1 + sinLatitude) / (1 - sinLatitude)) / (4 * Math.PI)
         Dim mapSize As UInteger = CUInt(MapSizeCalc(levelOfDetail))
-        ' Adding 0.5 before CLng rounds to the nearest pixel. The clamp keeps both results
+        ' CLng rounds to the nearest pixel. The clamp keeps both results
         ' inside 0..mapSize-1, even at longitude 180.
-        pixelX = CLng(Clamp(x * mapSize + 0.5, 0, mapSize - 1))
-        pixelY = CLng(Clamp(y * mapSize + 0.5, 0, mapSize - 1))
+        pixelX = CLng(Clamp(x * mapSize, 0, mapSize - 1))
+        pixelY = CLng(Clamp(y * mapSize, 0, mapSize - 1))
     End Sub
 
     Public Shared Sub PixelXYToLatLong(ByVal pixelX As Integer, ByVal pixelY As Integer, ByVal levelOfDetail As Integer, ByRef latitude As Double, ByRef longitude As Double)
@@ -72,6 +72,7 @@ Partial Public Class setcadmapclass_itrf
         ' The file is read as Windows code page 1254 so that Turkish characters decode
         ' correctly.
         Dim sr As New StreamReader(fs, System.Text.Encoding.GetEncoding(1254))
+        Try
 
         While sr.Peek >= 0
             ' Each record is one colon-separated line, and field 0 gives its type. Types not
@@ -131,8 +132,10 @@ Partial Public Class setcadmapclass_itrf
                     poly = Nothing
             End Select
         End While
+        Finally
         fs.Close()
         sr.Close()
+        End Try
     End Sub
 
     Public Sub OpenAGHAT(ByVal PATH1 As String)
@@ -150,6 +153,7 @@ Partial Public Class setcadmapclass_itrf
 
         Dim fs As New FileStream(PATH1, FileMode.Open)
         Dim sr As New StreamReader(fs, System.Text.Encoding.GetEncoding(1254))
+        Try
 
         While sr.Peek >= 0
             Dim field() As String = Split(sr.ReadLine, ":")
@@ -211,8 +215,10 @@ Partial Public Class setcadmapclass_itrf
                     poly = Nothing
             End Select
         End While
+        Finally
         fs.Close()
         sr.Close()
+        End Try
     End Sub
 
     Public Sub open_OGAGTRAFO(ByVal PATH1 As String, ByVal SembolAdi As String)
@@ -234,6 +240,7 @@ Partial Public Class setcadmapclass_itrf
 
         Dim fs As New FileStream(PATH1, FileMode.Open)
         Dim sr As New StreamReader(fs, System.Text.Encoding.GetEncoding(1254))
+        Try
 
         While sr.Peek >= 0
             Dim field() As String = Split(sr.ReadLine, ":")
@@ -258,8 +265,10 @@ Partial Public Class setcadmapclass_itrf
 
             End Select
         End While
+        Finally
         fs.Close()
         sr.Close()
+        End Try
     End Sub
 
 End Class
