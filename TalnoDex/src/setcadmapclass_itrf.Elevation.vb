@@ -44,6 +44,7 @@ Partial Public Class setcadmapclass_itrf
 
         stream1 = New FileStream(PATH1, FileMode.Open)
         reader1 = New StreamReader(stream1, Encoding.GetEncoding(1254))
+        Try
 
         Do While reader1.Peek >= 0
 
@@ -90,8 +91,10 @@ Partial Public Class setcadmapclass_itrf
 
         Loop
 
+        Finally
         stream1.Close()
         reader1.Close()
+        End Try
 
     End Sub
 
@@ -216,9 +219,9 @@ outer:
                 For Each textline1 In textlines
                     If textline1.Contains("elevation") Then
 
-                        ' The trailing comma is stripped and dots are turned into commas before
-                        ' converting, so the parse assumes a comma-decimal culture.
-                        Dim elev1 As Double = textline1.Split(":")(1).Replace(",", "").Replace(vbCrLf, "").Replace(".", ",")
+                        ' The trailing comma is stripped before converting, and the value is parsed
+                        ' with dot decimals whatever the culture.
+                        Dim elev1 As Double = Double.Parse(textline1.Split(":")(1).Replace(",", "").Replace(vbCrLf, ""), System.Globalization.CultureInfo.InvariantCulture)
                         ' The nth elevation found is written to the nth point, so the response
                         ' order must match the request order.
                         pointarray1(counter).Z = elev1
@@ -301,7 +304,7 @@ outer:
                 For Each textline1 In textlines
                     If textline1.Contains("elevation") Then
                         Dim textline2 = textline1.Split(",")
-                        Dim elev1 As Double = textline2(textline2.Count - 1).Split(":")(1).Replace(".", ",")
+                        Dim elev1 As Double = Double.Parse(textline2(textline2.Count - 1).Split(":")(1), System.Globalization.CultureInfo.InvariantCulture)
                         pointarray1(counter).Z = elev1
                         counter += 1
                     End If
