@@ -34,9 +34,10 @@ Partial Public Class setcadmapclass_itrf
         Next
         Dim urls As String = StringTable.CachedText144() & url & StringTable.CachedText145()
         Try
-            Dim request As WebClient = New WebClient()
-            Dim xmlstr As String = request.DownloadString(urls)
-            request.Dispose()
+            Dim xmlstr As String
+            Using request As WebClient = New WebClient()
+                xmlstr = request.DownloadString(urls)
+            End Using
             Dim xmlurl As New XmlDocument
             ' With no resolver, LoadXml does not fetch external DTDs or entities named in the
             ' response.
@@ -225,12 +226,15 @@ Partial Public Class setcadmapclass_itrf
                         ' The timeout is 1000 ms. There is no Catch here, so a timeout or a failed
                         ' request propagates to the caller before any block is moved.
                         htmlreq.Timeout = 1000
-                        Dim htmleadr As WebResponse = htmlreq.GetResponse()
-                        Dim htmleads As System.IO.Stream = htmleadr.GetResponseStream()
-                        Dim htmlecoder As New StreamReader(htmleads)
-                        Dim result As String = htmlecoder.ReadToEnd()
-                        htmlecoder.Close()
-                        htmleadr.Close()
+                        Dim result As String
+                        Using htmleadr As WebResponse = htmlreq.GetResponse()
+                            Dim htmleads As System.IO.Stream = htmleadr.GetResponseStream()
+                            Using htmlecoder As New StreamReader(htmleads)
+                                result = htmlecoder.ReadToEnd()
+                                htmlecoder.Close()
+                            End Using
+                            htmleadr.Close()
+                        End Using
                         Dim latlngstr As String = result
                         ' The response must contain at least one space. Otherwise index 1 does not
                         ' exist and Split throws.
