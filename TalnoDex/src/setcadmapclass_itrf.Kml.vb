@@ -8,7 +8,7 @@ Partial Public Class setcadmapclass_itrf
 
     Public Shared Function SaveMapCoordtoKML(ByVal PATH1 As Object)
         ' Append mode: an existing file at PATH1 is extended rather than replaced.
-        Dim sw As New System.IO.StreamWriter(PATH1, True)
+        Using sw As New System.IO.StreamWriter(PATH1, True)
         sw.WriteLine(StringTable.CachedText181())
         sw.WriteLine(StringTable.CachedText182())
         sw.WriteLine(StringTable.CachedText183())
@@ -54,10 +54,10 @@ Partial Public Class setcadmapclass_itrf
                         Case ObjectTypeEnum.BlockInsert
                             Dim simbol1 As ObjLib.BlockInsert = CType(baseitem, ObjLib.BlockInsert)
                             If addedstyles.Contains(simbol1.blok1.Name) = False Then
-                                sw.WriteLine(StringTable.CachedText202() & simbol1.blok1.Name & StringTable.CachedText198())
+                                sw.WriteLine(StringTable.CachedText202() & System.Security.SecurityElement.Escape(simbol1.blok1.Name) & StringTable.CachedText198())
                                 sw.WriteLine(StringTable.CachedText203())
                                 sw.WriteLine(StringTable.CachedText204())
-                                sw.WriteLine(StringTable.CachedText205() & simbol1.blok1.Name & StringTable.CachedText206())
+                                sw.WriteLine(StringTable.CachedText205() & System.Security.SecurityElement.Escape(simbol1.blok1.Name) & StringTable.CachedText206())
                                 sw.WriteLine(StringTable.CachedText207())
                                 sw.WriteLine(StringTable.CachedText208())
                                 sw.WriteLine(StringTable.CachedText209())
@@ -132,9 +132,9 @@ Partial Public Class setcadmapclass_itrf
                                 Next
                             End If
                             sw.WriteLine(StringTable.CachedText210())
-                            sw.WriteLine(StringTable.CachedText227() & namestyle1 & StringTable.CachedText228())
-                            sw.WriteLine(StringTable.CachedText229() & descriptionstyle1 & StringTable.CachedText230())
-                            sw.WriteLine(StringTable.CachedText231() & simbol1.blok1.Name & StringTable.CachedText232())
+                            sw.WriteLine(StringTable.CachedText227() & System.Security.SecurityElement.Escape(namestyle1) & StringTable.CachedText228())
+                            sw.WriteLine(StringTable.CachedText229() & System.Security.SecurityElement.Escape(descriptionstyle1) & StringTable.CachedText230())
+                            sw.WriteLine(StringTable.CachedText231() & System.Security.SecurityElement.Escape(simbol1.blok1.Name) & StringTable.CachedText232())
                             sw.WriteLine(StringTable.CachedText233())
                             sw.WriteLine(StringTable.CachedText222())
                             Dim Coordinates As String = StringTable.CachedText12()
@@ -150,7 +150,7 @@ Partial Public Class setcadmapclass_itrf
         ';FOLDER & PLACEMARK GEN.END
         sw.WriteLine(StringTable.CachedText235())
         sw.WriteLine(StringTable.CachedText236())
-        sw.Close()
+        End Using
 
     End Function
 
@@ -217,8 +217,8 @@ Partial Public Class setcadmapclass_itrf
         Dim strArr() As String
         ' The file is read as Windows code page 1254. Every line must have at least two fields
         ' after splitting. A line with only two fields keeps z1 from the previous line.
-        Dim fs1 As New System.IO.FileStream(PATH1, IO.FileMode.Open)
-        Dim sr1 As New System.IO.StreamReader(fs1, System.Text.Encoding.GetEncoding(1254))
+        Using fs1 As New System.IO.FileStream(PATH1, IO.FileMode.Open)
+        Using sr1 As New System.IO.StreamReader(fs1, System.Text.Encoding.GetEncoding(1254))
         Dim linecapstyle As Boolean = False
         Dim linedashstyle2 As Boolean = False
         Dim polyvertices1(0) As ObjLib.PolylineVertex
@@ -254,8 +254,8 @@ Partial Public Class setcadmapclass_itrf
         Loop
         Dim polyline2 As New ObjLib.PolyLineObj(ObjectTypeEnum.Polyline, ObjLib.DrawingSession.GetGlID(), polyvertices1, linecapstyle, aktlay1, cizgirenk1, linedashstyle2, cizgitipi1, cizgikalinlik1)
         polyline2.regen()
-        fs1.Close()
-        sr1.Close()
+        End Using
+        End Using
     End Function
 
 
@@ -304,7 +304,7 @@ Partial Public Class setcadmapclass_itrf
 
     Public Shared Function mapsearchstart(ByVal searchyap As Boolean, ByVal searchtext As String) As String
 
-        Dim addr As String = StringTable.CachedText239() & searchtext.Replace(StringTable.CachedText240(), StringTable.CachedText12())
+        Dim addr As String = StringTable.CachedText239() & Uri.EscapeDataString(searchtext.Replace(StringTable.CachedText240(), StringTable.CachedText12()))
         Try
             Dim client As New ExtendedWebClient(1800)
             client.Headers.Add(StringTable.CachedText241(), StringTable.CachedText242())
@@ -382,7 +382,8 @@ Partial Public Class setcadmapclass_itrf
                 End If
             Next
             Return addr1
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
         Return StringTable.CachedText12()
     End Function
