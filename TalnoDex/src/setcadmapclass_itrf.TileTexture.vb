@@ -22,7 +22,7 @@ Partial Public Class setcadmapclass_itrf
 
         request.UserAgent = StringTable.CachedText94()
 
-        Dim response = DirectCast(request.GetResponse(), HttpWebResponse)
+        Using response = DirectCast(request.GetResponse(), HttpWebResponse)
 
         ' Any other status, or a mismatched content type, returns and leaves the texture
         ' unchanged; HTTP error statuses make GetResponse throw instead.
@@ -35,7 +35,7 @@ Partial Public Class setcadmapclass_itrf
         End If
 
         Using s = response.GetResponseStream
-            Dim bm As New Bitmap(s)
+            Using bm As New Bitmap(s)
             Dim data As System.Drawing.Imaging.BitmapData
             Dim rect As New Rectangle(0, 0, 256, 256)
             ' LockBits needs the decoded tile to be at least 256x256 or it throws; a larger image
@@ -57,6 +57,8 @@ Partial Public Class setcadmapclass_itrf
             Gl.glDisable(Gl.GL_TEXTURE_2D)
             data = Nothing
             rect = Nothing
+            End Using
+        End Using
         End Using
 
     End Sub
