@@ -78,7 +78,7 @@ Partial Public Class setcadmapclass_itrf
                 MapLoaddocument()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -125,6 +125,7 @@ Partial Public Class setcadmapclass_itrf
         MapElevationClassCollection.Clear()
         Dim fs As New FileStream(Application.StartupPath + StringTable.CachedText42(), FileMode.Open)
         Dim reader As New StreamReader(fs, Encoding.GetEncoding(1254))
+        Try
         Dim provider As MapProviderClass = Nothing
         Dim elevation As MapElevationClass = Nothing
         While reader.Peek() >= 0
@@ -206,8 +207,10 @@ Partial Public Class setcadmapclass_itrf
                     End If
             End Select
         End While
+        Finally
         reader.Close()
         fs.Close()
+        End Try
     End Sub
 
     Public Sub imagesLoad(resimadi As String, scale As Double)
