@@ -327,6 +327,8 @@ Partial Public Class setcadmapclass_itrf
 
         If e.Result IsNot Nothing Then
             map_add_texture(CType(e.Result, Bitmap))
+            CType(e.Result, Bitmap).Dispose()
+        End If
 
             Dim threadIsAlive As Integer = 0
 
@@ -343,14 +345,13 @@ Partial Public Class setcadmapclass_itrf
                 DrawingSession.ActiveDoc1.request_refresh_notupdatebuffer()
                 DrawingSession.ActiveDoc1.UpdateDrawing()
             End If
-        End If
 
     End Sub
 
 
     ''' <summary>
     ''' Any exception, non-image content or other status leaves e.Result as Nothing, and the
-    ''' completion handler then does nothing.
+    ''' completion handler then adds no texture.
     ''' </summary>
     Public Shared Sub Backgroundwork_dowork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
 
@@ -371,6 +372,7 @@ Partial Public Class setcadmapclass_itrf
 
 
             response = request.GetResponse
+            Using response
 
             If response.StatusCode = HttpStatusCode.OK OrElse response.StatusCode = HttpStatusCode.MovedPermanently OrElse response.StatusCode = HttpStatusCode.Found Then
                 If response.ContentType.StartsWith(Resources.StringTable.CachedText95(), StringComparison.OrdinalIgnoreCase) Then
@@ -392,6 +394,7 @@ Partial Public Class setcadmapclass_itrf
 
                 End If
             End If
+            End Using
 
         Catch ex As Exception
         End Try
