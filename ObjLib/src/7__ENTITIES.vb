@@ -574,11 +574,14 @@ Public Class LayerColor
             ' px, placed at x 6 and 2 px below the row top. The text then starts at x 26 when the
             ' bounds start at 0.
             Dim rect1 As Rectangle = New Rectangle(6, e.Bounds.Top + 2, e.Bounds.Height - 5, e.Bounds.Height - 5)
-            e.Graphics.FillRectangle(New SolidBrush(itemColor), rect1)
+            Using itemBrush As New SolidBrush(itemColor)
+                e.Graphics.FillRectangle(itemBrush, rect1)
+            End Using
             e.Graphics.DrawRectangle(Pens.Black, rect1)
 
             ' This replaces any font chosen in the cases above, so every row uses the same regular
             ' 8-point sans-serif font.
+            If F1 IsNot Nothing Then F1.Dispose()
             F1 = New Drawing.Font(fontFamily1, emsize, FontStyle.Regular)
             e.Graphics.DrawString(str1, F1, Brushes.Black,
                                   New RectangleF(e.Bounds.X + rect1.Width + 13, e.Bounds.Y + 2, e.Bounds.Width,
@@ -587,6 +590,7 @@ Public Class LayerColor
             ' Excluding the row's bounds from the clip keeps any later drawing on this Graphics
             ' from painting over the row.
             e.Graphics.ExcludeClip(e.Bounds)
+            F1.Dispose()
             F1 = Nothing
 
         End If
