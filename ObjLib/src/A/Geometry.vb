@@ -35,7 +35,7 @@ Friend Module Geometry
         Result(0).Z = Points(0).Z
         For I = 1 To LastResult - 1
             U = I / LastResult * Range
-            If Math.Abs(U - (LastPoint + Order - 2)) <= Tolerance Then
+            If Math.Abs(U - Range) <= Tolerance Then
                 Result(I).X = Points(LastPoint).X
                 Result(I).Y = Points(LastPoint).Y
                 Result(I).Z = Points(LastPoint).Z
