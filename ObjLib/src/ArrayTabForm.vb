@@ -33,6 +33,8 @@ Public Class ArrayTabForm
         Dim b As New Drawing2D.LinearGradientBrush(cizimAlani, Color.FromArgb(80, 80, 80), Color.FromArgb(70, 70, 70), Drawing2D.LinearGradientMode.Vertical)
         Dim g As Graphics = Graphics.FromImage(resimAlan)
         g.FillRectangle(b, cizimAlani)
+        g.Dispose()
+        b.Dispose()
         ToolArrayStrip.BackgroundImage = resimAlan
         ToolArrayStrip.Renderer = Class1.ColorClass
         PanelVisibleUpdate()
