@@ -104,10 +104,16 @@ Public Class AttributeForm
         Else
             ' The prompt placeholder and "Attrib.name" are not accepted as names; the box is reset
             ' and focused so the user must type a real tag.
+            Dim height As Double
+            Dim rotation As Double
             If ComboAttributeName.Text = GetStr("ActLToolsPointNamePromt") Or Trim(ComboAttributeName.Text) = "Attrib.name" Then
                 MsgBox(GetStr("ActLToolsPointNamePromt"))
                 ComboAttributeName.Text = "Attrib.name"
                 ComboAttributeName.Focus()
+            ElseIf Not Double.TryParse(TextBoxHeight.Text, height) Then
+                TextBoxHeight.Focus()
+            ElseIf Not Double.TryParse(TextBoxRotation.Text, rotation) Then
+                TextBoxRotation.Focus()
             Else
                 AttributeName = ComboAttributeName.Text
                 Promt = AttributePrompt.Text
@@ -115,10 +121,9 @@ Public Class AttributeForm
                 TextStyle = ActiveDoc1.Objects.GetTextStyle(ComboTextStyle.Text)
                 ' The selected index is stored as text; with no selection this is "-1".
                 TextJustification = ComboJustification.SelectedIndex
-                ' Text that is not a number throws here, and the fields after this line keep their
-                ' previous values.
-                TextHeight = TextBoxHeight.Text
-                TextRotation = TextBoxRotation.Text
+                ' Height and rotation were checked as numbers before any field was set.
+                TextHeight = height
+                TextRotation = rotation
                 Invisible = CheckBoxInvisible.Checked
                 Verify = CheckBoxVerify.Checked
                 LockPosition = CheckBoxLockPosition.Checked
@@ -264,9 +269,10 @@ Public Class AttributeForm
                 If ComboTextStyle.Text <> GetStr("Attrib.name") Then
                     attribute.TextStyle = ActiveDoc1.GetTextStyle(ComboTextStyle.Text)
                     attribute.TextJustification = ComboJustification.SelectedIndex
-                    ' Height and rotation are converted implicitly and throw on non-numeric text.
-                    attribute.TextHeight = TextBoxHeight.Text
-                    attribute.TextRotation = TextBoxRotation.Text
+                    ' Height and rotation keep their previous values while the text is not a number.
+                    Dim numberValue As Double
+                    If Double.TryParse(TextBoxHeight.Text, numberValue) Then attribute.TextHeight = numberValue
+                    If Double.TryParse(TextBoxRotation.Text, numberValue) Then attribute.TextRotation = numberValue
                     attribute.Invisible = CheckBoxInvisible.Checked
                     attribute.Verify = CheckBoxVerify.Checked
                     attribute.Lock = CheckBoxLockPosition.Checked
@@ -316,7 +322,7 @@ Public Class AttributeForm
         LabelTextStyle.Text = GetStr("TS")
         ButtonNew.Text = GetStr("formcadgtools.ok.text")
         ButtonCancel.Text = GetStr("cancel")
-        Me.Text = "Attribute.Header"
+        Me.Text = GetStr("Attribute.Header")
     End Sub
 
     Private Sub CheckBoxSpecifyOnScreen_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxSpecifyOnScreen.CheckedChanged
