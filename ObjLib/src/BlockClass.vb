@@ -209,13 +209,17 @@ Public Class Block
             qw = CType(hg.Target, Entity)
 
             ' leggo l'oggetto priancipale  dalla fiugura.
+            Dim restoreFill As Boolean = False
+            Dim oldFill As AciColor = Nothing
 
             If qw.Type = 3 Then
                 Dim ppoo As PolyLineObj
                 ppoo = CType(qw, PolyLineObj)
                 ' This overwrites the polyline's stored fill colour with the pen colour. The
-                ' change stays on the entity after printing.
+                ' original colour is put back after printing.
                 If ppoo.Filled = True Then
+                    oldFill = ppoo._Fillcolor
+                    restoreFill = True
                     ppoo._Fillcolor = New AciColor(pen1.Color.R, pen1.Color.G, pen1.Color.B)
 
                 End If
@@ -224,6 +228,7 @@ Public Class Block
             End If
             ' Children print with a zero offset, and scale1 is passed on unchanged.
             qw.Print(Gr, pen1, New Vector(0, 0, 0), scale1)
+            If restoreFill Then CType(qw, PolyLineObj)._Fillcolor = oldFill
         Next
 
     End Sub
