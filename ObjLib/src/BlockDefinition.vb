@@ -178,11 +178,10 @@ Public Class BlockDefinition
         If CheckBoxFixScale.Checked Then
             Fixscale = True
         End If
-        ' This path swaps the separator and converts the string implicitly, rather than using
-        ' TryParse.
-        BasePt.X = Replace(TextBoxX.Text, StrCls.StrboxNoktaninAyrac, StrCls.Ayrac)
-        BasePt.Y = Replace(TextBoxY.Text, StrCls.StrboxNoktaninAyrac, StrCls.Ayrac)
-        BasePt.Z = Replace(TextBoxZ.Text, StrCls.StrboxNoktaninAyrac, StrCls.Ayrac)
+        ' This path swaps the separator before converting the string with TryParse.
+        Double.TryParse(Replace(TextBoxX.Text, StrCls.StrboxNoktaninAyrac, StrCls.Ayrac), BasePt.X)
+        Double.TryParse(Replace(TextBoxY.Text, StrCls.StrboxNoktaninAyrac, StrCls.Ayrac), BasePt.Y)
+        Double.TryParse(Replace(TextBoxZ.Text, StrCls.StrboxNoktaninAyrac, StrCls.Ayrac), BasePt.Z)
 
         If RadioButtonRetain.Checked Then
             RetainMode = 0
