@@ -1,4 +1,5 @@
 Imports System.Runtime.InteropServices
+Imports System.Windows.Forms
 
 Public Class BlockEditTabForm
     Private Sub BlockEditClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BlockEditClose.Click
@@ -31,6 +32,7 @@ Public Class BlockEditTabForm
 
             ActiveDoc1.Redraw("BlockEditClose1")
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
 
