@@ -40,12 +40,17 @@ Partial Public Class BlockInsert
                     If ent._Color.UseTrueColor Then
                         Gl.glColor3f(ent.Color.gl_r, ent.Color.gl_g, ent.Color.gl_b)
                     Else
-                        ' Indices 256 and 0 both take the layer colour of this reference, not the
-                        ' entity's own layer.
+                        ' Index 256 takes the layer colour of this reference, not the entity's own
+                        ' layer. Index 0 takes this reference's own colour, or its layer colour when
+                        ' the reference itself is 0 or 256.
                         If ent._Color.Index = 256 Then
                             Gl.glColor3f(Me._Layer.color.gl_r, Me._Layer.color.gl_g, Me._Layer.color.gl_b)
                         ElseIf ent._Color.Index = 0 Then
-                            Gl.glColor3f(Me._Layer.color.gl_r, Me._Layer.color.gl_g, Me._Layer.color.gl_b)
+                            If Me._Color.Index = 256 Or Me._Color.Index = 0 Then
+                                Gl.glColor3f(Me._Layer.color.gl_r, Me._Layer.color.gl_g, Me._Layer.color.gl_b)
+                            Else
+                                Gl.glColor3f(Me._Color.gl_r, Me._Color.gl_g, Me._Color.gl_b)
+                            End If
                         Else
                             Gl.glColor3f(ent.Color.gl_r, ent.Color.gl_g, ent.Color.gl_b)
                         End If
@@ -56,12 +61,9 @@ Partial Public Class BlockInsert
             End If
             If MmA = True Then
                 If ent._LineWeight <> LineWeight.ByLayer Then
-                    ' An entity whose weight equals its own layer's weight sets no width. It keeps
-                    ' whatever width the previous entity or the caller left.
-                    If ent.kalinlik <> ent._Layer.Kalinlik Then
-                        Gl.glLineWidth(CType(ent.kalinlik, Single))
-                        Gl.glPointSize(CType(ent.kalinlik, Single))
-                    End If
+                    ' An entity with an explicit weight always sets its own width.
+                    Gl.glLineWidth(CType(ent.kalinlik, Single))
+                    Gl.glPointSize(CType(ent.kalinlik, Single))
                 Else
                     Gl.glLineWidth(CType(Me._Layer.Kalinlik, Single))
                     Gl.glPointSize(CType(Me._Layer.Kalinlik, Single))
