@@ -22,13 +22,14 @@ Partial Public Class BlockInsert
 
         Dim Save1 As System.Drawing.Drawing2D.GraphicsState = Gr.Save
         Dim tmplw As Double = pen1.Width
+        Dim pen0 As System.Drawing.Pen = pen1
 
         If blok1 IsNot Nothing Then
             ' Moves the block base point to the insert point. Y is negated because screen Y grows
             ' downward. For example, origin (10, 5) with scale1 (2, 2) and Scale (1, 1) gives a
             ' translation of (-20, 10).
-            xx = -CSng(blok1.Origin.X * scale1.X * Scale.X)
-            yy = -CSng(blok1.Origin.Y * scale1.Y * Scale.Y)
+            xx = -CSng(blok1.Origin.X * scale1.X * scaleins.X)
+            yy = -CSng(blok1.Origin.Y * scale1.Y * scaleins.Y)
             Gr.TranslateTransform(xx, -yy)
             ' Each entry must be an IntPtr from a live GCHandle whose target is an Entity.
             ' Otherwise the cast fails.
@@ -207,7 +208,9 @@ Partial Public Class BlockInsert
 
                     End Select
 
+                    Dim oldpen As System.Drawing.Pen = pen1
                     pen1 = New System.Drawing.Pen(tmpcolor, pen1.Width)
+                    If oldpen IsNot pen0 Then oldpen.Dispose()
 
                     If ent1.Type <> 7 Then
                         ' Child scale is the view scale times the insert scale on X and Y. Z takes
@@ -237,6 +240,8 @@ Partial Public Class BlockInsert
 
                             If textent.AttributeName <> Ozellik.BASALIK Then
                                 Dim oldorigin As Vector = textent.Origin
+                                Dim oldscalex As Double = textent.Scale.X
+                                Dim oldscaley As Double = textent.Scale.Y
 
 
                                 Dim attdef1 As AttributeStructure
@@ -308,12 +313,14 @@ Partial Public Class BlockInsert
 
                                                     textent.Print(Gr, pen1, New Vector(0, 0, 0), New Vector(scale1.X * scaleins.X, scale1.Y * scaleins.Y, 1.0# * scaleins.Z))
 
-                                                    ' Origin is the only field put back. The text, font
-                                                    ' size, angles and scale set above stay on the
+                                                    ' Origin and scale are put back. The text, font
+                                                    ' size and angles set above stay on the
                                                     ' shared member after printing. Without this line
                                                     ' the insert-point and justification offsets would
                                                     ' pile up on every print.
                                                     textent.Origin = oldorigin
+                                                    textent.Scale.X = oldscalex
+                                                    textent.Scale.Y = oldscaley
                                                 End If
                                             End If
                                         End If
@@ -347,6 +354,7 @@ Partial Public Class BlockInsert
                 Gr.Restore(Save2)
             Next
         End If
+        If pen1 IsNot pen0 Then pen1.Dispose()
         Gr.Restore(Save1)
         ' The transform is cleared after restoring, so the caller always gets back an identity
         ' transform, whatever it passed in.
@@ -373,8 +381,9 @@ Partial Public Class BlockInsert
         End If
 
         Dim Save1 As System.Drawing.Drawing2D.GraphicsState = Gr.Save
-        xx = -CSng(blok1.Origin.X * scale1.X * Scale.X)
-        yy = -CSng(blok1.Origin.Y * scale1.Y * Scale.Y)
+        Dim pen0 As System.Drawing.Pen = pen1
+        xx = -CSng(blok1.Origin.X * scale1.X * scaleins.X)
+        yy = -CSng(blok1.Origin.Y * scale1.Y * scaleins.Y)
 
         Gr.TranslateTransform(xx, -yy)
 
@@ -412,7 +421,9 @@ Partial Public Class BlockInsert
                         If tmpcolor.R = 255 And tmpcolor.G = 255 And tmpcolor.B = 255 Then tmpcolor = Color.Black
                     End If
 
+                    Dim oldpen As System.Drawing.Pen = pen1
                     pen1 = New System.Drawing.Pen(tmpcolor, pen1.Width)
+                    If oldpen IsNot pen0 Then oldpen.Dispose()
 
                     If ent1.Type <> 7 Then
                         ent1.Print(Gr, pen1, New Vector(0, 0, 0), New Vector(scale1.X * scaleins.X, scale1.Y * scaleins.Y, 1.0# * scaleins.Z))
@@ -457,6 +468,7 @@ Partial Public Class BlockInsert
                 Gr.Restore(Save2)
             End If
         Next
+        If pen1 IsNot pen0 Then pen1.Dispose()
         Gr.Restore(Save1)
 
         Gr.ResetTransform()
