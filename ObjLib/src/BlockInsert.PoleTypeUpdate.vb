@@ -192,7 +192,11 @@ Partial Public Class BlockInsert
                                                     If Tip = DirekOzelAd_Normal Or Tip = DirekOzelAd_Gergi Then
                                                         ' This is the same width rule as the yesil case,
                                                         ' applied to the name after the update.
-                                                        If Attributes(DirekOzelAd_TypeNum).DefaultValue.KisaNotasyonGucClassla("True") = False Then
+                                                        Dim ad = Attributes(DirekOzelAd_TypeNum).DefaultValue
+                                                        If ad Is Nothing Then
+                                                            Exit Sub
+                                                        End If
+                                                        If ad.KisaNotasyonGucClassla("True") = False Then
                                                             Me.Scale.X = Me.Scale.Y * 0.6
                                                         Else
                                                             Me.Scale.X = Me.Scale.Y
@@ -237,7 +241,11 @@ Partial Public Class BlockInsert
                                         Case HesaplaTipi.Mevcut
                                             If Tip = DirekOzelAd_Normal OrElse Tip = DirekOzelAd_Gergi Then
                                                 If DOk = yesil.StokIsmi OrElse DOk = yesil_Secilde.StokIsmi Then
-                                                    If Attributes(DirekOzelAd_TypeNum).DefaultValue.KisaNotasyonGucClassla("True") = False Then
+                                                    Dim ad = Attributes(DirekOzelAd_TypeNum).DefaultValue
+                                                    If ad Is Nothing Then
+                                                        Exit Sub
+                                                    End If
+                                                    If ad.KisaNotasyonGucClassla("True") = False Then
                                                         Me.Scale.X = Me.Scale.Y * 0.6
                                                     Else
                                                         Me.Scale.X = Me.Scale.Y
