@@ -52,10 +52,9 @@ Partial Public Class BlockInsert
 
                     Select Case direkedi1harf
                         Case amq.LG
-                            ' When the value has more than one word, it must have at least six, or
-                            ' v(5) throws IndexOutOfRangeException. The other cases need eight
-                            ' words for v(7), four for v(3) and three for v(2).
-                            If v.Count > 1 Then
+                            ' Each case reads a word only when the value has enough words for
+                            ' its highest index; otherwise the fallback text is used.
+                            If v.Count > 5 Then
                                 direkedi = amq.afY + v(5)
                             Else
                                 direkedi = amq.afy
@@ -63,7 +62,7 @@ Partial Public Class BlockInsert
                             End If
 
                         Case amq.Lf
-                            If v.Count > 1 Then
+                            If v.Count > 7 Then
                                 direkedi = amq.afZ + v(1) + amq.EX + v(7) + amq.afz
                             Else
                                 direkedi = amq.aGA
@@ -72,7 +71,7 @@ Partial Public Class BlockInsert
 
 
                         Case amq.LF
-                            If v.Count > 1 Then
+                            If v.Count > 5 Then
                                 direkedi = amq.aGa + v(1) + amq.EX + v(5)
                             Else
                                 direkedi = amq.aGB
@@ -80,7 +79,7 @@ Partial Public Class BlockInsert
                             End If
 
                         Case amq.Le
-                            If v.Count > 1 Then
+                            If v.Count > 3 Then
                                 direkedi = amq.aGb + v(3)
                             Else
                                 direkedi = amq.aGC
@@ -88,20 +87,20 @@ Partial Public Class BlockInsert
                             End If
 
                         Case amq.LE
-                            If v.Count > 1 Then
+                            If v.Count > 3 Then
                                 direkedi = amq.aGc + v(3)
                             Else
                                 direkedi = amq.aGD
                             End If
                         Case amq.Ld
-                            If v.Count > 1 Then
+                            If v.Count > 2 Then
                                 direkedi = amq.afZ + v(1) + amq.EX + v(2)
                             Else
                                 direkedi = amq.aGA
                             End If
 
                         Case amq.LD
-                            If v.Count > 1 Then
+                            If v.Count > 2 Then
                                 direkedi = amq.aGd + v(1) + amq.EX + v(2)
                             Else
                                 direkedi = amq.aGE
@@ -254,6 +253,7 @@ Partial Public Class BlockInsert
             If sembolkoduetiket = amq.aGo Then
 
                 Dim direkuzunluğusembol As String = amq.BH
+                Dim direkuzunlukvar As Boolean = False
                 If Attributes.ContainsKey(amq.aGP) = True Then
                     If Attributes.ContainsKey(amq.aGp) Then
                         ' Val returns 0 for non-numeric text, so a missing or invalid value never
@@ -261,13 +261,14 @@ Partial Public Class BlockInsert
                         If Val(Attributes(amq.aGp).DefaultValue) > 150 Then
                             direkuzunluğusembol = Attributes(amq.aGP).DefaultValue
                             direkedi = amq.aGQ + direkuzunluğusembol + amq.aGq
+                            direkuzunlukvar = True
                         End If
                     End If
                 End If
 
 
-                ' When the length check above fails, direkedi still holds the text left by the
-                ' previous label, and that text is drawn here.
+                ' The length label is drawn only when the length check above passes.
+                If direkuzunlukvar Then
                 Temptext = New TextObj(New Vector(0, 0, 0), 769, GetGlID(), insertsembol._Layer, New AciColor(256), cizgi, LineWeight.ByLayer, Cbasli, SembolBoyut, direkedi, New Vector(0, 0, 0), False)
                 Temptext.Scale = New Vector(dpiRatio, 1, 1)
 
@@ -284,6 +285,7 @@ Partial Public Class BlockInsert
                 Temptext = Nothing
 
 
+                End If
             End If
             If Attributes.ContainsKey(amq.aGp) Then
                 Dim direkuzunluğusembol As String = Attributes(amq.aGp).DefaultValue
