@@ -310,7 +310,7 @@ Partial Public Class BlockInsert
                     If sembolad.Contains(InstallEnginApp.sastabaglantikutusuBlokName) = False Then
                         ' The section is the first space-separated token of the row's second
                         ' field. For a field "70 x", the section is 70.
-                        SectonDataCurrentFirst = CInt(tabloSatiri.Split(CType("|", Char))(1).Split(CType(" ", Char))(0))
+                        If IsNumeric(tabloSatiri.Split(CType("|", Char))(1).Split(CType(" ", Char))(0)) Then SectonDataCurrentFirst = CInt(tabloSatiri.Split(CType("|", Char))(1).Split(CType(" ", Char))(0))
                     Else
                         ' For a field such as "a b 5 (2.5 mm", the value after "(" gives 2.5 and
                         ' the third token before it gives 5.
