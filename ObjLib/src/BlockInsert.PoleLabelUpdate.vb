@@ -138,48 +138,48 @@ Partial Public Class BlockInsert
 
                                             ' The type is chosen by its first two characters only.
                                             ' Each type reads fixed word positions of the
-                                            ' space-split reference. A reference with no space is
-                                            ' one part, so it falls back to the matching _yok
-                                            ' text.
+                                            ' space-split reference. A reference with too few
+                                            ' words for the highest position read falls back to
+                                            ' the matching _yok text.
                                             Select Case Left(direk_tipi, 2)
                                                 Case Is = dxfatt.OGTipiTanimlari.Ahsap
-                                                    If plan_referans_parcalari.Count > 1 Then
+                                                    If plan_referans_parcalari.Count > 5 Then
                                                         Temp_pano_etiket = dxfattOGRalasels.Ahsap + plan_referans_parcalari(5)
                                                     Else
                                                         Temp_pano_etiket = dxfattOGRalasels.ahsap_yok
                                                     End If
                                                 Case Is = dxfatt.OGTipiTanimlari.Beton
-                                                    If plan_referans_parcalari.Count > 1 Then
+                                                    If plan_referans_parcalari.Count > 7 Then
                                                         Temp_pano_etiket = dxfattOGRalasels.icbeton + plan_referans_parcalari(1) + dxfattOGRalasels.metre + plan_referans_parcalari(7) + dxfattOGRalasels.metrebeton
                                                     Else
                                                         Temp_pano_etiket = dxfattOGRalasels.icbeton_yok
                                                     End If
                                                 Case Is = dxfatt.OGTipiTanimlari.cubuk
-                                                    If plan_referans_parcalari.Count > 1 Then
+                                                    If plan_referans_parcalari.Count > 5 Then
                                                         Temp_pano_etiket = dxfattOGRalasels.cubuk + plan_referans_parcalari(1) + dxfattOGRalasels.metre + plan_referans_parcalari(5)
                                                     Else
                                                         Temp_pano_etiket = dxfattOGRalasels.cubuk_yok
                                                     End If
                                                 Case Is = dxfatt.OGTipiTanimlari.celik
-                                                    If plan_referans_parcalari.Count > 1 Then
+                                                    If plan_referans_parcalari.Count > 3 Then
                                                         Temp_pano_etiket = dxfattOGRalasels.celik + plan_referans_parcalari(3)
                                                     Else
                                                         Temp_pano_etiket = dxfattOGRalasels.celik_yok
                                                     End If
                                                 Case Is = dxfatt.OGTipiTanimlari.betonpike
-                                                    If plan_referans_parcalari.Count > 1 Then
+                                                    If plan_referans_parcalari.Count > 3 Then
                                                         Temp_pano_etiket = dxfattOGRalasels.icbetonpike + plan_referans_parcalari(3)
                                                     Else
                                                         Temp_pano_etiket = dxfattOGRalasels.icbetonpike_yok
                                                     End If
                                                 Case Is = dxfatt.OGTipiTanimlari.alasvar
-                                                    If plan_referans_parcalari.Count > 1 Then
+                                                    If plan_referans_parcalari.Count > 2 Then
                                                         Temp_pano_etiket = dxfattOGRalasels.icbeton + plan_referans_parcalari(1) + dxfattOGRalasels.metre + plan_referans_parcalari(2)
                                                     Else
                                                         Temp_pano_etiket = dxfattOGRalasels.icbeton_yok
                                                     End If
                                                 Case Is = dxfatt.OGTipiTanimlari.berdart
-                                                    If plan_referans_parcalari.Count > 1 Then
+                                                    If plan_referans_parcalari.Count > 2 Then
                                                         Temp_pano_etiket = dxfattOGRalasels.betonberdart + plan_referans_parcalari(1) + dxfattOGRalasels.metre + plan_referans_parcalari(2)
                                                     Else
                                                         Temp_pano_etiket = dxfattOGRalasels.betonberdart_yok
