@@ -12,7 +12,8 @@ Partial Public Class BlockInsert
             ' Only blocks carrying a uniqid attribute have an attached fixture label to refresh.
             If Attributes.ContainsKey(IDmaneger.uniqid) Then
                 Dim armid = CType(Attributes(IDmaneger.armtipiid).DefaultValue, Int64)
-                Dim sc = CDbl(ActiveMainform1.KatsayiTextBox1.Text)
+                Dim sc As Double
+                Double.TryParse(ActiveMainform1.KatsayiTextBox1.Text, sc)
                 For Each Layer As Layers In ActiveDoc1.LayerManeger.CollectionList.Values
                     If Layer.IsVisible And Layer.isFrozen = False Then
                         ' Only the visible, unfrozen layer whose name matches this block's layer
@@ -263,7 +264,12 @@ Partial Public Class BlockInsert
 
         ' This commits the rotation that Rotate only previewed, then refreshes the bounds and the
         ' drawing.
-        Me.Angle.Z += (Aci * 180 / Math.PI)
+        ' As in Rotate, a block with negative X scale takes the angle with the opposite sign.
+        If Me.Scale.X > 0 Then
+            Me.Angle.Z += (Aci * 180 / Math.PI)
+        Else
+            Me.Angle.Z -= (Aci * 180 / Math.PI)
+        End If
 
         Me.BBoxupdate()
         Me.regen()
