@@ -293,6 +293,7 @@ Partial Public Class BlockInsert
             End If
 
 
+            If Not Attributes.ContainsKey(VeriTipleri.AttributeUniqID) Then Exit Sub
             Dim cizgitip As Long = Attributes(VeriTipleri.AttributeUniqID).DefaultValue
             ' Only texts with Type 7 and TypeAlt 769 that have a matching Uniqid take this colour.
             ' They must also sit on a visible, unfrozen layer with this entity's layer name, and
