@@ -175,6 +175,7 @@ Partial Public Class BlockInsert
 
 
                         blok1 = ActiveDoc1.GetBlock(erep)
+                        BlockName = blok1.Name
                     End If
 
 
@@ -202,6 +203,7 @@ Partial Public Class BlockInsert
                             If ActiveDoc1.BlockExists(erep) Then
 
                                 blok1 = ActiveDoc1.GetBlock(erep)
+                                BlockName = blok1.Name
 
                             End If
 
@@ -217,12 +219,13 @@ Partial Public Class BlockInsert
 
 
                         blok1 = ActiveDoc1.GetBlock(erep)
+                        BlockName = blok1.Name
                     End If
 
             End Select
 
             ' After the state pass, blok1 is reloaded whenever its name differs from BlockName.
-            ' Only the branch that syncs BlockName to blok1.Name keeps its override.
+            ' The branches above sync BlockName to blok1.Name, so their overrides are kept.
             If blok1.Name <> BlockName Then
                 blok1 = ActiveDoc1.GetBlock(BlockName)
             End If
