@@ -180,7 +180,7 @@ Partial Public Class BlockInsert
                     End If
 
                 End If
-                If Attributes.ContainsKey(dCapSymbol.amq.afV) Then
+                If Attributes.ContainsKey(dCapSymbol.amq.afV) AndAlso Attributes.ContainsKey(dCapSymbol.amq.wy) Then
                     Dim VargAkisciF As Object = Attributes(dCapSymbol.amq.wy).DefaultValue
                     If VargAkisciF = dCapSymbol.amq.ahR OrElse VargAkisciF = dCapSymbol.amq.ahr Then
                         Dim a2 As Object = Attributes(dCapSymbol.amq.afV).DefaultValue
