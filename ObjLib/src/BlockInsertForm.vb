@@ -114,8 +114,9 @@ Public Class BlockInsertForm
         ' "??" is the designer text for the label and stays until a list item is selected, so it
         ' marks "no block chosen".
         If LabelSelectedBlock.Text <> "??" Then
-            ' Every box must parse under the current culture. Double.Parse throws on empty or
-            ' non-numeric text, and nothing here catches it.
+            ' Every box must parse under the current culture. If one does not, it takes the
+            ' focus and nothing is inserted.
+            If Not BoxesParse() Then Exit Sub
             BlkScaleX = Double.Parse(TextBoxScaleX.Text)
             BlkScaleY = Double.Parse(TextBoxScaleY.Text)
             BlkScaleZ = Double.Parse(TextBoxScaleZ.Text)
@@ -434,6 +435,7 @@ Public Class BlockInsertForm
             ' if the user clicks on an empty area of the ListView,
             ' the value of selectedItem will be null, so always check for null values
 
+            If Not BoxesParse() Then Exit Sub
             BlkScaleX = Double.Parse(TextBoxScaleX.Text)
             BlkScaleY = Double.Parse(TextBoxScaleY.Text)
             BlkScaleZ = Double.Parse(TextBoxScaleZ.Text)
@@ -459,4 +461,15 @@ Public Class BlockInsertForm
             ActiveDoc1.Insert()
         End If
     End Sub
+
+    Private Function BoxesParse() As Boolean
+        Dim d As Double
+        For Each tb As TextBox In New TextBox() {TextBoxScaleX, TextBoxScaleY, TextBoxScaleZ, TextBoxRotationAngle, TextBoxInsertX, TextBoxInsertY, TextBoxInsertZ}
+            If Not Double.TryParse(tb.Text, d) Then
+                tb.Focus()
+                Return False
+            End If
+        Next
+        Return True
+    End Function
 End Class
