@@ -119,7 +119,7 @@ Public Class BlocksManager
                 Dim blok As Block = ActiveDoc1.Blocks.Item(selectedBlockName)
                 Global.Rendering.BlockRenderer.drawBlock(blok)
             End If
-            If gridvisibilititGlobal = True Then
+            If gridvisibilititGlobal = True AndAlso ActiveBlockList IsNot Nothing AndAlso ActiveBlockList.Contains(selectedBlockName) Then
                 ' This needs BlockListOku to have filled ActiveBlockList, and selectedBlockName
                 ' must be one of its keys.
                 Dim prevBlock As Block = ActiveBlockList(selectedBlockName)
@@ -131,21 +131,19 @@ Public Class BlocksManager
     End Sub
     Public Sub BlockdrawPrev(ByVal Mainblok As Block)
         Gl.glViewport(0, 0, SimpleOpenGlControl1.Width, SimpleOpenGlControl1.Height)
-        ' dAspRat stretches the shorter axis so both axes of the ortho window span the same number
-        ' of units. For BBoxGen 200 x 50, dAspRat is 4. X then runs from BBox1.X-20 to BBox1.X+220
-        ' and Y from BBox1.Y-20 to BBox1.Y+220, a 240-unit span on both. A zero BBoxGen.Y makes
-        ' the ratio infinite.
-        Dim dAspRat As Double = Mainblok.BBoxGen.X / Mainblok.BBoxGen.Y
+        ' The shorter axis is stretched so both axes of the ortho window span the same number
+        ' of units. For BBoxGen 200 x 50, X runs from BBox1.X-20 to BBox1.X+220
+        ' and Y from BBox1.Y-20 to BBox1.Y+220, a 240-unit span on both.
         Gl.glScaled(1, 1, 1)
         Dim linelong As Double = 0
         If Mainblok.BBoxGen.X > Mainblok.BBoxGen.Y Then
-            Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.X * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.Y * dAspRat * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.Y * dAspRat * 1.1, -100000, 100000)
+            Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.X * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.X * 1.1, -100000, 100000)
             ' The red origin cross has arms one tenth of the larger bounding-box extent.
             linelong = Mainblok.BBoxGen.X / 10
         Else
-            ' For a tall block the X span is widened instead. For 50 x 200, dAspRat is 0.25, so X
+            ' For a tall block the X span is widened instead. For 50 x 200, X
             ' runs from BBox1.X-5 to BBox1.X+220 and Y from BBox1.Y-5 to BBox1.Y+220.
-            Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.X / dAspRat * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.Y * dAspRat * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.Y * 1.1, -100000, 100000)
+            Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.Y * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.Y * 1.1, -100000, 100000)
             linelong = Mainblok.BBoxGen.Y / 10
         End If
         Gl.glLineWidth(1)
@@ -170,7 +168,8 @@ Public Class BlocksManager
                 Case EntTypes.Line, EntTypes.Polyline, EntTypes.Arc, EntTypes.Circle, EntTypes.Dimension, EntTypes.DimStyle, EntTypes.Leader, EntTypes.MLine,
                 EntTypes.Spline, EntTypes.TextObj, EntTypes.TextStyle, EntTypes.TraceObj, EntTypes.Face
                     Gl.glPushMatrix()
-                    AlObj1.Move(-Mainblok.Origin.X, -Mainblok.Origin.Y, -Mainblok.Origin.Z)
+                    Gl.glTranslated(-Mainblok.Origin.X, -Mainblok.Origin.Y, -Mainblok.Origin.Z)
+                    AlObj1.drawalt()
                     Gl.glPopMatrix()
                 Case EntTypes.BlockInsert
                     Dim BlockObj = CType(AlObj1, BlockInsert)
@@ -207,12 +206,15 @@ Public Class BlocksManager
                 ' Only blocks whose isignored value is 0 are removed. Any other value gets an
                 ' error message instead.
                 If CInt(ActiveDoc1.isignored(f.Text)) = 0 Then
+                    If CStr(f.Text) = selectedBlockName Then selectedBlockName = BlockAttributeNameString
                     ActiveDoc1.Blocks.Remove(f.Text)
                 Else
                     MsgBox(f.Text & BlocksDeleted &
                         GetStr(ErrorDeleteBlock))
                 End If
             Next
+            BlockListUpdate()
+            SimpleOpenGlControl1.Invalidate()
         End If
     End Sub
     Private Sub ButtonEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonEdit.Click
@@ -285,6 +287,7 @@ Public Class BlocksManager
     Public Sub blockListele()
         ListView1.Items.Clear()
         ListView1.CheckBoxes = True
+        ListView1.Columns.Clear()
         ListView1.Columns.Add(imported(), 100, HorizontalAlignment.Left)
         ListView1.Columns.Add(BlockCountString, 40, HorizontalAlignment.Left)
         ListView1.Columns.Add(CustomString, 40, HorizontalAlignment.Left)
