@@ -177,12 +177,13 @@ Public Class Class1
     ''' <summary>
     ''' Starts the auto-save timer from the profile's interval in minutes: 15 minutes gives 15 * 60
     ''' * 1000 = 900000 ms. Timer.Interval rejects values below 1, so File_Safety_EverMinutes must
-    ''' be at least 1. Each call attaches another Tick handler to the shared timer.
+    ''' be at least 1. The Tick handler is attached to the shared timer only once.
     ''' </summary>
     Public Shared Sub SaveFileStart(ByVal selectedProfile As GlobalSettingsStructure)
         selectedProfile.File_Safety_AutomaticSave = -1
         TimerSave.Enabled = True
         TimerSave.Interval = selectedProfile.File_Safety_EverMinutes * 60 * 1000
+        RemoveHandler TimerSave.Tick, AddressOf SaveFileAutomaticly
         AddHandler TimerSave.Tick, AddressOf SaveFileAutomaticly
     End Sub
     ''' <summary>
@@ -1706,11 +1707,11 @@ Public Class Class1
 
             ' Each property gets its own private backing field, named "_" plus the property name.
             Dim myField As FieldBuilder = myType.DefineField("_" & PropertyName, GetType(String), FieldAttributes.Private)
-            Dim myProp As PropertyBuilder = myType.DefineProperty(PropertyName, PropertyAttributes.None, GetType(String), New Type() {GetType(String)})
+            Dim myProp As PropertyBuilder = myType.DefineProperty(PropertyName, PropertyAttributes.None, GetType(String), Type.EmptyTypes)
             Dim getSetAttr As MethodAttributes = MethodAttributes.Public Or MethodAttributes.HideBySig
 
             ' Define the "get" accessor method.
-            Dim myMthdGet As MethodBuilder = myType.DefineMethod("get_ImageListIDLeft", getSetAttr, GetType(String), Type.EmptyTypes)
+            Dim myMthdGet As MethodBuilder = myType.DefineMethod("get_" & PropertyName, getSetAttr, GetType(String), Type.EmptyTypes)
             Dim myGetIL As ILGenerator = myMthdGet.GetILGenerator()
 
             myGetIL.Emit(OpCodes.Ldarg_0)
@@ -1718,7 +1719,7 @@ Public Class Class1
             myGetIL.Emit(OpCodes.Ret)
 
             ' Define the "set" accessor method.
-            Dim mySetBdr As MethodBuilder = myType.DefineMethod("set_ImageListIDLeft", getSetAttr, Nothing, New Type() {GetType(String)})
+            Dim mySetBdr As MethodBuilder = myType.DefineMethod("set_" & PropertyName, getSetAttr, Nothing, New Type() {GetType(String)})
             Dim mySetIL As ILGenerator = mySetBdr.GetILGenerator()
 
             mySetIL.Emit(OpCodes.Ldarg_0)
@@ -2080,6 +2081,9 @@ Public Class Class1
         Dim gGStart As Graphics = Graphics.FromImage(gStart)
 
         gGStart.FillRectangle(lgBrush, gStart.GetBounds(GraphicsUnit.Pixel))
+        gGStart.Dispose()
+        lgBrush.Dispose()
+        gStart.Dispose()
 
         MainTab.TabPages.Add(TabPg)
         mainTabControl = MainTab
@@ -2112,6 +2116,9 @@ Public Class Class1
         Dim gGStart As Graphics = Graphics.FromImage(gStart)
 
         gGStart.FillRectangle(lgBrush, gStart.GetBounds(GraphicsUnit.Pixel))
+        gGStart.Dispose()
+        lgBrush.Dispose()
+        gStart.Dispose()
 
         MainTab.TabPages.Add(TabPg)
         mainTabControl = MainTab
@@ -2158,6 +2165,9 @@ Public Class Class1
 
         Dim gGStart As Graphics = Graphics.FromImage(gStart)
         gGStart.FillRectangle(lgBrush, gStart.GetBounds(GraphicsUnit.Pixel))
+        gGStart.Dispose()
+        lgBrush.Dispose()
+        gStart.Dispose()
         MainTab.TabPages.Add(TabPg)
         mainTabControl = MainTab
     End Sub
@@ -2423,7 +2433,7 @@ Public Class Class1
                     End If
 
                 Next
-                If geciciPanelCollection.Count = 0 Then Exit Sub
+                If geciciPanelCollection.Count = 0 Then Exit Try
 
                 For Each pn As CustomPanel In geciciPanelCollection
 
@@ -2542,6 +2552,8 @@ ileriat:
             ' This line sits after the Try, so layout resumes even when an exception was swallowed
             ' inside it.
             Tab1.ResumeLayout()
+            Ft.Dispose()
+            FtFamily.Dispose()
             Ft = Nothing
 
         End If
@@ -3397,10 +3409,10 @@ ileriat:
         listview1.Items.Clear()
 
         GlControl1.Size = New Size(iy, iy)
-        Gl.glViewport(0, 0, GlControl1.Width, GlControl1.Height)
         ' The GL calls that follow act on whatever context is current, so this control's context
         ' must be current before drawing and reading pixels.
         GlControl1.MakeCurrent()
+        Gl.glViewport(0, 0, GlControl1.Width, GlControl1.Height)
         listview1.LargeImageList = Nothing
         Dim resim1 As Bitmap = Nothing
         Dim tmpMap(((iy * iy) * 3) - 1) As Byte
