@@ -22,10 +22,9 @@ Partial Public Class PolyLineObj
         With PropertyForm.formPropGrid
             ' Clearing first keeps rows from an earlier selection from staying in the grid.
             .Item.Clear()
-            ' Both start as Bos and are filled in only when the CableType and DirekMalzeme
-            ' attributes are reached. The conductor list therefore depends on dictionary order: if
-            ' MetodlarStr comes first, Bos is passed for both and the 25-name support list is
-            ' offered.
+            ' Both start as Bos and are filled in from the CableType and DirekMalzeme attributes,
+            ' either when they are reached or when MetodlarStr needs them, so the conductor list
+            ' does not depend on dictionary order.
             Dim malzeme As String = LanguageStrings.Bos
             Dim direkmalzeme As String = LanguageStrings.Bos
             ' Only attribute names listed in the Select Case get a row; any other attribute is
@@ -49,8 +48,10 @@ Partial Public Class PolyLineObj
                         direkmalzeme = CStr(atr.DefaultValue)
                     Case LanguageStrings.MetodlarStr
                         .Item.Add(LanguageStrings.Details, atr.DefaultValue, True, LanguageStrings.Details, LanguageStrings.Bos, True)
-                        ' The choices come from whatever cable type and support material have been
-                        ' read so far in this loop.
+                        ' The choices come from the cable type and support material attributes of
+                        ' this line, wherever they sit in the dictionary.
+                        If Me.Attributes.ContainsKey(LanguageStrings.CableType) Then malzeme = CStr(Me.Attributes.Item(LanguageStrings.CableType).DefaultValue)
+                        If Me.Attributes.ContainsKey(LanguageStrings.DirekMalzeme) Then direkmalzeme = CStr(Me.Attributes.Item(LanguageStrings.DirekMalzeme).DefaultValue)
                         Dim List As List(Of String) = Me.SetConductorMaterialNames(malzeme, direkmalzeme)
                         .Item(.Item.Count - 1).Choices = New PropertyGridEx.CustomChoices(List.ToArray, False)
                     Case LanguageStrings.UKm
