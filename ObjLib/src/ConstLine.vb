@@ -22,7 +22,7 @@ Public Class ConstLine
         Me.Type = ObjectNames.line
 
         Me.ID = ID
-        Me._Layer = LayerName : Me._Color = colors : Me.MyLineType = CizgiTip : Me._LineTypeScale = Class1.ActiveDoc1.drawing1.LineWeight
+        Me._Layer = LayerName : Me._Color = colors : Me.MyLineType = CizgiTip : Me._LineTypeScale = 1
         Me._LineWeight = lineweight1
         ' Every new construction line is registered when it is built.
         InitEntity(Me)
