@@ -128,6 +128,7 @@ Public Class Vs2010TabControl
                     Dim _r As New Rectangle(0, 0, Me.Width, 24)
                     Dim _lgb As New LinearGradientBrush(_r, Color.FromArgb(255, 255, 255), Color.FromArgb(200, 200, 200), LinearGradientMode.Vertical)
                     e.Graphics.FillRectangle(_lgb, _r)
+                    _lgb.Dispose()
 
                     For i As Integer = 0 To Me.TabPages.Count - 1
 
@@ -165,6 +166,7 @@ Public Class Vs2010TabControl
                     Dim _r As New Rectangle(0, 0, Me.Width, Me.Height)
                     Dim _lgb As New LinearGradientBrush(_r, Color.FromArgb(20, 20, 20), Color.FromArgb(50, 50, 50), LinearGradientMode.Vertical)
                     e.Graphics.FillRectangle(_lgb, _r)
+                    _lgb.Dispose()
 
                     For i As Integer = 0 To Me.TabPages.Count - 1
                         'get the TabPage's area
@@ -265,6 +267,7 @@ Public Class Vs2010TabControl
                 Dim _r As New Rectangle(0, 0, Me.Width, Me.Height)
                 Dim _lgb As New LinearGradientBrush(_r, Color.FromArgb(60, 60, 60), Color.FromArgb(90, 90, 90), LinearGradientMode.Vertical)
                 e.Graphics.FillRectangle(_lgb, _r)
+                _lgb.Dispose()
 
                 'lopp over all tab pages
                 For i As Integer = 0 To Me.TabPages.Count - 1
