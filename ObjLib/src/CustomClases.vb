@@ -260,12 +260,15 @@ Public Class RenkEditor
         sFont = 8
         Dim sText As String = tr(022, "Renk:") & e.Value.ToString
         Dim aFont As New Font(aFamily, sFont, FontStyle.Regular)
+        aFont.Dispose()
         ' The boxed value is converted to Color, so the edited property must hold a Color.
         aClr = e.Value
         ' The swatch is one pixel smaller each way; bounds 20 by 14 give a 19 by 13 fill starting
         ' one pixel lower.
         Dim r As New Rectangle(1, e.Bounds.Top + 1, e.Bounds.Width - 1, e.Bounds.Height - 1)
-        e.Graphics.FillRectangle(New SolidBrush(aClr), r)
+        Using aBrush As New SolidBrush(aClr)
+            e.Graphics.FillRectangle(aBrush, r)
+        End Using
     End Sub
 
     ''' <summary>
