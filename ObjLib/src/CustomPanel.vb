@@ -155,6 +155,7 @@ Public Class CustomPanel
             ' For a 90 px panel with w = 20, the band fills y 69 to 87 and the gradient runs from
             ' y 70 to 89.
             gr.FillRectangle(r9, 0, control1.Height - w - 1, control1.Width - 0, w - 1) 'w degeri gradientin bittigi yerden butonun bitis yerine kadar olan mesafe
+            r9.Dispose()
             ' The type test is exact: only a plain Form skips the arrow, so types derived from
             ' Form still draw it.
             If control1.GetType() IsNot GetType(Form) Then DrawMoreButton(gr)
@@ -250,7 +251,7 @@ Public Class CustomPanel
         If ReferansForm Is Nothing Then
             PanelText = Me.Tag
         Else
-            PanelText = ReferansForm.pFraHeader
+            PanelText = ReferansForm.Tag.ToString
         End If
         Dim tagstr As String() = PanelText.Split(";")
         Dim firstgap As Integer = CInt(tagstr(0))
@@ -484,7 +485,7 @@ Public Class CustomPanel
         Try
             Dim form1 As Object = Activator.CreateInstance(System.Reflection.Assembly.LoadFrom(Application.StartupPath + UIlocalized.FRMtextStyle).GetType(UIlocalized.FRMtextStyleClass))
             form1.showform(Class1.ActiveDoc1)
-            form1.Location(New Point(System.Windows.Forms.Cursor.Position.X - 100, System.Windows.Forms.Cursor.Position.Y - 50))
+            form1.Location = New Point(System.Windows.Forms.Cursor.Position.X - 100, System.Windows.Forms.Cursor.Position.Y - 50)
             form1 = Nothing
             ComboBox.SelectedItem = Class1.ActiveDoc1.currentTextStyle
         Catch ex As Exception
@@ -576,7 +577,7 @@ Public Class CustomPanel
                                              If ReferansForm Is Nothing Then
                                                  PanelText = Me.Tag.ToString
                                              Else
-                                                 PanelText = ReferansForm.pFraHeader.ToString
+                                                 PanelText = ReferansForm.Tag.ToString
                                              End If
 
                                              Dim tagstr As String() = PanelText.Split(";")
@@ -739,7 +740,7 @@ Public Class CustomPanel
                 If TargetPanel.ReferansForm Is Nothing Then
                     tagstr = TargetPanel.Tag.ToString
                 Else
-                    tagstr = TargetPanel.ReferansForm.pFraHeader.ToString
+                    tagstr = TargetPanel.ReferansForm.Tag.ToString
                 End If
                 Dim split As String() = tagstr.Split(";")
                 Dim panelTextstr As String = split(1)
@@ -1167,6 +1168,7 @@ Public Class CustomPanel
             ToolstripAdd.Width = MoreButtonForm1.Width
             ToolstripAdd.Height = MoreButtonForm1.Height - 20
             ToolstripAdd.BringToFront()
+            If MoreButtonGraphic IsNot Nothing Then MoreButtonGraphic.Dispose()
             MoreButtonGraphic = MoreButtonForm1.CreateGraphics
             PanelYeniDraw(MoreButtonGraphic, MoreButtonForm1)
 
@@ -1191,7 +1193,7 @@ Public Class CustomPanel
                                                     MoreButtonForm1 = Nothing
                                                 End Sub
             AddHandler MoreButtonForm1.LostFocus, Sub()
-                                                      Dim rolConveyor1 As New Rectangle(0, StartLocationForParent.Y, Me.Width, Me.Height)
+                                                      Dim rolConveyor1 As New Rectangle(StartLocationForParent.X, StartLocationForParent.Y, Me.Width, Me.Height)
                                                       Dim rolConveyor As New Rectangle(MoreButtonForm1.Left, MoreButtonForm1.Top, MoreButtonForm1.Width, MoreButtonForm1.Height)
 
                                                       ' Or binds looser than And. The pop-up closes when
