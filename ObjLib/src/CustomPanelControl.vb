@@ -73,6 +73,7 @@ Public Class CustomPanelControl
     Public Sub DrawmeLayer()
         Dim fgBrush As Brush = New SolidBrush(Color.White)
         g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAliasGridFit
+        g.Clear(Color.Transparent)
         Dim scrollbarwidth = 23
         ' Fewer than 13 rows leaves a 5-pixel right margin; otherwise 23 pixels are kept free for
         ' the scrollbar.
@@ -390,9 +391,12 @@ Public Class CustomPanelControl
                         Dim b As New Drawing2D.LinearGradientBrush(r, Color.FromArgb(150, 150, 150), Color.FromArgb(90, 90, 90), Drawing2D.LinearGradientMode.Vertical)
 
                         e.Graphics.FillRectangle(b, r)
+                        b.Dispose()
                         Dim Bar = 23
 
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(50, 50, 50)), New Rectangle(CInt(r.X), CInt(r.Y), Me.Width - Bar, itemHeight))
+                        Using borderPen As New Pen(Color.FromArgb(50, 50, 50))
+                            e.Graphics.DrawRectangle(borderPen, New Rectangle(CInt(r.X), CInt(r.Y), Me.Width - Bar, itemHeight))
+                        End Using
                         Dim r1 = New RectangleF(0, MousePos.Y - 10, Width - Bar, itemHeight)
                         ' The hovered row is found by sorted name and then looked up by name. This
                         ' keeps the highlight in step with the order DrawmeLayer used.
@@ -404,7 +408,9 @@ Public Class CustomPanelControl
                         e.Graphics.DrawImage(IIf(n.IsLocked, My.Resources.Layer_Locked, My.Resources.Layer_UnLocked), New Point(43, r1.Y + 1))
 
                         e.Graphics.DrawRectangle(Pens.Gray, New Rectangle(66, r1.Y + 2, 12, 12))
-                        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(n.color.R, n.color.G, n.color.B)), New RectangleF(67, r1.Y + 3, 11, 11))
+                        Using colorBrush As New SolidBrush(Color.FromArgb(n.color.R, n.color.G, n.color.B))
+                            e.Graphics.FillRectangle(colorBrush, New RectangleF(67, r1.Y + 3, 11, 11))
+                        End Using
                         e.Graphics.DrawString(n.name, fNormal, fgBrush, New Point(90, (MouseOn * itemHeight) + 8))
                     End If
                 End If
@@ -419,8 +425,12 @@ Public Class CustomPanelControl
                     Dim b As New Drawing2D.LinearGradientBrush(r, Color.FromArgb(150, 150, 150), Color.FromArgb(90, 90, 90), Drawing2D.LinearGradientMode.Vertical)
 
                     e.Graphics.FillRectangle(b, r)
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(50, 50, 50)), New Rectangle(CInt(r.X), CInt(r.Y), Me.Width - 23, itemHeight))
+                    b.Dispose()
+                    Using borderPen As New Pen(Color.FromArgb(50, 50, 50))
+                        e.Graphics.DrawRectangle(borderPen, New Rectangle(CInt(r.X), CInt(r.Y), Me.Width - 23, itemHeight))
+                    End Using
                     e.Graphics.DrawLine(p, New Point(5, MouseOn * itemHeight + 15), New Point(55, MouseOn * itemHeight + 15))
+                    p.Dispose()
                     e.Graphics.DrawString(Linename, fNormal, fgBrush, New Point(60, (MouseOn * itemHeight) + 8))
                 End If
             Case 2
@@ -431,7 +441,10 @@ Public Class CustomPanelControl
                         Dim b As New Drawing2D.LinearGradientBrush(r, Color.FromArgb(150, 150, 150), Color.FromArgb(90, 90, 90), Drawing2D.LinearGradientMode.Vertical)
 
                         e.Graphics.FillRectangle(b, r)
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(50, 50, 50)), New Rectangle(CInt(r.X), CInt(r.Y), Me.Width - 23, itemHeight))
+                        b.Dispose()
+                        Using borderPen As New Pen(Color.FromArgb(50, 50, 50))
+                            e.Graphics.DrawRectangle(borderPen, New Rectangle(CInt(r.X), CInt(r.Y), Me.Width - 23, itemHeight))
+                        End Using
                         Dim Linename As String = ""
                         Select Case MouseOn
                             Case 0
@@ -460,6 +473,7 @@ Public Class CustomPanelControl
         ' byblock always draws as a plain solid line and is never looked up in LineTypes.
         If LineTypetname = "byblock" Then
             graph.DrawLine(pen1, New Point(rect1.X + 5, rect1.Top + rect1.Height / 2), New Point(rect1.X + onmm, rect1.Top + rect1.Height / 2))
+            pen1.Dispose()
             Exit Sub
         End If
 
@@ -512,6 +526,7 @@ Public Class CustomPanelControl
 
 
         graph.DrawLine(pen1, New Point(rect1.X + 5, rect1.Top + rect1.Height / 2), New Point(rect1.X + onmm, rect1.Top + rect1.Height / 2))
+        pen1.Dispose()
     End Sub
 
     ' capture the mouse up event to close the external form
@@ -570,7 +585,7 @@ Public Class CustomPanelControl
                     ' without asking.
                     If Labn1.Name = Class1.ActiveDoc1.Document.CurrentLayer.name Then
                         MessageBoxVar = True
-                        If MessageBox.Show(Class1.GetStr("AskOff1"), "AskOff2", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
+                        If MessageBox.Show(Class1.GetStr("AskOff1"), Class1.GetStr("AskOff2"), MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                             Labn1.IsVisible = Not Labn1.IsVisible
                             Class1.ActiveDoc1.regen()
                         End If
@@ -590,7 +605,7 @@ Public Class CustomPanelControl
                     Labn1.isFrozen = Not Labn1.isFrozen
                 ElseIf Labn1.Name = Class1.ActiveDoc1.Document.CurrentLayer.name Then
                     MessageBoxVar = True
-                    MessageBox.Show(Class1.GetStr("AskFreeze1"), "AskOff2")
+                    MessageBox.Show(Class1.GetStr("AskFreeze1"), Class1.GetStr("AskOff2"))
                     MessageBoxVar = False
                 Else
                     Labn1.isFrozen = Not Labn1.isFrozen
