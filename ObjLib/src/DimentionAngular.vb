@@ -575,6 +575,7 @@ Public Class DimentionAngular
         Dim ds1 As New Size
         Dim ts1 As New TextObj
         CType(Obj, DimentionAngular).DimTextsize = ds1
+        CType(Obj, DimentionAngular).TextObj = ts1
     End Sub
     Public Overrides Sub EkrandaCizim(PolyPoints() As PolylineVertex, newMousePt As Vector)
 
@@ -662,6 +663,8 @@ Public Class DimentionAngular
         curarc._StartAngle = Me.Angular1 * Math.PI / 180
         curarc._EndAngle = Me.angular2 * Math.PI / 180
         curarc._Radius = Me.offset
+        ' Same wrap as in DimDataUpdate: an end angle below the start gets a full turn added.
+        If curarc._StartAngle > curarc._EndAngle Then curarc._EndAngle += 2.0 * Math.PI
 
         Dim FarkAci As Double = Math.Abs(curarc._StartAngle - curarc._EndAngle)
         Dim dtt As Double = FarkAci / segmentsayisi
@@ -669,8 +672,6 @@ Public Class DimentionAngular
         If dtt > 0.00001 Then
             Dim s1 As Double = curarc._StartAngle
             Dim s2 As Double = curarc._EndAngle
-            ' Same wrap as in DimDataUpdate: an end angle below the start gets a full turn added.
-            If s1 > s2 Then s2 += 2.0 * Math.PI
             For Rad As Double = s1 To s2 - dtt Step dtt
                 arcPt1.X = curarc.Center.X + curarc._Radius * Math.Cos(Rad)
                 arcPt1.Y = curarc.Center.Y + curarc._Radius * Math.Sin(Rad)
@@ -724,8 +725,10 @@ Public Class DimentionAngular
         Me.TextObj.regen()
         Me.TextObj.Selected = Me.Selected
         Me.TextObj.TextStyle = Me.MyDimStyle.TextStyle
+        CPen.Dispose()
         CPen = New Pen(NewColor, NewLWeight)
         Me.TextObj.Print(Gr, CPen, Panpt, scale1)
+        CPen.Dispose()
 
     End Sub
     Public Overrides Sub GetProperties(ByRef Prop As ArrayList)
