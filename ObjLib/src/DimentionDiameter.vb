@@ -106,11 +106,12 @@ Public Class DimentionDiameter
         TextObj.TextStyle = MyDimStyle.TextStyle
         TextObj._Layer = _Layer
         TextObj._Color = New AciColor(256S)
-        ' The text is measured with the angle at 0, so DimTextsize holds the unrotated width and
-        ' height used for the offsets below.
+        ' The text is measured with the angle at 0, so DimTextsize and textWidth hold the unrotated
+        ' size, and textWidth is used for the offsets below.
         TextObj.Angle.Z = 0
         TextObj.BBoxupdate()
         DimTextsize = New System.Drawing.Size(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
+        Dim textWidth As Double = TextObj.BOundingBox.Width
         TextObj.Angle.Z = TextAngle
 
 
@@ -129,7 +130,7 @@ Public Class DimentionDiameter
         ' ends at midTextPoint.
         If TextObj.Angle.Z <> 0 Then
             If firstreferencepoint.X < secondreferencepoint.X Then
-                TextObj.Origin = midTextPoint - normalVector * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - cfs * DimTextsize.Width
+                TextObj.Origin = midTextPoint - normalVector * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - cfs * textWidth
             Else
                 TextObj.Angle.Z = TextAngle + 180
                 TextObj.Origin = midTextPoint + normalVector * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall)
@@ -138,7 +139,7 @@ Public Class DimentionDiameter
             ' Horizontal text sits TextOffset above the text point. For a leftward line it is
             ' shifted left by its width so it ends at that point.
             If firstreferencepoint.X > secondreferencepoint.X Then
-                TextObj.Origin = midTextPoint + New Vector(0, 1, 0) * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - New Vector(1, 0, 0) * DimTextsize.Width
+                TextObj.Origin = midTextPoint + New Vector(0, 1, 0) * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - New Vector(1, 0, 0) * textWidth
             Else
                 TextObj.Origin = midTextPoint + New Vector(0, 1, 0) * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall)
             End If
@@ -160,7 +161,7 @@ Public Class DimentionDiameter
 
     End Sub
     ''' <summary>
-    ''' The box spans the two reference points and the text point. Starting extremes of ±1e11 let
+    ''' The box spans the two reference points, the definition point and the text point. Starting extremes of ±1e11 let
     ''' the first point always replace them.
     ''' </summary>
     Public Overrides Sub BBoxupdate()
@@ -181,6 +182,9 @@ Public Class DimentionDiameter
         If midTextPoint.X < t2.X Then t2.X = midTextPoint.X
         If midTextPoint.Y < t2.Y Then t2.Y = midTextPoint.Y
 
+        If definitionPoint.X < t2.X Then t2.X = definitionPoint.X
+        If definitionPoint.Y < t2.Y Then t2.Y = definitionPoint.Y
+
 
         If firstreferencepoint.X > t1.X Then t1.X = firstreferencepoint.X
         If firstreferencepoint.Y > t1.Y Then t1.Y = firstreferencepoint.Y
@@ -190,6 +194,9 @@ Public Class DimentionDiameter
 
         If midTextPoint.X > t1.X Then t1.X = midTextPoint.X
         If midTextPoint.Y > t1.Y Then t1.Y = midTextPoint.Y
+
+        If definitionPoint.X > t1.X Then t1.X = definitionPoint.X
+        If definitionPoint.Y > t1.Y Then t1.Y = definitionPoint.Y
 
 
         Dim w, h As Double
@@ -447,6 +454,7 @@ Public Class DimentionDiameter
         Dim es As New System.Drawing.Size
         Dim t As New TextObj
         CType(Obj, DimentionDiameter).DimTextsize = es
+        CType(Obj, DimentionDiameter).TextObj = t
     End Sub
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
     End Sub
@@ -538,6 +546,7 @@ Public Class DimentionDiameter
                 renk = Drawing.Color.Black
             End If
         End If
+        newpen.Dispose()
         newpen = New Pen(renk, kalinlik)
 
         ' The arrow scale uses scale1.X only.
@@ -576,8 +585,10 @@ Public Class DimentionDiameter
         End If
         TextObj.Selected = Me.Selected
         TextObj.TextStyle = MyDimStyle.TextStyle
+        newpen.Dispose()
         newpen = New Pen(renk, kalinlik)
         TextObj.Print(Gr, newpen, Panpt, scale1)
+        newpen.Dispose()
     End Sub
     Public Overrides Sub GetProperties(ByRef Prop As System.Collections.ArrayList)
         Dim col As New Collections.ArrayList
