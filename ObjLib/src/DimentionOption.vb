@@ -41,8 +41,8 @@ Public Class DimentionOption
 
         ComboLineWeight.Items.Clear()
         ComboExLineWeight.Items.Clear()
-        ' Each lineweight combo gets 25 blank rows, which drawComboLineWeight paints.
-        For i = 1 To 25
+        ' Each lineweight combo gets 27 blank rows, 0 to 26, which drawComboLineWeight paints.
+        For i = 0 To 26
             ComboLineWeight.Items.Add(" ")
             ComboExLineWeight.Items.Add(" ")
         Next
@@ -66,8 +66,8 @@ Public Class DimentionOption
         For Each item As TextStylesInfo In textStyles.Values
             ComboTextStyle.Items.Add(item.Name)
         Next
-        ' Throws ArgumentOutOfRangeException if TextStyleDb is empty.
-        ComboTextStyle.SelectedIndex = 0
+        ' Shows the text style of the style selected above.
+        ComboTextStyle.SelectedItem = DimStylesNew.TextStyle.Name
 
         ' The designer captions are replaced by GetStr lookups, using the keys as written.
         TabMain.Text = GetStr("Main")
@@ -191,14 +191,18 @@ Public Class DimentionOption
 
         'draw color rectangle
         l_t = New Rectangle(15, e.Bounds.Top + 2, e.Bounds.Height - 5, e.Bounds.Height - 5)
-        e.Graphics.FillRectangle(New SolidBrush(outlineCol), l_t)
+        Using swatchBrush As New SolidBrush(outlineCol)
+            e.Graphics.FillRectangle(swatchBrush, l_t)
+        End Using
         e.Graphics.DrawRectangle(Pens.Black, l_t)
 
         'draw text with regular font
+        drawFont.Dispose()
         drawFont = New Font(drawFamily, fSize, FontStyle.Regular)
         ' The text starts 22 pixels past the swatch width, measured from the row's left edge.
         e.Graphics.DrawString(colorstr, drawFont, Brushes.Black, New RectangleF(e.Bounds.X + l_t.Width + 22, e.Bounds.Y + 2, e.Bounds.Width, e.Bounds.Height))
         e.DrawFocusRectangle()
+        drawFont.Dispose()
         drawFont = Nothing
     End Sub
 
@@ -647,6 +651,7 @@ Public Class DimentionOption
             ' therefore ends the update here through the Catch, and no buffer swap happens.
             Dim MyFont As New System.Drawing.Font(fontName, fnt, FontStyle.Regular)
             DIm5.DimTextsize = TextRenderer.MeasureText(DIm5.DimText, MyFont)
+            MyFont.Dispose()
             MyFont = Nothing
 
             DIm5.MyDimStyle = DimStylesNew
@@ -730,6 +735,8 @@ Public Class DimentionOption
 
             IsProgramChange = False
         Catch ex As Exception
+        Finally
+            IsProgramChange = False
         End Try
 
 
@@ -803,10 +810,9 @@ Public Class DimentionOption
                             Dim DMindd As DimentionLinear
                             DMindd = DirectCast(FoundElement, DimentionLinear)
                             ' Rebinds the dimension to the style object now stored under its style
-                            ' name. That name must be a key of dimStyles, or the Dictionary
-                            ' indexer throws KeyNotFoundException; a style deleted in this dialog
-                            ' is one such case.
-                            DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
+                            ' name. A dimension whose style name is no longer a key of dimStyles,
+                            ' such as a style deleted in this dialog, keeps its current style object.
+                            If dimStyles.ContainsKey(DMindd.MyDimStyle.name) Then DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
                             ' Each dimension type below gets the same three steps in the same
                             ' order: data update, regen, then bounding box.
                             DMindd.DimDataUpdate()
@@ -815,28 +821,28 @@ Public Class DimentionOption
                         Case tObjType.DimAligned
                             Dim DMindd As DimentionAligned
                             DMindd = DirectCast(FoundElement, DimentionAligned)
-                            DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
+                            If dimStyles.ContainsKey(DMindd.MyDimStyle.name) Then DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
                             DMindd.DimDataUpdate()
                             DMindd.regen()
                             DMindd.BBoxupdate()
                         Case tObjType.DimRadial
                             Dim DMindd As DimentionRadius
                             DMindd = DirectCast(FoundElement, DimentionRadius)
-                            DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
+                            If dimStyles.ContainsKey(DMindd.MyDimStyle.name) Then DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
                             DMindd.DimDataUpdate()
                             DMindd.regen()
                             DMindd.BBoxupdate()
                         Case tObjType.DimDiameter
                             Dim DMindd As DimentionDiameter
                             DMindd = DirectCast(FoundElement, DimentionDiameter)
-                            DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
+                            If dimStyles.ContainsKey(DMindd.MyDimStyle.name) Then DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
                             DMindd.DimDataUpdate()
                             DMindd.regen()
                             DMindd.BBoxupdate()
                         Case tObjType.DimAngular
                             Dim DMindd As DimentionAngular
                             DMindd = DirectCast(FoundElement, DimentionAngular)
-                            DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
+                            If dimStyles.ContainsKey(DMindd.MyDimStyle.name) Then DMindd.MyDimStyle = dimStyles(DMindd.MyDimStyle.name)
                             DMindd.DimDataUpdate()
                             DMindd.regen()
                             DMindd.BBoxupdate()
@@ -1342,9 +1348,10 @@ Public Class DimentionOption
         Double.TryParse(TextExtLineExtent.Text, DimStylesNew.ExtLineExtend)
         Double.TryParse(TextCenterSize.Text, DimStylesNew.CenterMarkSize)
         Double.TryParse(TextArrowSize.Text, DimStylesNew.ArrowSize)
-        ' Double.Parse throws FormatException on empty or non-numeric text, where the lines above
-        ' would write 0. The exception leaves this method before the dictionary is rebuilt.
-        DimStylesNew.DimScaleOverall = Double.Parse(TextUnitOverallScale.Text)
+        ' Unlike the lines above, empty or non-numeric text here keeps the previous overall scale
+        ' instead of writing 0.
+        Dim overallScale As Double
+        If Double.TryParse(TextUnitOverallScale.Text, overallScale) Then DimStylesNew.DimScaleOverall = overallScale
 
         ' The cached drawing widths are recomputed from the stored lineweight codes through
         ' DimKalinlikAyarla.
@@ -1589,6 +1596,7 @@ Public Class DimentionOption
             ListBox1.SelectedIndex = ListBox1.Items.Count - 1
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
