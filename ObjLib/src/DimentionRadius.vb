@@ -420,6 +420,9 @@ Public Class DimentionRadius
         Obj = Me.MemberwiseClone
         Dim aPix1 As New Size
         Dim hj As New TextObj
+        CType(Obj, DimentionRadius).TextObj = hj
+        If Me._Color IsNot Nothing Then CType(Obj, DimentionRadius)._Color = If(Me._Color.UseTrueColor, New AciColor(Me._Color.R, Me._Color.G, Me._Color.B), New AciColor(Me._Color.Index))
+        CType(Obj, DimentionRadius).DimDataUpdate()
         ' The cached text size on the copy is reset.
         CType(Obj, DimentionRadius).DimTextsize = aPix1
 
@@ -527,6 +530,7 @@ Public Class DimentionRadius
                 ColorEnt = Drawing.Color.Black
             End If
         End If
+        pen3.Dispose()
         pen3 = New Drawing.Pen(ColorEnt, kalemKalinlik)
 
         ' The arrow size uses the X scale only.
@@ -556,8 +560,10 @@ Public Class DimentionRadius
         ' The label takes the selection state and the current style before printing.
         Me.TextObj.Selected = Me.Selected
         Me.TextObj.TextStyle = MyDimStyle.TextStyle
+        pen3.Dispose()
         pen3 = New Drawing.Pen(ColorEnt, kalemKalinlik)
         Me.TextObj.Print(Gr, pen3, Panpt, scale1)
+        pen3.Dispose()
 
     End Sub
 
