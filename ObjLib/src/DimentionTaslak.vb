@@ -149,7 +149,7 @@ Public Class DimentionTaslak
                 DimP1 = UzantiPt1
                 DimP2 = UzantiPt2
                 DimP1.Y = DimP2.Y
-            Case 90
+            Case 90, -90
                 DimVector = New Vector(0, 1, 0)
                 YonVec1 = New Vector(1, 0, 0)
                 YonVec2 = New Vector(1, 0, 0)
@@ -170,8 +170,8 @@ Public Class DimentionTaslak
                 DimP2 = UzantiPt2
                 DimP1.X = DimP2.X
             Case Else
-                ' Only -90 reaches this branch. Only DimVector is set, so the extension and
-                ' dimension points keep the values they already held.
+                ' Rotation is 0, 90 or -90 here, so this branch is not reached. Only DimVector
+                ' is set, so the extension and dimension points keep the values they already held.
                 DimVector = (secondreferencepoint - firstreferencepoint).norm()
         End Select
 
@@ -445,11 +445,12 @@ Public Class DimentionTaslak
     ''' this one.
     ''' </summary>
     Public Overrides Sub Clone(ByRef Obj As Entity)
-        Obj = CType(MemberwiseClone(), DimentionLinear)
+        Obj = CType(MemberwiseClone(), DimentionTaslak)
         Dim d As Size = New Size
         Dim t As New TextObj
         'taşınmayacak olanları default döndür.
-        CType(Obj, DimentionLinear).DimTextsize = d
+        CType(Obj, DimentionTaslak).DimTextsize = d
+        CType(Obj, DimentionTaslak).TextObj = t
     End Sub
 
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
@@ -547,8 +548,10 @@ Public Class DimentionTaslak
                     X2 = secondreferencepoint.X * scale1.X - Panpt.X
                     Y2 = secondreferencepoint.Y * scale1.Y - Panpt.Y
                     ' Each reference point gets a filled square one pen width across.
-                    Gr.FillRectangle(New SolidBrush(mypen.Color), X1 - mypen.Width / 2, (-Y1) - mypen.Width / 2, mypen.Width, mypen.Width)
-                    Gr.FillRectangle(New SolidBrush(mypen.Color), X2 - mypen.Width / 2, (-Y2) - mypen.Width / 2, mypen.Width, mypen.Width)
+                    Using br As New SolidBrush(mypen.Color)
+                        Gr.FillRectangle(br, X1 - mypen.Width / 2, (-Y1) - mypen.Width / 2, mypen.Width, mypen.Width)
+                        Gr.FillRectangle(br, X2 - mypen.Width / 2, (-Y2) - mypen.Width / 2, mypen.Width, mypen.Width)
+                    End Using
 
                     X1 = UzantiBasPt1.X * scale1.X - Panpt.X
                     Y1 = UzantiBasPt1.Y * scale1.Y - Panpt.Y
@@ -560,6 +563,7 @@ Public Class DimentionTaslak
                     X2 = UzantiSonPt2.X * scale1.X - Panpt.X
                     Y2 = UzantiSonPt2.Y * scale1.Y - Panpt.Y
                     Gr.DrawLine(mypen, X1, -Y1, X2, -Y2)
+                    mypen.Dispose()
                     mypen = Nothing
                 Case 1
                     If ActiveDoc1.MacroRunning Then
@@ -609,6 +613,7 @@ Public Class DimentionTaslak
                     End If
 
 
+                    mypen.Dispose()
                     mypen = New Pen(clr, lw)
                     ' The arrow size uses scale1.X only.
                     Dim ArjSize As Double = MyDimStyle.ArrowSize * MyDimStyle.DimScaleOverall * scale1.X
@@ -646,8 +651,10 @@ Public Class DimentionTaslak
 
                     TextObj.Selected = Selected
                     TextObj.TextStyle = MyDimStyle.TextStyle
+                    mypen.Dispose()
                     mypen = New Pen(clr, lw)
                     TextObj.Print(Gr, mypen, Panpt, scale1)
+                    mypen.Dispose()
                     Gr.ResetTransform()
 
             End Select
