@@ -704,8 +704,8 @@ Public Class Direk
     ''' <summary>
     ''' Finds the smallest vertical gap between the template curve and the terrain line lifted by
     ''' 0.5 plus yanprofilsol. For example, a template point at Y 30 over ground at 20 with
-    ''' yanprofilsol 1 gives 30 - 21.5 = 8.5. If no downward ray crosses a segment, the result stays
-    ''' 10000000000.0 and iletken_yukseklik_pt keeps its default.
+    ''' yanprofilsol 1 gives 30 - 21.5 = 8.5. If no downward ray crosses a segment, the result is
+    ''' 0.0 and iletken_yukseklik_pt keeps its default.
     ''' </summary>
     Public Function getiletken_yukseklik() As Double
 
@@ -748,6 +748,7 @@ Public Class Direk
                 End If
             Next
         Next
+        If mini = 10000000000.0 Then mini = 0.0
         iletken_yukseklik = mini
         iletken_yukseklik_pt = iletken
         Return iletken_yukseklik
@@ -867,9 +868,10 @@ Public Class Direk
         Dim edge() As KotPtStructure
         If ActiveMainform1.TesisHesapContainer Is Nothing Then Return New Vector(0, 0, -1.0)
 
-        ' DirekStart is Me, not a copy, so the X written here is this pole's own start point.
+        ' DirekStart is Me, so the X is written to a copy of its start point.
         Dim DirekStart As Direk = Me
-        DirekStart.StartPt.X = x
+        Dim DirekStartPt As Vector = DirekStart.StartPt
+        DirekStartPt.X = x
         edge = ActiveDoc1.CADdoc.DirekObjectProfilListe
 
         Dim pts(1) As Vector
@@ -877,8 +879,8 @@ Public Class Direk
 
         Dim DuzlemSecimPtc(1) As Vector
 
-        DuzlemSecimPtc(0) = New Vector(DirekStart.StartPt.X, 10000, 0)
-        DuzlemSecimPtc(1) = New Vector(DirekStart.StartPt.X, -10000, 0)
+        DuzlemSecimPtc(0) = New Vector(DirekStartPt.X, 10000, 0)
+        DuzlemSecimPtc(1) = New Vector(DirekStartPt.X, -10000, 0)
 
 
         For i = 0 To edge.Count - 2
