@@ -63,6 +63,7 @@ Public Class Enh_sembol
         Me._alpha = 0.15
         Me.Type = ObjectType.enhSembol
         Me.TypeAlt = Type
+        Me.KesisimhatiAdi = msg.Tanimsiz
         Me._Color = New AciColor(7)
         ' Must run after TypeAlt is set, since it picks the clearance and the default name from
         ' it. _Fillcolor then copies _Color.
