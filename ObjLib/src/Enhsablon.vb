@@ -77,6 +77,7 @@ Public Class Enhsablon
     Public Sub New(ID As Integer, Origin As Vector, LayerName As Layers, colors As AciColor, lineweight1 As LineWeight, iletkentipi As iletkentip, Bolgeno1 As Integer, a_ort1 As Double, yatayolcek1 As Double, dikeyolcek1 As Double, mesnet_zincir1 As Integer)
         Me.[Type] = 49
         Me.ID = ID
+        Me.Origin = Origin
         Me._Layer = LayerName
         Me._Color = colors
         Me._LineTypeScale = ActiveDoc1.Settings.CizgiTipiOlcegi
@@ -170,7 +171,7 @@ Public Class Enhsablon
             Dim LL = MaxParabol * 1000 * (tt ^ 2) + fark 'LL düsey
 
             Dim px As Single = (tt * Myscale_X) * scale1.X + Origin.X - Panpt.X
-            Dim py As Single = (LL * myscale_Y) * scale1.Y - Panpt.Y
+            Dim py As Single = (LL * myscale_Y) * scale1.Y + Origin.Y - Panpt.Y
             ' Y is negated because GDI+ y grows downward.
             parabol.Add(New PointF(px, -py))
         Next
