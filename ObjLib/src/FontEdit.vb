@@ -41,7 +41,7 @@ Public Class FontEdit
         ActiveDoc1.TextStyle = FontEditTextStyle.Text
 
         If FontEditHeight.Text = "0" Then
-            FontEditHeight.Text = "Pusula"
+            FontEditHeight.Text = "1"
         End If
 
         ActiveDoc1.LastTextStyle.StyID = StyleInfo
@@ -99,7 +99,7 @@ Public Class FontEdit
         For I As Integer = 40 To 100 Step 10
             FontEditHeight.Items.Add(I)
         Next
-        FontEditHeight.Text = GetSetting(vbDcmdProjectName, "2566", "2567", "Tahoma")
+        FontEditHeight.Text = GetSetting(vbDcmdProjectName, "2566", "2567", CStr(TextFontHeight))
         ' Val reads only a leading number, so "12.5 mm" gives 12.5 and text with no number gives
         ' 0.
         TaslakText.FontSize = Val(FontEditHeight.Text)
@@ -170,8 +170,9 @@ Public Class FontEdit
     Private Sub FontEditHeight_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontEditHeight.SelectedIndexChanged
     End Sub
     Private Sub FontEdit_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim Brush1 As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 200, 200, 200))
-        e.Graphics.FillRectangle(Brush1, 0, 0, Me.Width, Me.Height)
+        Using Brush1 As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(0, Me.Height), Color.FromArgb(255, 255, 255, 255), Color.FromArgb(255, 200, 200, 200))
+            e.Graphics.FillRectangle(Brush1, 0, 0, Me.Width, Me.Height)
+        End Using
     End Sub
 
     Private Sub FontEdit_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
