@@ -5,6 +5,7 @@ Public Class FormDesignCenter
     Dim WantDrawKind As String
     Dim CurrentFilepathKind As String
     Dim DesignCenterTypeid As Integer
+    Dim LastLoadFailed As Boolean
 
     Sub New()
         MyBase.New()
@@ -68,7 +69,13 @@ Public Class FormDesignCenter
                     ' error.
                     Blockdraw(ActualBlock)
                 Catch ex As Exception
-
+                    ' Close an open begin/end pair and unwind pushed matrices.
+                    Gl.glEnd()
+                    Dim depth(0) As Integer
+                    Gl.glGetIntegerv(Gl.GL_MODELVIEW_STACK_DEPTH, depth)
+                    For d As Integer = depth(0) To 2 Step -1
+                        Gl.glPopMatrix()
+                    Next
                 End Try
 
 
@@ -86,7 +93,7 @@ Public Class FormDesignCenter
 
                 Gl.glPixelStorei(Gl.GL_PACK_SWAP_BYTES, 1)
                 Gl.glReadPixels(0, 0, _
-                   31, 31, _
+                   32, 32, _
                    Gl.GL_BGR_EXT, Gl.GL_UNSIGNED_BYTE, _
                    pix_bytes)
 
@@ -119,19 +126,17 @@ Public Class FormDesignCenter
     ''' </summary>
     Public Sub Blockdraw(ByVal Mainblok As Block)
 
-        ' For an 200 x 100 box, mainpsize is 2 and both ranges span 240 units (BBox1 -20 to +220).
-        ' For 100 x 200 it is 0.5 and both span 230. So the window is always square for the square
-        ' 32 x 32 viewport. A zero Y extent makes mainpsize Infinity or NaN, not an exception.
-        Dim mainpsize As Double = Mainblok.BBoxGen.X / Mainblok.BBoxGen.Y
+        ' For an 200 x 100 box both ranges span 240 units (BBox1 -20 to +220), and for 100 x 200
+        ' both span 230. So the window is always square for the square 32 x 32 viewport.
         Gl.glScaled(1, 1, 1)
         Dim minpointline As Double = 0
 
         If Mainblok.BBoxGen.X > Mainblok.BBoxGen.Y Then
-            Call Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.X * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.Y * mainpsize * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.Y * mainpsize * 1.1, -100000, 100000)
+            Call Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.X * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.X * 1.1, -100000, 100000)
             ' Half-length of the red origin cross: a tenth of the larger box extent.
             minpointline = Mainblok.BBoxGen.X / 10
         Else
-            Call Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.X / mainpsize * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.Y * mainpsize * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.Y * 1.1, -100000, 100000)
+            Call Gl.glOrtho(Mainblok.BBox1.X - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.X + Mainblok.BBoxGen.Y * 1.1, Mainblok.BBox1.Y - Mainblok.BBoxGen.X * 0.1, Mainblok.BBox1.Y + Mainblok.BBoxGen.Y * 1.1, -100000, 100000)
             minpointline = Mainblok.BBoxGen.Y / 10
         End If
 
@@ -240,13 +245,13 @@ Public Class FormDesignCenter
         For Each ActualBlock As Block In ReadBlockList.MyBlokCollection
             ' This condition repeats the one in BlockImageUpdate.
             If (ActualBlock.Name.Contains("*") Or ActualBlock.Name.Contains("MARK_2") Or ActualBlock.Name.Contains("MARK_3") Or ActualBlock.Name.Contains("MARK_4")) = False Then
+                it += 1
                 If Microsoft.VisualBasic.Left(ActualBlock.Name, 2) <> "_$" And ActualBlock.Name.Contains("DIMARR") = False And ActualBlock.Name.Contains("PELCHEINIZECOMP") = False Then
                     Dim lvItem As ListViewItem
                     Dim NewString As String = ActualBlock.Name
                     ' Add the Name of the Block to the ListView Item
-                    Dim ImageIndex As Integer = it + 1
+                    Dim ImageIndex As Integer = it
 
-                    it += 1
                     lvItem = New ListViewItem(NewString, ImageIndex)
 
                     ' Increase counter, read next Name
@@ -383,6 +388,11 @@ Public Class FormDesignCenter
                     'Check whether file changed or not
                     If CurrentFilepathKind <> FilePath Then
                         dwgdxfac(FilePath)
+                        If LastLoadFailed = True Then
+                            ListView1.Items.Clear()
+                            CurrentFilepathKind = ""
+                            Exit Try
+                        End If
                         CurrentFilepathKind = FilePath
 
                     End If
@@ -427,6 +437,7 @@ Public Class FormDesignCenter
     ''' DXF. Any failure is swallowed, and the previous collections stay as they were.
     ''' </summary>
     Public Sub dwgdxfac(ByVal FileName As String)
+        LastLoadFailed = False
         Try
             ' Make sure that the file selected is a matching file
 
@@ -461,7 +472,7 @@ Public Class FormDesignCenter
                             System.IO.File.Copy(FileName, FileNametmep)
                             ' Wait is True, so this blocks until the translator exits and the DXF
                             ' it writes exists before it is read.
-                            Shell(ODATranslatorsAddr + ThirdDocVariables.SpaceStr + TempFolderPath + ThirdDocVariables.SpaceStr + TEMPPath + ThirdDocVariables.ReplaceAcadVersionStr, AppWinStyle.Hide, True)
+                            Shell(QuoteArg(ODATranslatorsAddr) + ThirdDocVariables.SpaceStr + QuoteArg(TempFolderPath) + ThirdDocVariables.SpaceStr + QuoteArg(TEMPPath) + ThirdDocVariables.ReplaceAcadVersionStr, AppWinStyle.Hide, True)
                             ' The output is read from the temp path, under the copied file's base
                             ' name with the DXF extension.
                             Call ObjLib.ReadBlockList.opendxfBlocks(TEMPPath + ThirdDocVariables.BackSlashStr + System.IO.Path.GetFileNameWithoutExtension(FileNametmep) + ThirdDocVariables.DXFStr)
@@ -472,10 +483,16 @@ Public Class FormDesignCenter
             End If
 
         Catch ex As Exception
-
+            LastLoadFailed = True
 
         End Try
     End Sub
+
+    Private Function QuoteArg(ByVal s As String) As String
+        ' A trailing backslash is doubled so it does not escape the closing quote.
+        If s.EndsWith("\") Then s &= "\"
+        Return Chr(34) & s & Chr(34)
+    End Function
 
     Private Sub ListView1_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseDown
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
