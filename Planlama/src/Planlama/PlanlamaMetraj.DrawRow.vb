@@ -793,6 +793,7 @@ Partial Public Class PlanlamaMetraj
 
         PlanningState.NoSelection = metraj.ProjeTipi_Musterek_or_UzunAralikli
         ' The returned value is the row total plus any summary and transport amounts added above.
+        sf.Dispose()
         Return toplambirimfiyat
     End Function
 
