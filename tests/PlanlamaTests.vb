@@ -100,4 +100,46 @@ Public Class PlanlamaTests
         classplanlama.diregebagli_acilar.RemoveAt(1)
         Assert.Equal(0.0, Direk_travers_tipleri.Get_cer_ruzgar_yuku())
     End Sub
+
+    ''' <summary>
+    ''' A corner stopper pole shows the strongest side's pull at that side's angle and the other
+    ''' side's pull at the other angle, also when another side carries the largest wind and when
+    ''' two conductors leave on the same side.
+    ''' </summary>
+    <Fact>
+    Public Sub CornerStopper_ShowsEachSidesPullAtItsOwnAngle()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        classplanlama.diregebagli_acilar.Clear()
+        classplanlama.diregebagli_acilar.AddRange({"0", "90"})
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Clear()
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("A;1;0;1000;1;0")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("B;0;1;300;1;90")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("C;0;1;200;1;90")
+        classplanlama.cer_ruzgar_kuvvetleri.Clear()
+        classplanlama.cer_ruzgar_kuvvetleri.AddRange({"1000|10|0", "300|50|90", "200|20|90"})
+
+        Direk_travers_tipleri.Get_kosede_durdurucu_cer_bileske("", True, True, False)
+
+        Assert.Equal(0.0, classplanlama.vectorList(0).X)
+        Assert.Equal(1000.0, classplanlama.vectorList(0).Y, 6)
+        Assert.Equal(90.0, classplanlama.vectorList(1).X)
+        Assert.Equal(500.0, classplanlama.vectorList(1).Y, 6)
+    End Sub
+
+    ''' <summary>
+    ''' A branched corner pole whose conductors are all slack (tension 0) has no pull: the result
+    ''' is zero, not an error.
+    ''' </summary>
+    <Fact>
+    Public Sub BranchedCornerPole_WithSlackConductors_HasNoPull()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        classplanlama.diregebagli_acilar.Clear()
+        classplanlama.diregebagli_acilar.AddRange({"0", "90", "180"})
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Clear()
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("A;1;0;0;1;0")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("B;0;1;0;1;90")
+        classplanlama.diregebagli_iletken_aci_ve_cerleri.Add("C;-1;0;0;1;180")
+
+        Assert.Equal(New Vector(0, 0, 0), Direk_travers_tipleri.Get_cer_bileske_tevzi(""))
+    End Sub
 End Class
