@@ -106,6 +106,7 @@ Public Class VeriimportForm
     Sub dosyaacdialog(ByVal dosyaformat As String)
         Application.UseWaitCursor = True
         Dim OFD As New OpenFileDialog
+        Try
         OFD.InitialDirectory = Directory.GetCurrentDirectory
         OFD.Filter = dosyaformat
         OFD.Multiselect = True
@@ -120,7 +121,9 @@ Public Class VeriimportForm
                 End Select
             Next
         End If
-        Application.UseWaitCursor = False
+        Finally
+            Application.UseWaitCursor = False
+        End Try
         OFD = Nothing
     End Sub
 
