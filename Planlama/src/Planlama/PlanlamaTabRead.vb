@@ -132,7 +132,7 @@ Partial Public Class PlanlamaTab
                                             ' The key is the child name with Point replaced by Hc.
                                             ' A missing key throws KeyNotFoundException. Only the
                                             ' first index child is read.
-                                            v = propertiesDic(child_name2.Replace(UiStrings.Point, UiStrings.Hc)).Replace(UiStrings.ReturnN, UiStrings.Space).Split(Chr(32))
+                                            v = propertiesDic(child_name2.Replace(UiStrings.Point, UiStrings.Hc)).Replace(UiStrings.ReturnN, UiStrings.Space).Split(New Char() {Chr(32), Chr(9), Chr(13), Chr(10)}, StringSplitOptions.RemoveEmptyEntries)
 
                                             Exit For
                                         Next
@@ -141,12 +141,12 @@ Partial Public Class PlanlamaTab
                                 Case UiStrings.Nodal
 
                                     ' normals
-                                    n = propertiesDic(child_name.Replace(UiStrings.Point, UiStrings.Hc)).Replace(UiStrings.ReturnN, UiStrings.Space).Split(Chr(32))
+                                    n = propertiesDic(child_name.Replace(UiStrings.Point, UiStrings.Hc)).Replace(UiStrings.ReturnN, UiStrings.Space).Split(New Char() {Chr(32), Chr(9), Chr(13), Chr(10)}, StringSplitOptions.RemoveEmptyEntries)
 
                                 Case UiStrings.Texture
 
                                     ' textures
-                                    t = propertiesDic(child_name.Replace(UiStrings.Point, UiStrings.Hc)).Replace(UiStrings.ReturnN, UiStrings.Space).Split(Chr(32))
+                                    t = propertiesDic(child_name.Replace(UiStrings.Point, UiStrings.Hc)).Replace(UiStrings.ReturnN, UiStrings.Space).Split(New Char() {Chr(32), Chr(9), Chr(13), Chr(10)}, StringSplitOptions.RemoveEmptyEntries)
 
                             End Select
                         Next
@@ -197,17 +197,17 @@ Partial Public Class PlanlamaTab
         Dim xyz2(n.Count - 1) As Double
 
         For i As Integer = 0 To n.Count - 1 Step 3
-            xyz2(i) = Double.Parse(n(i))
-            xyz2(i + 1) = Double.Parse(n(i + 1))
-            xyz2(i + 2) = Double.Parse(n(i + 2))
+            xyz2(i) = Double.Parse(n(i), CultureInfo.InvariantCulture)
+            xyz2(i + 1) = Double.Parse(n(i + 1), CultureInfo.InvariantCulture)
+            xyz2(i + 2) = Double.Parse(n(i + 2), CultureInfo.InvariantCulture)
         Next
 
         Dim xyz3(t.Count - 1) As Double
 
         ' Texture coordinates come in pairs, so t needs an even count.
         For i As Integer = 0 To t.Count - 1 Step 2
-            xyz3(i) = Double.Parse(t(i))
-            xyz3(i + 1) = Double.Parse(t(i + 1))
+            xyz3(i) = Double.Parse(t(i), CultureInfo.InvariantCulture)
+            xyz3(i + 1) = Double.Parse(t(i + 1), CultureInfo.InvariantCulture)
             ' no third dimenson 
         Next
 
@@ -260,19 +260,19 @@ Partial Public Class PlanlamaTab
 
         ' The matrix must hold at least 16 numeric entries, or the parse throws.
         For j As Integer = 0 To 15
-            floats(j) = CSng(Double.Parse(matrix(j)))
+            floats(j) = CSng(Double.Parse(matrix(j), CultureInfo.InvariantCulture))
         Next
 
         ' The translation is read from 3, 7 and 11, added into 12, 13 and 14, and then cleared.
         ' Example: matrix(3)=5 and matrix(12)=0 give floats(12)=5 and floats(3)=0. The 3×3 block
         ' is kept as read.
-        floats(12) += Double.Parse(matrix(3))
+        floats(12) += Double.Parse(matrix(3), CultureInfo.InvariantCulture)
         floats(3) = 0
 
-        floats(13) += Double.Parse(matrix(7))
+        floats(13) += Double.Parse(matrix(7), CultureInfo.InvariantCulture)
         floats(7) = 0
 
-        floats(14) += Double.Parse(matrix(11))
+        floats(14) += Double.Parse(matrix(11), CultureInfo.InvariantCulture)
         floats(11) = 0
 
         sobj.matrix = floats
