@@ -43,6 +43,8 @@ Partial Public Class EnhProfil
 
                 Dim tquad As Vector() = {sgpt11, sgpt12, sgpt21, sgpt22}
                 Dim testpt As Vector = pt0
+                ' A 4326 route is measured in its points' own frame, so the point is not shifted either.
+                If seg_pt1.NoktaEnt.hedef_epsg = 4326 Then testpt = pt0 + CType(ort, Vector)
 
                 If AppSession.TestPtinPolygon(tquad, testpt) Or BoundControl = False Then
 
