@@ -318,9 +318,8 @@ Partial Public Class classplanlama
 
         Dim metrajstring As String = Localization.UiStrings.Bx()
         ' Entries whose type is listed below are dropped because they are regenerated from
-        ' MetrajPozItems; all other entries are kept as they were. The types jp() and jr() are
-        ' dropped here but are not among the types re-emitted later, so those entries leave the
-        ' attribute.
+        ' MetrajPozItems; all other entries are kept as they were. The same types are re-emitted
+        ' below.
         For Each aaaa As String In donangokunacak_metin
             Dim bbbb = aaaa.Split(";"c)(0)
             Select Case bbbb
@@ -358,9 +357,11 @@ Partial Public Class classplanlama
                     Case Localization.UiStrings.jO()
                     Case Localization.UiStrings.jo()
                     Case Localization.UiStrings.jP()
+                    Case Localization.UiStrings.jp()
                     Case Localization.UiStrings.jQ()
                     Case Localization.UiStrings.jq()
                     Case Localization.UiStrings.jR()
+                    Case Localization.UiStrings.jr()
                     Case Localization.UiStrings.jS()
                     Case Localization.UiStrings.js()
                     Case Localization.UiStrings.jT()
