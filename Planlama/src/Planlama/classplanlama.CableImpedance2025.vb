@@ -382,7 +382,7 @@ Partial Public Class classplanlama
         Dim Reaktans As Double = 0.001 * Uzunluk_Meter * 2 * PI * Freq * D_dep
         Dim yaricap As Double = Cap / 1000 / 2
         Dim KapasiteHesap As Double = 0.0242 / Log10(GMD / yaricap)
-        Dim KapasitansDeger As Double = 0
+        Dim KapasitansDeger As Double = 0.001 * Uzunluk_Meter * KapasiteHesap
 
         Dim sonuc As New kablotipleri
         sonuc.Kesit = KesitAlan
