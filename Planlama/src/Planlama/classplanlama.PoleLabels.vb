@@ -129,7 +129,7 @@ Partial Public Class classplanlama
                     yeniEtiketYönü1 = New Vector(Cos(i), -Sin(i), 0)
                     fonksiyon1 = False
                     For Each cizi1 As Vector In ciziler1
-                        Dim derece1 As Double = Math.Acos(cizi1.dot_product(cizi1, yeniEtiketYönü1)) * 180 / PI
+                        Dim derece1 As Double = Math.Acos(Math.Max(-1.0, Math.Min(1.0, cizi1.dot_product(cizi1, yeniEtiketYönü1)))) * 180 / PI
                         If derece1 < 40 Then
                             fonksiyon1 = True
                         End If
@@ -146,7 +146,7 @@ Partial Public Class classplanlama
                         yeniEtiketYönü1 = New Vector(Cos(i), -Sin(i), 0)
                         fonksiyon1 = False
                         For Each cizi1 As Vector In ciziler1
-                            Dim derece1 As Double = Math.Acos(cizi1.dot_product(cizi1, yeniEtiketYönü1)) * 180 / PI
+                            Dim derece1 As Double = Math.Acos(Math.Max(-1.0, Math.Min(1.0, cizi1.dot_product(cizi1, yeniEtiketYönü1)))) * 180 / PI
                             If derece1 < 40 Then
                                 fonksiyon1 = True
                             End If
