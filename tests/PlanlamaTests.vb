@@ -142,4 +142,14 @@ Public Class PlanlamaTests
 
         Assert.Equal(New Vector(0, 0, 0), Direk_travers_tipleri.Get_cer_bileske_tevzi(""))
     End Sub
+
+    ''' <summary>
+    ''' A computed overhead conductor carries its line capacitance: 0.0242 / log10(GMD / r) uF per
+    ''' km, here 10.5 mm wire at 20 cm flat spacing over 1000 m, about 0.0144 uF.
+    ''' </summary>
+    <Fact>
+    Public Sub ComputedConductor_KeepsItsCapacitance()
+        Dim kablo = classplanlama.GetDirenc_r_x_c("A|" & Localization.UiStrings.Iletken67, 1000, True, 20, True)
+        Assert.Equal(0.0144, kablo.Kapasitans.X, 4)
+    End Sub
 End Class
