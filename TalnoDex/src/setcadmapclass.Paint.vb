@@ -338,8 +338,8 @@ Partial Public Class setcadmapclass
         Dim y = 0.5 - Math.Log((1 + sinLatitude) / (1 - sinLatitude)) / (4 * Math.PI)
         Dim mapSize As UInteger = MapSizeCalc(levelOfDetail)
         ' Results are kept inside 0..mapSize-1.
-        pixelX = CLng(Clamp(x * mapSize + 0.5, 0, mapSize - 1))
-        pixelY = CLng(Clamp(y * mapSize + 0.5, 0, mapSize - 1))
+        pixelX = CLng(Clamp(x * mapSize, 0, mapSize - 1))
+        pixelY = CLng(Clamp(y * mapSize, 0, mapSize - 1))
     End Sub
     ''' <summary>
     ''' Converts a pixel from pixel XY coordinates at a specified level of detail
