@@ -243,9 +243,10 @@ Partial Public Class setcadmapclass
         Dim GoogleRouteURL As String = My.Settings.DirectionsUrl + strurl + "&sensor=false&mode=driving"
         Try
 
-            Dim client1 As New System.Net.WebClient()
-            Dim geresult As String = client1.DownloadString(GoogleRouteURL)
-            client1.Dispose()
+            Dim geresult As String
+            Using client1 As New System.Net.WebClient()
+                geresult = client1.DownloadString(GoogleRouteURL)
+            End Using
             Dim xm As New XmlDocument()
             xm.LoadXml(geresult)
 
