@@ -71,7 +71,7 @@ Partial Public Class setcadmapclass
     ''' visible, unfrozen layers, so each style appears once and ahead of any placemark.
     ''' </summary>
     Public Shared Function SaveMapCoordtoKML(PATH1)
-        Dim sr As New System.IO.StreamWriter(PATH1, True)
+        Using sr As New System.IO.StreamWriter(PATH1, True)
         sr.WriteLine(Resources.StringTable.CachedText181())
         sr.WriteLine(Resources.StringTable.CachedText182())
         sr.WriteLine(Resources.StringTable.CachedText183())
@@ -115,10 +115,10 @@ Partial Public Class setcadmapclass
                         Case Is = ObjectType.Block
                             With CType(qx, BlockInsert)
                                 If Not listcolor.Contains(.blok1.Name) Then
-                                    sr.WriteLine(Resources.StringTable.CachedText202() & .blok1.Name & Resources.StringTable.CachedText198())
+                                    sr.WriteLine(Resources.StringTable.CachedText202() & System.Security.SecurityElement.Escape(.blok1.Name) & Resources.StringTable.CachedText198())
                                     sr.WriteLine(Resources.StringTable.CachedText203())
                                     sr.WriteLine(Resources.StringTable.CachedText204())
-                                    sr.WriteLine(Resources.StringTable.CachedText205() & .blok1.Name & Resources.StringTable.CachedText206())
+                                    sr.WriteLine(Resources.StringTable.CachedText205() & System.Security.SecurityElement.Escape(.blok1.Name) & Resources.StringTable.CachedText206())
                                     sr.WriteLine(Resources.StringTable.CachedText207())
                                     sr.WriteLine(Resources.StringTable.CachedText208())
                                     sr.WriteLine(Resources.StringTable.CachedText209())
@@ -208,9 +208,9 @@ Partial Public Class setcadmapclass
 
 
                                 sr.WriteLine(Resources.StringTable.CachedText210())
-                                sr.WriteLine(Resources.StringTable.CachedText227() & ColorInfo & Resources.StringTable.CachedText228())
-                                sr.WriteLine(Resources.StringTable.CachedText229() & Tag & Resources.StringTable.CachedText230())
-                                sr.WriteLine(Resources.StringTable.CachedText231() & .blok1.Name & Resources.StringTable.CachedText232())
+                                sr.WriteLine(Resources.StringTable.CachedText227() & System.Security.SecurityElement.Escape(ColorInfo) & Resources.StringTable.CachedText228())
+                                sr.WriteLine(Resources.StringTable.CachedText229() & System.Security.SecurityElement.Escape(Tag) & Resources.StringTable.CachedText230())
+                                sr.WriteLine(Resources.StringTable.CachedText231() & System.Security.SecurityElement.Escape(.blok1.Name) & Resources.StringTable.CachedText232())
                                 sr.WriteLine(Resources.StringTable.CachedText233())
                                 sr.WriteLine(Resources.StringTable.CachedText222())
                                 Dim satirdeger As String = Resources.StringTable.CachedText12()
@@ -232,7 +232,7 @@ Partial Public Class setcadmapclass
         Next
         sr.WriteLine(Resources.StringTable.CachedText235())
         sr.WriteLine(Resources.StringTable.CachedText236())
-        sr.Close()
+        End Using
         SaveMapCoordtoKML = Nothing
     End Function
     ''' <summary>
