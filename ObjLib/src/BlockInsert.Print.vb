@@ -48,13 +48,18 @@ Partial Public Class BlockInsert
                         If ent1._Color.UseTrueColor Then
                             tmpcolor = Color.FromArgb(ent1._Color.R, ent1._Color.G, ent1._Color.B)
                         Else
-                            ' Index 256 and index 0 both take the colour of this insert's layer,
-                            ' not the member's layer.
+                            ' Index 256 takes the colour of this insert's layer, not the member's
+                            ' layer. Index 0 takes this insert's own colour, or its layer colour
+                            ' when the insert itself is 0 or 256.
                             If ent1._Color.Index = &H100S Then
                                 tmpcolor = Color.FromArgb(_Layer.color.R, _Layer.color.G, _Layer.color.B)
                             Else
                                 If ent1._Color.Index = 0 Then
-                                    tmpcolor = Color.FromArgb(_Layer.color.R, _Layer.color.G, _Layer.color.B)
+                                    If _Color.Index = 256 Or _Color.Index = 0 Then
+                                        tmpcolor = Color.FromArgb(_Layer.color.R, _Layer.color.G, _Layer.color.B)
+                                    Else
+                                        tmpcolor = Color.FromArgb(_Color.R, _Color.G, _Color.B)
+                                    End If
                                 Else
                                     tmpcolor = Color.FromArgb(ent1._Color.R, ent1._Color.G, ent1._Color.B)
                                 End If
