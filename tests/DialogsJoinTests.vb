@@ -191,6 +191,22 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>The insert dialog's OK with its X scale box emptied inserts nothing, and the click raises no error.</summary>
+    <Fact>
+    Public Sub BlockInsertDialog_EmptyScaleBoxInsertsNothing()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.Blocks.Add(New Block With {.Name = "BOS", .Scale = New Vector(1, 1, 1)}, "BOS")
+        DugmeyeBas(ana, "BlokEkleButton")
+        Dim bif = Class1.InsertForm
+        CType(Kontrol(bif, "CheckBoxInsertScreen"), CheckBox).Checked = False
+        CType(Kontrol(bif, "TextBoxScaleX"), TextBox).Text = ""
+        CType(Kontrol(bif, "LabelSelectedBlock"), Label).Text = "BOS"
+        Tikla(bif, "ButtonOK")
+        Assert.Empty(Nesneler(doc).OfType(Of BlockInsert)())
+        ana.Dispose()
+    End Sub
+
     <Fact>
     Public Sub HatchTab_SetsTheDocumentsHatchAndCloses()
         Dim ana = Program.Baslat()
