@@ -598,6 +598,7 @@ Public Class DimentionAligned : Inherits Entity
         Dim shape1 As New Size
         Dim TextObjenew As New TextObj
         DirectCast(Obj, DimentionAligned).DimTextsize = shape1
+        DirectCast(Obj, DimentionAligned).TextObj = TextObjenew
     End Sub
 
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
