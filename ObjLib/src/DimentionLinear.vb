@@ -723,6 +723,7 @@ Public Class DimentionLinear
         Dim dim1 As Size
         Dim txt As New TextObj
         CType(Obj, DimentionLinear).DimTextsize = dim1
+        CType(Obj, DimentionLinear).TextObj = txt
     End Sub
 
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
