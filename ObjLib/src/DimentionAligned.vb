@@ -20,7 +20,7 @@ Public Class DimentionAligned : Inherits Entity
     Public lineSpacingStyle As MTextLineSpacingStyle
     Public userText As String
     Public DimText As String
-    Public DimTextsize As Size
+    Public DimTextsize As SizeF
     Public TextAngle As Double
     Public TextObj As New TextObj
     Public DimVector As Vector
@@ -145,10 +145,7 @@ Public Class DimentionAligned : Inherits Entity
 
         Me.TextObj.BBoxupdate()
 
-        ' Size holds integers, so the measured text box is rounded to whole drawing units. A width
-        ' under 0.5 becomes 0, and the gap in the dimension line then shrinks to TextOffset on
-        ' each side.
-        DimTextsize = New Size(Me.TextObj.BOundingBox.Width, Me.TextObj.BOundingBox.Height)
+        DimTextsize = New SizeF(Me.TextObj.BOundingBox.Width, Me.TextObj.BOundingBox.Height)
         Me.TextObj.Angle.Z = Me.TextAngle
         ' This flip must stay after the extension points are computed. It reverses YonVec1 and
         ' normal in place, so from here on they only place the text and turn it by 180 degrees
