@@ -26,7 +26,7 @@ Public Class DimentionAngular
     Private Const Ayirici As String = "Ayirici"
     Private Const ProGridNotAvailableValue As String = "*VARIES*"
     Public DimText As String
-    Public DimTextsize As Size
+    Public DimTextsize As SizeF
     Public TextAngle As Double
     Public TextObj As New TextObj
     Public DimVector As Vector
@@ -282,7 +282,7 @@ Public Class DimentionAngular
         TextObj.Angle.Z = 0.0
         TextObj.Points(1) = New Vector(0, 0, 0)
         TextObj.BBoxupdate()
-        Me.DimTextsize = New Size(CInt(TextObj.BOundingBox.Width), CInt(TextObj.BOundingBox.Height))
+        Me.DimTextsize = New SizeF(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
         TextObj.Angle.Z = Me.TextAngle
         ' DIMTAD 0 keeps the text horizontal and 1 aligns it with the arc. Any other value keeps
         ' the tangent angle set just above.
