@@ -36,7 +36,7 @@ Public Class DimentionLinear
         Ust = 1
     End Enum
     Public DimText As String
-    Public DimTextsize As Size
+    Public DimTextsize As SizeF
     Public TextAngle As Double
     Public TextObj As New TextObj
 
@@ -266,9 +266,7 @@ Public Class DimentionLinear
         TextObj.Points(1) = New Vector(0, 0, 0)
         TextObj.BBoxupdate()
 
-        ' Size holds whole numbers, so the text box width and height are rounded here. Every text
-        ' gap and origin below uses the rounded values.
-        DimTextsize = New Size(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
+        DimTextsize = New SizeF(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
 
         Dim Ort_Nokta As Vector = (UzantiPt1 + UzantiPt2) / 2
         Select Case Rotation
