@@ -23,7 +23,7 @@ Public Class DimentionRadius
     Public lineSpacingStyle As MTextLineSpacingStyle
     Public userText As String
     Public DimText As String
-    Public DimTextsize As Size
+    Public DimTextsize As SizeF
     Public TextAngle As Double
     Public TextObj As New TextObj
     Public DimAngle As Double
@@ -116,7 +116,7 @@ Public Class DimentionRadius
         TextObj.Angle.Z = 0
         TextObj.BBoxupdate()
 
-        DimTextsize = New Size(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
+        DimTextsize = New SizeF(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
         TextObj.Angle.Z = TextAngle
 
 
