@@ -31,7 +31,7 @@ Public Class DimentionTaslak
     Public lineSpacingStyle As MTextLineSpacingStyle
     Public userText As String
     Public DimText As String
-    Public DimTextsize As Size
+    Public DimTextsize As SizeF
     Public TextAngle As Double
     Public TextObj As New TextObj
     Public DimVector As Vector
@@ -230,7 +230,7 @@ Public Class DimentionTaslak
         ' on content, font and angle.
         TextObj.Points(1) = New Vector(0, 0, 0)
         TextObj.BBoxupdate()
-        DimTextsize = New Size(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
+        DimTextsize = New SizeF(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
 
         Dim mid As Vector = (UzantiPt1 + UzantiPt2) / 2
         If Rotation = 0 Then
