@@ -16,7 +16,7 @@ Public Class Leader : Inherits Entity
     Public MyDimStyle As DimensionStyle
 
     Public DimText As String
-    Public DimTextsize As Drawing.Size
+    Public DimTextsize As Drawing.SizeF
     Public TextObj As New TextObj
     Public TextAngle As Double
     Public style As String
@@ -834,7 +834,7 @@ Public Class Leader : Inherits Entity
         ' Angle.Z is zeroed before measuring, so DimTextsize holds the unrotated width.
         TextObj.Angle.Z = 0
         TextObj.BBoxupdate()
-        DimTextsize = New Drawing.Size(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
+        DimTextsize = New Drawing.SizeF(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
 
 
         Dim YonVec1x As Vector
