@@ -492,6 +492,26 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>Yazı with a height of 0 confirmed: the text is placed at height 1 and no error is raised.</summary>
+    <Fact>
+    Public Sub TextDialog_ZeroHeightIsPlacedAtHeightOne()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim hata As Exception = Nothing
+        Dim yakala As Threading.ThreadExceptionEventHandler = Sub(s, e) hata = e.Exception
+        AddHandler Application.ThreadException, yakala
+        DugmeyeBas(ana, "YaziButton", Sub(d)
+                                           CType(Kontrol(d, "FontEditText"), TextBox).Text = "abc"
+                                           CType(Kontrol(d, "FontEditHeight"), ComboBox).Text = "0"
+                                           Tikla(d, "ButtonOK")
+                                       End Sub)
+        RemoveHandler Application.ThreadException, yakala
+        Assert.Null(hata)
+        Assert.Equal("abc", doc.LastTextStyle.textStr)
+        Assert.Equal(1.0, doc.LastTextStyle.FontSize)
+        ana.Dispose()
+    End Sub
+
     ''' <summary>The colour row's drop-down (UITypeEditor_Layer_color over LayerColor) turns the selected circle red; its copy keeps its colour.</summary>
     <Fact>
     Public Sub ColourEditor_TurnsTheSelectedCircleRedNotItsCopy()
