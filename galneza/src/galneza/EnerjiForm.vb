@@ -211,17 +211,7 @@ Public Class EnerjiForm
                     ' The row is built by string concatenation. Only Integer values go in, so the
                     ' values part holds only digits and signs.
                     Dim Query As String = Str_Enerji_InsertTable.Replace(strEnerji, "enerji_echadat") & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
-                    connCBS.Open()
-                    Try
-                        Dim cmd As MySqlCommand
-                        cmd = New MySqlCommand(Query, connCBS)
-                        cmd.ExecuteNonQuery()
-
-
-                        cmd.Dispose()
-                    Finally
-                        connCBS.Close()
-                    End Try
+                    SorguCalistir(Query)
                 End If
             End If
         Next
@@ -253,15 +243,7 @@ Public Class EnerjiForm
                         If TrafoIDM = 315087 Then
 
                             Dim qry As String = SPOT_POWER.Replace(strEnerji, "enerji_aydinlatma") & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
-                            connCBS.Open()
-                            Try
-                                Dim cmd As MySqlCommand
-                                cmd = New MySqlCommand(qry, connCBS)
-                                cmd.ExecuteNonQuery()
-                                cmd.Dispose()
-                            Finally
-                                connCBS.Close()
-                            End Try
+                            SorguCalistir(qry)
                         End If
                     End If
 
@@ -289,15 +271,7 @@ Public Class EnerjiForm
                         FiderIDM = kisa.Y
                         If TrafoIDM = 315087 Then
                             Dim qry As String = SPOT_POWER.Replace(strEnerji, A_PANO_lari) & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
-                            connCBS.Open()
-                            Try
-                                Dim cmd As MySqlCommand
-                                cmd = New MySqlCommand(qry, connCBS)
-                                cmd.ExecuteNonQuery()
-                                cmd.Dispose()
-                            Finally
-                                connCBS.Close()
-                            End Try
+                            SorguCalistir(qry)
                         End If
                     End If
                 Next
@@ -321,15 +295,7 @@ Public Class EnerjiForm
                         FiderIDM = kisa.Y
                         If TrafoIDM = 315087 Then
                             Dim qry As String = SPOT_POWER.Replace(strEnerji, A_Dolap) & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
-                            connCBS.Open()
-                            Try
-                                Dim cmd As MySqlCommand
-                                cmd = New MySqlCommand(qry, connCBS)
-                                cmd.ExecuteNonQuery()
-                                cmd.Dispose()
-                            Finally
-                                connCBS.Close()
-                            End Try
+                            SorguCalistir(qry)
                         End If
                     End If
                 Next
@@ -353,20 +319,26 @@ Public Class EnerjiForm
                         FiderIDM = kisa.Y
                         If TrafoIDM = 315087 Then
                             Dim qryb As String = SPOT_POWER.Replace(strEnerji, "enerji_bekci_kutusu") & TrafoIDM & strbogaz & FiderIDM & strbogaz & enericiL & strbogazOne
-                            connCBS.Open()
-                            Try
-                                Dim cmd As MySqlCommand
-                                cmd = New MySqlCommand(qryb, connCBS)
-                                cmd.ExecuteNonQuery()
-                                cmd.Dispose()
-                            Finally
-                                connCBS.Close()
-                            End Try
+                            SorguCalistir(qryb)
                         End If
                     End If
                 Next
             End If
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs one row's statement on connCBS, and closes the connection also when the statement fails.
+    ''' </summary>
+    Private Sub SorguCalistir(ByVal qry As String)
+        connCBS.Open()
+        Try
+            Using cmd As New MySqlCommand(qry, connCBS)
+                cmd.ExecuteNonQuery()
+            End Using
+        Finally
+            connCBS.Close()
+        End Try
     End Sub
 
 
