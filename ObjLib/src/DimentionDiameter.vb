@@ -24,7 +24,7 @@ Public Class DimentionDiameter
     Public lineSpacingStyle As MTextLineSpacingStyle
     Public userText As String
     Public DimText As String
-    Public DimTextsize As System.Drawing.Size
+    Public DimTextsize As System.Drawing.SizeF
     Public TextAngle As Double
     Public TextObj As New TextObj
     Private cfs As Vector
@@ -106,12 +106,11 @@ Public Class DimentionDiameter
         TextObj.TextStyle = MyDimStyle.TextStyle
         TextObj._Layer = _Layer
         TextObj._Color = New AciColor(256S)
-        ' The text is measured with the angle at 0, so DimTextsize and textWidth hold the unrotated
-        ' size, and textWidth is used for the offsets below.
+        ' The text is measured with the angle at 0, so DimTextsize holds the unrotated width and
+        ' height used for the offsets below.
         TextObj.Angle.Z = 0
         TextObj.BBoxupdate()
-        DimTextsize = New System.Drawing.Size(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
-        Dim textWidth As Double = TextObj.BOundingBox.Width
+        DimTextsize = New System.Drawing.SizeF(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
         TextObj.Angle.Z = TextAngle
 
 
@@ -130,7 +129,7 @@ Public Class DimentionDiameter
         ' ends at midTextPoint.
         If TextObj.Angle.Z <> 0 Then
             If firstreferencepoint.X < secondreferencepoint.X Then
-                TextObj.Origin = midTextPoint - normalVector * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - cfs * textWidth
+                TextObj.Origin = midTextPoint - normalVector * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - cfs * DimTextsize.Width
             Else
                 TextObj.Angle.Z = TextAngle + 180
                 TextObj.Origin = midTextPoint + normalVector * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall)
@@ -139,7 +138,7 @@ Public Class DimentionDiameter
             ' Horizontal text sits TextOffset above the text point. For a leftward line it is
             ' shifted left by its width so it ends at that point.
             If firstreferencepoint.X > secondreferencepoint.X Then
-                TextObj.Origin = midTextPoint + New Vector(0, 1, 0) * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - New Vector(1, 0, 0) * textWidth
+                TextObj.Origin = midTextPoint + New Vector(0, 1, 0) * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall) - New Vector(1, 0, 0) * DimTextsize.Width
             Else
                 TextObj.Origin = midTextPoint + New Vector(0, 1, 0) * (MyDimStyle.TextOffset * MyDimStyle.DimScaleOverall)
             End If
@@ -161,8 +160,8 @@ Public Class DimentionDiameter
 
     End Sub
     ''' <summary>
-    ''' The box spans the two reference points, the definition point and the text point. Starting extremes of ±1e11 let
-    ''' the first point always replace them.
+    ''' The box spans the two reference points, the definition point and the text point. Starting
+    ''' extremes of ±1e11 let the first point always replace them.
     ''' </summary>
     Public Overrides Sub BBoxupdate()
         Dim t1, t2 As Vector
