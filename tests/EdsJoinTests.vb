@@ -19,21 +19,7 @@ Public Class EdsJoinTests
     Public Sub LoadFlow_BusNumbersOtherThanOneToNSolveTheSameFeeder()
         Baslat()
         Try
-            Dim doc = anaForm.Document
-            doc.TextStyles.Add("Sc", doc.TextStyles("Standard"))
-            Dim katman = hatlar(0)._Layer
-            Dim eleman = Sub(tip As Integer, a As Vector, b As Vector, veri As Dictionary(Of String, String))
-                             Dim t As New TransmissionObj(3, Class1.GetGlID(), {New PolylineVertex With {.Location = a}, New PolylineVertex With {.Location = b}}, False, katman, New AciColor(256), False, doc.LineTypes(1))
-                             t.TypeAlt = tip
-                             t.xDataNew = veri
-                         End Sub
-            Dim bara = Function(no As Integer, sira As Integer, tur As BusType) New Dictionary(Of String, String) From {
-                {"no", CStr(no)}, {"Name", dil.dilOku.SahHane & "-" & sira}, {"BusType", CStr(CInt(tur))}, {"FinalV", "0"}, {"FinalAngle", "0"},
-                {"MaxVar", "0"}, {"MinVar", "0"}, {"ShG", "0"}, {"ShB", "0"}}
-            eleman(10, New Vector(0, 100), New Vector(0, 104), bara(4, 1, BusType.Slack))
-            eleman(10, New Vector(100, 100), New Vector(100, 104), bara(9, 2, BusType.LoadBus))
-            eleman(EntityType.ACLINE, New Vector(0, 102), New Vector(100, 102), New Dictionary(Of String, String) From {
-                {"bus1", "4"}, {"bus2", "9"}, {"Status", "True"}, {"R", "1"}, {"X", "2"}, {"B", "0"}, {"Ratio", "0"}})
+            IkiBaraliHatCiz(4, 9)
             PowerAnaliz.Nodeler = New List(Of PlanlamaNodes) From {New PlanlamaNodes, New PlanlamaNodes With {.Bagli_tr_cbs_Kodlari = New List(Of String) From {"TR2"}}}
             PowerAnaliz.TrafoYukProfili = New Dictionary(Of String, YukProfili) From {{"TR2", New YukProfili With {.p = {1000.0}, .q = {500.0}, .p_uretim = {0.0}, .q_uretim = {0.0}}}}
             PowerAnaliz.LossReport = New LossReport With {.MinMaxV = New Vector(0) {}, .LineLoss = New Vector(0) {}, .TrLoss = New Vector(0) {}}
@@ -141,6 +127,29 @@ Public Class EdsJoinTests
             End If
             If f.Visible Then f.Close()
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Draws the two-bus feeder of the load-flow tests as load-flow elements: the slack bus numbered
+    ''' slack (named -1) and the load bus numbered yuk (named -2), 100 apart, and a line of R 1, X 2
+    ''' between them.
+    ''' </summary>
+    Private Sub IkiBaraliHatCiz(slack As Integer, yuk As Integer)
+        Dim doc = anaForm.Document
+        doc.TextStyles.Add("Sc", doc.TextStyles("Standard"))
+        Dim katman = hatlar(0)._Layer
+        Dim eleman = Sub(tip As Integer, a As Vector, b As Vector, veri As Dictionary(Of String, String))
+                         Dim t As New TransmissionObj(3, Class1.GetGlID(), {New PolylineVertex With {.Location = a}, New PolylineVertex With {.Location = b}}, False, katman, New AciColor(256), False, doc.LineTypes(1))
+                         t.TypeAlt = tip
+                         t.xDataNew = veri
+                     End Sub
+        Dim bara = Function(no As Integer, sira As Integer, tur As BusType) New Dictionary(Of String, String) From {
+            {"no", CStr(no)}, {"Name", dil.dilOku.SahHane & "-" & sira}, {"BusType", CStr(CInt(tur))}, {"FinalV", "0"}, {"FinalAngle", "0"},
+            {"MaxVar", "0"}, {"MinVar", "0"}, {"ShG", "0"}, {"ShB", "0"}}
+        eleman(10, New Vector(0, 100), New Vector(0, 104), bara(slack, 1, BusType.Slack))
+        eleman(10, New Vector(100, 100), New Vector(100, 104), bara(yuk, 2, BusType.LoadBus))
+        eleman(EntityType.ACLINE, New Vector(0, 102), New Vector(100, 102), New Dictionary(Of String, String) From {
+            {"bus1", CStr(slack)}, {"bus2", CStr(yuk)}, {"Status", "True"}, {"R", "1"}, {"X", "2"}, {"B", "0"}, {"Ratio", "0"}})
     End Sub
 
     Private Sub Bitir()
@@ -340,22 +349,7 @@ Public Class EdsJoinTests
             ' is not drawn again.
             anaForm.Hide()
 
-            Dim doc = anaForm.Document
-            doc.TextStyles.Add("Sc", doc.TextStyles("Standard"))
-            Dim katman = hatlar(0)._Layer
-            Dim eleman = Function(tip As Integer, a As Vector, b As Vector, veri As Dictionary(Of String, String))
-                             Dim t As New TransmissionObj(3, Class1.GetGlID(), {New PolylineVertex With {.Location = a}, New PolylineVertex With {.Location = b}}, False, katman, New AciColor(256), False, doc.LineTypes(1))
-                             t.TypeAlt = tip
-                             t.xDataNew = veri
-                             Return t
-                         End Function
-            Dim bara = Function(no As Integer, tur As BusType) New Dictionary(Of String, String) From {
-                {"no", CStr(no)}, {"Name", dil.dilOku.SahHane & "-" & no}, {"BusType", CStr(CInt(tur))}, {"FinalV", "0"}, {"FinalAngle", "0"},
-                {"MaxVar", "0"}, {"MinVar", "0"}, {"ShG", "0"}, {"ShB", "0"}}
-            eleman(10, New Vector(0, 100), New Vector(0, 104), bara(1, BusType.Slack))
-            eleman(10, New Vector(100, 100), New Vector(100, 104), bara(2, BusType.LoadBus))
-            eleman(EntityType.ACLINE, New Vector(0, 102), New Vector(100, 102), New Dictionary(Of String, String) From {
-                {"bus1", "1"}, {"bus2", "2"}, {"Status", "True"}, {"R", "1"}, {"X", "2"}, {"B", "0"}, {"Ratio", "0"}})
+            IkiBaraliHatCiz(1, 2)
             PowerAnaliz.Nodeler = New List(Of PlanlamaNodes) From {New PlanlamaNodes, New PlanlamaNodes With {.Bagli_tr_cbs_Kodlari = New List(Of String) From {"TR2"}}}
             ' NetworkPlanner hands the profiles on to PowerAnaliz.
             PowerAnaliz.TrafoYukProfili = edsClass.TrafoYukProfili
