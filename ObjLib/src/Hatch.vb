@@ -154,7 +154,7 @@ Public Class Hatch
 
             Else
                 'drawing
-                If ID <> 0 And ColorDrawingYapiliyor = False Then
+                If ID > 0 And ColorDrawingYapiliyor = False Then
                     'display list
                     If Selected = False Then
                         ' The list under this ID is compiled by regen. A selected hatch is drawn
@@ -727,7 +727,7 @@ Public Class Hatch
                         Dim vec1 As New Vector(1, 0, 0)
                         Dim outangle As Double = GetAngle(vec1, (outpt1 - ay2.Center).norm) * Math.PI / 180
                         If a2 > 2 * Math.PI Then
-                            If outangle >= 0 And outangle <= a2 Then
+                            If outangle + 2 * Math.PI >= a1 And outangle + 2 * Math.PI <= a2 Then
                                 If IntersectionBoundControl(cizgNok_Start, cizgNok_end, outpt1 + New Vector(-1, -1, 0), outpt1 + New Vector(1, 1, 0), outpt1) = True Then
                                     Out = outpt1
                                     Return True
@@ -735,12 +735,14 @@ Public Class Hatch
                             End If
                             vec1 = New Vector(1, 0, 0)
                             outangle = GetAngle(vec1, (outpt2 - ay2.Center).norm) * Math.PI / 180
-                            If outangle >= 0 And outangle <= a2 Then
+                            If outangle + 2 * Math.PI >= a1 And outangle + 2 * Math.PI <= a2 Then
                                 If IntersectionBoundControl(cizgNok_Start, cizgNok_end, outpt2 + New Vector(-1, -1, 0), outpt2 + New Vector(1, 1, 0), outpt2) = True Then
                                     Out = outpt2
                                     Return True
                                 End If
                             End If
+                            ' outangle is outpt1's again for the check below.
+                            outangle = GetAngle(vec1, (outpt1 - ay2.Center).norm) * Math.PI / 180
                         End If
                         If outangle >= a1 And outangle <= a2 Then
                             If IntersectionBoundControl(cizgNok_Start, cizgNok_end, outpt1 + New Vector(-1, -1, 0), outpt1 + New Vector(1, 1, 0), outpt1) = True Then
@@ -841,10 +843,10 @@ Public Class Hatch
                     ' Reads the second point, so each segment needs at least two points.
                     Dim pt1 As Vector = seg.points(2)
                     Dim opengap1 As Boolean = True ' acikligi belirler
-                    ' When the first two points coincide, the whole open-end check stops, leaving
-                    ' this and all later segments unchecked.
+                    ' When the first two points coincide, this segment is left unchecked and the
+                    ' check moves on to the next one.
                     If Math.Abs(spt.X - pt1.X) < epsilon And Math.Abs(spt.Y - pt1.Y) < epsilon And Math.Abs(spt.Z - pt1.Z) < epsilon Then
-                        Exit For
+                        Continue For
                     End If
                     For Each seg1 As SegmentlerStr In Segments
                         If Not seg1.SecimID = seg.SecimID Then
@@ -1448,7 +1450,7 @@ Public Class Hatch
                 ' Replace resets the clip for each region, so holes excluded for one region do not
                 ' carry over to the next.
                 gr.SetClip(r1, Drawing2D.CombineMode.Replace)
-                r1 = Nothing
+                r1.Dispose()
 
                 'hole1
                 For j1 = 1 To myregion1.ChildRegions.Count
@@ -1463,8 +1465,8 @@ Public Class Hatch
                     Dim r2 As New Drawing.Region(gp1)
                     gr.ExcludeClip(r2)
                     myPtArr2 = Nothing
-                    gp1 = Nothing
-                    r2 = Nothing
+                    gp1.Dispose()
+                    r2.Dispose()
                 Next
 
                 If _PatternName = "SOLID" Or _PatternName = "Solid" Then
@@ -1649,7 +1651,7 @@ Public Class Hatch
 
                 End If
                 myPtArr1 = Nothing
-                gp = Nothing
+                gp.Dispose()
 
 
             End If
@@ -2015,7 +2017,7 @@ Public Class Hatch
         Next
         Gl.glEnd()
 
-        Gl.glStencilOp(Gl.GL_NOTEQUAL, Gl.GL_NOTEQUAL, Gl.GL_NOTEQUAL)
+        Gl.glStencilOp(Gl.GL_KEEP, Gl.GL_KEEP, Gl.GL_ZERO)
         If ColorDrawing = False Then Gl.glColor4f(0.0F, 0, 0, 0)
 
         Gl.glBegin(Gl.GL_TRIANGLES)
