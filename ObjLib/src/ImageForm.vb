@@ -191,8 +191,12 @@ Public Class ImageForm
                 Dim format As Imaging.PixelFormat = sourceBitmap.PixelFormat
                 ' Work on a clone so the flip below leaves the document's bitmap untouched.
                 Dim cloneBitmap As Bitmap = sourceBitmap.Clone(cloneRect, format)
-                PictureBoxPrev.CreateGraphics.DrawImage(cloneBitmap, 0, 0)
+                Using g As Graphics = PictureBoxPrev.CreateGraphics
+                    g.DrawImage(cloneBitmap, 0, 0)
+                End Using
+                Dim oldPreview As Image = PictureBoxPrev.Image
                 PictureBoxPrev.Image = cloneBitmap
+                If oldPreview IsNot Nothing Then oldPreview.Dispose()
                 ' The stored bitmap was flipped when it was loaded. Flipping this copy again shows
                 ' the preview upright.
                 PictureBoxPrev.Image.RotateFlip(RotateFlipType.Rotate180FlipX)
@@ -225,7 +229,13 @@ Public Class ImageForm
             ' is refused.
             If ActiveDoc1.Images.ContainsKey(imageOb.imageName) = False Then
 
-                Dim newBMP As New Bitmap(DosyaAdi)
+                Dim newBMP As Bitmap = Nothing
+                Try
+                    newBMP = New Bitmap(DosyaAdi)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Return
+                End Try
                 ' Rotate180FlipX is the same as a vertical flip. It puts the first row of the file
                 ' at the bottom, which is where OpenGL expects the first texture row. Every other
                 ' use of the stored image has to allow for this.
@@ -258,6 +268,12 @@ Public Class ImageForm
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
 
+        Dim x, y, z, s As Double
+        If Not Double.TryParse(TextBoxX.Text, x) OrElse Not Double.TryParse(TextBoxY.Text, y) OrElse Not Double.TryParse(TextBoxZ.Text, z) OrElse Not Double.TryParse(TextBoxScale.Text, s) Then
+            Beep()
+            Return
+        End If
+
         activeImage = ComboBoxImages.Text
 
         If CheckBoxInsertPt.Checked = False Then
@@ -267,11 +283,11 @@ Public Class ImageForm
         End If
 
 
-        ' Double.Parse uses the current culture and throws on text it cannot read. The settings
-        ' assigned before the failing field are already stored.
-        ImageOrigin.X = Double.Parse(TextBoxX.Text)
-        ImageOrigin.Y = Double.Parse(TextBoxY.Text)
-        ImageOrigin.Z = Double.Parse(TextBoxZ.Text)
+        ' The values were read with the current culture at the start. If any field could not be
+        ' read, nothing has been stored.
+        ImageOrigin.X = x
+        ImageOrigin.Y = y
+        ImageOrigin.Z = z
 
 
         If CheckBoxScale.Checked = False Then
@@ -280,7 +296,7 @@ Public Class ImageForm
             ImageScaleFix = False
         End If
 
-        ImageScale = Double.Parse(TextBoxScale.Text)
+        ImageScale = s
 
         ' A zero or negative scale is replaced by 1, and the box shows the corrected value.
         If ImageScale <= 0 Then
