@@ -101,7 +101,7 @@ Inherits Entity
             Exit Sub
         End If
         ' The shifted origin lives only for this Draw call; MoveEnd commits the offset.
-        Dim pntbasnew As Vector = New Vector(_origin.X, _origin.Y, 0)
+        Dim pntbasnew As Vector = New Vector(_origin.X, _origin.Y, _origin.Z)
         _origin.X = _origin.X + dx
         _origin.Y = _origin.Y + dy
         _origin.Z = _origin.Z + dz
@@ -366,6 +366,8 @@ Inherits Entity
         Next
         ReDim NewImage.Contours(0 To Contours.Count - 1)
         For i As Integer = 1 To Contours.Count - 1
+            ReDim NewImage.Contours(i).Points(0 To Contours(i).Points.Count - 1)
+            ReDim NewImage.Contours(i).TextCoordinate(0 To Contours(i).Points.Count - 1)
             For j As Integer = 0 To Contours(i).Points.Count - 1
                 NewImage.Contours(i).Points(j).Location = New Vector(Contours(i).Points(j).Location.X, Contours(i).Points(j).Location.Y, Contours(i).Points(j).Location.Z)
                 NewImage.Contours(i).TextCoordinate(j) = New Vector(Contours(i).Points(j).Location.X, Contours(i).Points(j).Location.Y, Contours(i).Points(j).Location.Z)
@@ -482,6 +484,7 @@ Inherits Entity
         Gr.FillRectangle(Brush, rectF)
 
         Brush.Dispose()
+        pth1.Dispose()
         tmpImg.image.RotateFlip(RotateFlipType.RotateNoneFlipY)
 
     End Sub
@@ -879,7 +882,9 @@ Inherits Entity
                     ' Copying into a new Bitmap frees it from the response stream.
                     ' Bitmap.FromStream would otherwise need that stream kept open, and it closes
                     ' at End Using.
-                    Dim bmpOut As Bitmap = New Bitmap(Bitmap.FromStream(responseStream))
+                    Dim srcImg As Image = Bitmap.FromStream(responseStream)
+                    Dim bmpOut As Bitmap = New Bitmap(srcImg)
+                    srcImg.Dispose()
                     ' The bitmap is flipped because OpenGL reads texture rows bottom-up.
                     bmpOut.RotateFlip(RotateFlipType.RotateNoneFlipY)
                     LoadTexture(bmpOut, imagestruct1.ID)
