@@ -331,8 +331,11 @@ Public Class LayerForm
         Dim p1 As New Pen(Color.Black, w * EkranKalinlikAyari * 1.68 / 2.645833333)
         LayerFont = New Font(LayerFontname, 8, FontStyle.Regular)
         e.Graphics.DrawLine(p1, New Point(e.Bounds.X + 5, e.Bounds.Y + (e.Bounds.Height / 2)), (New Point(e.Bounds.X + 40, e.Bounds.Y + (e.Bounds.Height / 2))))
+        LayerFont.Dispose()
         LayerFont = New Font(LayerFontname, 8, FontStyle.Regular)
         e.Graphics.DrawString(s, LayerFont, Brushes.Black, New RectangleF(e.Bounds.X + 50, e.Bounds.Y + 2, e.Bounds.Width, e.Bounds.Height))
+        LayerFont.Dispose()
+        p1.Dispose()
 
     End Sub
     Private Sub ComboLineWeight_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboLineWeight.SelectedIndexChanged
@@ -568,7 +571,9 @@ Public Class LayerForm
                                 Dim color1 As AciColor = ActiveDoc1.mainviewport.layersDoc(clayer.Name).Color
                                 LayerColor = Color.FromArgb((color1.R), (color1.G), (color1.B))
                                 Dim i As Rectangle = New Rectangle(e.Bounds.X + 15, e.Bounds.Top + 2, e.Bounds.Height - 6, e.Bounds.Height - 6)
-                                e.Graphics.FillRectangle(New SolidBrush(LayerColor), i)
+                                Using renkFirca As New SolidBrush(LayerColor)
+                                    e.Graphics.FillRectangle(renkFirca, i)
+                                End Using
                                 e.Graphics.DrawRectangle(Pens.Black, i)
                                 Dim LayerFort As FontFamily = FontFamily.GenericSansSerif
                                 Dim LayerFont As Font = New Font(LayerFort, 8, FontStyle.Regular)
@@ -601,6 +606,7 @@ Public Class LayerForm
                                 End If
 
                                 e.Graphics.DrawString(tmpStr, LayerFont, Brushes.Black, New RectangleF(e.Bounds.X + 35, e.Bounds.Y + 2, e.Bounds.Width, e.Bounds.Height))
+                                LayerFont.Dispose()
                             Case GetStr(01899)
                                 e.Graphics.DrawString(clayer.LineType.name, Me.Listview1.Font, Brushes.Black, New RectangleF(e.Bounds.X + 2, e.Bounds.Y + 2, e.Bounds.Width, e.Bounds.Height))
 
@@ -618,6 +624,9 @@ Public Class LayerForm
                                 Dim LayerFont As Font = New Font(LayerFontname, 8, FontStyle.Regular)
                                 e.Graphics.DrawLine(p1, New Point(e.Bounds.X + 5, e.Bounds.Y + (e.Bounds.Height / 2)), (New Point(e.Bounds.X + 40, e.Bounds.Y + (e.Bounds.Height / 2))))
                                 e.Graphics.DrawString(s, LayerFont, Brushes.Black, New RectangleF(e.Bounds.X + 50, e.Bounds.Y + 2, e.Bounds.Width, e.Bounds.Height))
+                                LayerFont.Dispose()
+                                p1.Dispose()
+                                p2.Dispose()
 
                             Case GetStr(01893)
 
@@ -707,6 +716,7 @@ Public Class LayerForm
                         Layer1.color = color1.outColor
 
                     End If
+                    color1.Dispose()
                 End If
                 Dim itemxpos8 As Double = Me.Listview1.SelectedItems(0).SubItems(6).Bounds.X
                 Dim itemxpos8d As Double = Me.Listview1.SelectedItems(0).SubItems(7).Bounds.X
@@ -762,14 +772,19 @@ Public Class LayerForm
                     If tupleform2.Top + tupleform2.Height > Screen.PrimaryScreen.Bounds.Height Then tupleform2.Top = Screen.PrimaryScreen.Bounds.Height - tupleform2.Height - 30 ' Taskbar'ın yukarıdaki alanı kapattığı için 30(k)
 
                     tupleform2.ShowDialog()
+                    tupleform2.Dispose()
                     Dim a As String = GetStr(01923)
                     If layertuplename1 = a Then
                         Dim lineTypeForm1 As New LineTypeForm
                         With lineTypeForm1
                             .Location = New Point(Cursor.Position.X - Int(.Width / 2), Cursor.Position.Y + 20)
                         End With
+                        Dim tipSayisi As Integer = ActiveDoc1.CizgiTipi.Count
                         lineTypeForm1.ShowDialog()
-                        Layer1.LineType = ActiveDoc1.CizgiTipi(ActiveDoc1.CizgiTipi.Count)
+                        lineTypeForm1.Dispose()
+                        If ActiveDoc1.CizgiTipi.Count > tipSayisi Then
+                            Layer1.LineType = ActiveDoc1.CizgiTipi(ActiveDoc1.CizgiTipi.Count)
+                        End If
                     End If
                     If layertuplename1 <> a And layertuplename1 <> BYBLAYER Then
                         Layer1.LineType = ActiveDoc1.CizgiTipi.Item(layertuplename1)
@@ -941,11 +956,11 @@ Public Class LayerForm
 
     End Sub
     ''' <summary>
-    ''' TextOverlay shares this handler, so Delete pressed while renaming also deletes the selected
-    ''' layers, after the prompt.
+    ''' TextOverlay shares this handler, but Delete pressed while renaming only edits the text and
+    ''' deletes no layers.
     ''' </summary>
     Private Sub Listview1_KeyDown(sender As Object, e As KeyEventArgs) Handles Listview1.KeyDown, TextOverlay.KeyDown
-        If e.KeyCode = Keys.Delete Then secilenlayerlersil()
+        If e.KeyCode = Keys.Delete AndAlso sender IsNot TextOverlay Then secilenlayerlersil()
     End Sub
 
     Private Sub ToolStripButtonCurrent_Click(sender As Object, e As EventArgs) Handles ToolStripButtonCurrent.Click
@@ -1147,7 +1162,12 @@ Public Class LayerForm
                     If openfile1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                         Dim filename As String = openfile1.FileName
                         SaveFile1.SaveFile(filename, ActiveDoc1, layer1.Name, False)
+                        Dim eskiAd As String = layer1.Name
                         layer1.Name = layer1.Name & Class1.sepToRef & filename
+                        layers1.Remove(eskiAd)
+                        layers1.Add(layer1.Name, layer1)
+                        Listview1.SelectedItems(i).Text = layer1.Name
+                        Listview1.SelectedItems(i).Tag = layer1.Name
                     End If
                 End If
             Next
