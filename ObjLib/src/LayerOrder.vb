@@ -51,7 +51,7 @@ Public Class LayerOrder
             Dim j As Integer, Index As Integer
             ' The data to insert into the drop location:
             ' Get the index of the item the mouse is below.
-            j = CType(e.Data.GetData(DataFormats.Text), Integer)
+            If Not Integer.TryParse(CStr(e.Data.GetData(DataFormats.Text)), j) OrElse j < 0 OrElse j >= ListBox1.Items.Count Then Exit Sub
             ' e.X and e.Y are screen coordinates, so they are converted before hit-testing the
             ' list.
             Index = ListBox1.IndexFromPoint(ListBox1.PointToClient(New Point(e.X, e.Y)))
@@ -97,7 +97,9 @@ Public Class LayerOrder
                 e.Graphics.DrawImage(My.Resources.JEN_OBJECT_INVISABLE, e.Bounds.X, e.Bounds.Y)
             End If
 
-            e.Graphics.DrawString(li.Name, New Font(SystemFont, 9, FontStyle.Regular), New SolidBrush(Color.Black), rc1, fmt)
+            Using fnt As New Font(SystemFont, 9, FontStyle.Regular), br As New SolidBrush(Color.Black)
+                e.Graphics.DrawString(li.Name, fnt, br, rc1, fmt)
+            End Using
 
 
         End If
