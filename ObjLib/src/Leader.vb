@@ -502,6 +502,7 @@ Public Class Leader : Inherits Entity
     End Sub
     Public Overrides Sub MoveGripEnd(ByVal GripNo As Integer, ByVal Pt As Vector, ByVal rawcoord As Vector)
 
+        If GripNo - 1 < points.Count Then points(GripNo - 1).Location = rawcoord
 
         DimDataUpdate()
         BBoxupdate()
@@ -688,7 +689,9 @@ Public Class Leader : Inherits Entity
                 y1 = points(0).Location.Y * scale1.Y - Panpt.Y
 
                 ' The point marker is a square one pen width wide, centred on points(0).
-                Gr.FillRectangle(New SolidBrush(Dummypen.Color), x1 - Dummypen.Width / 2, -y1 - Dummypen.Width / 2, Dummypen.Width, Dummypen.Width)
+                Using fillBrush As New SolidBrush(Dummypen.Color)
+                    Gr.FillRectangle(fillBrush, x1 - Dummypen.Width / 2, -y1 - Dummypen.Width / 2, Dummypen.Width, Dummypen.Width)
+                End Using
 
         End Select
 
@@ -712,6 +715,7 @@ Public Class Leader : Inherits Entity
                         DummyColor = Color.Black
                     End If
                 End If
+                Dummypen.Dispose()
                 Dummypen = New Pen(DummyColor, DummyPenWidth)
 
                 arrowsize = MyDimStyle.ArrowSize * MyDimStyle.DimScaleOverall * scale1.X
@@ -750,8 +754,10 @@ Public Class Leader : Inherits Entity
         ' The text style is re-read from the dimension style before printing.
         TextObj.TextStyle = MyDimStyle.TextStyle
 
+        Dummypen.Dispose()
         Dummypen = New Pen(DummyColor, DummyPenWidth)
         TextObj.Print(Gr, Dummypen, Panpt, scale1)
+        Dummypen.Dispose()
     End Sub
     Public Overrides Sub regen()
         ' An entity without a line type gets ActiveDoc1.AL(1) and moves to the Surfaces layer.
@@ -833,6 +839,7 @@ Public Class Leader : Inherits Entity
 
         ' Angle.Z is zeroed before measuring, so DimTextsize holds the unrotated width.
         TextObj.Angle.Z = 0
+        TextObj.BBoxupdate2()
         TextObj.BBoxupdate()
         DimTextsize = New Drawing.SizeF(TextObj.BOundingBox.Width, TextObj.BOundingBox.Height)
 
