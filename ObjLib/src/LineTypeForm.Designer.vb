@@ -239,7 +239,7 @@ Partial Class LineTypeForm
         Me.ButtonNew.Name = "ButtonNew"
         Me.ButtonNew.Size = New System.Drawing.Size(75, 23)
         Me.ButtonNew.TabIndex = 4
-        Me.ButtonNew.Text = "OK"
+        Me.ButtonNew.Text = "New"
         Me.ButtonNew.UseVisualStyleBackColor = False
         '
         'ButtonAddFromFile
@@ -251,7 +251,7 @@ Partial Class LineTypeForm
         Me.ButtonAddFromFile.Name = "ButtonAddFromFile"
         Me.ButtonAddFromFile.Size = New System.Drawing.Size(111, 23)
         Me.ButtonAddFromFile.TabIndex = 5
-        Me.ButtonAddFromFile.Text = "New"
+        Me.ButtonAddFromFile.Text = "Add from file"
         Me.ButtonAddFromFile.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.ButtonAddFromFile.UseVisualStyleBackColor = False
         '
@@ -285,7 +285,7 @@ Partial Class LineTypeForm
         Me.ButtonOK.Name = "ButtonOK"
         Me.ButtonOK.Size = New System.Drawing.Size(75, 23)
         Me.ButtonOK.TabIndex = 9
-        Me.ButtonOK.Text = "Add from file"
+        Me.ButtonOK.Text = "OK"
         Me.ButtonOK.UseVisualStyleBackColor = False
         '
         'ButtonCancel
