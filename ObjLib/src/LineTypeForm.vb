@@ -68,7 +68,7 @@ Public Class LineTypeForm
                 Dim array() As String = CizgiInfo.Split(",")
                 For Each sAsString As String In array
                     Dim nSegment As New CizgiTipiSegType
-                    nSegment.length = Double.Parse(sAsString.Replace(".", ",")) * prevScale
+                    nSegment.length = Double.Parse(sAsString.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)) * prevScale
                     nSegment.type = 1
                     EklenecekCollection.Add(nSegment)
                 Next
@@ -79,7 +79,7 @@ Public Class LineTypeForm
                 shapebaslangic = InStr(CizgiInfo, "[", CompareMethod.Text)
                 shapebitis = InStr(CizgiInfo, "]", CompareMethod.Text)
                 Dim metin1 As String = Strings.Left(CizgiInfo, shapebaslangic - 1)
-                Dim metin2 As String = Strings.Right(CizgiInfo, CizgiInfo.Length - shapebitis - 1)
+                Dim metin2 As String = Strings.Right(CizgiInfo, Math.Max(0, CizgiInfo.Length - shapebitis - 1))
                 Dim metinshape As String = Mid(CizgiInfo, shapebaslangic + 1, shapebitis - shapebaslangic - 1)
 
                 Dim arr1 As String() = metin1.Split(",")
@@ -163,7 +163,7 @@ Public Class LineTypeForm
             TextBox4.Enabled = True
         End If
 
-        PictureBox1.CreateGraphics()
+        PictureBox1.CreateGraphics().Dispose()
         PictureBox1.Invalidate()
 
         Select Case ListBox1.SelectedItem
@@ -191,7 +191,7 @@ Public Class LineTypeForm
                     Dim tmp As CizgiTipiSegType = curType.segments(i)
 
                     If tmp.type = 1 Or tmp.type = 0 Then
-                        strshape = strshape & Replace(Trim(tmp.length), ",", ".", 1) & "; "
+                        strshape = strshape & Replace(Trim(tmp.length), ",", ".", 1) & ","
                     ElseIf tmp.type = 2 Then
                         ' A missing style is filled in on the stored clone itself, not only for
                         ' display.
@@ -208,7 +208,7 @@ Public Class LineTypeForm
                     End If
 
                 Next
-                TextBox3.Text = strshape
+                TextBox3.Text = strshape.TrimEnd(","c)
 
         End Select
 
@@ -228,6 +228,7 @@ Public Class LineTypeForm
         Try
             e.Graphics.PageUnit = GraphicsUnit.Point
 
+            ltypeviewpic.Dispose()
             ltypeviewpic = New Pen(Color.Black, 0.2)
 
             Dim tmpglscale As String = TextBox4.Text
@@ -341,6 +342,7 @@ Public Class LineTypeForm
 
                         Dim PastLineVektor As Vector = baslangic
                         Dim vektorUzunlugu As Double = 0
+                        Dim TasanBaslangic As PointF = EndPoint
                         Do While vektorUzunlugu <= SatirUzunlugu2
                             Dim oncekiUzunluk As Double = vektorUzunlugu
                             For Each ssAsObject As Object In array
@@ -374,15 +376,18 @@ Public Class LineTypeForm
                                         ElseIf ss.length > 0 Then
 
                                             Dim PastPoint As New PointF(PastLineVektor.X, PastLineVektor.Y)
+                                            Dim BasUzunluk As Double = (PastLineVektor - baslangic).norm2
 
                                             PastLineVektor = PastLineVektor + BirimVektor * ss.length * ltscale
                                             Uzunluk = PastLineVektor - baslangic
                                             vektorUzunlugu = Uzunluk.norm2
-                                            ' A dash is drawn only if its end stays within the
-                                            ' line length.
+                                            ' A dash whose end stays within the line length is
+                                            ' drawn whole; one crossing the end is clipped later.
                                             If vektorUzunlugu <= SatirUzunlugu2 Then
                                                 Dim PastPoint2 As New PointF(PastLineVektor.X, PastLineVektor.Y)
                                                 e.Graphics.DrawLine(ltypeviewpic, PastPoint, PastPoint2)
+                                            ElseIf BasUzunluk < SatirUzunlugu2 Then
+                                                TasanBaslangic = PastPoint
                                             End If
                                         End If
 
@@ -405,6 +410,7 @@ Public Class LineTypeForm
                                             e.Graphics.DrawString(ss.text, fnt1, Brushes.Black, New PointF(0, CType(-fntSize / 2, Single)))
                                             e.Graphics.ResetTransform()
 
+                                            fnt1.Dispose()
                                             fnt1 = Nothing
                                         End If
 
@@ -418,10 +424,10 @@ Public Class LineTypeForm
                             If vektorUzunlugu <= oncekiUzunluk Then Exit Do
                         Loop
 
-                        If vektorUzunlugu > SatirUzunlugu2 Then
+                        If vektorUzunlugu > SatirUzunlugu2 AndAlso TasanBaslangic <> EndPoint Then
 
                             Dim PastPoint As New PointF(bitis.X, bitis.Y)
-                            Dim PastPoint2 As New PointF(PastLineVektor.X, PastLineVektor.Y)
+                            Dim PastPoint2 As New PointF(TasanBaslangic.X, TasanBaslangic.Y)
                             e.Graphics.DrawLine(ltypeviewpic, PastPoint, PastPoint2)
 
                         End If
@@ -457,7 +463,11 @@ Public Class LineTypeForm
                     Dim tmp70 As CizgiTipi = LTypeTumListe(ListBox1.SelectedItem)
                     LTypeTumListe.Remove(tmp70.name)
                     tmp70.name = TextBox1.Text
-                    LTypeTumListe.Add(tmp70, TextBox1.Text)
+                    If ListBox1.SelectedIndex < LTypeTumListe.Count Then
+                        LTypeTumListe.Add(tmp70, TextBox1.Text, ListBox1.SelectedIndex + 1)
+                    Else
+                        LTypeTumListe.Add(tmp70, TextBox1.Text)
+                    End If
                     Dim myindex = ListBox1.SelectedIndex
                     listboxlistele()
                     ' listboxlistele always selects index 0, so the previous selection is restored
@@ -608,7 +618,7 @@ Public Class LineTypeForm
                 Dim handle As GCHandle = GCHandle.FromIntPtr(entityPtr)
                 Dim lyr As Entity = handle.Target
                 If lyr IsNot Nothing Then
-                    lyr.MyLineType = ActiveDoc1.GetLineTypes(lyr.MyLineType.name)
+                    If ActiveDoc1.GetLineTypes.Contains(lyr.MyLineType.name) Then lyr.MyLineType = ActiveDoc1.GetLineTypes(lyr.MyLineType.name)
 
                     If lyr.MyLineType.segments.Count > 0 Then lyr.regen()
                 End If
@@ -633,9 +643,10 @@ Public Class LineTypeForm
 
             ' Segments are rebuilt from the pattern text at the TextBox4 scale. Lenght is the sum
             ' of absolute lengths, so "10,-5,0" gives 15.
+            Dim yeniOlcek As Double = Double.Parse(TextBox4.Text)
             ChangeType.segments.Clear()
 
-            CizgiTipiStringSegmentEkle(TextBox3.Text, Double.Parse(TextBox4.Text), ChangeType.segments)
+            CizgiTipiStringSegmentEkle(TextBox3.Text, yeniOlcek, ChangeType.segments)
             ChangeType.Lenght = 0
 
             For Each asks As Object In ChangeType.segments
