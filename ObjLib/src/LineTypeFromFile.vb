@@ -54,9 +54,10 @@ Public Class LineTypeFromFile
             If Microsoft.VisualBasic.Right(Microsoft.VisualBasic.LCase(FileName), 4) = ".lin" Then
                 Dim objselectioncollection As New Collection
 
-                FS = New FileStream(FileName, FileMode.Open)
+                FS = New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 ' Decodes the file with Windows code page 1254.
                 Dim sr As New StreamReader(FS, System.Text.Encoding.GetEncoding(1254))
+                Try
 
                 Dim Line As String
                 Dim SEARCHname As String
@@ -100,8 +101,10 @@ Public Class LineTypeFromFile
                         tavx = Nothing
                     End If
                 Loop
-                sr.Close()
-                FS.Close()
+                Finally
+                    sr.Close()
+                    FS.Close()
+                End Try
                 Return objselectioncollection
             Else
                 MsgBox(FileName & "")
