@@ -96,6 +96,7 @@ Public Class MTextEdit
 
         islemyapma = True
         FontNameFill()
+        islemyapma = True
         ' Throws if FontCollections is empty, since there is then no row 0 to select.
         ToolStripComboFont.SelectedIndex = 0
 
@@ -170,8 +171,10 @@ Public Class MTextEdit
                 e.Graphics.DrawRectangle(System.Drawing.Pens.Gray, New Rectangle(5, e.Bounds.Top + 2, 12, 12))
 
 
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(kh.R, kh.G, kh.B)), _
-                    New RectangleF(6, e.Bounds.Top + 3, 11, 11))
+                Using br As New SolidBrush(Color.FromArgb(kh.R, kh.G, kh.B))
+                    e.Graphics.FillRectangle(br, _
+                        New RectangleF(6, e.Bounds.Top + 3, 11, 11))
+                End Using
 
 
                 e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
@@ -194,9 +197,12 @@ Public Class MTextEdit
     Public Sub renkciz(ByVal color1 As Color, ByVal menuitem As ToolStripMenuItem)
 
         Dim bitmap As New Bitmap(16, 16)
-        Dim g As Graphics = Graphics.FromImage(bitmap)
-        g.FillRectangle(New SolidBrush(color1), New Rectangle(0, 0, 16, 16))
-        g.DrawRectangle(System.Drawing.Pens.Gray, New Rectangle(0, 0, 15, 15))
+        Using g As Graphics = Graphics.FromImage(bitmap)
+            Using br As New SolidBrush(color1)
+                g.FillRectangle(br, New Rectangle(0, 0, 16, 16))
+            End Using
+            g.DrawRectangle(System.Drawing.Pens.Gray, New Rectangle(0, 0, 15, 15))
+        End Using
         menuitem.Image = bitmap
         ' The tag joins the digits with no separator, so red 255, green 0, blue 0 gives "25500".
         menuitem.Tag = color1.R & "" & color1.G & "" & color1.B
@@ -367,6 +373,7 @@ Public Class MTextEdit
             customColor = clform.outColor
             renkGonder()
         End If
+        clform.Dispose()
     End Sub
     Private Sub ToolStripComboBox2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolStripComboBox2.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -513,9 +520,9 @@ Public Class MTextEdit
 
     Private Sub ComboColor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboColor.SelectedIndexChanged
         If islemyapma = False Then
-            ' The last of the 257 rows (index 256) sends nothing when picked. Every other row goes
+            ' Nothing is sent while no row is selected. Every row goes
             ' through the mapping below.
-            If ComboColor.SelectedIndex <> ComboColor.ComboBox.Items.Count - 1 Then
+            If ComboColor.SelectedIndex <> -1 Then
 
                 ' Rows map to colour indexes as follows. Row 0 is by layer (256), row 1 is by
                 ' block (0), and any row n from 2 up is index n-1, so row 8 sends index 7.
