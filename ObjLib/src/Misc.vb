@@ -42,8 +42,8 @@ Public Class CizimImageList
     ''' <remarks></remarks>
     Public Overrides Function GetStandardValuesExclusive(ByVal context As System.ComponentModel.ITypeDescriptorContext) As _
     Boolean
-        ' False lets the grid accept typed text as well as the listed image names.
-        Return False
+        ' True limits the grid to the listed image names only.
+        Return True
     End Function
 End Class
 
