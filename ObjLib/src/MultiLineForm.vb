@@ -21,7 +21,8 @@ Public Class MultiLineForm
     Dim ItemCollection As New Collection
     ''' <summary>
     ''' Fills ItemCollection from the document before anything calls Getitem, which looks styles up
-    ''' by key. The document must hold a style named "MyMLStyle", or the Getitem call below fails.
+    ''' by key. The editors show the document's current style, or "MyMLStyle" when that is not among
+    ''' its styles.
     ''' </summary>
     Private Sub Getitem(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ListBox1.Items.Clear()
@@ -33,15 +34,15 @@ Public Class MultiLineForm
 
         ListBox1.SelectedItem = ActiveDoc1.MLStyle
         Label4.Text = ActiveDoc1.MLStyle
-        Getitem("MyMLStyle")
+        Getitem(If(ItemCollection.Contains(ActiveDoc1.MLStyle), ActiveDoc1.MLStyle, "MyMLStyle"))
         ComboBox2.Items.Clear()
         Dim i As Integer = 1
         Do
-            ' ComboBox2 gets 255 entries, indices 0 to 254. Only the selected index is used,
+            ' ComboBox2 gets 257 entries, indices 0 to 256. Only the selected index is used,
             ' through the mapping in ComboBox2_SelectedIndexChanged and ComboBox2_DrawItem.
             ComboBox2.Items.Add(TrueColorIndex)
             i = i + 1
-        Loop Until i > 255
+        Loop Until i > 257
         ComboBox3.Items.Clear()
         ComboBox3.Items.Add(SLnLineNone)
         ComboBox3.Items.Add(SLnLineByBlock)
@@ -353,13 +354,18 @@ Public Class MultiLineForm
         Dim MyLayer As Layers = ActiveDoc1.ActiveLayOut.ActiveViewPort.GetLayer(DefaultLayerName)
         Select Case e.Item.SubItems(1).Text
             ' 0 draws black and 256 draws the default layer's colour. Any other value is drawn as
-            ' that ACI index.
-            Case 0
+            ' that ACI index, or from its R,G,B components for true colour.
+            Case "0"
                 BaseColor = New AciColor(0, 0, 0)
-            Case 256
+            Case "256"
                 BaseColor = MyLayer.color
             Case Else
-                BaseColor = New AciColor(CShort(CInt(e.Item.SubItems(1).Text)))
+                If e.Item.SubItems(1).Text.Contains(Chr(44)) Then
+                    Dim RGBParts() As String = e.Item.SubItems(1).Text.Split(Chr(44))
+                    BaseColor = New AciColor(CByte(RGBParts(0)), CByte(RGBParts(1)), CByte(RGBParts(2)))
+                Else
+                    BaseColor = New AciColor(CShort(CInt(e.Item.SubItems(1).Text)))
+                End If
         End Select
         RealColor = Drawing.Color.FromArgb(BaseColor.R, BaseColor.G, BaseColor.B)
         ' The swatch is a square inset 2 px, with side = cell height - 6, so a 17 px row gives an
@@ -373,24 +379,20 @@ Public Class MultiLineForm
                 str = SLnLineNone
             Case DefaultLayerName
                 str = SLnLineByBlock
-            Case 1
-                str = "Continuous"
-            Case 2
-                str = "Dashed"
-            Case 3
-                str = "Dotted"
-            Case 4
-                str = "Center"
-            Case 5
-                str = "Divide"
-            Case 6
-                str = "Border"
-            Case 7
-                str = "Phantom"
-            Case 8
-                str = "Hidden"
-            Case 9
-                str = "DashDot"
+            Case "1"
+                str = "Red"
+            Case "2"
+                str = "Yellow"
+            Case "3"
+                str = "Green"
+            Case "4"
+                str = "Cyan"
+            Case "5"
+                str = "Blue"
+            Case "6"
+                str = "Magenta"
+            Case "7"
+                str = "White"
             Case Else
                 str = e.Item.SubItems(1).Text
         End Select
@@ -603,9 +605,9 @@ Public Class MultiLineForm
             For Each MyMl As MultilineStructure In ItemCollection
                 If MyMl.Name = ListBox1.SelectedItem Then
 
-                    MyMl.Elements(selectedIndex(0)).LineType = CType(ComboBox3.SelectedItem, CizgiTipi)
-                    TempItemcollection.Add(MyMl, MyMl.Name)
+                    MyMl.Elements(selectedIndex(0)).LineType = ActiveDoc1.LineTypes.Item(CStr(ComboBox3.SelectedItem))
                 End If
+                TempItemcollection.Add(MyMl, MyMl.Name)
             Next
             ItemCollection = TempItemcollection
             TempItemcollection = Nothing
@@ -830,10 +832,14 @@ Public Class MultiLineForm
                     Select Case MyEntity.Type
                         Case 13
                             Dim MyMLine As MultiLine = CType(MyEntity, MultiLine)
-                            ' The lookup is by the multiline's style name, so every style in use
-                            ' must still be a key after the refill above. Multilines in frozen
-                            ' entity groups are skipped and keep their old style object.
-                            MyMLine.mlStyle = ActiveDoc1.GetAllMLines().Item(MyMLine.mlStyle.Name)
+                            ' The lookup is by the multiline's style name. A multiline whose style
+                            ' is no longer a key after the refill above gets "MyMLStyle". Multilines
+                            ' in frozen entity groups are skipped and keep their old style object.
+                            If ItemCollection.Contains(MyMLine.mlStyle.Name) Then
+                                MyMLine.mlStyle = ActiveDoc1.GetAllMLines().Item(MyMLine.mlStyle.Name)
+                            Else
+                                MyMLine.mlStyle = ActiveDoc1.GetAllMLines().Item("MyMLStyle")
+                            End If
                             ' Vertices and bounding box are rebuilt so the stored geometry follows
                             ' the newly assigned style.
                             MyMLine.regenVertex()
