@@ -585,7 +585,7 @@ Public Class PointEnt
         A = pen1.Width
         Dim x1, y1 As Single
         x1 = _x * scale1.X - Panpt.X - scale1.X * A / 2
-        y1 = _y * scale1.Y - Panpt.Y - scale1.Y * A / 2
+        y1 = _y * scale1.Y - Panpt.Y + scale1.Y * A / 2
         ' Drawing y grows upward and GDI+ y grows downward, so y is negated. The dot is a square
         ' as wide as the pen.
         Gr.FillRectangle(New SolidBrush(pen1.Color), x1, -y1, A, A)
