@@ -20,6 +20,11 @@ Public Class PointStylesForm
 
     End Sub
 
+    Private Sub PointStylesForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        dbGraphics.Dispose()
+        db.Dispose()
+    End Sub
+
     Private Sub PointStylesForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The stored style index is zero-based and the grid cells are numbered from 1, so the
         ' index is shifted here and shifted back in Button1_Click.
@@ -93,6 +98,8 @@ Public Class PointStylesForm
             ' The selected cell is gray with a white symbol; every other cell is white with a
             ' black symbol.
             If idx = SelectedPointIdx Then
+                rpen.Dispose()
+                rbrush.Dispose()
                 rpen = New Drawing.Pen(Color.White)
                 rbrush = New Drawing.SolidBrush(Color.White)
                 dbGraphics.FillRectangle(Brushes.Gray, x, y, w, h)
@@ -101,9 +108,9 @@ Public Class PointStylesForm
             End If
 
             If idx = TestRectangleIdx1 Then
-                dbGraphics.DrawRectangle(New Drawing.Pen(Color.Blue, 1), x, y, w, h)
+                dbGraphics.DrawRectangle(Pens.Blue, x, y, w, h)
             Else
-                dbGraphics.DrawRectangle(New Drawing.Pen(Color.Black, 1), x, y, w, h)
+                dbGraphics.DrawRectangle(Pens.Black, x, y, w, h)
             End If
 
             ' Cells are square, so w also serves as the vertical half-size.
@@ -256,6 +263,8 @@ Public Class PointStylesForm
                     h = 20
                     dbGraphics.DrawArc(rpen, x, y, w, h, 0, 360)
             End Select
+            rpen.Dispose()
+            rbrush.Dispose()
         Next
         ' Invalidate makes Paint copy the updated buffer to the screen.
         Invalidate()
@@ -287,10 +296,12 @@ Public Class PointStylesForm
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' The size is parsed before the style index is assigned or either setting is saved.
+        ' Text that is not a number leaves the dialog open with nothing changed.
+        Dim ptSize As Double
+        If Not Double.TryParse(TextBoxPointSize.Text, ptSize) Then Exit Sub
         ActiveDoc1.idxPtCurStyle = SelectedPointIdx - 1
-        ' Parse runs after the style index has been assigned but before either setting is saved.
-        ' Text that is not a number throws here.
-        ActiveDoc1.PtCurSize = Double.Parse(TextBoxPointSize.Text)
+        ActiveDoc1.PtCurSize = ptSize
         ' Only the style and the size are written to settings; the absolute or relative choice is
         ' not.
         SaveSetting(prg_Name, "Format", "CurrentPointStyle", ActiveDoc1.idxPtCurStyle)
