@@ -162,7 +162,9 @@ Partial Public Class PolyLineObj
                     pc(1) = New PointF(ptAr(1).X * scale1.X - panpt.X, (ptAr(1).Y * scale1.Y - panpt.Y) * -1)
                     pc(2) = New PointF(ptAr(2).X * scale1.X - panpt.X, (ptAr(2).Y * scale1.Y - panpt.Y) * -1)
                     pc(3) = New PointF(ptAr(3).X * scale1.X - panpt.X, (ptAr(3).Y * scale1.Y - panpt.Y) * -1)
-                    gr.FillPolygon(New SolidBrush(pen1.Color), pc)
+                    Using fillBrush As New SolidBrush(pen1.Color)
+                        gr.FillPolygon(fillBrush, pc)
+                    End Using
                 End If
 
             Else
@@ -194,12 +196,39 @@ Partial Public Class PolyLineObj
 
             ptAr(2) = ilkNokta1
             ptAr(3) = ilkNokta2
-            Gl.glBegin(Gl.GL_POLYGON) 'QUADS
-            Gl.glVertex2f(ptAr(0).X, ptAr(0).Y)
-            Gl.glVertex2f(ptAr(1).X, ptAr(1).Y)
-            Gl.glVertex2f(ptAr(2).X, ptAr(2).Y)
-            Gl.glVertex2f(ptAr(3).X, ptAr(3).Y)
-            Gl.glEnd()
+            angle1 = vertexler(vertexler.Count - 2).StartWidth
+            angle2 = vertexler(vertexler.Count - 2).EndWidth
+            If Not (angle2 = 0) Or Not (angle1 = 0) Then
+                If mode1 = myLang.Metinler.OpenGlModu Then
+                    Gl.glBegin(Gl.GL_POLYGON) 'QUADS
+                    Gl.glVertex2f(ptAr(0).X, ptAr(0).Y)
+                    Gl.glVertex2f(ptAr(1).X, ptAr(1).Y)
+                    Gl.glVertex2f(ptAr(2).X, ptAr(2).Y)
+                    Gl.glVertex2f(ptAr(3).X, ptAr(3).Y)
+                    Gl.glEnd()
+                Else
+                    Dim pc(3) As PointF
+                    pc(0) = New PointF(ptAr(0).X * scale1.X - panpt.X, (ptAr(0).Y * scale1.Y - panpt.Y) * -1)
+                    pc(1) = New PointF(ptAr(1).X * scale1.X - panpt.X, (ptAr(1).Y * scale1.Y - panpt.Y) * -1)
+                    pc(2) = New PointF(ptAr(2).X * scale1.X - panpt.X, (ptAr(2).Y * scale1.Y - panpt.Y) * -1)
+                    pc(3) = New PointF(ptAr(3).X * scale1.X - panpt.X, (ptAr(3).Y * scale1.Y - panpt.Y) * -1)
+                    Using fillBrush As New SolidBrush(pen1.Color)
+                        gr.FillPolygon(fillBrush, pc)
+                    End Using
+                End If
+            Else
+                If mode1 = myLang.Metinler.OpenGlModu Then
+                    Gl.glBegin(Gl.GL_LINES)
+                    Gl.glVertex2f(pt2.X, pt2.Y)
+                    Gl.glVertex2f(pt1.X, pt1.Y)
+                    Gl.glEnd()
+                Else
+                    Dim pc(1) As PointF
+                    pc(0) = New PointF(pt2.X * scale1.X - panpt.X, (pt2.Y * scale1.Y - panpt.Y) * -1)
+                    pc(1) = New PointF(pt1.X * scale1.X - panpt.X, (pt1.Y * scale1.Y - panpt.Y) * -1)
+                    gr.DrawLines(pen1, pc)
+                End If
+            End If
         End If
 
     End Sub
@@ -615,7 +644,7 @@ Partial Public Class PolyLineObj
         str = myLang.Metinler.kapaliPolylinePenceresi
         str = str & myLang.Metinler.KatmanTxt & _Layer.Name & myLang.Metinler.YeniSatirHtml
 
-        For i = 1 To Points.Count - 1
+        For i = 0 To Points.Count - 1
             str = str & myLang.Metinler.polyline_noktasi & i & " : " & Points(i).Location.ToString & myLang.Metinler.YeniSatirHtml
         Next
 
