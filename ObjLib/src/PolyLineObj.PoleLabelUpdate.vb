@@ -68,8 +68,10 @@ Partial Public Class PolyLineObj
                                                             Dim EtA As EdsHatBagliBilgi = If(Attributes(amq.aEL).DefaultValue, New EdsHatBagliBilgi)
                                                             etiket.textStr = EtA.TopluYuk_P & amq.aKU
                                                             If yaziyolunduzlesitir = False Then
-                                                                etiket.Origin = tempinsertP - (tempetiketmi * referanceX * etiket.BOundingBox.Width * 0.5) - yaziyukseklik * referanceX.crossProduct(referanceX, New Vector(0, 0, 1)) * tempetiketmi * -1
                                                                 etiket.Height = tempFontHeight
+                                                                etiket.BBoxupdate2()
+                                                                etiket.BBoxupdate()
+                                                                etiket.Origin = tempinsertP - (tempetiketmi * referanceX * etiket.BOundingBox.Width * 0.5) - yaziyukseklik * referanceX.crossProduct(referanceX, New Vector(0, 0, 1)) * tempetiketmi * -1
                                                             End If
                                                             etiket.BBoxupdate2()
                                                             etiket.BBoxupdate()
@@ -215,7 +217,7 @@ Partial Public Class PolyLineObj
                         Dim ikinci As Integer = 0
                         ' Only the first key containing amq.Bl, in enumeration order, is used;
                         ' Exit For stops the scan even when neither split shape matches. With 4
-                        ' parts the fourth one wraps the name once. With more than 6 parts the
+                        ' parts the fourth one wraps the name once when above 0. With more than 6 parts the
                         ' third and seventh wrap it when above 0. With 5 or 6 parts the name is
                         ' unchanged.
                         For Each kvp In Attributes
@@ -225,7 +227,7 @@ Partial Public Class PolyLineObj
                                     ' Val returns 0 for empty or non-numeric text, so no prefix is
                                     ' added.
                                     ikinci = Val(empty(3))
-                                    EtiketAdismp = ikinci & amq.Zm & EtiketAdismp & amq.ZN
+                                    If ikinci > 0 Then EtiketAdismp = ikinci & amq.Zm & EtiketAdismp & amq.ZN
                                 End If
                                 If empty.Count > 6 Then
                                     ilk = Val(empty(2))
