@@ -53,11 +53,9 @@ Partial Public Class PolyLineObj
                     End If
                 Else
                     'cizgi kutu kesişimi kontrol ediliyor
-                    ustptest = New Vector(ptest.X + 1, ptest.Y + 1, 0)
-                    altstptest = New Vector(ptest.X - 1, ptest.Y - 1, 0)
-                    lt.StartPt = ustptest
-                    lt.EndPt = altstptest
-                    If IntersectionBoundControl(p1, p2, lt.StartPt, lt.EndPt, intp) Then
+                    Dim ustdiag As New Vector(ptest.X + 1, ptest.Y + 1, 0)
+                    Dim altdiag As New Vector(ptest.X - 1, ptest.Y - 1, 0)
+                    If IntersectionBoundControl(p1, p2, ustdiag, altdiag, intp) Then
                         'ust dip kutu duvarları çizgiyi kesiyor
                         Dim dist As Double = Math.Sqrt((intp.X - ptest.X) ^ 2 + (intp.Y - ptest.Y) ^ 2)
                         If dist < pickbox Then
@@ -72,9 +70,9 @@ Partial Public Class PolyLineObj
                 ' Both circle crossings are compared, and either one can set the result.
                 If intersection_line_circle(lt.StartPt, lt.EndPt, ArcRef, ınt1, ınt2) = True Then
                     Dim dist = Math.Sqrt((ınt1.X - ptest.X) ^ 2 + (ınt1.Y - ptest.Y) ^ 2)
-                    If dist < MinDist Then MinDist = dist : index = i
+                    If dist < pickbox AndAlso dist < MinDist Then MinDist = dist : index = i
                     dist = Math.Sqrt((ınt2.X - ptest.X) ^ 2 + (ınt2.Y - ptest.Y) ^ 2)
-                    If dist < MinDist Then MinDist = dist : index = i
+                    If dist < pickbox AndAlso dist < MinDist Then MinDist = dist : index = i
                 End If
                 ArcRef = Nothing
             End If
@@ -196,16 +194,19 @@ Partial Public Class PolyLineObj
                         ' The alpha is multiplied by 255, so _alpha must stay between 0 and 1 or
                         ' FromArgb throws. Index 0 and 256 take the colour from ColorFillDrawing.
                         Dim kwacolor As System.Drawing.Color = System.Drawing.Color.FromArgb(_alpha * 255, ColorFillDrawing.gl_r * 255, ColorFillDrawing.gl_g * 255, ColorFillDrawing.gl_b * 255)
-                        Dim solidBrush As Brush = New SolidBrush(kwacolor)
-                        Gr.FillPolygon(solidBrush, curve)
+                        Using solidBrush As Brush = New SolidBrush(kwacolor)
+                            Gr.FillPolygon(solidBrush, curve)
+                        End Using
                     Case Else
                         Dim tcolor As System.Drawing.Color = System.Drawing.Color.FromArgb(_alpha * 255, _Fillcolor.R, _Fillcolor.G, _Fillcolor.B)
-                        Dim solidBrush As Brush = New SolidBrush(tcolor)
-                        Gr.FillPolygon(solidBrush, curve)
+                        Using solidBrush As Brush = New SolidBrush(tcolor)
+                            Gr.FillPolygon(solidBrush, curve)
+                        End Using
                 End Select
             End If
             If _Border = True Then
                 ' The border is drawn after the fill so it stays on top.
+                curvcollection.Clear()
                 print_border(Gr, pen1, Panpt, scale1, curvcollection)
             End If
         Else
