@@ -167,7 +167,7 @@ Partial Public Class PolyLineObj
             If vertexler.Count >= 3 Then
                 If _Filled Then
                     For i = 1 To vertexler.Count - 1
-                        If i < Points.Count - 1 Then
+                        If i < vertexler.Count - 1 Then
                             sonraki = i + 1
                         Else
                             sonraki = 1
