@@ -227,10 +227,12 @@ Partial Public Class PolyLineObj
     End Sub
 
     Public Sub TriangleDraw()
+        Dim beginAcik As Boolean = False
         Try
             glPolygonMode(GL_FRONT_AND_BACK, GL_FILL)
             If Not Triangles Is Nothing Then
                 glBegin(GL_TRIANGLES)
+                beginAcik = True
                 For i As Integer = 0 To Triangles.Count - 1
                     ' Triangle indices count real vertices from 0, so +1 skips the empty
                     ' placeholder at vertexler(0).
@@ -250,6 +252,7 @@ Partial Public Class PolyLineObj
                 If Triangles Is Nothing Then Exit Sub
 
                 glBegin(GL_TRIANGLES)
+                beginAcik = True
                 For i As Integer = 0 To Triangles.Count - 1
                     Dim tria As Vector = vertexler(Triangles(i).P1 + 1).Location
                     Dim trib As Vector = vertexler(Triangles(i).P2 + 1).Location
@@ -263,6 +266,7 @@ Partial Public Class PolyLineObj
                 glEnd()
             End If
         Catch ex As Exception
+            If beginAcik Then glEnd()
             regen()
             regenVertex()
             TriangulateAyarla()
@@ -489,9 +493,16 @@ Partial Public Class PolyLineObj
                     Dim i1 As Integer = ii + 1
                     If ii = Me.Points.Count - 1 Then
                         i1 = 0
-                        ' An open polyline's last bulge has no next point, so the loop stops and
-                        ' that last point is never added.
-                        If Me.Closed = False Then Exit For
+                        ' An open polyline's last bulge has no next point, so that last point is
+                        ' added as a plain vertex and the loop stops.
+                        If Me.Closed = False Then
+                            Dim vv As PolylineVertex = Nothing
+                            vv.Location = Me.Points(ii).Location
+                            vv.StartWidth = width
+                            vv.EndWidth = endwidth
+                            temiz_vertexler.Add(vv)
+                            Exit For
+                        End If
                     End If
 
                     bulgeCenter = Me.Points(ii).Location + (Me.Points(i1).Location - Me.Points(ii).Location) / 2
