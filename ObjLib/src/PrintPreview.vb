@@ -93,7 +93,7 @@ Public Class PrintPreview
         settingsprinter()
 
         ' Val reads non-numeric text as 0, and values above 30 are capped at 30.
-        PrintDocument1.DefaultPageSettings.PrinterSettings.Copies = Val(ComboBox1.Text)
+        PrintDocument1.DefaultPageSettings.PrinterSettings.Copies = Math.Max(0, Math.Min(30, Val(ComboBox1.Text)))
         If PrintDocument1.DefaultPageSettings.PrinterSettings.Copies > 30 Then
             PrintDocument1.DefaultPageSettings.PrinterSettings.Copies = 30
         End If
@@ -102,6 +102,7 @@ Public Class PrintPreview
 
         frmPP.WindowState = FormWindowState.Maximized
         frmPP.ShowDialog()
+        frmPP.Dispose()
 
     End Sub
     Public Sub settingsprinter()
@@ -185,7 +186,7 @@ Public Class PrintPreview
             Else
                 WndX = SelectedWindow.Y
             End If
-            PrintScale = PaperX / WndX
+            If WndX <> 0 Then PrintScale = PaperX / WndX
         End If
 
     End Sub
