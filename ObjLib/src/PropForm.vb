@@ -8,6 +8,7 @@ Public Class PropForm
     Private arrays As Object
     Private arrays2() As Object
     Private tanimlar() As Object
+    Private filtreli As Boolean
 
     Sub New()
         InitializeComponent()
@@ -67,8 +68,8 @@ Public Class PropForm
 
     Public degisiklikYapma As Boolean
     ''' <summary>
-    ''' When degisiklikYapma is set, one call only clears it and returns. ComboBoxGuncelle and the
-    ''' filter branch set it before the next index change.
+    ''' When degisiklikYapma is set, one call only clears it and returns. ComboBoxGuncelle sets it
+    ''' before the next index change.
     ''' </summary>
     Public Sub propDropDownChane(sender As Object, e As EventArgs)
         Try
@@ -89,7 +90,7 @@ Public Class PropForm
                 Exit Sub
             ElseIf sender.selectedIndex > 0 Then
 
-                degisiklikYapma = True
+                degisiklikYapma = False
                 Dim selectedText As Object = sender.selectedIndex
 
                 ' If no label matches, index stays 0 and only entities whose Type is 0 are
@@ -159,10 +160,10 @@ Public Class PropForm
                 ' With no match, arrays2 is left as one Nothing element rather than empty. Each
                 ' match grows it by one. For example, three matches give indexes 0 to 2.
                 ReDim arrays2(0)
-                ' Each element is cast to Entity. A Nothing or non-Entity element throws, the
-                ' empty Catch ends the call, and the swap below does not happen.
-                For Each ent As Entity In PropertyGridObjeArray
-                    If ent.Type = index Then
+                ' Elements that are Nothing or not an Entity are skipped.
+                For Each obj As Object In PropertyGridObjeArray
+                    Dim ent As Entity = TryCast(obj, Entity)
+                    If ent IsNot Nothing AndAlso ent.Type = index Then
                         ReDim Preserve arrays2(secilenVarMi)
                         arrays2(secilenVarMi) = ent
                         secilenVarMi += 1
@@ -171,8 +172,9 @@ Public Class PropForm
             End If
 
             ' The unfiltered set is kept in tanimlar so choosing index 0 can bring it back.
-            tanimlar = _selectedObjects
-            _selectedObjects = arrays2
+            If Not filtreli Then tanimlar = _selectedObjects
+            selectedObjects = arrays2
+            filtreli = True
             formPropGrid.SuspendLayout()
             formPropGrid.Invalidate()
             formPropGrid.ResumeLayout()
@@ -221,18 +223,22 @@ Public Class PropForm
         End Get
         Set(ByVal value() As Object)
             Try
+                filtreli = False
                 _selectedObjects = value
                 formPropGrid.SelectedObjects = value
                 Dim root As GridItem = formPropGrid.SelectedGridItem
                 If root IsNot Nothing Then
                     If root.GridItems IsNot Nothing Then
-                        For Each gi As Object In root.GridItems
+                        Try
+                            For Each gi As Object In root.GridItems
 
-                            If gi.PropertyDescriptor.Category = "Parça Bilgileri" Or gi.PropertyDescriptor.Category = "Metraj" Then
-                                gi.PropertyDescriptor.ShouldSerializeValue = True
-                            End If
+                                If gi.PropertyDescriptor.Category = "Parça Bilgileri" Or gi.PropertyDescriptor.Category = "Metraj" Then
+                                    gi.PropertyDescriptor.ShouldSerializeValue = True
+                                End If
 
-                        Next
+                            Next
+                        Catch ex As Exception
+                        End Try
                     End If
                 End If
                 formPropGrid.Invalidate()
@@ -260,19 +266,19 @@ Public Class PropForm
 
 
             'Seçili Olanlar
-            If Class1.PropertyForm.selectedObjects.Count > 0 And Class1.PropertyForm.CustomObject_selected Is Nothing Then
+            If Class1.PropertyForm.selectedObjects IsNot Nothing AndAlso Class1.PropertyForm.selectedObjects.Count > 0 And Class1.PropertyForm.CustomObject_selected Is Nothing Then
 
             End If
 
             Dim ent As Entity = Nothing
-            ' Source priority is the custom object, then the first element of selectedObjects,
+            ' Source priority is the custom object, then the first object shown in the grid,
             ' then selectedObject. With several objects selected, only index 0 is written back.
             If Class1.PropertyForm.CustomObject_selected IsNot Nothing Then
 
                 ent = Class1.PropertyForm.CustomObject_selected
             Else
-                If formPropGrid.SelectedObjects IsNot Nothing Then
-                    ent = Class1.PropertyForm.selectedObjects(0)
+                If formPropGrid.SelectedObjects.Length > 0 Then
+                    ent = formPropGrid.SelectedObjects(0)
                 ElseIf formPropGrid.SelectedObject IsNot Nothing Then
                     ent = Class1.PropertyForm.selectedObject
                 End If
@@ -314,7 +320,7 @@ Public Class PropForm
                                 If bi.Attributes.Values(i).Name = attKey Then
                                     ' The old value is read before the overwrite so a "Hesap Tipi"
                                     ' change can be detected below.
-                                    Dim eskiDeger = CType(att.DefaultValue, HesaplaTipi)
+                                    Dim eskiDeger = If(attKey = "Hesap Tipi", CType(att.DefaultValue, HesaplaTipi), Nothing)
 
                                     att.DefaultValue = e.ChangedItem.Value
                                     ' Remove then Add stores the edited copy back under attKey.
@@ -427,11 +433,11 @@ Public Class PropForm
                                 Case "Diğer"
                             End Select
 
-                            ' The label is rebuilt with a "|" after every field, including the
-                            ' last one. For example, "A|3|0" becomes "A|3|0|".
+                            ' The label is rebuilt with a "|" between fields. For example, the
+                            ' fields A, 3 and 0 give "A|3|0".
                             eng.Etiket = ""
                             For i = 0 To etiketMetin.Count - 1
-                                eng.Etiket += etiketMetin(i) & "|"
+                                eng.Etiket += etiketMetin(i) & If(i < etiketMetin.Count - 1, "|", "")
                             Next
                     End Select
 
@@ -442,7 +448,7 @@ Public Class PropForm
             Class1.ActiveDoc1.Regen()
             Class1.ActiveDoc1.Refresh()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Public CustomObject_selected As Entity
