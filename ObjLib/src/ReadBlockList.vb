@@ -99,8 +99,14 @@ Public Module ReadBlockList
             Return Nothing
         End Try
 
+        Try
         ' line counter
-        _char_line = System.IO.File.ReadAllLines(FileName).Count
+        Using lineCounter As New StreamReader(File.Open(FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            _char_line = 0
+            Do While lineCounter.ReadLine() IsNot Nothing
+                _char_line += 1
+            Loop
+        End Using
 
         ' reset counter processed lines
         _char_code = 0
@@ -150,13 +156,15 @@ Public Module ReadBlockList
             End If
         Loop
 
+        Finally
         ' reseting vars
-        DxfStream.Close()
+        If DxfStream IsNot Nothing Then DxfStream.Close()
         ' The reader is closed before the underlying stream. Both references are then cleared, so
         ' a later readRecord fails at once instead of reading a closed stream.
         stream.Close()
         DxfStream = Nothing
         stream = Nothing
+        End Try
         Return MyBlokCollection
     End Function
 
@@ -319,7 +327,7 @@ Public Module ReadBlockList
     ''' Skips the classes section record by record, up to its end marker.
     ''' </summary>
     Public Sub readClasses()
-        Do While (s_value <> ama.amq.IZ())
+        Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.IZ())
             Call readRecord()
         Loop
     End Sub
@@ -814,7 +822,7 @@ Public Module ReadBlockList
         Loop
 
         ' Collection.Item throws for a missing key, so an attribute whose definition was not read
-        ' earlier ends in an exception. ReadEntity_Insert swallows that exception and drops the
+        ' earlier ends in an exception. ReadEntity_Insert reports that exception and drops the
         ' insert.
         Dim yeniAtt As AttributeStructure = MyAttributeCollection.Item(yeniAttStructure.[Name])
         yeniAttStructure.[InsertPt] = yeniAtt.[InsertPt]
@@ -1356,10 +1364,10 @@ Public Module ReadBlockList
             ' single empty entry.
             Dim vertattr() As PolylineVertex = New PolylineVertex(0) {}
 
+            If hatch1.HatchScale = 0 Then hatch1.HatchScale = 5
             Dim hatch1Obj As New Hatch(10, glid, New Vector(0, 0, 0), vertattr, Ent1._Layer, entcolor, Ent1.MyLineType, hatch1._PatternName, hatch1.HatchAngle, hatch1.HatchScale, Ent1._LineWeight)
             hatch1Obj.Origin = hatch1.Origin
             hatch1Obj.Segments = hatch1.Segments
-            If hatch1.HatchScale = 0 Then hatch1.HatchScale = 5
 
             hatch1Obj.HatchRegionBul(False)
             hatch1Obj.HatchRegionSirala()
@@ -2153,6 +2161,7 @@ Public Module ReadBlockList
                     Call readRecord()
                 Case 70 'flag 1 polyline is closed same as number 75. things shold be handled more
                     Dim polylineFlag As Integer = CInt(s_value)
+                    If (polylineFlag And 1) = 1 Then Propaties1 = True
                     Call readRecord()
                 Case 75
                     Dim surfaceType As Integer = CInt(s_value)
@@ -2559,7 +2568,6 @@ Public Module ReadBlockList
                 Case 1
                     uptext = s_value
                     If Left(uptext, 2) = ama.amq.JU() Then uptext = Right(uptext, Len(uptext) - 2)
-                    uptext = ama.amq.BH()
                     Call readRecord()
                 Case 2
                     'block name
@@ -2596,7 +2604,7 @@ Public Module ReadBlockList
                     myTmpIntegerDimtypedegerleri = myTmpIntegerDimtype
                     ' Bits 32, 64 and 128 are removed to leave the type number. For example, 166 =
                     ' 128 + 32 + 6 gives 6, and 161 gives 1. diketlik is set only when bit 32 is
-                    ' present or the whole value is below 32.
+                    ' present, bit 64 is set without bit 128, or the whole value is below 32.
                     If myTmpIntegerDimtypedegerleri >= 128 Then
                         myTmpIntegerDimtype -= 128
                         If myTmpIntegerDimtype >= 64 Then
@@ -2617,6 +2625,8 @@ Public Module ReadBlockList
                             myTmpIntegerDimtype -= 32
                             diketlik = CType(myTmpIntegerDimtype, DimensionType)
 
+                        Else
+                            diketlik = CType(myTmpIntegerDimtype, DimensionType)
                         End If
                     ElseIf myTmpIntegerDimtypedegerleri >= 32 Then
                         myTmpIntegerDimtype -= 32
@@ -2632,6 +2642,12 @@ Public Module ReadBlockList
                     Select Case s_value
                         Case ama.amq.Ju(), ama.amq.JV(), ama.amq.Jv(), ama.amq.JW(), ama.amq.Jw(), ama.amq.JX(), ama.amq.Jx()
                             gazabe3 = True
+                        Case Else
+                            ' An unsupported dimension kind is skipped up to the next code 0.
+                            Do
+                                Call readRecord()
+                            Loop Until i_code = 0
+                            Return
                     End Select
                 Case Else
                     Call readRecord()
@@ -3226,9 +3242,9 @@ Public Module ReadBlockList
                     If interspace <= 0 Then interspace = 10
                     Call readRecord()
                 Case 50
-                    ' Code 50 is stored in radians; when a direction is given, it is replaced
+                    ' Code 50 is stored in degrees; when a direction is given, it is replaced
                     ' below by an angle in degrees.
-                    Normal.Z = ToDouble(s_value) * Math.PI / 180
+                    Normal.Z = ToDouble(s_value)
                     Call readRecord()
                 Case 71
                     alignment = CInt(Val(s_value))
@@ -3243,7 +3259,7 @@ Public Module ReadBlockList
         Dim glid As Integer = GetGlID()
         Dim entcolor As AciColor = Ent1._Color
         If isDirextionGiven Then
-            Dim angle As Double = Math.Acos(Normal.dot_product(New Vector(1, 0, 0), Direction)) * 180 / Math.PI
+            Dim angle As Double = Math.Atan2(Direction.Y, Direction.X) * 180 / Math.PI
             Normal.Z = angle
         End If
         If tstylename = ama.amq.BH() Then tstylename = ama.amq.Ge()
@@ -3596,8 +3612,8 @@ Public Module ReadBlockList
     ''' </summary>
     Public Sub ReadEntity_Insert(Ent1 As Line, BlockAktif As Boolean)
         Dim j_BasePoint As Vector
-        ' Every exception is swallowed, so a bad insert is dropped without a message and the
-        ' stream stays wherever the failure left it.
+        ' An exception shows a message and drops the insert, and the stream is moved on to the
+        ' next code-0 record.
         Try
             Dim scale1 As New Vector(1, 1, 1)
             Dim blockname As String = ama.amq.BH()
@@ -3692,12 +3708,18 @@ Public Module ReadBlockList
             m_BlockInsert._LineTypeScale = Ent1._LineTypeScale
             If attributs IsNot Nothing Then
                 m_BlockInsert.Attributes = New Dictionary(Of String, AttributeStructureShort)
+                For Each att As AttributeStructureShort In attributs
+                    m_BlockInsert.Attributes(att.Name) = att
+                Next
             End If
 
             If BlockAktif Then Blok1.Objects.Add(m_BlockInsert.Handle)
             m_BlockInsert = Nothing
         Catch ex1 As Exception
-
+            MsgBox(ex1.Message)
+            Do While (i_code <> 0)
+                Call readRecord()
+            Loop
         End Try
     End Sub
 
