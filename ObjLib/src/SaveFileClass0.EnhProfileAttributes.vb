@@ -76,6 +76,11 @@ Partial Public Class SaveFileClass0
         ' block, so nothing more is read.
         If ktip > 35 Then
             projectInfo.Gerilimindex = attOku(Fileno).DefaultValue
+            ' Any further records up to the stored count are read and not kept, so the next
+            ' object starts at the right offset.
+            For i As Integer = 37 To ktip
+                attOku(Fileno)
+            Next
         End If
 
         ' The parsed profile is kept only in cjm. The document is not updated here.
