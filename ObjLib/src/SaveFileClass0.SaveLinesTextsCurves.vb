@@ -287,10 +287,12 @@ Partial Public Class SaveFileClass0
 		Dim txt_uzunlugu As Integer = 0
 		Dim objeVersion1 As New Ver1Leader
 		Dim degisen_koordinat As Vector
-		' The marker is written into the leader's own third point before the points are copied, so
-		' the entity in memory keeps the changed location after saving. Index 2 needs at least
+		Dim eski_koordinat As Vector = Nothing
+		' The marker is written into the leader's own third point before the points are copied, and
+		' the original location is put back once the record is written. Index 2 needs at least
 		' three points.
 		If mycizgi.vertexler.Count > 4 Then
+			eski_koordinat = mycizgi.points(2).Location
 			degisen_koordinat = New Vector(-99009976, mycizgi.TypeAlt, 0)
 			mycizgi.points(2).Location = degisen_koordinat
 		End If
@@ -314,6 +316,7 @@ Partial Public Class SaveFileClass0
 		FilePut(Fileno, 18I) '*********  START ONJECT SPECIFIER *******
 		FilePut(Fileno, txt_uzunlugu, -1)
 		FilePut(Fileno, objeVersion1, -1)
+		If mycizgi.vertexler.Count > 4 Then mycizgi.points(2).Location = eski_koordinat
 		SaveEntityAttributes(mycizgi, Fileno)
 		objeVersion1 = Nothing
 	End Sub
