@@ -173,7 +173,15 @@ Partial Public Class SaveFileClass0
 
         FilePut(Fileno, count)
         FilePut(Fileno, l4)
-        FilePut(Fileno, objehatch.Segments.Count)
+        Dim segcount As Integer = 0
+        For s = 1 To objehatch.Segments.Count
+            Dim objeq0 As Entity = CallByName(objehatch.Segments(s), ama.amq.Js(), CallType.Get)
+            Select Case objeq0.Type
+                Case 1, 3, 4, 44
+                    segcount += 1
+            End Select
+        Next
+        FilePut(Fileno, segcount)
         For n = 1 To objehatch.Segments.Count
             ' Segments is 1-based. Each segment entity is read through the late-bound property
             ' named by ama.amq.Js().
