@@ -206,12 +206,12 @@ Partial Public Class SaveFileClass0
                     Exit While
                 Else
                     FileGet(Fileno, cltbname)
-                    .name = System.Text.Encoding.UTF8.GetString(cltbname).Trim
+                    .name = System.Text.Encoding.UTF8.GetString(cltbname).TrimEnd(ChrW(0)).Trim
                     FileGet(Fileno, pointerdeger)
                     CheckLineTypeFieldLength(Fileno, pointerdeger)
                     ReDim cltbname(pointerdeger)
                     FileGet(Fileno, cltbname)
-                    .Description = System.Text.Encoding.UTF8.GetString(cltbname).Trim
+                    .Description = System.Text.Encoding.UTF8.GetString(cltbname).TrimEnd(ChrW(0)).Trim
 
                     FileGet(Fileno, pointerdeger)
                     CheckLineTypeFieldLength(Fileno, pointerdeger)
