@@ -51,8 +51,9 @@ Partial Public Class SaveFileClass0
 
 
             Catch ex As Exception
-                ' The error is shown and the loop goes on to the next record.
+                ' The error is shown and reading stops, since the position may no longer be at a record.
                 MsgBox(ex.Message)
+                Exit While
             End Try
         End While
         If Not cji Then doc.BlockCollection.OnAra()
@@ -137,7 +138,7 @@ Partial Public Class SaveFileClass0
             Dim sayfaadıString(SayNo) As Byte
             Dim yenisayfa As New SayfaStructure
             FileGet(Fileno, sayfaadıString)
-            yenisayfa.SayfaAdi = System.Text.Encoding.UTF8.GetString(sayfaadıString).Trim()
+            yenisayfa.SayfaAdi = System.Text.Encoding.UTF8.GetString(sayfaadıString).Trim(ChrW(0)).Trim()
             FileGet(Fileno, SayNo)
             FileGet(Fileno, yenisayfa.id)
             If Not cji Then
@@ -172,8 +173,8 @@ Partial Public Class SaveFileClass0
                 FileGet(Fileno, tmpVector)
 
             End If
-            ' SayfaIdCounter is raised to id + 1 only when a loaded id exceeds it.
-            If Not cji AndAlso yenisayfa.id > doc.SayfaIdCounter Then doc.SayfaIdCounter = yenisayfa.id + 1
+            ' SayfaIdCounter is raised to id + 1 only when a loaded id reaches or exceeds it.
+            If Not cji AndAlso yenisayfa.id >= doc.SayfaIdCounter Then doc.SayfaIdCounter = yenisayfa.id + 1
             If Not cji Then
                 ' Per-page state that is not stored in the file is reset to defaults.
                 yenisayfa.LayerCollection = New Dictionary(Of String, Layers)
