@@ -151,9 +151,12 @@ Partial Public Class SaveFileClass0
             Dim passThroughPath As String = Application.StartupPath
             Dim sampleStream As BinaryFormatter = New BinaryFormatter()
             Dim TransferFileStream As New FileStream(passThroughPath & AppStrings.FontPathPrefix() & fontName & AppStrings.FontFileExtension(), FileMode.Open)
-            Dim TFrame As FontConnectionInfo = CType(sampleStream.Deserialize(TransferFileStream), FontConnectionInfo)
-            TransferFileStream.Close()
-            Return TFrame
+            Try
+                Dim TFrame As FontConnectionInfo = CType(sampleStream.Deserialize(TransferFileStream), FontConnectionInfo)
+                Return TFrame
+            Finally
+                TransferFileStream.Close()
+            End Try
         Catch ex As Exception
 
         End Try
