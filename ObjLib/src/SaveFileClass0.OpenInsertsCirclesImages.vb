@@ -184,6 +184,7 @@ Partial Public Class SaveFileClass0
 #End Region
         Catch E As Exception
             MsgBox(Language.Mesaj.hataolustu & E.Message())
+            Throw
         End Try
     End Sub
     ''' <summary>
