@@ -201,9 +201,10 @@ Partial Public Class SaveFileClass0
             FileGet(Fileno, lenght)
 
         Catch ex As Exception
-            ' On failure the message is shown, lenght stays 0 and reading goes on with a one-byte
-            ' text buffer.
+            ' On failure the message is shown and the error is passed on, so the record is not read
+            ' from the wrong offset.
             MsgBox(ex.Message)
+            Throw
         End Try
         CheckArrayCount(Fileno, lenght)
         ' 0 To lenght holds lenght+1 bytes.
