@@ -28,6 +28,8 @@ Partial Public Class SaveFileClass0
                 bb.Plot = lay.Plot
                 bb.LineType = ActiveDoc1.Cy(lay.LineType).id
                 bb.LineWeight = lay._LineWeight
+                bb.Kalinlik = lay.Kalinlik
+                bb.Transparency = lay.Transparency
                 bb.IsShowScale = lay.IsShowScale
                 bb.Name = System.Text.Encoding.UTF8.GetBytes(lay.Name + vbNullChar)
 
