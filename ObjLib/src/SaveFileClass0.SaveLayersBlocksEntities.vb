@@ -71,7 +71,7 @@ Partial Public Class SaveFileClass0
                 ' An id with no matching key falls back to the first item instead of failing the
                 ' whole load.
                 If LayerName.Contains(VerLayers1.LineType) Then
-                    .LineType = LayerName.Item(VerLayers1.LineType)
+                    .LineType = LayerName.Item(CStr(VerLayers1.LineType))
                 Else
                     .LineType = LayerName.Item(1)
                 End If
