@@ -38,6 +38,7 @@ Partial Public Class SaveFileClass0
         saveSelectedOnly = _saveSelected
 
         Dim outFile As Integer = FreeFile()
+        System.IO.File.Delete(FileName)
         FileSystem.FileOpen(outFile, FileName, OpenMode.Binary)
 
         ' Each section has its own Try. The first failure shows its message, closes the file and
@@ -204,19 +205,26 @@ Partial Public Class SaveFileClass0
             ProgresBar.Visible = False
             Exit Sub
         End If
-        ' The upper bound is the stored count, so count + 1 bytes are read. For example, a count
-        ' of 9 reads 10 bytes.
-        ReDim readBuffer(readBuffercount)
-        FileSystem.FileGet(InFile, readBuffer)
-        FileSystem.FileGet(InFile, resultBuffercount)
-        If Not IsValidBufferCount(resultBuffercount, FileLen) Then
+        Try
+            ' The upper bound is the stored count, so count + 1 bytes are read. For example, a count
+            ' of 9 reads 10 bytes.
+            ReDim readBuffer(readBuffercount)
+            FileSystem.FileGet(InFile, readBuffer)
+            FileSystem.FileGet(InFile, resultBuffercount)
+            If Not IsValidBufferCount(resultBuffercount, FileLen) Then
+                FileSystem.FileClose(InFile)
+                ProgresBar.Visible = False
+                Exit Sub
+            End If
+            ' Same sizing rule as readBuffer: resultBuffercount + 1 bytes.
+            ReDim resultBytes(resultBuffercount)
+            FileSystem.FileGet(InFile, resultBytes)
+        Catch ex As Exception
+            MsgBox(ex.Message)
             FileSystem.FileClose(InFile)
             ProgresBar.Visible = False
             Exit Sub
-        End If
-        ' Same sizing rule as readBuffer: resultBuffercount + 1 bytes.
-        ReDim resultBytes(resultBuffercount)
-        FileSystem.FileGet(InFile, resultBytes)
+        End Try
 
         Try
             ' Sections are handled in the order they appear in the file. An unknown section id
@@ -257,6 +265,7 @@ Partial Public Class SaveFileClass0
                 End Select
             End While
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
         FileSystem.FileClose(InFile)
         ProgresBar.Visible = False
@@ -378,6 +387,9 @@ Partial Public Class SaveFileClass0
                 End Select
             End While
         Catch ex As Exception
+            MsgBox(ex.Message)
+            FileSystem.FileClose(InFile)
+            Exit Sub
         End Try
         FileSystem.FileClose(InFile)
 
