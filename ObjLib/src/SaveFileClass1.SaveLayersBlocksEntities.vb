@@ -115,8 +115,7 @@ Partial Public Class SaveFileClass1
 
             For Each myblok As Block In doc.Blocks
 
-                ' A block that throws is reported and skipped, and the loop moves on to the next
-                ' block.
+                ' A block that throws stops the save, since the block total is already written.
                 Try
 
                     ' A block with ID 0 gets a number from 100000 to 556122 before anything is
@@ -148,7 +147,7 @@ Partial Public Class SaveFileClass1
                     block_2 = Nothing
 
                 Catch ex As Exception
-                    MsgBox(ex.Message)
+                    Throw
                 End Try
 
             Next
@@ -170,7 +169,7 @@ Partial Public Class SaveFileClass1
                     h = System.Runtime.InteropServices.GCHandle.FromIntPtr(myhandle)
                     Dim myobje As Entity = h.Target
 
-                    ' A failing entity is reported and the rest of the block keeps being written.
+                    ' A failing entity stops the save.
                     Try
                         Select Case myobje.Type
 
@@ -230,7 +229,7 @@ Partial Public Class SaveFileClass1
 
                         End Select
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
                     End Try
 
                 Next
@@ -242,7 +241,8 @@ Partial Public Class SaveFileClass1
             FilePut(Fileno, 100)
 
         Catch ex As Exception
-            MsgBox(ex.Message)
+            saveblock = False
+            Throw
         End Try
     End Sub
 
@@ -347,7 +347,7 @@ Partial Public Class SaveFileClass1
 
                         End If
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
                     End Try
                 Next
 
