@@ -213,6 +213,7 @@ Partial Public Class SaveFileClass1
         objee = objee1
         Dim oku As New Ver1Line2
         With oku
+            .ID = objee1.ID
             .StartPt = objee.StartPt
             .EndPt = objee.EndPt
 
@@ -243,6 +244,7 @@ Partial Public Class SaveFileClass1
         objee = objee1
         Dim oku As New Ver1Line2
         With oku
+            .ID = objee1.ID
             .StartPt = objee.StartPt
             .EndPt = objee.EndPt
 
