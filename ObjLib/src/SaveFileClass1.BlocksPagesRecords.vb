@@ -459,9 +459,10 @@ Partial Public Class SaveFileClass1
                 End If
 
             Catch ex As Exception
-                ' A failed record is only reported. The loop then continues from wherever the file
-                ' position stopped.
+                ' A failed record is reported and ends the block list, since the file position
+                ' can no longer be trusted.
                 MsgBox(ex.Message)
+                Exit Do
             End Try
         Loop
 
