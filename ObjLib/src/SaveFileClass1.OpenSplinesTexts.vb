@@ -312,7 +312,7 @@ Partial Public Class SaveFileClass1
             End If
 
         Catch ex As Exception
-
+            System.Diagnostics.Trace.TraceError("open_entities_text: " & ex.ToString)
         End Try
 
     End Sub
@@ -372,7 +372,7 @@ Partial Public Class SaveFileClass1
             End If
 
         Catch ex As Exception
-
+            System.Diagnostics.Trace.TraceError("open_entities_text2: " & ex.ToString)
         End Try
 
     End Sub
@@ -433,7 +433,7 @@ Partial Public Class SaveFileClass1
             End If
 
         Catch ex As Exception
-
+            System.Diagnostics.Trace.TraceError("open_entities_text_yeni: " & ex.ToString)
         End Try
 
     End Sub
