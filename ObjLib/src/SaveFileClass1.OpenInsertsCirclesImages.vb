@@ -25,10 +25,11 @@ Partial Public Class SaveFileClass1
 
     ''' <summary>
     ''' Reads one block-insert record in the oldest layout, which is followed by its attributes.
-    ''' Errors are shown in a message box and are not rethrown, so the caller carries on with the
-    ''' next record.
+    ''' Errors are shown in a message box. One raised before the whole record is read is then
+    ''' rethrown, because the file position is no longer at a record boundary.
     ''' </summary>
     Sub open_entities_insert(ByVal Fileno As Integer)
+        Dim kayitOkundu As Boolean = False
         Try
             Dim NewColor = New AciColor(256)
             Dim GlID = Class1.GetGlID
@@ -98,6 +99,7 @@ Partial Public Class SaveFileClass1
                 basinsert.AddAttribute(attr)
                 attr = Nothing
             Next
+            kayitOkundu = True
             ' The label is shown only when at least one attribute was stored.
             If AttributeCount > 0 Then basinsert.ShowLabel = True
 
@@ -110,6 +112,7 @@ Partial Public Class SaveFileClass1
             InsertIn = Nothing
         Catch ex As Exception
             MsgBox(Language.Items.cError & ex.Message)
+            If Not kayitOkundu Then Throw
         End Try
     End Sub
 
