@@ -181,11 +181,12 @@ Partial Public Class SaveFileClass1
         Dim dim1 As New Ver1Dimenion3
         Dim kkkkk As Integer
         Try
-            ' If this read fails, the message is shown and kkkkk stays 0. The record is then read
-            ' with a one-byte text buffer.
+            ' If this read fails, the message is shown and the exception is passed on, so no
+            ' record is read.
             FileGet(Fileno, kkkkk)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
         ' kkkkk is an upper array bound, not a count, so -1 is the smallest valid value and means
         ' no text. A value that is not smaller than the file length cannot fit in the file, so it
@@ -339,10 +340,11 @@ Partial Public Class SaveFileClass1
         Dim dim1 As New Ver1Dimenion4
         Dim kkkkk As Integer
         Try
-            ' As in the second layout, a failed read is only reported, and kkkkk stays 0.
+            ' As in the second layout, a failed read is reported and the exception is passed on.
             FileGet(Fileno, kkkkk)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
         ' The same bound check applies: -1 means no text, and a bound at or past the file length
         ' is rejected.
