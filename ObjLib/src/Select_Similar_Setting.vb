@@ -11,6 +11,7 @@ Public Class Select_Similar_Setting
 			.StartPosition = FormStartPosition.CenterParent
 		}
 		frm.ShowDialog()
+		frm.Dispose()
 	End Sub
 
 	Private Sub Select_Similar_Setting_Load(sender As Object, e As EventArgs) Handles Me.Load
