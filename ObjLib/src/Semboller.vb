@@ -104,6 +104,7 @@ Public Class Semboller
     Private Sub ListView1_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.Leave
 
 
+        If Class1.ActiveDoc1 Is Nothing Then Exit Sub
         Class1.ActiveDoc1.IsEditModeActive = False
         CallByName(CallByName(Class1.ActiveDoc1, ama.amq.[of](), CallType.Get), ama.amq.XO(), CallType.Method)
 
@@ -213,8 +214,9 @@ Public Class Semboller
             Dim NameX As String = lvitem.Text
 
             If e.Button = Windows.Forms.MouseButtons.Left Then
+                If Not IsNumeric(SembolScaleText.Text) OrElse Not IsNumeric(SembolAciText.Text) Then Exit Sub
                 BlockInsertForm.BlockName = NameX
-                ' CDbl throws on empty or non-numeric text. One value feeds X, Y and Z, so scaling
+                ' Empty or non-numeric text is skipped above. One value feeds X, Y and Z, so scaling
                 ' is always uniform.
                 Class1.InsertForm.BlkScaleX = CDbl(SembolScaleText.Text)
                 Class1.InsertForm.BlkScaleY = CDbl(SembolScaleText.Text)
