@@ -182,7 +182,7 @@ Public Class SnapGridSetting
     End Sub
 
     ''' <summary>
-    ''' Checks the four spacing fields and the bold line count in order and stops at the first
+    ''' Checks the four spacing fields, the bold line count and the increment angle in order and stops at the first
     ''' failure, leaving the dialog open with focus on that field. Only when all pass are the rest
     ''' written, the drawing redrawn and the form closed.
     ''' </summary>
@@ -219,6 +219,12 @@ Public Class SnapGridSetting
             BoldLineEvery.Focus()
             Exit Sub
         End If
+        Dim SnapAng As Double
+        If Double.TryParse(ComboIncreamentAngles.Text, SnapAng) = False Then
+            MsgBox(GetStr(GetStr_134), , )
+            ComboIncreamentAngles.Focus()
+            Exit Sub
+        End If
         ' Z of the grid vector carries the bold line interval alongside the X and Y spacing. Val
         ' has already been checked to be non-zero above.
         GPT.Z = Val(BoldLineEvery.Text)
@@ -244,7 +250,7 @@ Public Class SnapGridSetting
         ActiveDoc1.SnapType = ComboBox4.SelectedIndex
         ' This is parsed with the current culture, the same culture the KeyPress handlers read the
         ' separator from.
-        ActiveDoc1.SnapAngle = Double.Parse(ComboIncreamentAngles.Text)
+        ActiveDoc1.SnapAngle = SnapAng
         If CheckBoxPolarTrackingOn.Checked = True Then
             ActiveDoc1.PolarTrackingOn = True
         Else
@@ -364,8 +370,10 @@ Public Class SnapGridSetting
 
     Private Sub ButtonNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNew.Click
         Dim A As Double
-        A = InputBox(GetStr_136, GetStr_137,
+        Dim AText As String
+        AText = InputBox(GetStr_136, GetStr_137,
                      Ellipse3p_28, -1, -1)
+        If Double.TryParse(AText, A) = False Then Exit Sub
         ' An angle already shown in the list is not added a second time.
         If ListBox1.Items.Contains(A) = False Then
             ActiveDoc1.polarProp.addPolarAngle(A)
