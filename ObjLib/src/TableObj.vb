@@ -63,13 +63,13 @@ Public Class TableObj
         Rowpos(0) = 0
         Rowpos1 = 0
         ' Rowpos(m) is the bottom edge of row m, below Origin.y. With Origin.y = 0 and rows of 20,
-        ' Rowpos(1) = -20 and Rowpos(2) = -40. Rowpos(RowCount) keeps the value 0.
-        For m = 1 To Me.RowCount - 1
+        ' Rowpos(1) = -20 and Rowpos(2) = -40. Rowpos(RowCount) is the bottom edge of the last row.
+        For m = 1 To Me.RowCount
             Rowpos1 = Rowpos1 + Me.RowWith(m)
             Rowpos(m) = Origin.y - Rowpos1
         Next
         ' All fills are drawn in their own pass, so every border line is emitted after every fill.
-        For m = 1 To Me.RowCount - 1
+        For m = 1 To Me.RowCount
             For n = 1 To Me.ColCount
                 ' Collection lookup by a missing key throws, so every row/column key in the loop
                 ' range must exist. Generate creates them.
@@ -93,7 +93,7 @@ Public Class TableObj
                 Gl.glEnd()
             Next
         Next
-        For m = 1 To Me.RowCount - 1
+        For m = 1 To Me.RowCount
             For n = 1 To Me.ColCount
                 Dim cell1 As CellStructure = Me.Cells(CStr(m) & CellKeySeparator() & CStr(n))
                 pos1.x = Colpos(n)
@@ -139,7 +139,7 @@ Public Class TableObj
         Next
         Colpos1 = 0
         Rowpos1 = 0
-        For m = 1 To Me.RowCount - 1
+        For m = 1 To Me.RowCount
             Rowpos1 = Rowpos1 + Me.RowWith(m)
             Colpos1 = 0
             For n = 1 To Me.ColCount
@@ -315,12 +315,12 @@ Public Class TableObj
         ReDim Rowpos(Me.RowCount)
         Rowpos(0) = 0
         Rowpos1 = 0
-        For m = 1 To Me.RowCount - 1
+        For m = 1 To Me.RowCount
             Rowpos1 = Rowpos1 + Me.RowWith(m)
             Rowpos(m) = Origin.y - Rowpos1
         Next
-        ' As in Draw, rows 1 to RowCount - 1 are visited.
-        For m = 1 To Me.RowCount - 1
+        ' As in Draw, rows 1 to RowCount are visited.
+        For m = 1 To Me.RowCount
             For n = 1 To Me.ColCount
                 Dim cell1 As CellStructure = Me.Cells(CStr(m) & CellKeySeparator() & CStr(n))
                 pos1.x = Colpos(n)
@@ -357,7 +357,7 @@ Public Class TableObj
         Next
         Colpos1 = 0
         Rowpos1 = 0
-        For m = 1 To Me.RowCount - 1
+        For m = 1 To Me.RowCount
             Rowpos1 = Rowpos1 + Me.RowWith(m)
             Colpos1 = 0
             For n = 1 To Me.ColCount
@@ -491,7 +491,7 @@ Public Class TableObj
             Colpos1 = Colpos1 + Me.Colwidth(n)
         Next
         ' General ends at the bottom-right corner: Origin.x plus the total column width, and
-        ' Origin.y minus the total row height. Unlike Draw, this loop covers all RowCount rows.
+        ' Origin.y minus the total row height. As in Draw, this loop covers all RowCount rows.
         General.x = Origin.x + Colpos1
 
 
@@ -502,8 +502,8 @@ Public Class TableObj
             Rowpos(m) = Origin.y - Rowpos1
         Next
         General.y = Origin.y - Rowpos1
-        Dim w As Double = Math.Abs(p3.x - General.x)
-        Dim h As Double = Math.Abs(p3.y - General.y)
+        Dim w As Double = Math.Abs(General.x - Origin.x)
+        Dim h As Double = Math.Abs(Origin.y - General.y)
         If w < 0.001 Then w = 0.01
         If h < 0.001 Then h = 0.01
         ' The box is anchored at Origin.x and the bottom edge of the table.
@@ -517,9 +517,24 @@ Public Class TableObj
     End Sub
     Public Overrides Sub Clone(ByRef Obj As Entity)
 
-        ' MemberwiseClone is shallow, so the clone shares the Cells collection and the size arrays
-        ' with this table. It also copies Handle.
-        Obj = CType(Me.MemberwiseClone(), TableObj)
+        ' MemberwiseClone is shallow, so the copy gets its own Cells collection with copies of the
+        ' cells, its own size arrays and an empty Handle below.
+        Dim T As TableObj = CType(Me.MemberwiseClone(), TableObj)
+        T.Cells = New Collection
+        Dim m, n As Integer
+        For m = 1 To Me.RowCount
+            For n = 1 To Me.ColCount
+                Dim Anahtar As String = CStr(m) & CellKeySeparator() & CStr(n)
+                If Me.Cells.Contains(Anahtar) Then
+                    Dim cell1 As CellStructure = Me.Cells(Anahtar)
+                    T.Cells.Add(New CellStructure With {.Text = cell1.Text, .Font = cell1.Font, .FontSize = cell1.FontSize, .FontColor = cell1.FontColor, .BackColor = cell1.BackColor, .BorderColor = cell1.BorderColor, .Border = cell1.Border}, Anahtar)
+                End If
+            Next
+        Next
+        If Me.Colwidth IsNot Nothing Then T.Colwidth = CType(Me.Colwidth.Clone(), Double())
+        If Me.RowWith IsNot Nothing Then T.RowWith = CType(Me.RowWith.Clone(), Double())
+        T.Handle = Nothing
+        Obj = T
     End Sub
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As ObjLib.PolylineVertex, ByVal newMousePt As ObjLib.Vector)
 
