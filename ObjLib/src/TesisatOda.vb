@@ -71,7 +71,7 @@ Public Class TesisatOda : Inherits PolyLineObj
         Dim _P2 As Vector
         Dim _P3 As Vector
 
-        For i = 1 To Me.Triangles.Count - 1
+        For i = 0 To Me.Triangles.Count - 1
             ' An owner of 0 means the outer Points array. Any other value indexes Contours.
             Dim t As Integer = TriangleS(i).P1_Obj
             If t = 0 Then
@@ -129,8 +129,9 @@ Public Class TesisatOda : Inherits PolyLineObj
         ' this room.
         Gl.glDisable(Gl.GL_POLYGON_STIPPLE)
 
-        ' Fitting points are drawn only when ColorDrawing is False, as 10-pixel white points.
-        If ColorDrawing = False Then
+        ' Fitting points are drawn only when ColorDrawing is False and the column count is not
+        ' 0, as 10-pixel white points.
+        If ColorDrawing = False AndAlso _Armatur_kolon_say <> 0 Then
 
 
             Dim minx As New Vector(Me.BOundingBox.X, Me.BOundingBox.Y, 0)
