@@ -112,11 +112,10 @@ Public Class TriangulateEarClipping
                 ' A nearly collinear corner is dropped without producing a triangle.
                 If System.Math.Abs(normal.Z) < 0.01 Then
                     indexesto_remove.Add(j.index)
-                End If
 
-                ' Only corners with a non-negative normal Z, within a small tolerance, count as
-                ' convex.
-                If normal.Z > -0.000001 Then
+                    ' Only corners with a non-negative normal Z, within a small tolerance, count as
+                    ' convex.
+                ElseIf normal.Z > -0.000001 Then
 
                     Dim npts(2) As Vector
                     npts(0) = iOzelNokta.pt
@@ -387,9 +386,8 @@ FinishTriangulation:
 
                 If System.Math.Abs(normal.Z) < 0.01 Then
                     indexesto_remove.Add(j.index)
-                End If
 
-                If normal.Z > -0.000001 Then
+                ElseIf normal.Z > -0.000001 Then
 
                     Dim npts(2) As Vector
                     npts(0) = iOzelNokta.pt
