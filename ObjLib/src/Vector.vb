@@ -125,7 +125,9 @@ Imports System.Math
     ''' </summary>
     Function toDouble(ByVal value As String, ByRef Out As Decimal) As Boolean
 
-        If Double.TryParse(value, Out) Then
+        Dim d As Double
+        If Double.TryParse(value, d) AndAlso Abs(d) < CDbl(Decimal.MaxValue) Then
+            Out = CDec(d)
             Return True
         Else
             Return False
@@ -192,8 +194,14 @@ Imports System.Math
         'baryY = barycentric Y
         Dim baryY As Double
 
+        X = TVec.dot_product(TVec, PVec) * Inv_Det
+        If X < 0.0 Or X > 1.0 Then Return False
+
         'Prepare to get the V coordinate
         PVec = TVec.crossProduct(TVec, Edge1)
+
+        baryY = RayDir.dot_product(RayDir, PVec) * Inv_Det
+        If baryY < 0.0 Or X + baryY > 1.0 Then Return False
 
         'Calculate the distance
         Dist = Edge2.dot_product(Edge2, PVec) * Inv_Det
