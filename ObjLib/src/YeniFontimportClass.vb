@@ -45,8 +45,8 @@ Public Class YeniFontimportClass
 
         Dim kmt As Integer = 0
         ' This is the progress denominator: the shown percentage is kmt × 100 / maxkmt, so kmt
-        ' 444 shows 50%.
-        Dim maxkmt As Integer = 888
+        ' at half of maxkmt shows 50%.
+        Dim maxkmt As Integer = chf.Length * 4
 
         Dim kareCollection As Collection
         kareCollection = New Collection
@@ -169,6 +169,8 @@ Public Class YeniFontimportClass
 
         FontCollections.Add(tfontconninfo, tfontconninfo.FontName)
         tfontconninfo = Nothing
+        _gr.Dispose()
+        kare1.Dispose()
     End Sub
     ''' <summary>
     ''' Turns the outline already placed in graphics_path into a triangulated glyph and adds it
