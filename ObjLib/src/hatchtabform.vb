@@ -34,10 +34,10 @@ Public Class HatchTabForm
         'ListView içindeki ImageListe resimlerini yükler.
         If Not ActiveDoc1 Is Nothing Then
             If ActiveDoc1.IsPattern = False Then
-                ' More than five pattern names is taken to mean the lists are already filled. Only
-                ' the current pattern is reselected, and the method returns without reloading,
-                ' even when no item matches.
-                If ToolHatchHatchPattern.Items.Count > 5 Then
+                ' More than five names, the first of them a pattern name, is taken to mean the lists
+                ' are already filled. Only the current pattern is reselected, and the method returns
+                ' without reloading, even when no item matches.
+                If ToolHatchHatchPattern.Items.Count > 5 AndAlso ActiveMainform1.Resimler.Images.ContainsKey(CStr(ToolHatchHatchPattern.Items(0))) Then
                     Dim i As Integer
                     For i = 0 To ToolHatchListView1.Items.Count - 1
                         If ToolHatchListView1.Items(i).Text = ActiveDoc1.PatternName Then
@@ -101,6 +101,9 @@ Public Class HatchTabForm
 
             Dim g As Graphics = Drawing.Graphics.FromImage(bmp)
             g.FillRectangle(gr, r)
+            g.Dispose()
+            gr.Dispose()
+            bmp.Dispose()
         End If
 
     End Sub
@@ -111,11 +114,12 @@ Public Class HatchTabForm
     End Sub
 
     Sub pickButton()
-        ' Double.Parse throws on empty or non-numeric angle or scale text. A scale of 0 becomes 1,
+        ' Empty or non-numeric angle or scale text leaves the stored value. A scale of 0 becomes 1,
         ' so "0" is sent as 1. All values are set before the message is sent.
         ActiveDoc1.PatternName = ToolHatchHatchPattern.Text
-        ActiveDoc1.HatchAngle = Double.Parse(ToolHatchHatchAngle.Text)
-        ActiveDoc1.HatchScale = Double.Parse(ToolHatchHatchScale.Text)
+        Dim deger As Double
+        If Double.TryParse(ToolHatchHatchAngle.Text, deger) Then ActiveDoc1.HatchAngle = deger
+        If Double.TryParse(ToolHatchHatchScale.Text, deger) Then ActiveDoc1.HatchScale = deger
         If ActiveDoc1.HatchScale = 0 Then
             ActiveDoc1.HatchScale = 1
         End If
@@ -254,6 +258,7 @@ Public Class HatchTabForm
             Sub(obj As Object, args As EventArgs)
                 ' Setting the combo text raises its SelectedIndexChanged, which updates
                 ' PatternName and calls hatchupdate while the popup holds the flag.
+                If popUp.SelectedItems.Count = 0 Then Return
                 real.Text = popUp.SelectedItems(0).Text
                 ActiveDoc1.PatternName = ToolHatchHatchPattern.Text
             End Sub
@@ -280,13 +285,13 @@ Public Class HatchTabForm
 
     Private Sub ToolHatchHatchScale_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolHatchHatchScale.TextChanged
         If _islemyap = False Then Exit Sub
-        ' Empty text is skipped because Double.Parse throws on it, for example while the box is
-        ' being cleared.
+        ' Empty text is skipped, for example while the box is being cleared.
         If ToolHatchHatchScale.Text <> "" Then
             If Not ActiveDoc1 Is Nothing Then
-                ' Commas become dots before parsing, so the parse depends on how the current
-                ' culture reads a dot.
-                ActiveDoc1.HatchScale = Double.Parse(Replace(ToolHatchHatchScale.Text, ",", "."))
+                ' Commas become dots before parsing with the invariant culture; text that does not
+                ' parse is skipped.
+                Dim deger As Double
+                If Double.TryParse(Replace(ToolHatchHatchScale.Text, ",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, deger) Then ActiveDoc1.HatchScale = deger
             End If
         End If
     End Sub
@@ -357,7 +362,7 @@ Public Class HatchTabForm
 
     Private Sub ToolHatchHatchScale_KeyDown(sender As Object, e As KeyEventArgs) Handles ToolHatchHatchScale.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ActiveDoc1.HatchAngle = Val(ToolHatchHatchAngle.Text)
+            ActiveDoc1.HatchScale = Val(Replace(ToolHatchHatchScale.Text, ",", "."))
             If _islemyap Then
                 hatchupdate()
                 e.SuppressKeyPress = True
