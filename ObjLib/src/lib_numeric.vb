@@ -396,7 +396,7 @@ Public Enum HucreType
     Salt_BaraYuksetme = 80909
     Salt_OlcuBaraYuks = 80910
     'genel kesici ve ayırıcılarda bulunabilecek tüm ekipmanlar sembolize edilmiştir 
-    Salt_AkimOlcu = 80901
+    Salt_AkimOlcu = 80934
     Salt_BaraBolmeKesicili = 80911
     Salt_BaraBolmeYukAyirici = 80912
     Salt_KesiciTekrarKapamali = 80913
