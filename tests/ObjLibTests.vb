@@ -11,4 +11,47 @@ Public Class ObjLibTests
         ln.BBoxupdate()
         Assert.Equal(New RectangleF(5, 3, 1, 4), ln.BOundingBox)
     End Sub
+
+    <Fact>
+    Public Sub HucreType_EveryCellTypeHasItsOwnCode()
+        Dim kodlar = [Enum].GetValues(GetType(HucreType)).Cast(Of Integer)()
+        Assert.Equal(kodlar.Count(), kodlar.Distinct().Count())
+    End Sub
+
+    <Fact>
+    Public Sub Images_CloneCopiesAddedContours()
+        Dim img As New Images With {.Points = {New Vector(0, 0), New Vector(4, 0), New Vector(4, 3), New Vector(0, 3)}}
+        img.addContour({New Vector(1, 1), New Vector(2, 1), New Vector(2, 2)})
+        Dim kopya As Entity = Nothing
+        img.Clone(kopya)
+        Dim c = CType(kopya, Images).Contours(1)
+        Assert.Equal(New Vector(2, 1), c.Points(1).Location)
+        Assert.Equal(3, c.TextCoordinate.Length)
+    End Sub
+
+    ''' <summary>A segment whose first two points coincide doesn't end the open-end check: a later loose segment is still removed.</summary>
+    <Fact>
+    Public Sub Hatch_OpenEndCheckGoesOnPastASegmentWithRepeatedFirstPoint()
+        Dim h As New Hatch
+        Dim parcalar = {({New Vector(0, 0), New Vector(0, 0), New Vector(5, 0)}), ({New Vector(5, 0), New Vector(0, 5)}), ({New Vector(0, 5), New Vector(0, 0)}), ({New Vector(10, 10), New Vector(20, 20)})}
+        For n = 1 To parcalar.Length
+            Dim seg As New SegmentlerStr With {.SecimID = n, .points = New Collection, .Obje = New Line(parcalar(n - 1)(0), parcalar(n - 1).Last(), 0, 0, Nothing, New AciColor(1), New CizgiTipi)}
+            For Each p In parcalar(n - 1) : seg.points.Add(p) : Next
+            h.Segments.Add(seg, n.ToString)
+        Next
+        h.HatchRegionBul(True)
+        Assert.False(h.Segments.Contains("4"))
+        Assert.Equal(1, h.Regions.Count)
+    End Sub
+
+    ''' <summary>A corner on a straight edge is dropped without a triangle: every triangle has an area.</summary>
+    <Fact>
+    Public Sub EarClipping_DropsAStraightCornerWithoutAFlatTriangle()
+        Dim pts = {New Vector(0, 0), New Vector(1, 0), New Vector(2, 0), New Vector(2, 2), New Vector(0, 2)}
+        Dim bolgeler As New Collection From {New reginfo With {.SegmentPtler = pts, .RegionArea = 4}}
+        For Each ucgenler In {TriangulateEarClipping.Triangulate(bolgeler), TriangulateEarClipping.Triangulate_with_region(bolgeler)}
+            Assert.NotEmpty(ucgenler)
+            Assert.All(ucgenler, Sub(t) Assert.NotEqual(0.0, New Vector().Cross(pts(t.P2) - pts(t.P1), pts(t.P3) - pts(t.P1))))
+        Next
+    End Sub
 End Class
