@@ -223,6 +223,49 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>The hatch tab's boxes: pick with the angle box emptied keeps the angle; "0,5" typed on a Turkish system is half; Enter in the scale box stores the scale.</summary>
+    <Fact>
+    Public Sub HatchTab_ReadsTheAngleAndScaleBoxes()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        DugmeyeBas(ana, "TaramaButton")
+        Dim hf = Class1.hatcform
+        Dim olcek = CType(Kontrol(hf, "ToolHatchHatchScale"), ToolStripComboBox)
+        doc.HatchAngle = 30
+        CType(Kontrol(hf, "ToolHatchHatchAngle"), ToolStripComboBox).Text = ""
+        olcek.Text = "2"
+        Tikla(hf, "ToolHatchButtonPick")
+        Assert.Equal(30.0, doc.HatchAngle)
+        HatchTabForm._islemyap = True
+        Try
+            KulturIle("tr-TR", Sub() olcek.Text = "0,5")
+            Assert.Equal(0.5, doc.HatchScale)
+        Finally
+            HatchTabForm._islemyap = False
+        End Try
+        olcek.Text = "3"
+        hf.GetType().GetMethod("ToolHatchHatchScale_KeyDown", Gizli).Invoke(hf, {olcek, New KeyEventArgs(Keys.Enter)})
+        Assert.Equal(3.0, doc.HatchScale)
+        Tikla(hf, "ToolStripButtonClose")
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>The image dialog's OK with a coordinate box that holds no number stores nothing, and the click raises no error.</summary>
+    <Fact>
+    Public Sub ImageDialog_OkWithANonNumericCoordinateStoresNothing()
+        Dim ana = Program.Baslat()
+        ana.Document.Images.addImage(New InstalledImageStructure With {.imageName = "a.png", .image = New Bitmap(4, 4)}, "a.png")
+        DugmeyeBas(ana, "ResimButton")
+        Dim imf = Class1.ImageForm
+        Dim eski = Class1.ImageOrigin
+        CType(Kontrol(imf, "TextBoxX"), TextBox).Text = "12"
+        CType(Kontrol(imf, "TextBoxY"), TextBox).Text = "abc"
+        Tikla(imf, "ButtonOK")
+        Assert.Equal(eski, Class1.ImageOrigin)
+        imf.Close()
+        ana.Dispose()
+    End Sub
+
     ''' <summary>The hatch table: each "*name" opens a pattern whose lines are "angle,x,y,dx,dy[,dashes]".</summary>
     <Fact>
     Public Sub HatchTable_ReadsPatternsWithTheirLineFamilies()
