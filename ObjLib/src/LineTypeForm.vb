@@ -87,7 +87,7 @@ Public Class LineTypeForm
                 For Each sAsString As String In arr1
                     If sAsString.Trim <> "" Then
                         Dim nSegment As New CizgiTipiSegType
-                        nSegment.length = Double.Parse(sAsString.Replace(".", ","))
+                        nSegment.length = Double.Parse(sAsString.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator))
                         nSegment.type = 1
                         EklenecekCollection.Add(nSegment)
                     End If
@@ -131,7 +131,7 @@ Public Class LineTypeForm
                 For Each sAsString As String In arr2
                     If sAsString.Trim <> "" Then
                         Dim nSegment As New CizgiTipiSegType
-                        nSegment.length = Double.Parse(sAsString.Replace(".", ","))
+                        nSegment.length = Double.Parse(sAsString.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator))
                         nSegment.type = 1
                         EklenecekCollection.Add(nSegment)
                     End If
