@@ -67,6 +67,49 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>Delete pressed in the rename box edits the name: no delete prompt opens, and the layer stays even where one is answered yes.</summary>
+    <Fact>
+    Public Sub LayerDialog_DeleteInTheRenameBoxKeepsTheLayer()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.Layers.Add("Kat1", New Layers("Kat1", New AciColor(1), False, False, True, doc.LineTypes(1), LineWeight.Default1))
+        DugmeyeBas(ana, "KatmanlarButton")
+        Dim lf = Class1.formag
+        Dim liste As ListView = Kontrol(lf, "Listview1")
+        liste.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Kat1").Selected = True
+        Dim soruldu As Boolean = False
+        Dim evet As New Timer With {.Interval = 100}
+        AddHandler evet.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
+                                      soruldu = True
+                                      f.DialogResult = DialogResult.Yes
+                                  Next
+                              End Sub
+        evet.Start()
+        GetType(Control).GetMethod("OnKeyDown", Gizli).Invoke(Kontrol(lf, "TextOverlay"), {New KeyEventArgs(Keys.Delete)})
+        evet.Dispose()
+        Assert.False(soruldu)
+        Assert.True(doc.Layers.ContainsKey("Kat1"))
+        lf.Close()
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>Text that is not a row number, dropped on the layer order list, moves no layer and raises no error.</summary>
+    <Fact>
+    Public Sub LayerOrder_DroppedTextMovesNoLayer()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.Layers.Add("Kat1", New Layers("Kat1", New AciColor(1), False, False, True, doc.LineTypes(1), LineWeight.Default1))
+        Dim lo As New LayerOrder
+        lo.Show()
+        Dim liste As ListBox = Kontrol(lo, "ListBox1")
+        Dim veri As New DataObject(DataFormats.Text, "Kat1")
+        GetType(Control).GetMethod("OnDragDrop", Gizli).Invoke(liste, {New DragEventArgs(veri, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)})
+        Assert.Equal({"0", "Kat1"}, liste.Items.Cast(Of String)().ToArray())
+        lo.Dispose()
+        ana.Dispose()
+    End Sub
+
     <Fact>
     Public Sub LineTypeDialog_AddsTheTypesLoadedFromTheTable()
         Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
@@ -122,6 +165,78 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The line type dialog: a used type deleted, then a dashed type's description edited and the type
+    ''' renamed in place; OK keeps its dashes and its place and raises no error.
+    ''' </summary>
+    <Fact>
+    Public Sub LineTypeDialog_EditsRenamesAndDeletesTypes()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = TurkceKultur
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        For Each ad In {"A", "B", "SILINECEK", "KESIK", "SON"}
+            doc.LineTypes.Add(New CizgiTipi With {.name = ad, .segments = New Collection}, ad)
+        Next
+        doc.LineTypes("KESIK").segments.Add(New CizgiTipiSegType With {.type = 1, .length = 5})
+        doc.LineTypes("KESIK").segments.Add(New CizgiTipiSegType With {.type = 1, .length = -2.5})
+        Cizgi(doc, 0, 0, 10, 0).MyLineType = doc.LineTypes("SILINECEK")
+        Dim hata As Exception = Nothing
+        DugmeyeBas(ana, "CizgiTipleriButton", Sub(lt)
+                                                   Dim liste As ListBox = Kontrol(lt, "ListBox1")
+                                                   liste.SelectedItem = "SILINECEK"
+                                                   Tikla(lt, "ButtonDelete")
+                                                   liste.SelectedItem = "KESIK"
+                                                   CType(Kontrol(lt, "TextBox2"), TextBox).Text = "Kesik"
+                                                   Dim ad As TextBox = Kontrol(lt, "TextBox1")
+                                                   GetType(Control).GetMethod("OnKeyDown", Gizli).Invoke(ad, {New KeyEventArgs(Keys.U)})
+                                                   ad.Text = "UZUN"
+                                                   Tikla(lt, "ButtonNew")
+                                                   Try
+                                                       Tikla(lt, "ButtonOK")
+                                                   Catch ex As Exception
+                                                       hata = ex
+                                                   End Try
+                                               End Sub)
+        Assert.Null(hata)
+        Assert.Equal({"CONTINUOUS", "A", "B", "UZUN", "SON"}, doc.LineTypes.Keys.ToArray())
+        Assert.Equal({5.0, -2.5}, doc.LineTypes("UZUN").segments.Cast(Of CizgiTipiSegType)().Select(Function(s) s.length).ToArray())
+        Threading.Thread.CurrentThread.CurrentCulture = kultur
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>A pattern's lengths read alike under a culture with a decimal point, also beside a shape, and a pattern that ends with its shape keeps its dashes.</summary>
+    <Fact>
+    Public Sub LineTypePattern_ReadsDecimalPointsAndAClosingShape()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Dim ana = Program.Baslat()
+        Dim segler As New Collection
+        LineTypeForm.CizgiTipiStringSegmentEkle("12.7,-6.35", 1, segler)
+        Assert.Equal({12.7, -6.35}, segler.Cast(Of CizgiTipiSegType)().Select(Function(s) s.length).ToArray())
+        segler = New Collection
+        LineTypeForm.CizgiTipiStringSegmentEkle("5,-2.5,[""X"",Standard]", 1, segler)
+        Assert.Equal({5.0, -2.5, 0.0}, segler.Cast(Of CizgiTipiSegType)().Select(Function(s) s.length).ToArray())
+        Threading.Thread.CurrentThread.CurrentCulture = kultur
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>A .lin file that another program holds open for reading is read all the same.</summary>
+    <Fact>
+    Public Sub LineTypeFile_ReadsAFileOpenElsewhere()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = TurkceKultur
+        Dim ana = Program.Baslat()
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_acik.lin")
+        IO.File.WriteAllText(dosya, "*KESIK,Kesik __ __" & vbCrLf & "A,5,-2.5" & vbCrLf)
+        Dim baskasi As New IO.FileStream(dosya, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+        Dim tipler = New LineTypeFromFile().OpenLineTypes(dosya)
+        baskasi.Dispose()
+        Assert.Equal({"KESIK"}, tipler.Cast(Of CizgiTipi)().Select(Function(t) t.name).ToArray())
+        Threading.Thread.CurrentThread.CurrentCulture = kultur
+        ana.Dispose()
+    End Sub
+
     <Fact>
     Public Sub LineWeightDialog_SetsTheCurrentAndDefaultWeight()
         Dim ana = Program.Baslat()
@@ -163,6 +278,22 @@ Public Class DialogsJoinTests
         Tikla(ps, "Button1")
         Assert.Equal(3, doc.NoktaTipi)
         Assert.Equal(2.5, doc.NoktaBoyut)
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>The point style dialog's OK with its size box emptied changes neither the style nor the size, and raises no error.</summary>
+    <Fact>
+    Public Sub PointStyleDialog_EmptySizeBoxChangesNothing()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim once = {CDbl(doc.NoktaTipi), doc.PtCurSize}
+        DugmeyeBas(ana, "NoktaStiliButton")
+        Dim ps = Class1.PointStylesForm
+        ps.GetType().GetField("SelectedPointIdx", Gizli).SetValue(ps, 4)
+        CType(Kontrol(ps, "TextBoxPointSize"), TextBox).Text = ""
+        Tikla(ps, "Button1")
+        Assert.Equal(once, {CDbl(doc.NoktaTipi), doc.PtCurSize})
+        ps.Close()
         ana.Dispose()
     End Sub
 
@@ -399,6 +530,36 @@ Public Class DialogsJoinTests
                                                  fo.Dispose()
                                              End Sub)
         Assert.Equal(72, CType(Class1.GlobalSettingsCollection(1), GlobalSettingsStructure).Window_DisplayResArcSegment)
+        ana.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The snap and grid dialog with its increment angle emptied: OK writes no grid spacing, and an
+    ''' additional angle prompt left empty adds none; neither raises an error.
+    ''' </summary>
+    <Fact>
+    Public Sub SnapGridDialog_EmptyAnglesChangeNothing()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim izgara = doc.GridGap.Y
+        DugmeyeBas(ana, "KenetIzgaraButton")
+        Dim sg = Class1.SnapGridSettingForm
+        CType(Kontrol(sg, "TextBox5"), TextBox).Text = "20"
+        CType(Kontrol(sg, "ComboIncreamentAngles"), ComboBox).Text = ""
+        Dim kutu As New Timer With {.Interval = 100}
+        AddHandler kutu.Tick, Sub()
+                                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
+                                      f.Close()
+                                  Next
+                              End Sub
+        kutu.Start()
+        Tikla(sg, "ButtonOK")
+        Dim acilar = doc.polarProp.PolarAngleInc
+        sg.GetType().GetMethod("ButtonNew_Click", Gizli).Invoke(sg, {Nothing, EventArgs.Empty})
+        kutu.Dispose()
+        Assert.Equal(izgara, doc.GridGap.Y)
+        Assert.Equal(acilar, doc.polarProp.PolarAngleInc)
+        sg.Close()
         ana.Dispose()
     End Sub
 
