@@ -54,4 +54,25 @@ Public Class ObjLibTests
             Assert.All(ucgenler, Sub(t) Assert.NotEqual(0.0, New Vector().Cross(pts(t.P2) - pts(t.P1), pts(t.P3) - pts(t.P1))))
         Next
     End Sub
+
+    ''' <summary>A filled outline run counter-clockwise keeps its point order when triangulated; only a clockwise one is turned round.</summary>
+    <Fact>
+    Public Sub PolyLine_FilledCounterClockwiseOutlineKeepsItsPointOrder()
+        Dim pl As New PolyLineObj With {._Filled = True}
+        pl.Points = {New PolylineVertex With {.Location = New Vector(10, 100)}, New PolylineVertex With {.Location = New Vector(20, 100)},
+                     New PolylineVertex With {.Location = New Vector(20, 110)}, New PolylineVertex With {.Location = New Vector(0, 110)}}
+        pl.TriangulateAyarla()
+        Assert.Equal(New Vector(10, 100), pl.Points(0).Location)
+        Assert.Equal(New Vector(0, 110), pl.Points(3).Location)
+    End Sub
+
+    ''' <summary>An open polyline whose last point carries a bulge still ends at that point: (0,0)-(10,0)-(10,10) is 20 long.</summary>
+    <Fact>
+    Public Sub PolyLine_OpenWithABulgeOnItsLastPointKeepsItsLastSegment()
+        Dim pl As New PolyLineObj()
+        pl.Points = {New PolylineVertex With {.Location = New Vector(0, 0)}, New PolylineVertex With {.Location = New Vector(10, 0)},
+                     New PolylineVertex With {.Location = New Vector(10, 10), .Bulge = 0.5}}
+        pl.regenVertex()
+        Assert.Equal(20.0, pl.Lenght, 9)
+    End Sub
 End Class
