@@ -329,6 +329,7 @@ Public Class PrintPreview
                 End If
                 ent.Print(Gr, pen1, Panpt, scale1)
                 Gr.ResetTransform()
+                pen1.Dispose()
             Next
         Next
         e.HasMorePages = False
