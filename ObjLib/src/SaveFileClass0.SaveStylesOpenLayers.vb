@@ -97,7 +97,7 @@ Partial Public Class SaveFileClass0
                 .IsLocked = lay.IsLocked
                 .IsVisible = lay.IsVisible
                 If a.Contains(lay.LineType) Then
-                    .LineType = a.Item(lay.LineType)
+                    .LineType = a.Item(CStr(lay.LineType))
                 Else
                     ' A line type that is not found falls back to the first entry of a, so the
                     ' layer still loads.
