@@ -52,9 +52,9 @@ Partial Public Class SaveFileClass0
             FileGet(Fileno, VerLayers1)
             Dim Tlayer As New Layers
             With Tlayer
-                .Name = System.Text.Encoding.UTF8.GetString(VerLayers1.Name).Trim()
+                .Name = System.Text.Encoding.UTF8.GetString(VerLayers1.Name).TrimEnd(ChrW(0)).Trim()
                 Tlayer.Name = Tlayer.Name.Replace("Ñ", "Ð")
-                .Description = System.Text.Encoding.UTF8.GetString(VerLayers1.Description).Trim()
+                .Description = System.Text.Encoding.UTF8.GetString(VerLayers1.Description).TrimEnd(ChrW(0)).Trim()
                 ' T False means the layer uses an indexed colour; T True means R, G and B hold a
                 ' true colour.
                 If VerLayers1.color.T = False Then
