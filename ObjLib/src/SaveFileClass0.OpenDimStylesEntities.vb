@@ -46,7 +46,7 @@ Partial Public Class SaveFileClass0
 
             FileGet(FileNo, fIle)
             Dim style As New DimensionStyle
-            style.name = Encoding.UTF8.GetString(fIle.name).Trim
+            style.name = Encoding.UTF8.GetString(fIle.name).TrimEnd(ChrW(0)).Trim
             style.id = fIle.id
 
             If fIle.DimLineColor.T Then
