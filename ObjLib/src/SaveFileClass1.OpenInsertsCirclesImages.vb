@@ -121,6 +121,7 @@ Partial Public Class SaveFileClass1
     ''' record.
     ''' </summary>
     Sub open_entities_insert2(ByVal Fileno As Integer)
+        Dim kayitOkundu As Boolean = False
         Try
             Dim NewColor = New AciColor(256)
             Dim GlID = Class1.GetGlID
@@ -133,6 +134,7 @@ Partial Public Class SaveFileClass1
             FileGet(Fileno, lon)
             ReDim InsertIn.BlockName(CountInFile(Fileno, lon))
             FileGet(Fileno, InsertIn)
+            kayitOkundu = True
             If InsertIn.Color.T = True Then
                 NewColor = New AciColor(InsertIn.Color.R, InsertIn.Color.G, InsertIn.Color.B)
             Else
@@ -170,6 +172,7 @@ Partial Public Class SaveFileClass1
             InsertIn = Nothing
         Catch ex As Exception
             MsgBox(Language.Items.cError & ex.Message)
+            If Not kayitOkundu Then Throw
         End Try
     End Sub
 
@@ -177,6 +180,7 @@ Partial Public Class SaveFileClass1
     ''' Newest insert layout: adds the group number and has no attribute list.
     ''' </summary>
     Sub open_entities_insert_yeni(ByVal Fileno As Integer)
+        Dim kayitOkundu As Boolean = False
         Try
             Dim NewColor = New AciColor(256)
             Dim GlID = Class1.GetGlID
@@ -189,6 +193,7 @@ Partial Public Class SaveFileClass1
             FileGet(Fileno, lon)
             ReDim InsertIn.BlockName(CountInFile(Fileno, lon))
             FileGet(Fileno, InsertIn)
+            kayitOkundu = True
             If InsertIn.Color.T = True Then
                 NewColor = New AciColor(InsertIn.Color.R, InsertIn.Color.G, InsertIn.Color.B)
             Else
@@ -225,6 +230,7 @@ Partial Public Class SaveFileClass1
             InsertIn = Nothing
         Catch ex As Exception
             MsgBox(Language.Items.cError & ex.Message)
+            If Not kayitOkundu Then Throw
         End Try
     End Sub
 
