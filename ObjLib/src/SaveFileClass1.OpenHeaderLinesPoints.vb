@@ -364,7 +364,9 @@ Partial Public Class SaveFileClass1
         newline.regen()
         newline.BBoxupdate()
         If Owner = 0 Then 'Block
-            CType(Blockstable.Item((-linevar.owner).ToString()), Block).Objects.Add(newline.Handle)
+            If Blockstable.Contains((-linevar.owner).ToString()) Then
+                CType(Blockstable.Item((-linevar.owner).ToString()), Block).Objects.Add(newline.Handle)
+            End If
         End If
         newline = Nothing
 
@@ -452,7 +454,9 @@ Partial Public Class SaveFileClass1
         newline.regen()
         newline.BBoxupdate()
         If Owner = 0 Then 'Block
-            CType(Blockstable.Item((-linevar.owner).ToString()), Block).Objects.Add(newline.Handle)
+            If Blockstable.Contains((-linevar.owner).ToString()) Then
+                CType(Blockstable.Item((-linevar.owner).ToString()), Block).Objects.Add(newline.Handle)
+            End If
         End If
         newline = Nothing
 
