@@ -204,7 +204,7 @@ Public Module ReadBlockList
     ''' </summary>
     Public Sub readHeader()
         Dim yeniVars As New MyHeaderVariables
-        Do While (s_value <> ama.amq.IZ())
+        Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.IZ())
             Select Case s_value
                 Case ama.amq.iC()
                     Call readRecord()
@@ -338,12 +338,12 @@ Public Module ReadBlockList
     ''' </summary>
     Public Sub readTables()
         'Tables consist of zero or more tables and is terminated by a zero-length table.
-        Do While (s_value <> ama.amq.IZ())
+        Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.IZ())
             ' readin section name which needs to be Tables
             If s_value = ama.amq.iu() Then
                 ' Reads one table until the JA marker. Every branch must consume at least one
                 ' record, or the loop would not advance.
-                Do While (s_value <> ama.amq.JA())
+                Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.JA())
                     Select Case s_value
                         Case ama.amq.iV()
                             Call readRecord()
@@ -372,19 +372,19 @@ Public Module ReadBlockList
                         ' Records up to the iz marker are skipped, so ReadLineType starts on that
                         ' marker; the layer and text style branches below do the same.
                         Case ama.amq.iW()
-                            Do While (s_value <> ama.amq.iz())
+                            Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.iz())
                                 Call readRecord()
                             Loop
                             Call ReadLineType()
                         Case ama.amq.iw()
-                            Do While (s_value <> ama.amq.iz())
+                            Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.iz())
                                 Call readRecord()
                             Loop
                             Call ReadLayers()
                         Case ama.amq.iX()
                             Call readRecord()
                         Case ama.amq.ix()
-                            Do While (s_value <> ama.amq.iz())
+                            Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.iz())
                                 Call readRecord()
                             Loop
                             Call readTextsStyleHndls()
@@ -971,7 +971,7 @@ Public Module ReadBlockList
 
         ' Every entity up to the Jr marker is read with BlockAktif True, so its object is added to
         ' Blok1.Objects by handle.
-        Do While (s_value <> ama.amq.Jr())
+        Do While (s_value IsNot Nothing AndAlso s_value <> ama.amq.Jr())
             ReadEntity(True)
         Loop
 
@@ -2185,7 +2185,7 @@ Public Module ReadBlockList
         Loop
         Dim Vertices As New List(Of PolylineVertex)
         ' Only records equal to JT start a vertex, and the loop ends at the Jt marker.
-        Do While s_value <> ama.amq.Jt()
+        Do While s_value IsNot Nothing AndAlso s_value <> ama.amq.Jt()
             If s_value = ama.amq.JT() Then
                 Call readRecord()
                 Dim vert As New PolylineVertex
@@ -3672,7 +3672,7 @@ Public Module ReadBlockList
             ' marker, and the closing entity is then read past.
             If s_value = ama.amq.Jz() Then
                 attributs = New ArrayList
-                Do Until s_value = ama.amq.Jt()
+                Do Until s_value Is Nothing OrElse s_value = ama.amq.Jt()
                     Dim lastattr As AttributeStructureShort = ReadAttribute()
                     attributs.Add(lastattr)
                 Loop
@@ -3827,7 +3827,7 @@ Public Module ReadBlockList
             tmpDimStyle.AngularPrecision = defaultDimStyle.AngularPrecision
             tmpDimStyle.DimScaleOverall = defaultDimStyle.DimScaleOverall
             ' Skips records up to the iz marker.
-            Do While (Not (s_value = ama.amq.iz()))
+            Do While (s_value IsNot Nothing AndAlso Not (s_value = ama.amq.iz()))
                 Call readRecord()
             Loop
 
