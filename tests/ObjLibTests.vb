@@ -75,4 +75,20 @@ Public Class ObjLibTests
         pl.regenVertex()
         Assert.Equal(20.0, pl.Lenght, 9)
     End Sub
+
+    ''' <summary>
+    ''' Block files cut off inside the header and inside the tables section (the markers are the
+    ''' hidden-string keys this build reads): the block list comes back empty instead of the reader
+    ''' looping at the end of the stream.
+    ''' </summary>
+    <Fact>
+    Public Sub ReadBlockList_FileCutOffInASection_EndsWithNoBlocks()
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_kesik.dxf")
+        For Each bolum In {({"2", ama.amq.iA, "9", "$ACADVER", "1", "AC1015"}), ({"2", ama.amq.iB, "0", ama.amq.iU, "2", "LAYER"})}
+            IO.File.WriteAllLines(dosya, {"0", ama.amq.IZ, "0", ama.amq.IZ}.Concat(bolum))
+            Dim okuma = Threading.Tasks.Task.Run(Function() ReadBlockList.opendxfBlocks(dosya))
+            Assert.True(okuma.Wait(10000), bolum(1) & ": opendxfBlocks did not return")
+            Assert.Equal(0, okuma.Result.Count)
+        Next
+    End Sub
 End Class
