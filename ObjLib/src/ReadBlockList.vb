@@ -2603,8 +2603,8 @@ Public Module ReadBlockList
                     tamdegerindeficeri = myTmpIntegerDimtype
                     myTmpIntegerDimtypedegerleri = myTmpIntegerDimtype
                     ' Bits 32, 64 and 128 are removed to leave the type number. For example, 166 =
-                    ' 128 + 32 + 6 gives 6, and 161 gives 1. diketlik is set only when bit 32 is
-                    ' present, bit 64 is set without bit 128, or the whole value is below 32.
+                    ' 128 + 32 + 6 gives 6, and 161 gives 1. diketlik is set whether or not bit 32
+                    ' is present.
                     If myTmpIntegerDimtypedegerleri >= 128 Then
                         myTmpIntegerDimtype -= 128
                         If myTmpIntegerDimtype >= 64 Then
@@ -2616,6 +2616,8 @@ Public Module ReadBlockList
                         End If
                         If myTmpIntegerDimtype >= 32 Then
                             myTmpIntegerDimtype -= 32
+                            diketlik = CType(myTmpIntegerDimtype, DimensionType)
+                        Else
                             diketlik = CType(myTmpIntegerDimtype, DimensionType)
                         End If
 
