@@ -496,8 +496,8 @@ Partial Public Class DxfMain
                     If LineSpacingFactor <= 0 Then LineSpacingFactor = 10
                     readRecord()
                 Case 50
-                    ' Group 50 is in degrees and is converted to radians here.
-                    Rotation.Z = ParseDouble(_recordValue) * System.Math.PI / 180
+                    ' Group 50 is in degrees, the unit Mtext keeps in Angle.Z.
+                    Rotation.Z = ParseDouble(_recordValue)
                     readRecord()
                 Case 71
                     ' Val returns 0 for non-numeric input, so a bad record maps to enum value 0.
