@@ -180,11 +180,11 @@ Public Class Leader : Inherits Entity
                 ' scales it again.
                 TextObj.textStr = ActiveDoc1.aJl & Math.Round(Xcoord, 8)
 
-                ' regen and both BBoxupdate calls must follow every textStr change. Without them,
-                ' BOundingBox.Width still holds the previous string's width.
+                ' regen and both BBoxupdate calls must follow every textStr change, BBoxupdate2
+                ' first. Otherwise BOundingBox.Width still holds the previous string's width.
                 TextObj.regen()
-                TextObj.BBoxupdate()
                 TextObj.BBoxupdate2()
+                TextObj.BBoxupdate()
 
                 TextObj.Rotation = Rotation
 
