@@ -468,23 +468,19 @@ Public Class MultiLineForm
             Case 1
                 Text2 = SLnLineByBlock
             Case 2
-                Text2 = "Continuous"
+                Text2 = "Red"
             Case 3
-                Text2 = "Dashed"
+                Text2 = "Yellow"
             Case 4
-                Text2 = "Dotted"
+                Text2 = "Green"
             Case 5
-                Text2 = "Center"
+                Text2 = "Cyan"
             Case 6
-                Text2 = "Divide"
+                Text2 = "Blue"
             Case 7
-                Text2 = "Border"
+                Text2 = "Magenta"
             Case 8
-                Text2 = "Phantom"
-            Case 9
-                Text2 = "Hidden"
-            Case 10
-                Text2 = "DashDot"
+                Text2 = "White"
             Case Else
                 Text2 = CStr(e.Index - 1)
         End Select
