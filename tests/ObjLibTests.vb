@@ -91,4 +91,30 @@ Public Class ObjLibTests
             Assert.Equal(0, okuma.Result.Count)
         Next
     End Sub
+
+    ''' <summary>A 3-column, 4-row table of default cells (columns 100, rows 20) with its top left corner at (10, 50).</summary>
+    Private Shared Function Tablo() As TableObj
+        Dim t As New TableObj With {.ColCount = 3, .RowCount = 4, .Origin = New Vector(10, 50)}
+        t.Generate()
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub Table_BoundingBoxSpansItsColumnsAndRows()
+        Dim t = Tablo()
+        t.BBoxupdate()
+        Assert.Equal(New RectangleF(10, -30, 300, 80), t.BOundingBox)
+    End Sub
+
+    <Fact>
+    Public Sub Table_CloneGetsItsOwnCellsAndSizes()
+        Dim t = Tablo()
+        Dim kopya As Entity = Nothing
+        t.Clone(kopya)
+        Dim k = CType(kopya, TableObj)
+        CType(k.Cells(1), CellStructure).Text = "kopya"
+        k.Colwidth(1) = 40
+        Assert.NotEqual("kopya", CType(t.Cells(1), CellStructure).Text)
+        Assert.Equal(100.0, t.Colwidth(1))
+    End Sub
 End Class
