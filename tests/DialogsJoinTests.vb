@@ -294,6 +294,43 @@ Public Class DialogsJoinTests
         Tikla(ps, "Button1")
         Assert.Equal(once, {CDbl(doc.NoktaTipi), doc.PtCurSize})
         ps.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The multiline dialog opens on the document's current style (not on MyMLStyle, whose caps it would
+    ''' write onto it) and sets an element's line type, keeping the other styles.
+    ''' </summary>
+    <Fact>
+    Public Sub MultilineDialog_EditsTheCurrentStyleAndKeepsTheOthers()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.CizgiTipleri.Add(New CizgiTipi With {.name = "DASHED", .LineTypeScale = 1, .id = 2}, "DASHED")
+        Dim varsayilan = doc.MultiLineStyles(DrawingDocument.VarsayilanCokluCizgi)
+        varsayilan.Caps_Line_Start = True
+        doc.MultiLineStyles(DrawingDocument.VarsayilanCokluCizgi) = varsayilan
+        Dim ml As New MultilineStructure With {.Name = "ml1", .Scale = 1, .id = 2}
+        ml.Elements = {New MultiLineElement With {.offset = 1, .Color = New AciColor(256), .LineType = doc.LineTypes(1)},
+                       New MultiLineElement With {.offset = -1, .Color = New AciColor(256), .LineType = doc.LineTypes(1)}}
+        doc.MultiLineStyles.Add(ml, ml.Name)
+        doc.MLStyle = ml.Name
+        Dim hata As Exception = Nothing
+        Dim yakala As Threading.ThreadExceptionEventHandler = Sub(s, e) hata = e.Exception
+        AddHandler Application.ThreadException, yakala
+        DugmeyeBas(ana, "CokluCizgiStiliButton", Sub(d)
+                                                      Try
+                                                          Dim liste As ListView = Kontrol(d, "ListView1")
+                                                          liste.Items(1).Selected = True
+                                                          CType(Kontrol(d, "ComboBox3"), ComboBox).SelectedItem = "DASHED"
+                                                          Tikla(d, "ButtonOK")
+                                                      Catch ex As Exception
+                                                          hata = ex
+                                                      End Try
+                                                  End Sub)
+        RemoveHandler Application.ThreadException, yakala
+        Assert.Null(hata)
+        Assert.Equal({DrawingDocument.VarsayilanCokluCizgi, "ml1"}, doc.MultiLineStyles.Keys.ToArray())
+        Assert.False(doc.MultiLineStyles("ml1").Caps_Line_Start)
+        Assert.Equal("DASHED", doc.MultiLineStyles("ml1").Elements(1).LineType.name)
         ana.Dispose()
     End Sub
 
