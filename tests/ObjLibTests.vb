@@ -117,4 +117,17 @@ Public Class ObjLibTests
         Assert.NotEqual("kopya", CType(t.Cells(1), CellStructure).Text)
         Assert.Equal(100.0, t.Colwidth(1))
     End Sub
+
+    ''' <summary>A room whose fitting column count is set to 0 draws without its fitting points.</summary>
+    <Fact>
+    Public Sub Room_WithNoFittingColumnsDraws()
+        Dim ana = TalnoDex.Program.Baslat()
+        Dim oda As New TesisatOda With {._Closed = True, ._Filled = True, ._Layer = ana.Document.Layers("0"), ._armatur_sayisi = 2, ._Armatur_kolon_say = 0}
+        oda.Points = {New Vector(0, 0), New Vector(10, 0), New Vector(10, 8), New Vector(0, 8)}.Select(Function(v) New PolylineVertex With {.Location = v}).ToArray()
+        oda.TriangulateAyarla()
+        oda.regenVertex()
+        oda.BBoxupdate()
+        oda.Draw()
+        ana.Dispose()
+    End Sub
 End Class
