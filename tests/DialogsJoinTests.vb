@@ -375,6 +375,23 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>A click on a symbol of the symbol palette with its scale box emptied inserts nothing, and raises no error.</summary>
+    <Fact>
+    Public Sub SymbolPalette_EmptyScaleBoxInsertsNothing()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.Blocks.Add(New Block With {.Name = "BOS", .Scale = New Vector(1, 1, 1)}, "BOS")
+        DugmeyeBas(ana, "SembollerButton")
+        Dim sf = Class1.SembollerForm
+        Dim liste As ListView = Kontrol(sf, "ListView1")
+        liste.Items.Add("BOS")
+        CType(Kontrol(sf, "SembolScaleText"), TextBox).Text = ""
+        Dim yer = liste.Items(0).Bounds.Location + New Size(2, 2)
+        liste.GetType().GetMethod("OnMouseDown", Gizli).Invoke(liste, {New MouseEventArgs(MouseButtons.Left, 1, yer.X, yer.Y, 0)})
+        Assert.Empty(Nesneler(doc).OfType(Of BlockInsert)())
+        ana.Dispose()
+    End Sub
+
     <Fact>
     Public Sub HatchTab_SetsTheDocumentsHatchAndCloses()
         Dim ana = Program.Baslat()
