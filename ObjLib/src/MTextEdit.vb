@@ -100,7 +100,6 @@ Public Class MTextEdit
         ' Throws if FontCollections is empty, since there is then no row 0 to select.
         ToolStripComboFont.SelectedIndex = 0
 
-        islemyapma = False
 
 
         ' Owner drawing lets combocolordrawitem paint every row. Without it the empty strings
@@ -124,9 +123,10 @@ Public Class MTextEdit
 
         Next
 
-        ' islemyapma is already False here, so this selection reaches
-        ' ComboColor_SelectedIndexChanged and sends by layer when a drawing is open.
+        ' islemyapma is still True here, so this selection does not reach
+        ' ComboColor_SelectedIndexChanged and sends no colour to the drawing.
         Me.ComboColor.ComboBox.SelectedIndex = 0
+        islemyapma = False
 
         Me.Invalidate()
 
