@@ -770,6 +770,27 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The multiline text toolbar, opened over a selected text, leaves the text's style and colour as they
+    ''' are; its last colour row applies colour 255.
+    ''' </summary>
+    <Fact>
+    Public Sub MTextToolbar_KeepsTheTextsStyleAndColourOnLoadAndAppliesColour255()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim standart = doc.TextStyles(DrawingDocument.StandardName)
+        Dim diger As New TextStylesInfo With {.Name = "Diger", .FontName = "Diger", .SetCadFont = standart.SetCadFont, .widthFactor = 1, .id = 2}
+        doc.TextStyles.Add(diger.Name, diger)
+        Dim mt As New Mtext(New Vector(0, 0), Class1.GetGlID(), doc.Layers("0"), New AciColor(1), doc.LineTypes(1), LineWeight.Default1, diger, 1, "abc", New Vector(0, 0, 0), 10, 1, 1)
+        doc.SelectedObjects.Add(mt)
+        Tikla(ana, "CokSatirliYaziButton")
+        Assert.Same(diger, mt.TextStyle)
+        Assert.Equal(1, CInt(mt._Color.Index))
+        CType(Kontrol(Class1.MTextForm, "ComboColor"), ToolStripComboBox).SelectedIndex = 256
+        Assert.Equal(255, CInt(mt._Color.Index))
+        ana.Dispose()
+    End Sub
+
     ''' <summary>The colour row's drop-down (UITypeEditor_Layer_color over LayerColor) turns the selected circle red; its copy keeps its colour.</summary>
     <Fact>
     Public Sub ColourEditor_TurnsTheSelectedCircleRedNotItsCopy()
