@@ -130,4 +130,18 @@ Public Class ObjLibTests
         oda.Draw()
         ana.Dispose()
     End Sub
+
+    ''' <summary>Releasing a leader's grip moves the point it stands for; the leader's lines follow.</summary>
+    <Fact>
+    Public Sub Leader_GripEndMovesItsPoint()
+        Dim ana = TalnoDex.Program.Baslat()
+        Dim doc = ana.Document
+        Dim ld As New Leader With {.MyDimStyle = doc.DimensionStyles(TalnoDex.DrawingDocument.StandardName), ._Layer = doc.Layers("0"), .MyLineType = doc.LineTypes(1), .DimText = "A", .nCount = 2}
+        ld.points = {New Vector(0, 0), New Vector(10, 10), New Vector(20, 10)}.Select(Function(v) New PolylineVertex With {.Location = v}).ToArray()
+        ld.DimDataUpdate()
+        ld.MoveGripEnd(2, New Vector(10, 10), New Vector(12, 15))
+        Assert.Equal(New Vector(12, 15), ld.points(1).Location)
+        Assert.Equal(New Vector(12, 15), ld.vertexler(1))
+        ana.Dispose()
+    End Sub
 End Class
