@@ -67,6 +67,7 @@ Partial Public Class SaveFileClass1
         ActiveDoc1 = Doc1
         saveOnlySelected = _saveSelected
         Dim outFile As Integer = FreeFile()
+        System.IO.File.Delete(FileName)
         FileSystem.FileOpen(outFile, FileName, OpenMode.Binary)
         ' The sections go in the order OpenFile reads them (SaveFileClass0.SaveFile's sequence). The
         ' first failure shows its message and stops, leaving only the sections written so far.
