@@ -187,10 +187,14 @@ Partial Public Class SaveFileClass1
         Dim newlead = CType(objee1, Leader)
         Dim mycount As Integer = 0
         Dim myleader3 As New Ver1Leader3
+        Dim eski_koordinat As Vector = Nothing
         ' Past four vertices the third point is overwritten with a marker vector that carries
-        ' TypeAlt in Y. This changes the live leader, not only the record, and needs at least
-        ' three points.
-        If newlead.vertexler.Count > 4 Then newlead.points(2).Location = New Vector(-99009976, newlead.TypeAlt, 0)
+        ' TypeAlt in Y, and its location is put back once the record is written. This needs at
+        ' least three points.
+        If newlead.vertexler.Count > 4 Then
+            eski_koordinat = newlead.points(2).Location
+            newlead.points(2).Location = New Vector(-99009976, newlead.TypeAlt, 0)
+        End If
         myleader3.points = newlead.points
         myleader3.DimText = System.Text.Encoding.UTF8.GetBytes(newlead.DimText + DXFString.Second)
         ' Counted from the stored DimText bytes, so the prefix matches what the structure holds.
@@ -216,6 +220,7 @@ Partial Public Class SaveFileClass1
         FilePut(Fileno, 111908)
         FilePut(Fileno, mycount)
         FilePut(Fileno, myleader3)
+        If newlead.vertexler.Count > 4 Then newlead.points(2).Location = eski_koordinat
         SaveEntExtData1(newlead, Fileno)
         myleader3 = New Ver1Leader3
     End Sub
