@@ -159,8 +159,8 @@ Partial Public Class SaveFileClass1
         BasBloklariniAtla(q)
         Try
             ' Each section starts with an Integer tag. An unknown tag ends reading, and tags 21
-            ' and 22 consume nothing more. Any exception also ends reading, so whatever was loaded
-            ' before it is kept and the file is still closed.
+            ' and 22 consume nothing more. Any exception also ends reading: its message is shown,
+            ' whatever was loaded before it is kept and the file is still closed.
             Do While Not EOF(q)
                 If EOF(q) Then Exit Do
                 FileGet(q, t)
@@ -196,6 +196,7 @@ Partial Public Class SaveFileClass1
                 End Select
             Loop
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
         ' Every section collection is cleared once the file is read. This drops the references
@@ -309,6 +310,7 @@ Partial Public Class SaveFileClass1
                 End Select
             Loop
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
         FileClose(q)
