@@ -346,7 +346,7 @@ Partial Public Class SaveFileClass1
 
                     ' An unknown line type falls back to a(1), the first entry in a.
                     If a.Contains(yeniKat.LineType) Then
-                        .LineType = a(yeniKat.LineType)
+                        .LineType = a(CStr(yeniKat.LineType))
                     Else
                         .LineType = a(1)
                     End If
@@ -419,7 +419,7 @@ Partial Public Class SaveFileClass1
                 .IsVisible = yeniKat.IsVisible
 
                 If a.Contains(yeniKat.LineType) Then
-                    .LineType = a(yeniKat.LineType)
+                    .LineType = a(CStr(yeniKat.LineType))
                 Else
                     .LineType = a(1)
                 End If
