@@ -206,7 +206,7 @@ Partial Public Class SaveFileClass1
             ReDim DimStyles.m_dimpost(BoundedLength(FileNo, DimPostLenght))
             FileGet(FileNo, DimStyles) ' dimension information part 1
             DS = New DimensionStyle
-            DS.name = System.Text.Encoding.UTF8.GetString(DimStyles.name).Trim
+            DS.name = System.Text.Encoding.UTF8.GetString(DimStyles.name).TrimEnd(ChrW(0)).Trim
             DS.id = DimStyles.id
             If DimStyles.DimLineColor.T Then
                 DS.DimLineColor = New AciColor(DimStyles.DimLineColor.R, DimStyles.DimLineColor.G, DimStyles.DimLineColor.B)
