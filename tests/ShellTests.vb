@@ -58,6 +58,47 @@ Public Class ShellTests
         anaForm.Dispose()
     End Sub
 
+    ''' <summary>File > Save with a dimension-form leader (five vertices): its third point stays where it was drawn.</summary>
+    <Fact>
+    Public Sub NativeFile_SavingLeavesALeadersPointsInPlace()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim sifir As Layers = doc.Layers("0")
+        Dim ld As New Leader With {.ID = Class1.GetGlID(), .Type = EntityType.Leader, .TypeAlt = LeaderTypeAlternatives.DIMVERTICAL, ._Layer = sifir, .MyLineType = doc.LineTypes(1), ._Color = New AciColor(1), .DimText = ""}
+        ld.points = {New PolylineVertex With {.Location = New Vector(0, 0)}, New PolylineVertex With {.Location = New Vector(10, 20)}, New PolylineVertex With {.Location = New Vector(30, 20)}}
+        ' The five vertices the dimension forms derive (DimDataUpdate needs the view's text measuring).
+        ld.vertexler = New Vector(4) {}
+        ld.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(ld))
+        sifir.CollectionEntities.Add(ld.Handle)
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_kilavuz.bin")
+        IO.File.Delete(dosya)
+
+        anaForm.BelgeKaydet(dosya)
+
+        Assert.Equal(New Vector(30, 20), ld.points(2).Location)
+        anaForm.Dispose()
+    End Sub
+
+    ''' <summary>A drawing saved and opened again keeps the names of its page, text style (and its font) and dimension style, so the current dimension style is found.</summary>
+    <Fact>
+    Public Sub NativeFile_OpenedDrawingKeepsItsPageAndStyleNames()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim yazitipi As String = anaForm.Document.TextStyles("Standard").FontName
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_adlar.bin")
+        IO.File.Delete(dosya)
+
+        anaForm.BelgeKaydet(dosya)
+        anaForm.BelgeAc(dosya)
+
+        Dim doc = anaForm.Document
+        Assert.Equal({"Model"}, doc.Sayfalar.Keys.ToArray())
+        Assert.Equal({"Standard"}, doc.TextStyles.Keys.ToArray())
+        Assert.Equal(yazitipi, doc.TextStyles("Standard").FontName)
+        Assert.Equal({"Standard"}, doc.DimensionStyles.Keys.ToArray())
+        Assert.Equal("Standard", doc.CurrentDimStyle.name)
+        anaForm.Dispose()
+    End Sub
+
     ''' <summary>
     ''' At the window's start size the EDS, Planlama and ENH pages are wider than the ribbon: each
     ''' scrolls, so its last items (the calculation panel, the Metraj panel, the Exit button) come
