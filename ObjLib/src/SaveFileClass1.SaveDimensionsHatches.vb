@@ -136,7 +136,7 @@ Partial Public Class SaveFileClass1
         FilePut(Fileno, myHatch.Segments.Count)
         ' Segments and Regions are 1-based Collections. SegmentPtler is read from index 0.
         For j1 As Integer = 1 To myHatch.Segments.Count
-            Dim itm1 As Entity = myHatch.Segments.Item(j1).Entity
+            Dim itm1 As Entity = myHatch.Segments.Item(j1).Obje
             Select Case itm1.Type
                 Case ObjectType.Line
                     Dim lineent As Line = CType(itm1, Line)
