@@ -2392,7 +2392,7 @@ Public Class Hatch
             ' RegionNo is renumbered to the position in the list after HatchRegionSirala filtered
             ' it.
             Regions(i).RegionNo = i
-            Regions(i).sayac = 0
+            Regions(i).Counter = 0
             regvec.Add(Regions(i))
 
             Dim triangles1 As List(Of TriangleEski) = TriangulateEarClipping.Triangulate(regvec)
