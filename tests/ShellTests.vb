@@ -36,6 +36,55 @@ Public Class ShellTests
         anaForm.Dispose()
     End Sub
 
+    ''' <summary>File > Save then File > Open with a hatch bounded by a closed polyline (built as the DXF reader builds one): the hatch comes back with its boundary and region, and the line after it too.</summary>
+    <Fact>
+    Public Sub NativeFile_SavedHatchOpensWithItsBoundary()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim sifir As Layers = doc.Layers("0")
+        ' A closed polyline path as DxfMain.ReadHatchBoundaryPaths reads it; the mean of its corners, the hatch origin, is zero.
+        Dim kose = {New Vector(-5, -5), New Vector(5, -5), New Vector(5, 5), New Vector(-5, 5)}
+        Dim kare As New PolyLineObj With {.Type = 3, ._Closed = True, .Points = kose.Select(Function(v) New PolylineVertex With {.Location = v}).ToArray()}
+        kare.regenVertex()
+        Dim seg As New SegmentlerStr With {.Obje = kare, .GroupNo = 1, .SecimID = 1, .points = New Collection}
+        For i = 1 To kare.vertexler.Count - 1
+            seg.points.Add(kare.vertexler(i).Location)
+        Next
+        Dim tarama As New Hatch(10, Class1.GetGlID(), New Vector(0, 0, 0), New PolylineVertex(0) {}, sifir, New AciColor(1), doc.LineTypes(1), "SOLID", 0, 1, LineWeight.ByLayer)
+        tarama.Segments.Add(seg, seg.SecimID.ToString)
+        tarama.HatchRegionBul(False)
+        tarama.HatchRegionSirala()
+        tarama.BBoxupdate()
+        tarama.regen()
+        Dim ln As New Line(New Vector(0, 0), New Vector(10, 5), 0, Class1.GetGlID(), sifir, New AciColor(1), doc.LineTypes(1))
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_tarama.bin")
+        IO.File.Delete(dosya)
+
+        ' The reader and writer report a failure in a message box: it is closed and its text kept.
+        Dim mesajlar As New List(Of String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim kutu = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                               If kutu Is Nothing Then Return
+                               mesajlar.Add(CStr(kutu.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(kutu)))
+                               kutu.Close()
+                           End Sub
+        t.Start()
+        anaForm.BelgeKaydet(dosya)
+        anaForm.BelgeAc(dosya)
+        t.Stop()
+
+        Assert.Equal("", String.Join(" | ", mesajlar))
+
+        Dim gelen = anaForm.Document.Layers("0").CollectionEntities.Select(Function(h) GCHandle.FromIntPtr(h).Target).ToList()
+        Dim tarama2 = gelen.OfType(Of Hatch).Single()
+        Dim kare2 = CType(tarama2.Segments.Cast(Of SegmentlerStr)().Single().Obje, PolyLineObj)
+        Assert.Equal(kose, kare2.Points.Select(Function(p) p.Location).ToArray())
+        Assert.Single(tarama2.Regions)
+        Assert.Equal(New Vector(10, 5), gelen.OfType(Of Line).Single().EndPt)
+        anaForm.Dispose()
+    End Sub
+
     ''' <summary>A drawing saved and opened again takes layer "0" and CONTINUOUS as current: a line drawn on it lands there, and Katmanlar opens.</summary>
     <Fact>
     Public Sub NativeFile_OpenedDrawingTakesLayerZeroForNewLines()
