@@ -403,7 +403,7 @@ Public Class Hatch
                         End If
                     Next
                 Case EntityType.Circle
-                    cirkl1.Center = seg.Obje.Centerget
+                    cirkl1.Center = seg.Obje.Center
                     cirkl1._radius = seg.Obje._Radius
 
                     If intersection_line_circle(cizgNok_Start, cizgNok_end, cirkl1, deger1, IntersPt) Then
@@ -416,7 +416,7 @@ Public Class Hatch
                     End If
 
                 Case EntityType.Arc
-                    ay2.Center = seg.Obje.Centerget
+                    ay2.Center = seg.Obje.Center
                     ay2._Radius = seg.Obje._Radius
                     ay2._StartAngle = seg.Obje._StartAngle
                     ay2._EndAngle = seg.Obje._EndAngle
@@ -544,7 +544,7 @@ Public Class Hatch
                         End If
                     Next
                 Case EntityType.Circle
-                    cirkl1.Center = Seg.Obje.Centerget
+                    cirkl1.Center = Seg.Obje.Center
                     cirkl1._radius = Seg.Obje._Radius
                     If intersection_line_circle(cizgNok_Start, cizgNok_end, cirkl1, deger1, IntersPt) Then
                         If IntersectionBoundControl(cizgNok_Start, cizgNok_end, deger1 + New Vector(-1, -1, 0), deger1 + New Vector(1, 1, 0), deger1) Then
@@ -555,7 +555,7 @@ Public Class Hatch
                         End If
                     End If
                 Case EntityType.Arc
-                    ay2.Center = Seg.Obje.Centerget
+                    ay2.Center = Seg.Obje.Center
                     ay2._Radius = Seg.Obje._Radius
                     ay2._StartAngle = Seg.Obje._StartAngle
                     ay2._EndAngle = Seg.Obje._EndAngle
@@ -698,7 +698,7 @@ Public Class Hatch
                     Next
 
                 Case EntityType.Circle
-                    cirkl1.Center = seg.Obje.Centerget
+                    cirkl1.Center = seg.Obje.Center
                     cirkl1._radius = seg.Obje._Radius
 
                     Dim newpt1, newpt2 As New Vector
@@ -714,7 +714,7 @@ Public Class Hatch
                         End If
                     End If
                 Case EntityType.Arc
-                    ay2.Center = seg.Obje.Centerget
+                    ay2.Center = seg.Obje.Center
                     ay2._Radius = seg.Obje._Radius
                     ay2._StartAngle = seg.Obje._StartAngle
                     ay2._EndAngle = seg.Obje._EndAngle
