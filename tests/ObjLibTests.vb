@@ -44,6 +44,17 @@ Public Class ObjLibTests
         Assert.Equal(1, h.Regions.Count)
     End Sub
 
+    ''' <summary>An arc from 300 degrees past 0 to 60 (centre 0,0, radius 10) is crossed by x = 8 at (8, 6) or (8, -6), but not by x = -5, which meets only the missing part of its circle.</summary>
+    <Fact>
+    Public Sub Hatch_BoundaryCrossingSkipsTheMissingPartOfAnArcThatWrapsPastZero()
+        Dim h As New Hatch
+        h.Segments.Add(New SegmentlerStr With {.SecimID = 1, .points = New Collection, .Obje = New Arc With {.Type = EntityType.Arc, .Center = New Vector(0, 0), ._Radius = 10, ._StartAngle = 5 * Math.PI / 3, ._EndAngle = Math.PI / 3}}, "1")
+        Dim kesisim As Vector
+        Assert.True(h.KenarKesisimTest(New Vector(8, -20), New Vector(8, 20), kesisim))
+        Assert.Equal(8.0, kesisim.X, 9) : Assert.Equal(6.0, Math.Abs(kesisim.Y), 9)
+        Assert.False(h.KenarKesisimTest(New Vector(-5, -20), New Vector(-5, 20), kesisim))
+    End Sub
+
     ''' <summary>A corner on a straight edge is dropped without a triangle: every triangle has an area.</summary>
     <Fact>
     Public Sub EarClipping_DropsAStraightCornerWithoutAFlatTriangle()
