@@ -145,6 +145,7 @@ Public Class ShellTests
         Assert.Equal(yazitipi, doc.TextStyles("Standard").FontName)
         Assert.Equal({"Standard"}, doc.DimensionStyles.Keys.ToArray())
         Assert.Equal("Standard", doc.CurrentDimStyle.name)
+        Assert.Equal({"MyMLStyle"}, doc.MultiLineStyles.Keys.ToArray())
         anaForm.Dispose()
     End Sub
 

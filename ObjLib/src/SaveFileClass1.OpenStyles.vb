@@ -31,7 +31,7 @@ Partial Public Class SaveFileClass1
             FileGet(Fileno, NewMultilineStruct)
             bc = NewMultilineStruct
 
-            aa.Name = System.Text.Encoding.UTF8.GetString(bc.Name).Trim
+            aa.Name = System.Text.Encoding.UTF8.GetString(bc.Name).TrimEnd(ChrW(0)).Trim
             aa.id = bc.id
             aa.Scale = bc.Scale
             aa.Justification = bc.Justification
