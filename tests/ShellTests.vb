@@ -133,6 +133,7 @@ Public Class ShellTests
     Public Sub NativeFile_OpenedDrawingKeepsItsPageAndStyleNames()
         Dim anaForm = TalnoDex.Program.Baslat()
         Dim yazitipi As String = anaForm.Document.TextStyles("Standard").FontName
+        Dim olcuEkleri = {anaForm.Document.CurrentDimStyle.prefix, anaForm.Document.CurrentDimStyle.suffix, anaForm.Document.CurrentDimStyle.m_dimpost}
         Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_adlar.bin")
         IO.File.Delete(dosya)
 
@@ -145,6 +146,7 @@ Public Class ShellTests
         Assert.Equal(yazitipi, doc.TextStyles("Standard").FontName)
         Assert.Equal({"Standard"}, doc.DimensionStyles.Keys.ToArray())
         Assert.Equal("Standard", doc.CurrentDimStyle.name)
+        Assert.Equal(olcuEkleri, {doc.CurrentDimStyle.prefix, doc.CurrentDimStyle.suffix, doc.CurrentDimStyle.m_dimpost})
         Assert.Equal({"MyMLStyle"}, doc.MultiLineStyles.Keys.ToArray())
         anaForm.Dispose()
     End Sub

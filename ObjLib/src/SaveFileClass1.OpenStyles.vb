@@ -263,11 +263,11 @@ Partial Public Class SaveFileClass1
             DS.DimScaleOverall = DimStyles.DimScaleOverall
             DS.DIMTIH = DimStyles.DIMTIH
             DS.DIMTOH = DimStyles.DIMTOH
-            DS.prefix = System.Text.Encoding.UTF8.GetString(DimStyles.prefix).Trim
-            DS.suffix = System.Text.Encoding.UTF8.GetString(DimStyles.suffix).Trim
+            DS.prefix = System.Text.Encoding.UTF8.GetString(DimStyles.prefix).TrimEnd(ChrW(0)).Trim
+            DS.suffix = System.Text.Encoding.UTF8.GetString(DimStyles.suffix).TrimEnd(ChrW(0)).Trim
             DS.AngularPrecision = DimStyles.AngularPrecision
             DS.LengthPrecision = DimStyles.LengthPrecision
-            DS.m_dimpost = System.Text.Encoding.UTF8.GetString(DimStyles.m_dimpost).Trim
+            DS.m_dimpost = System.Text.Encoding.UTF8.GetString(DimStyles.m_dimpost).TrimEnd(ChrW(0)).Trim
             DS.DecimalSeparator = CChar(System.Text.Encoding.UTF8.GetString(DimStyles.DecimalSeparator).Trim)
             DS.DimScaleLinear = DimStyles.DimScaleLinear
             DS.DimLengthUnits = DimStyles.DimLengthUnits
