@@ -581,7 +581,7 @@ Partial Public Class SaveFileClass1
 
             FileGet(Fileno, Dummy)
 
-            newbgs.SayfaAdi = System.Text.Encoding.UTF8.GetString(Dummy).TrimEnd(ChrW(0)).Trim
+            newbgs.SayfaAdi = OkunanMetin(Dummy)
             ' Reads the constant 1 field into white, so the loop goes on to the next record.
             FileGet(Fileno, white)
 

@@ -5,6 +5,10 @@ Partial Public Class SaveFileClass1
     ''' SaveFileClass0 writes the same records with vbNullChar.
     ''' </summary>
     Private Const IrregularCharacter As String = vbNullChar
+    ''' <summary>A string written with IrregularCharacter at its end, read back without it.</summary>
+    Private Shared Function OkunanMetin(ByVal bytes() As Byte) As String
+        Return System.Text.Encoding.UTF8.GetString(bytes).TrimEnd(CChar(IrregularCharacter)).Trim
+    End Function
     ''' <summary>Image names ending in this are stored without their bitmap (see save_image_styles).</summary>
     Private Const GeoTiff As String = ".glf"
     ''' <summary>Text style given to an attribute or a line-type text segment that has none.</summary>

@@ -31,7 +31,7 @@ Partial Public Class SaveFileClass1
             FileGet(Fileno, NewMultilineStruct)
             bc = NewMultilineStruct
 
-            aa.Name = System.Text.Encoding.UTF8.GetString(bc.Name).TrimEnd(ChrW(0)).Trim
+            aa.Name = OkunanMetin(bc.Name)
             aa.id = bc.id
             aa.Scale = bc.Scale
             aa.Justification = bc.Justification
@@ -206,7 +206,7 @@ Partial Public Class SaveFileClass1
             ReDim DimStyles.m_dimpost(BoundedLength(FileNo, DimPostLenght))
             FileGet(FileNo, DimStyles) ' dimension information part 1
             DS = New DimensionStyle
-            DS.name = System.Text.Encoding.UTF8.GetString(DimStyles.name).TrimEnd(ChrW(0)).Trim
+            DS.name = OkunanMetin(DimStyles.name)
             DS.id = DimStyles.id
             If DimStyles.DimLineColor.T Then
                 DS.DimLineColor = New AciColor(DimStyles.DimLineColor.R, DimStyles.DimLineColor.G, DimStyles.DimLineColor.B)
@@ -263,11 +263,11 @@ Partial Public Class SaveFileClass1
             DS.DimScaleOverall = DimStyles.DimScaleOverall
             DS.DIMTIH = DimStyles.DIMTIH
             DS.DIMTOH = DimStyles.DIMTOH
-            DS.prefix = System.Text.Encoding.UTF8.GetString(DimStyles.prefix).TrimEnd(ChrW(0)).Trim
-            DS.suffix = System.Text.Encoding.UTF8.GetString(DimStyles.suffix).TrimEnd(ChrW(0)).Trim
+            DS.prefix = OkunanMetin(DimStyles.prefix)
+            DS.suffix = OkunanMetin(DimStyles.suffix)
             DS.AngularPrecision = DimStyles.AngularPrecision
             DS.LengthPrecision = DimStyles.LengthPrecision
-            DS.m_dimpost = System.Text.Encoding.UTF8.GetString(DimStyles.m_dimpost).TrimEnd(ChrW(0)).Trim
+            DS.m_dimpost = OkunanMetin(DimStyles.m_dimpost)
             DS.DecimalSeparator = CChar(System.Text.Encoding.UTF8.GetString(DimStyles.DecimalSeparator).Trim)
             DS.DimScaleLinear = DimStyles.DimScaleLinear
             DS.DimLengthUnits = DimStyles.DimLengthUnits

@@ -451,7 +451,7 @@ Partial Public Class SaveFileClass1
                     Exit Do
                 Else
                     FileGet(Fileno, buffer, , False, False)
-                    .Name = System.Text.Encoding.UTF8.GetString(buffer).TrimEnd(ChrW(0)).Trim
+                    .Name = OkunanMetin(buffer)
 
                 End If
 
@@ -460,7 +460,7 @@ Partial Public Class SaveFileClass1
                 EnsureBufferFits(Fileno, LenghtOf_Next_variable)
                 Dim buffer2(LenghtOf_Next_variable) As Byte
                 FileGet(Fileno, buffer2, , False, False)
-                .FontName = System.Text.Encoding.UTF8.GetString(buffer2).TrimEnd(ChrW(0)).Trim
+                .FontName = OkunanMetin(buffer2)
 
                 FileGet(Fileno, LenghtOf_Next_variable)
                 FileGet(Fileno, .id)
