@@ -487,8 +487,7 @@ Partial Public Class DxfMain
             Return Basepoint
         End If
         Dim wcTransformation As Matrix3 = DxfMain.BuildRotationMatrix(Normal1)
-        Dim result As Vector = wcTransformation * Basepoint
-        Return result
+        Return wcTransformation * Basepoint
     End Function
 
     Private Shared Function BuildRotationMatrix(A As Vector) As Matrix3
