@@ -332,8 +332,7 @@ Partial Public Class DxfMain
             Dim insertPoint As Vector
             Dim scaled As Vector = New Vector(1, 1, 1)
             Dim fe As Double = 0
-            Dim bl1 As String = ""
-            Dim tbl1 As String = bl1
+            Dim tbl1 As String = ""
             Dim st As New Vector(0, 0, 1)
             Dim atb As New Collection
             Dim ptr As Vector
