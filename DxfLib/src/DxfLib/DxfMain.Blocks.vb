@@ -159,8 +159,7 @@ Partial Public Class DxfMain
 
 
             imagetexture = ActiveDoc1.InstalledImages.Get(imageName).image
-            Dim FileImage = imagetexture
-            ObjLib.ImageForm.LoadTexture(FileImage, ActiveDoc1.InstalledImages.Get(imageName).ID)
+            ObjLib.ImageForm.LoadTexture(imagetexture, ActiveDoc1.InstalledImages.Get(imageName).ID)
             activeImage = imageName
             imagetexture = Nothing
         End If
