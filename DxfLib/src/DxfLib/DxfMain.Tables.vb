@@ -405,8 +405,7 @@ Partial Public Class DxfMain
                 Case 281
                     readRecord()
                 Case 3
-                    Dim name = _recordValue
-                    _headerLines.Add(name & StringTable.GetString110() & ownerblockrecordid)
+                    _headerLines.Add(_recordValue & StringTable.GetString110() & ownerblockrecordid)
                     readRecord()
 
                 Case 350
