@@ -515,8 +515,7 @@ Partial Public Class DxfMain
         ' 21 leaves the group 50 rotation in place. When the direction is used, it overrides group
         ' 50.
         If TextDirectionBool = True Then
-            Dim tmpAngle As Double = DocumentHost.GetAngle(New Vector(1, 0, 0), TextDirection)
-            Rotation.Z = tmpAngle
+            Rotation.Z = DocumentHost.GetAngle(New Vector(1, 0, 0), TextDirection)
         End If
         If TextStyle = StringTable.GetString4() Then TextStyle = StringTable.GetString49()
         Dim tS As TextStylesInfo = Nothing
