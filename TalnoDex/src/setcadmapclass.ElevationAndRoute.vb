@@ -276,8 +276,7 @@ Partial Public Class setcadmapclass
                                     ' Decoded values are read as pairs, and a trailing
                                     ' unpaired value is dropped.
                                     For i1 As Integer = 0 To arr.Count - 2 Step 2
-                                        Dim stry As String = arr(i1).ToString
-                                        Dim stry1 As String = stry
+                                        Dim stry1 As String = arr(i1).ToString
                                         Dim strx1 As String = arr(i1 + 1).ToString
 
                                         xv.Add(New ObjLib.Vector(CDbl(stry1.Replace(".", ",")), CDbl(strx1.Replace(".", ",")), 0))
