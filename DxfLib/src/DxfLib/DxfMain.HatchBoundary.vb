@@ -19,7 +19,7 @@ Partial Public Class DxfMain
                     Dim pathTypeFlag As ObjLib.HatchBoundaryPathTypeFlag = Val(_recordValue)
                     If pathTypeFlag.HasFlag(HatchBoundaryPathTypeFlag.Polyline) Then
                         Dim plobj As New PolyLineObj
-                        plobj.Type = 3
+                        plobj.Type = EntityType.PolyLine
                         plobj._Closed = True
                         plobj.Points = ReadEdgePolylineBoundaryPath()
                         If plobj.Points.Count > 0 Then
@@ -67,7 +67,7 @@ Partial Public Class DxfMain
                 Dim eY As Double = ParseDouble(_recordValue)
                 readRecord()
                 Dim Line1 As New ObjLib.Line
-                Line1.Type = 1
+                Line1.Type = EntityType.Line
                 Line1.StartPt = New ObjLib.Vector(sX, sY, 0)
                 Line1.EndPt = New ObjLib.Vector(eX, eY, 0)
                 Dim segmentlerst As New SegmentlerStr
@@ -96,7 +96,7 @@ Partial Public Class DxfMain
                 readRecord()
 
                 Dim Arc1 As New ObjLib.Arc
-                Arc1.Type = 44
+                Arc1.Type = EntityType.Arc
                 Arc1.Center = New Vector(cX, cY, 0)
                 If ccw <> 0 Then
                     Arc1._StartAngle = sA * Math.PI / 180
@@ -149,7 +149,7 @@ Partial Public Class DxfMain
                 readRecord()
 
                 Dim ellipse As New ObjLib.Ellipse
-                ellipse.Type = 45
+                ellipse.Type = EntityType.Ellipse
                 ellipse.m_center = New ObjLib.Vector(cX, cY, 0)
                 ellipse.m_MajorAxisPt = New ObjLib.Vector(majorX, majorY, 0) * 2
                 ellipse.Ratio = ratio / 2
@@ -193,7 +193,7 @@ Partial Public Class DxfMain
                 ellipse.regenVertex()
                 ObjLib.DocumentHost.segmentsayisi = eskisegmentsayisi
                 Dim plobj As New PolyLineObj
-                plobj.Type = 3
+                plobj.Type = EntityType.PolyLine
                 ReDim plobj.Points(ellipse.vertexler.Count - 1)
                 For j As Integer = 0 To ellipse.vertexler.Count - 1
                     plobj.Points(j) = Nothing
@@ -243,7 +243,7 @@ Partial Public Class DxfMain
                     cpts.Add(New Vector(ctlptX, ctlptY, 0))
                 Next
                 Dim Spline1 As New ObjLib.Spline
-                Spline1.Type = 14
+                Spline1.Type = EntityType.Spline
                 Spline1.TypeAlt = 1
 
                 ReDim Spline1.Points(cpts.Count - 1)
@@ -253,7 +253,7 @@ Partial Public Class DxfMain
                 Next
                 Spline1.regenVertex()
                 Dim plobj As New PolyLineObj
-                plobj.Type = 3
+                plobj.Type = EntityType.PolyLine
                 ReDim plobj.Points(Spline1.vertexler.Count - 1)
                 For j As Integer = 0 To Spline1.vertexler.Count - 1
                     plobj.Points(j) = Nothing
@@ -454,7 +454,7 @@ Partial Public Class DxfMain
                     ehandle = GCHandle.Alloc(lin)
                     lin.Handle = GCHandle.ToIntPtr(ehandle)
                     ehandle = Nothing
-                    lin.Type = 1
+                    lin.Type = EntityType.Line
                     lin.BBoxupdate()
 
                     _currentBlock.Objects.Add(lin.Handle)
@@ -558,7 +558,7 @@ Partial Public Class DxfMain
                 pntlist(i).Location = AppHelpers.CoordinateTransform.TransformCoordinate(pntlist(i).Location)
             Next
         End If
-        Dim plobj As New PolyLineObj(3, gid, pntlist, closed, Ent1._Layer, clr, False, Ent1.MyLineType, Ent1._LineWeight)
+        Dim plobj As New PolyLineObj(EntityType.PolyLine, gid, pntlist, closed, Ent1._Layer, clr, False, Ent1.MyLineType, Ent1._LineWeight)
         plobj._LineTypeScale = Ent1._LineTypeScale
 
         If _useOffset Then 'eger blok okunuyorsa
