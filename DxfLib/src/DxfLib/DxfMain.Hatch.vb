@@ -94,7 +94,7 @@ Partial Public Class DxfMain
         End If
 
         Dim Poly As PolyLineObj
-        Poly = New PolyLineObj(3, Poly_ObjeGlID, OVerts, Filled, Ent1._Layer, _
+        Poly = New PolyLineObj(EntityType.PolyLine, Poly_ObjeGlID, OVerts, Filled, Ent1._Layer, _
               Poly_Color, False, Ent1.MyLineType, Ent1._LineWeight)
         Poly._LineTypeScale = Ent1._LineTypeScale
         Poly._Filled = True
@@ -208,7 +208,7 @@ Partial Public Class DxfMain
             Next
         End If
         Dim currPoly As Leader
-        currPoly = New Leader(18, Poly_ObjeGlID, OVerts, DimStyleName, Ent1._Layer, _
+        currPoly = New Leader(EntityType.Leader, Poly_ObjeGlID, OVerts, DimStyleName, Ent1._Layer, _
               Poly_Color, False, Ent1.MyLineType, Ent1._LineWeight)
         currPoly._LineTypeScale = Ent1._LineTypeScale
         If _useOffset = True Then
@@ -312,26 +312,26 @@ Partial Public Class DxfMain
                     Case 2 'Block
                         Continue For
 
-                    Case 1   'Line
+                    Case EntityType.Line
                         Lin1 = CType(Objcx, Line)
                         CurrentHatch.Origin += Lin1.StartPt
                         i_Sonar += 1
                         CurrentHatch.Origin += Lin1.EndPt
                         i_Sonar += 1
-                    Case 3 'PolyLine
+                    Case EntityType.PolyLine
                         Poly1 = CType(Objcx, PolyLineObj)
                         Pcount = Poly1.Points.Count - 1
                         For iPoi = 0 To Pcount
                             CurrentHatch.Origin += Poly1.Points(iPoi).Location
                             i_Sonar += 1
                         Next
-                    Case 4 'Circle
+                    Case EntityType.Circle
 
                         Circ1 = CType(Objcx, Circle)
                         CurrentHatch.Origin += Circ1.Center
                         i_Sonar += 1
 
-                    Case 44 'Arc
+                    Case EntityType.Arc
                         Dim Ar1 As Arc
                         Ar1 = CType(Objcx, Arc)
                         CurrentHatch.Origin += Ar1.Center
@@ -357,7 +357,7 @@ Partial Public Class DxfMain
                 ' Boundary entities and their ring points are both made relative to the same
                 ' origin, so the two stay in step.
                 Objcx.MoveEnd(-CurrentHatch.Origin.X, -CurrentHatch.Origin.Y, 0.0#)
-                If Objcx.Type = 3 Then
+                If Objcx.Type = EntityType.PolyLine Then
                     Dim PolyLine_ As PolyLineObj
                     PolyLine_ = CType(Objcx, PolyLineObj)
                     PolyLine_.regenVertex()
@@ -379,7 +379,7 @@ Partial Public Class DxfMain
             Dim Vertdizi(0) As PolylineVertex
 
 
-            Dim oHatch As New Hatch(10, Hatch_ObjeGlID, New Vector(0.0#, 0.0#, 0.0#), Vertdizi, Ent1._Layer, Hatch_Color, _
+            Dim oHatch As New Hatch(EntityType.Hatch, Hatch_ObjeGlID, New Vector(0.0#, 0.0#, 0.0#), Vertdizi, Ent1._Layer, Hatch_Color, _
                                 Ent1.MyLineType, CurrentHatch._PatternName, CurrentHatch.HatchAngle, CurrentHatch.HatchScale, Ent1._LineWeight)
 
             ' For names containing this string, a scale below 0.1 is multiplied by 100. A scale
