@@ -30,7 +30,7 @@ Partial Public Class DxfMain
             readRecord()
         Loop
         center1 = ProjectPoint(center1, BlockAktif)
-        Dim crc1 As New Circle(4, If(BlockAktif, 0, GetGlID()), center1, rad1, Ent1._Layer, Ent1._Color, Ent1.MyLineType, Ent1._LineWeight)
+        Dim crc1 As New Circle(EntityType.Circle, If(BlockAktif, 0, GetGlID()), center1, rad1, Ent1._Layer, Ent1._Color, Ent1.MyLineType, Ent1._LineWeight)
         crc1._LineTypeScale = Ent1._LineTypeScale
         PlaceEntity(crc1, BlockAktif)
     End Sub
@@ -62,7 +62,7 @@ Partial Public Class DxfMain
             readRecord()
         Loop
         center1 = ProjectPoint(center1, BlockAktif)
-        Dim a1 As New Arc(44, If(BlockAktif, 0, GetGlID()), center1, rad1, strtangle1, endangle1, Ent1._Layer, Ent1._Color, Ent1.MyLineType, Ent1._LineWeight)
+        Dim a1 As New Arc(EntityType.Arc, If(BlockAktif, 0, GetGlID()), center1, rad1, strtangle1, endangle1, Ent1._Layer, Ent1._Color, Ent1.MyLineType, Ent1._LineWeight)
         a1._LineTypeScale = Ent1._LineTypeScale
         PlaceEntity(a1, BlockAktif)
     End Sub
@@ -213,7 +213,7 @@ Partial Public Class DxfMain
                 vert(0).Location = taslak.firstreferencepoint
                 vert(1).Location = taslak.secondreferencepoint
                 vert(2).Location = taslak.secondreferencepoint
-                Dim lead1Obj As New Leader(18, glid, vert, "", Ent1._Layer, Ent1._Color, False, Ent1.MyLineType, Ent1._LineWeight)
+                Dim lead1Obj As New Leader(EntityType.Leader, glid, vert, "", Ent1._Layer, Ent1._Color, False, Ent1.MyLineType, Ent1._LineWeight)
                 ' Raw type values above 38 (6 plus bit 32) carry bit 64 or 128.
                 lead1Obj.TypeAlt = If(flags > 38, 1, If(flags = 0, 0, 2))
                 lead1Obj.DimDataUpdate()

@@ -347,7 +347,7 @@ Partial Public Class DxfMain
         End If
 
 
-        Dim pline As New PolyLineObj(3, NewPID, contours, IsClosed, Ent1._Layer, nentColor, False, Ent1.MyLineType, Ent1._LineWeight)
+        Dim pline As New PolyLineObj(EntityType.PolyLine, NewPID, contours, IsClosed, Ent1._Layer, nentColor, False, Ent1.MyLineType, Ent1._LineWeight)
         pline._LineTypeScale = Ent1._LineTypeScale
 
         If _useOffset Then
@@ -470,7 +470,7 @@ Partial Public Class DxfMain
         End If
 
 
-        Dim spline As New Spline(14, NewPID, points, perioid, Ent1._Layer, nentColor, False, Ent1.MyLineType, Ent1._LineWeight)
+        Dim spline As New Spline(EntityType.Spline, NewPID, points, perioid, Ent1._Layer, nentColor, False, Ent1.MyLineType, Ent1._LineWeight)
         spline._LineTypeScale = Ent1._LineTypeScale
         ' TypeAlt records which point set the spline was built from.
         spline.TypeAlt = Dereceleri
