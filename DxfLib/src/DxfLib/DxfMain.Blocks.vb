@@ -201,9 +201,9 @@ Partial Public Class DxfMain
             End Select
         End While
         Dim layer = Document.Layers._Layers.Get("0")
-        Dim clipBoundary = CType(New PolyLineObj(3, GetGlID, lineptlist.ToArray, True, layer, New AciColor(256), False, Document.LineTypes(1), (-1)), Entity)
+        Dim clipBoundary = CType(New PolyLineObj(EntityType.PolyLine, GetGlID, lineptlist.ToArray, True, layer, New AciColor(256), False, Document.LineTypes(1), (-1)), Entity)
         clipBoundary._LineTypeScale = 1
-        clipBoundary.TypeAlt = 759
+        clipBoundary.TypeAlt = EntityType.SPATIAL_FILTER
     End Sub
 
     Public Sub ReadBlocks()

@@ -263,7 +263,7 @@ Partial Public Class DxfMain
                                       New Vector(-1, 1, 0)}, katman, 1, FileName, clr, linetype, LineWeight.ByBlock)
             CType(blkEntity, Images).FixRatio = True
             CType(blkEntity, Images)._ImageName = FileName
-            blkEntity.TypeAlt = 779
+            blkEntity.TypeAlt = EntityType.ExternalReference
             CType(blkEntity, Images).ext_ref_obj_list = Entities
             ' Loaded entities are taken off their layers so they are held only by the image's
             ' ext_ref_obj_list.
