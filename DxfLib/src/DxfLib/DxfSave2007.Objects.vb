@@ -177,8 +177,8 @@ Partial Public Class DxfSave2007
                 ' The checks are nested, so TypeAlt is read only for entities whose Type is 3. The
                 ' narrowing assignment to PolyLineObj at 144 runs only for entities that match
                 ' both values.
-                If p.Type = 3 Then
-                    If p.TypeAlt = 759 Then
+                If p.Type = EntityType.PolyLine Then
+                    If p.TypeAlt = EntityType.SPATIAL_FILTER Then
                         pline = p
                         ' Polylines without a filter reference are skipped completely and use no
                         ' sequence values. The test also keeps IntPtr.Zero away from
