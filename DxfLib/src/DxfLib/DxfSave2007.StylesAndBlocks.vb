@@ -257,36 +257,36 @@ Partial Public Class DxfSave2007
                 Select Case objEnt.Type
 
 
-                    Case 1
+                    Case EntityType.Line
                         dxfsaveEntities_LINE(file, objEnt)
-                    Case 3
+                    Case EntityType.PolyLine
                         dxfsaveEntities_LWPOLYLINE(file, objEnt)
-                    Case 44
+                    Case EntityType.Arc
                         dxfsaveEntities_ARC(file, objEnt)
-                    Case 4
+                    Case EntityType.Circle
                         dxfsaveEntities_CIRCLE(file, objEnt)
-                    Case 45
+                    Case EntityType.Ellipse
                         dxfsaveEntities_ELLIPSE(file, objEnt)
-                    Case 2
+                    Case EntityType.Point
                         dxfsaveEntities_POINT(file, objEnt)
-                    Case 14
+                    Case EntityType.Spline
                         dxfsaveEntities_SPLINE(file, objEnt)
-                    Case 13
+                    Case EntityType.MultiLine
                         dxfsaveEntities_MLINE(file, objEnt)
-                    Case 7
+                    Case EntityType.Text
                         dxfsaveEntities_TEXT(file, objEnt)
-                    Case 8
+                    Case EntityType.MText
                         dxfsaveEntities_MTEXT(file, objEnt)
-                    Case 41
+                    Case EntityType.Ray
                         dxfsaveEntities_RAY(file, objEnt)
-                    Case 42
+                    Case EntityType.XLine
                         dxfsaveEntities_XLINE(file, objEnt)
-                    Case 9
+                    Case EntityType.Insert
                         dxfsaveEntities_INSERT(file, objEnt)
-                    Case 10
+                    Case EntityType.Hatch
                         dxfsaveEntities_HATCH(file, objEnt)
 
-                    Case 18
+                    Case EntityType.Leader
                         ' Type 18 is split on TypeAlt: 0 writes a leader and any other value
                         ' writes a dimension. DirectCast throws if a type-18 entity is not a
                         ' Leader.
@@ -297,7 +297,7 @@ Partial Public Class DxfSave2007
                         End If
                     ' The range is inclusive, so types 19, 190, 191, 192 and 193 all use the
                     ' dimension writer. That is five types, plus type 18 when TypeAlt is not 0.
-                    Case 19, 190 To 193
+                    Case EntityType.DimentionLinear, EntityType.DimentionAligned To EntityType.DimentionAngular
                         dxfsaveEntities_DIMENSION(file, objEnt)
                 End Select
             Next
