@@ -304,7 +304,7 @@ Namespace DxfLib
                                     Me.dxfsaveEntities_DIMENSION(file, Ent1)
                                 ' Types 190 to 193 are written by the same dimension writer as
                                 ' EntType.DIMENSION.
-                                Case 190 To 193
+                                Case EntType.DimentionAligned To EntType.DimentionAngular
                                     Me.dxfsaveEntities_DIMENSION(file, Ent1)
 
                                 Case EntType.Leader

@@ -82,7 +82,7 @@ Partial Public Class DxfSave2007
         End If
         ' Type 780 is a title frame. It draws a 190 x 280 box from the first vertex and a material
         ' table, then exits without writing the polyline itself.
-        If Ent1.TypeAlt <> 0 AndAlso Ent1.TypeAlt = 780 Then
+        If Ent1.TypeAlt <> 0 AndAlso Ent1.TypeAlt = EntityType.Salt_icmal_tablosu Then
             Dim bx_X As Double = poly.Points(0).Location.X
             Dim bx_Y As Double = poly.Points(0).Location.Y
             Dim lines As New ObjLib.Line
@@ -297,7 +297,7 @@ Partial Public Class DxfSave2007
 
         ' These four types get end ticks perpendicular to the first and last segments, 2 units to
         ' each side along that perpendicular. The polyline is still written afterwards.
-        If Ent1.TypeAlt <> 0 AndAlso (Ent1.TypeAlt = 767 Or Ent1.TypeAlt = 768 Or Ent1.TypeAlt = 770 Or Ent1.TypeAlt = 771) Then
+        If Ent1.TypeAlt <> 0 AndAlso (Ent1.TypeAlt = EntityType.planlama_kanal_toprak Or Ent1.TypeAlt = EntityType.planlama_kanal_tuvanen Or Ent1.TypeAlt = EntityType.planlama_yatay_delgi Or Ent1.TypeAlt = EntityType.planlama_yon_yatay_delgi) Then
             Dim poly0 As ObjLib.PolyLineObj = Ent1
             ' Ticks need at least two vertices to define the end segments.
             If poly0.Points.Count > 1 Then
