@@ -110,7 +110,7 @@ Partial Public Class setcadmapclass
                     gl1 = GetGlID()
 
 
-                    Dim sencop2 = New PolyLineObj(3, gl1, ild10, ek_onay, layer1, New AciColor(256), False, lineTypek)
+                    Dim sencop2 = New PolyLineObj(EntityType.PolyLine, gl1, ild10, ek_onay, layer1, New AciColor(256), False, lineTypek)
                     ' Field 6 equal to "Kapali" marks the polyline with OzelRenk 1, while its
                     ' layer and colour arguments stay the same.
                     If s1(6) = "Kapali" Then

@@ -127,7 +127,7 @@ Partial Public Class setcadmapclass
                     Dim pnt As GCHandle = GCHandle.FromIntPtr(objentt2)
                     Dim objentt As ObjLib.Entity = pnt.Target
 
-                    If objentt.Type = 9 Then
+                    If objentt.Type = EntityType.Insert Then
                         Dim blockenty As BlockInsert = objentt
                         Dim NesneRequest As System.Net.WebRequest
                         Dim NesneResponse As System.Net.WebResponse

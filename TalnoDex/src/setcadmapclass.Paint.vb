@@ -465,7 +465,7 @@ Partial Public Class setcadmapclass
                         sayi += 1
                     Next
                     Dim id As Integer = DrawingSession.GetGlID()
-                    Dim plin As New PolyLineObj(3, id, pt, kapalimi, lay, New AciColor(256), izgaracizgisi, kl1)
+                    Dim plin As New PolyLineObj(EntityType.PolyLine, id, pt, kapalimi, lay, New AciColor(256), izgaracizgisi, kl1)
                     If readdata(6) = "MESH" Then plin.OzelRenk = 1
                     plin.regen()
                     plin = Nothing
