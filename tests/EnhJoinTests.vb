@@ -147,7 +147,7 @@ Public Class EnhJoinTests
         ' The profile's constructor reads its line type scale through a hidden name, so the profile
         ' is made empty and given what the constructor gives it.
         Dim sifir As Layers = doc.Layers("0")
-        Dim profil As New ENH_profil With {.Type = 46, .ID = Class1.GetGlID(), ._Layer = sifir, ._Color = New AciColor(256), ._LineTypeScale = 1, ._LineWeight = LineWeight.ByLayer, .ProjeBilgi = New ProjeBilgiTip}
+        Dim profil As New ENH_profil With {.Type = EntityType.ENH_Profile, .ID = Class1.GetGlID(), ._Layer = sifir, ._Color = New AciColor(256), ._LineTypeScale = 1, ._LineWeight = LineWeight.ByLayer, .ProjeBilgi = New ProjeBilgiTip}
         profil.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(profil))
         sifir.CollectionEntities.Add(profil.Handle)
         doc.Dr = profil

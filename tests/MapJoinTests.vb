@@ -88,7 +88,7 @@ Public Class MapJoinTests
             kose(0).Location = New Vector(0, 0)
             kose(1).Location = New Vector(400, 0)
             kose(2).Location = New Vector(800, 300)
-            Dim hat As New PolyLineObj(3, Class1.GetGlID(), kose, False, sifir, New AciColor(256), False, doc.CurrentLinetype)
+            Dim hat As New PolyLineObj(EntityType.PolyLine, Class1.GetGlID(), kose, False, sifir, New AciColor(256), False, doc.CurrentLinetype)
             hat.Selected = True
             Using kapatici = MesajlariKapat()
                 Arac(anaForm, "YukseklikButton").PerformClick()
@@ -154,7 +154,7 @@ Public Class MapJoinTests
             Dim kose(1) As PolylineVertex
             kose(0).Location = New Vector(0, 0, 12)
             kose(1).Location = New Vector(400, 300, 0)
-            Dim hat As New PolyLineObj(3, Class1.GetGlID(), kose, False, doc.Layers("0"), New AciColor(256), False, doc.CurrentLinetype)
+            Dim hat As New PolyLineObj(EntityType.PolyLine, Class1.GetGlID(), kose, False, doc.Layers("0"), New AciColor(256), False, doc.CurrentLinetype)
             Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_harita.kml")
             IO.File.Delete(dosya)
 

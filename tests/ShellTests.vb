@@ -44,13 +44,13 @@ Public Class ShellTests
         Dim sifir As Layers = doc.Layers("0")
         ' A closed polyline path as DxfMain.ReadHatchBoundaryPaths reads it; the mean of its corners, the hatch origin, is zero.
         Dim kose = {New Vector(-5, -5), New Vector(5, -5), New Vector(5, 5), New Vector(-5, 5)}
-        Dim kare As New PolyLineObj With {.Type = 3, ._Closed = True, .Points = kose.Select(Function(v) New PolylineVertex With {.Location = v}).ToArray()}
+        Dim kare As New PolyLineObj With {.Type = EntityType.PolyLine, ._Closed = True, .Points = kose.Select(Function(v) New PolylineVertex With {.Location = v}).ToArray()}
         kare.regenVertex()
         Dim seg As New SegmentlerStr With {.Obje = kare, .GroupNo = 1, .SecimID = 1, .points = New Collection}
         For i = 1 To kare.vertexler.Count - 1
             seg.points.Add(kare.vertexler(i).Location)
         Next
-        Dim tarama As New Hatch(10, Class1.GetGlID(), New Vector(0, 0, 0), New PolylineVertex(0) {}, sifir, New AciColor(1), doc.LineTypes(1), "SOLID", 0, 1, LineWeight.ByLayer)
+        Dim tarama As New Hatch(EntityType.Hatch, Class1.GetGlID(), New Vector(0, 0, 0), New PolylineVertex(0) {}, sifir, New AciColor(1), doc.LineTypes(1), "SOLID", 0, 1, LineWeight.ByLayer)
         tarama.Segments.Add(seg, seg.SecimID.ToString)
         tarama.HatchRegionBul(False)
         tarama.HatchRegionSirala()
