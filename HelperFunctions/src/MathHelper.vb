@@ -1528,12 +1528,12 @@ Public Class MathHelper
 
 
             Else
-                If CDbl(Val(TempCizgiTipi(index))) = 0 Then
+                If Val(TempCizgiTipi(index)) = 0 Then
                     'burayi bosver
                 Else
                     Dim tempdist As Double
-                    tempdist = CDbl(Val(TempCizgiTipi(index)))
-                    If CDbl(Val(TempCizgiTipi(index))) < 0 Then
+                    tempdist = Val(TempCizgiTipi(index))
+                    If Val(TempCizgiTipi(index)) < 0 Then
 
                         tempdist = -tempdist
                         Dim myCurrentStartPt As Vector
