@@ -344,13 +344,13 @@ End Sub
 
         'aligner
         Dim er As ObjLib.Vector = [dim].firstreferencepoint - [dim].secondreferencepoint
-        ' mamba is the distance between the two reference points, so er * mamba after normalising
+        ' distance is the length between the two reference points, so er * distance after normalising
         ' equals the original difference vector.
-        Dim mamba As Double = er.Lenght
+        Dim distance As Double = er.Lenght
         er = er.norm
         ' q mirrors the second point through the first. For example, first (3,4) and second (0,0)
         ' give length 5, unit (0.6,0.8), and q = (3,4) + (3,4) = (6,8), before the offset.
-        Dim q As ObjLib.Vector = [dim].firstreferencepoint + (er * mamba) + OffsetPS
+        Dim q As ObjLib.Vector = [dim].firstreferencepoint + (er * distance) + OffsetPS
         ' m and e get the paper-space offset added here, as q does above.
         Dim m As ObjLib.Vector = [dim].midTextPoint + OffsetPS
         Dim e As ObjLib.Vector = [dim].secondreferencepoint + OffsetPS
