@@ -611,16 +611,16 @@ Partial Public Class DxfMain
             Return EskiAdi
         End If
 
-        Dim Koce As Integer = EskiAdi.Length
+        Dim uzunluk As Integer = EskiAdi.Length
 
         Dim Sb As New StringBuilder()
 
-        For i As Integer = 0 To Koce - 1
+        For i As Integer = 0 To uzunluk - 1
             Dim c As Char = EskiAdi.Chars(i)
 
             ' The escape takes seven characters, so i + 6 must still be inside the string. Shorter
             ' tails are copied unchanged.
-            If c = "\"c AndAlso i + 6 < Koce Then
+            If c = "\"c AndAlso i + 6 < uzunluk Then
                 If (EskiAdi(i + 1) = "U"c OrElse EskiAdi(i + 1) = "u"c) AndAlso EskiAdi(i + 2) = "+"c Then
                     Dim lChar As Integer
                     ' If the four characters are not hex, the backslash is kept and copying goes
