@@ -147,7 +147,7 @@ Partial Public Class DrawingDocument
     Public _DisplayLwt As Boolean
 
     ''' <summary>The default line weight in hundredths of a millimetre (the weight "Default" stands for).</summary>
-    Public DefaultLineWeight As Integer = 25
+    Public DefaultLineWeight As Integer = LineWeight.W25
 
     ''' <summary>
     ''' Runs a command the dialogs send: a number is the new default line weight in hundredths of a
