@@ -1086,7 +1086,7 @@ Partial Public Class DrawingDocument
                 Yerlestir(New Arc(EntityType.Arc, GetGlID(), merkez, FilletRadius, b1, b2, a._Layer, YeniRenk(), CurrentLinetype, CurrentLineWeight))
             End If
         End If
-        If If(pah, ChamferMode, FilletMode) = 0 Then
+        If If(pah, ChamferMode, FilletMode) = FilletModeStr.trim Then
             KoseyeKadar(a, uzakA, t1)
             KoseyeKadar(b, uzakB, t2)
         End If
