@@ -42,11 +42,11 @@ Namespace Excel
             End Try
             If String.IsNullOrEmpty(text) Then Return
             Dim first As IXLCell = Selection.Cells.FirstCell()
-            Dim lines As String() = text.Replace(vbCrLf, vbLf).Split(ChrW(10))
+            Dim lines As String() = text.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
             Dim count As Integer = lines.Length
             If count > 0 AndAlso lines(count - 1) = "" Then count -= 1
             For r As Integer = 0 To count - 1
-                Dim fields As String() = lines(r).Split(ChrW(9))
+                Dim fields As String() = lines(r).Split(ControlChars.Tab)
                 For c As Integer = 0 To fields.Length - 1
                     Dim cell As IXLCell = first.CellBelow(r).CellRight(c)
                     Dim number As Double
