@@ -384,8 +384,7 @@ Public Class RayLine
         Get
             ' Values are shown rounded to 4 decimals, while the stored coordinate keeps full
             ' precision.
-            Dim r As Double = Math.Round(StartPt.X, 4)
-            Return r
+            Return Math.Round(StartPt.X, 4)
         End Get
         Set(value As Double)
             StartPt.X = value
@@ -399,8 +398,7 @@ Public Class RayLine
     <[ReadOnly](False)>
     Public Property Start_Y() As Double
         Get
-            Dim r As Double = Math.Round(StartPt.Y, 4)
-            Return r
+            Return Math.Round(StartPt.Y, 4)
         End Get
 
         Set(value As Double)
@@ -415,8 +413,7 @@ Public Class RayLine
     <[ReadOnly](False)>
     Public Property Start_Z() As Double
         Get
-            Dim r As Double = Math.Round(StartPt.Z, 4)
-            Return r
+            Return Math.Round(StartPt.Z, 4)
         End Get
 
         Set(value As Double)
@@ -436,8 +433,7 @@ Public Class RayLine
     <[ReadOnly](False)>
     Public Property End_X() As Double
         Get
-            Dim r As Double = Math.Round(EndPt.X, 4)
-            Return r
+            Return Math.Round(EndPt.X, 4)
         End Get
         Set(value As Double)
             EndPt.X = value
@@ -451,8 +447,7 @@ Public Class RayLine
     <[ReadOnly](False)>
     Public Property End_Y() As Double
         Get
-            Dim r As Double = Math.Round(EndPt.Y, 4)
-            Return r
+            Return Math.Round(EndPt.Y, 4)
         End Get
         Set(value As Double)
             EndPt.Y = value
@@ -466,8 +461,7 @@ Public Class RayLine
     <[ReadOnly](False)>
     Public Property End_Z() As Double
         Get
-            Dim r As Double = Math.Round(EndPt.Z, 4)
-            Return r
+            Return Math.Round(EndPt.Z, 4)
         End Get
         Set(value As Double)
             EndPt.Z = value
@@ -489,8 +483,7 @@ Public Class RayLine
             ' The getter returns the angle in radians rounded to 4 places, so reading Angle and
             ' writing it back need not give the same direction.
             Dim angle1 As Double = GetAngle(Vektor1, Vektor2.norm) * Math.PI / 180 'In radian
-            Dim r As Double = Math.Round(angle1, 4)
-            Return r
+            Return Math.Round(angle1, 4)
         End Get
         Set(value As Double)
             Dim Lenght1 As Double = (StartPt - EndPt).Lenght
