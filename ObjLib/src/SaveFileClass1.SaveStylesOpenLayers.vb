@@ -317,13 +317,13 @@ Partial Public Class SaveFileClass1
         FileGet(Fileno, Layer_Count)
         ' Terminator starts nonzero only so the loop is entered. Each record is prefixed by
         ' its name length, and a 0 ends the list.
-        Do While Terminator <> CInt(0)
+        Do While Terminator <> 0
             FileGet(Fileno, Terminator)
-            If Terminator = CInt(0) Then
+            If Terminator = 0 Then
                 FileGet(Fileno, Layer_Count)
                 Exit Do
             Else
-                OtherLength = ReadableLength(Fileno, CInt(Terminator))
+                OtherLength = ReadableLength(Fileno, Terminator)
                 Dim yeniKat As New Ver1Layers
                 ' ReDim to the stored length gives length + 1 bytes, which matches the count -
                 ' 1 convention used when writing.
