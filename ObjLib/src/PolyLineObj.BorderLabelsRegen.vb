@@ -107,8 +107,7 @@ Partial Public Class PolyLineObj
         Return Nothing
     End Function
     Private Function kotanejeneigiHesapla(ByVal start_x, ByVal end_x, ByVal start_y, ByVal end_y) As Vector
-        Dim nokta As New Vector(CDbl(start_y), CDbl(end_y), 0)
-        Return nokta
+        Return New Vector(CDbl(start_y), CDbl(end_y), 0)
     End Function
 
     Private Sub glyaziYaz(ByVal str As String, ByVal origin As Vector, ByVal angle_deg As Double)

@@ -289,8 +289,7 @@ Partial Public Class PolyLineObj
         Utmzone = ActiveMainform1.End_Noktasi.UtmZone
         Dim boylam As Double = ((b.X / Delta_x1) + Utmzone.m1) / 100000000
         Dim cum As DotNetCoords.UTMRef = New DotNetCoords.LatLng(((b.Y / delta_y1) + Utmzone.m2) / 100000000, boylam, 0).ToUtmRef()
-        Dim tsvt1 As New Vector(cum.Easting, cum.Northing, 0)
-        Return tsvt1
+        Return New Vector(cum.Easting, cum.Northing, 0)
     End Function
 
     Function CalcArea_trimethod() As Double
