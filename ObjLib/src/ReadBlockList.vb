@@ -4104,7 +4104,7 @@ Public Module ReadBlockList
     Public Sub ReadTextStyle()
         Dim tstylename As String = Nothing
         Dim TStylefontname As String = Nothing
-        Dim TStylesizekysdj As Double = 0.0
+        Dim TStylesize As Double = 0.0
         Dim TStylewidth As Double = 0
         Dim TStyleobliqueAngle As Double = 0
         Dim textstylehandle As String = ama.amq.BH()
@@ -4136,10 +4136,10 @@ Public Module ReadBlockList
                     Call readRecord()
 
                 Case 40
-                    TStylesizekysdj = ToDouble(s_value)
+                    TStylesize = ToDouble(s_value)
                     ' A size below zero becomes 0, a width outside 0.01 to 100 becomes 1, and an
                     ' oblique angle outside ±85 becomes 0.
-                    If TStylesizekysdj <= 0 Then TStylesizekysdj = 0
+                    If TStylesize <= 0 Then TStylesize = 0
                     Call readRecord()
 
                 Case 41
@@ -4163,7 +4163,7 @@ Public Module ReadBlockList
                 Dim TextStylegerge As TextStylesInfo = D_TextStyles.Item(tstylename)
                 TextStylegerge.Name = tstylename
                 TextStylegerge.FontName = TStylefontname
-                TextStylegerge.FontSize = CType(TStylesizekysdj, Single)
+                TextStylegerge.FontSize = CType(TStylesize, Single)
                 Select Case TStylefontname
                     Case ama.amq.jD()
                         TStylefontname = ama.amq.Ge()
@@ -4189,7 +4189,7 @@ Public Module ReadBlockList
                 Dim TextStylegerge As New TextStylesInfo
                 TextStylegerge.Name = tstylename
                 TextStylegerge.FontName = TStylefontname
-                TextStylegerge.FontSize = CType(TStylesizekysdj, Single)
+                TextStylegerge.FontSize = CType(TStylesize, Single)
                 Select Case TStylefontname
                     Case ama.amq.jD()
                         TStylefontname = ama.amq.Ge()
