@@ -2554,7 +2554,7 @@ Public Module ReadBlockList
         Dim diketlik As DimensionType
         Dim uptext As String = ama.amq.BH()
         Dim dstyleName As String = ama.amq.Ge()
-        Dim gazabe3 As Boolean = False
+        Dim typeMarkerFound As Boolean = False
         Dim gergeciciDimType As DimentionTaslak = New DimentionTaslak()
         Dim tamdegerindeficeri As Integer = 0
         Dim gergecicitext As New Mtext
@@ -2562,7 +2562,7 @@ Public Module ReadBlockList
 
         ' The loop ends on a code-100 record holding one of the listed markers, without reading
         ' past it. Each type reader steps over that record first.
-        Do While (Not gazabe3)
+        Do While (Not typeMarkerFound)
             ' read every line in dim entity
             Select Case i_code
                 Case 1
@@ -2643,7 +2643,7 @@ Public Module ReadBlockList
                 Case 100
                     Select Case s_value
                         Case ama.amq.Ju(), ama.amq.JV(), ama.amq.Jv(), ama.amq.JW(), ama.amq.Jw(), ama.amq.JX(), ama.amq.Jx()
-                            gazabe3 = True
+                            typeMarkerFound = True
                         Case Else
                             ' An unsupported dimension kind is skipped up to the next code 0.
                             Do
