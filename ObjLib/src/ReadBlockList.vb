@@ -4082,19 +4082,16 @@ Public Module ReadBlockList
                 ' Handles are looked up trimmed in d_textstlhndls; an unknown handle takes the
                 ' Ge() style from D_TextStyles.
                 If d_textstlhndls.Contains(s_value.Trim) Then
-                    Dim gazabe1 As TextStylesInfo = d_textstlhndls.Item(s_value.Trim)
-                    DimStyle1.TextStyle = gazabe1
+                    Dim styleByHandle As TextStylesInfo = d_textstlhndls.Item(s_value.Trim)
+                    DimStyle1.TextStyle = styleByHandle
                 Else
-                    Dim gazabe9 As Object = D_TextStyles.Item(ama.amq.Ge())
-                    DimStyle1.TextStyle = gazabe9
+                    DimStyle1.TextStyle = D_TextStyles.Item(ama.amq.Ge())
                 End If
 
             Case 371
-                Dim gazabe6 As Integer = CInt(Val(s_value))
-                DimStyle1.DimLineLineweight = gazabe6
+                DimStyle1.DimLineLineweight = CInt(Val(s_value))
             Case 372
-                Dim gazabe7 As Integer = CInt(Val(s_value))
-                DimStyle1.ExtLineLineweight = CType(gazabe7, LineWeight)
+                DimStyle1.ExtLineLineweight = CType(CInt(Val(s_value)), LineWeight)
         End Select
     End Sub
 
