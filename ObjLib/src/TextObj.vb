@@ -995,16 +995,16 @@ Public Class TextObj : Inherits Entity
         Dim Origin1Norm As Vector = Origin - p1
         Dim newPoint As Vector = RotateVectorAxis(Origin1Norm, EksenPt2, Aci) + p1
 
-        Dim bbb As New Vector(Origin.X, Origin.Y, Origin.Z)
+        Dim savedOrigin As New Vector(Origin.X, Origin.Y, Origin.Z)
         Origin = newPoint
 
-        Dim bbb2 As New Vector(Angle.X, Angle.Y, Angle.Z)
+        Dim savedAngle As New Vector(Angle.X, Angle.Y, Angle.Z)
         Angle.Z += Aci * 180 / Math.PI
         Try
             Draw()
         Finally
-            Origin = bbb
-            Angle = bbb2
+            Origin = savedOrigin
+            Angle = savedAngle
         End Try
     End Sub
 
@@ -1030,9 +1030,9 @@ Public Class TextObj : Inherits Entity
     ''' restored after Draw.
     ''' </summary>
     Public Overrides Sub Mirror(ByVal p1 As ObjLib.Vector, ByVal p2 As ObjLib.Vector)
-        Dim aaassd As New Vector(Origin.X, Origin.Y, Origin.Z)
-        Dim aaassd2 As New Vector(Angle.X, Angle.Y, Angle.Z)
-        Dim aaassd3 As Double = Scale.Y
+        Dim savedOrigin As New Vector(Origin.X, Origin.Y, Origin.Z)
+        Dim savedAngle As New Vector(Angle.X, Angle.Y, Angle.Z)
+        Dim savedScaleY As Double = Scale.Y
 
         Dim v As Vector = Origin
         ' k is the projection parameter of v on the line, and alt is the foot of the
@@ -1077,16 +1077,16 @@ Public Class TextObj : Inherits Entity
         ' -Width along X.
         If Math.Abs(Angle.Z) > 90 And Math.Abs(Angle.Z) < 270 Then
             Angle.Z += 180
-            Dim hhh2 As New Vector(Math.Cos(Angle.Z * Math.PI / 180), Math.Sin(Angle.Z * Math.PI / 180), 0)
-            Origin -= hhh2 * CDbl(BOundingBox.Width)
+            Dim newDirection As New Vector(Math.Cos(Angle.Z * Math.PI / 180), Math.Sin(Angle.Z * Math.PI / 180), 0)
+            Origin -= newDirection * CDbl(BOundingBox.Width)
         End If
 
         Try
             Draw()
         Finally
-            Origin = aaassd
-            Angle = aaassd2
-            Scale.Y = aaassd3
+            Origin = savedOrigin
+            Angle = savedAngle
+            Scale.Y = savedScaleY
         End Try
 
     End Sub
@@ -1096,9 +1096,9 @@ Public Class TextObj : Inherits Entity
     ''' 180-degree shift uses BOundingBox.Width from before the mirror.
     ''' </summary>
     Public Overrides Sub MirrorEnd(ByVal p1 As ObjLib.Vector, ByVal p2 As ObjLib.Vector)
-        Dim aaassd As New Vector(Origin.X, Origin.Y, Origin.Z)
-        Dim aaassd2 As New Vector(Angle.X, Angle.Y, Angle.Z)
-        Dim aaassd3 As Double = Scale.Y
+        Dim savedOrigin As New Vector(Origin.X, Origin.Y, Origin.Z)
+        Dim savedAngle As New Vector(Angle.X, Angle.Y, Angle.Z)
+        Dim savedScaleY As Double = Scale.Y
 
         Dim v As Vector = Origin
         Dim k As Double = ((v.X - p1.X) * (p2.X - p1.X) + (v.Y - p1.Y) * (p2.Y - p1.Y) + (v.Z - p1.Z) * (p2.Z - p1.Z)) /
@@ -1135,8 +1135,8 @@ Public Class TextObj : Inherits Entity
 
         If Math.Abs(Angle.Z) > 90 And Math.Abs(Angle.Z) < 270 Then
             Angle.Z += 180
-            Dim hhh2 As New Vector(Math.Cos(Angle.Z * Math.PI / 180), Math.Sin(Angle.Z * Math.PI / 180), 0)
-            Origin -= hhh2 * CDbl(BOundingBox.Width)
+            Dim newDirection As New Vector(Math.Cos(Angle.Z * Math.PI / 180), Math.Sin(Angle.Z * Math.PI / 180), 0)
+            Origin -= newDirection * CDbl(BOundingBox.Width)
         End If
 
         regen()
@@ -1159,7 +1159,7 @@ Public Class TextObj : Inherits Entity
         Dim newpt As Vector = p1 + ((nPosition - p1).norm2 * birimvec)
         Origin = newpt
 
-        Dim bbb As New Vector(Angle.X, Angle.Y, Angle.Z)
+        Dim savedAngle As New Vector(Angle.X, Angle.Y, Angle.Z)
 
         ' FontSize follows sFactor.X alone; the Y and Z factors only move the origin.
         FontSize *= sFactor.X
