@@ -503,9 +503,9 @@ Public Class TextObj : Inherits Entity
                 End If
 
                 toplam = 0
-                ' hhh is 5 divided by a value read through the document's CallByName chain. The
-                ' caret overhang and tick half-length are both hhh.
-                Dim hhh As Double = 5 / CallByName(CallByName(CallByName(CallByName(ActiveDoc1, hmlanguage.Cv, CallType.Get), hmlanguage.KQ, CallType.Get), hmlanguage.Kq, CallType.Get), hmlanguage.ja, CallType.Get)
+                ' caretSize is 5 divided by a value read through the document's CallByName chain. The
+                ' caret overhang and tick half-length are both caretSize.
+                Dim caretSize As Double = 5 / CallByName(CallByName(CallByName(CallByName(ActiveDoc1, hmlanguage.Cv, CallType.Get), hmlanguage.KQ, CallType.Get), hmlanguage.Kq, CallType.Get), hmlanguage.ja, CallType.Get)
 
                 Dim previousObje As Fonts = Nothing
                 For i = 1 To Len(AciArray(0))
@@ -553,15 +553,12 @@ Public Class TextObj : Inherits Entity
                         If i > p1 And i <= p2 Then
                             Gl.glColor4f(0.2, 0.2, 0.9, 0.6)
 
-                            Dim ddd As Double = x2
-                            Dim xxxxxx As Double = x1
-
                             Gl.glBegin(Gl.GL_POLYGON)
 
-                            Gl.glVertex3f(xxxxxx, y1, 0)
-                            Gl.glVertex3f(xxxxxx + ddd, y1, 0)
-                            Gl.glVertex3f(xxxxxx + ddd, y1 + FontSize, 0)
-                            Gl.glVertex3f(xxxxxx, y1 + FontSize, 0)
+                            Gl.glVertex3f(x1, y1, 0)
+                            Gl.glVertex3f(x1 + x2, y1, 0)
+                            Gl.glVertex3f(x1 + x2, y1 + FontSize, 0)
+                            Gl.glVertex3f(x1, y1 + FontSize, 0)
                             Gl.glEnd()
                         End If
                     End If
@@ -572,25 +569,25 @@ Public Class TextObj : Inherits Entity
 
                         Gl.glColor3f(BeamColor.X, BeamColor.Y, BeamColor.Z)
 
-                        ' The caret line is 2 × hhh left of the character start. It runs from hhh
-                        ' below the baseline to hhh above FontSize, with ticks 2 × hhh wide at
+                        ' The caret line is 2 × caretSize left of the character start. It runs from caretSize
+                        ' below the baseline to caretSize above FontSize, with ticks 2 × caretSize wide at
                         ' both ends.
-                        Dim rnk = x1 - (hhh * 2)
+                        Dim rnk = x1 - (caretSize * 2)
 
-                        Dim ddppp = y1 - hhh
+                        Dim caretBottom = y1 - caretSize
 
-                        Dim ddppp2 = y1 + FontSize + hhh
+                        Dim caretTop = y1 + FontSize + caretSize
 
                         Gl.glBegin(Gl.GL_LINES)
 
-                        Gl.glVertex3f(rnk, ddppp, 0)
-                        Gl.glVertex3f(rnk, ddppp2, 0)
+                        Gl.glVertex3f(rnk, caretBottom, 0)
+                        Gl.glVertex3f(rnk, caretTop, 0)
 
-                        Gl.glVertex3f(rnk - hhh, ddppp, 0)
-                        Gl.glVertex3f(rnk + hhh, ddppp, 0)
+                        Gl.glVertex3f(rnk - caretSize, caretBottom, 0)
+                        Gl.glVertex3f(rnk + caretSize, caretBottom, 0)
 
-                        Gl.glVertex3f(rnk - hhh, ddppp2, 0)
-                        Gl.glVertex3f(rnk + hhh, ddppp2, 0)
+                        Gl.glVertex3f(rnk - caretSize, caretTop, 0)
+                        Gl.glVertex3f(rnk + caretSize, caretTop, 0)
 
                         Gl.glEnd()
                     End If
