@@ -195,13 +195,13 @@ Public Class Layers
     End Sub
 
     Public Function Clone() As Layers
-        Dim asdasd As New Layers
+        Dim copy As New Layers
         ' This is a shallow copy, so the clone shares color and the same Handle, which still
         ' refers to the original layer.
-        asdasd = Me.MemberwiseClone()
+        copy = Me.MemberwiseClone()
         ' A fresh list keeps entities added to the clone out of the original layer.
-        asdasd.CollectionEntities = New List(Of IntPtr)
-        Return asdasd
+        copy.CollectionEntities = New List(Of IntPtr)
+        Return copy
     End Function
     Public Sub xmlWrite(XmlWrt As XmlWriter)
         With XmlWrt
