@@ -865,7 +865,7 @@ Public Class TextObj : Inherits Entity
         Dim toplam As Double = 0
         Dim horizadvance As Double = 0
 
-        Dim asdasd As Fonts = Nothing
+        Dim glyph As Fonts = Nothing
 
         For i = 1 To textStr.Length
             Dim karakter As String = Mid(textStr, i, 1)
@@ -886,19 +886,19 @@ Public Class TextObj : Inherits Entity
 
                     'String ayracı ascw=kısa asc uzun bu yüzden yanyana komutlar denince okuma yapmıyor diğerinde okuyor
                     If TextStyle.SetCadFont.Fontlar.Contains(hmlanguage.aBa & CStr(OLDASCC)) Then
-                        asdasd = TextStyle.SetCadFont.Fontlar.Item(hmlanguage.aBa & CStr(OLDASCC))
+                        glyph = TextStyle.SetCadFont.Fontlar.Item(hmlanguage.aBa & CStr(OLDASCC))
                     Else
                         ' A character without its own glyph is measured with the glyph stored
                         ' under code 39.
-                        asdasd = TextStyle.SetCadFont.Fontlar.Item(hmlanguage.aBa & CStr(39))
+                        glyph = TextStyle.SetCadFont.Fontlar.Item(hmlanguage.aBa & CStr(39))
                     End If
 
 
-                    If asdasd Is Nothing = False Then
-                        asdasd.x = toplam
-                        asdasd.y = 0
+                    If glyph Is Nothing = False Then
+                        glyph.x = toplam
+                        glyph.y = 0
                         If karakter <> hmlanguage.EX Then
-                            horizadvance = asdasd.BBoxGen.X * FontSize
+                            horizadvance = glyph.BBoxGen.X * FontSize
                             toplam = toplam + horizadvance
                         End If
 
