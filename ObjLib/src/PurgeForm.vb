@@ -47,26 +47,26 @@ Public Class PurgeForm
         Close()
     End Sub
     Sub purgezeroentity()
-        Dim gggg As New List(Of IntPtr)
+        Dim silinecekentities As New List(Of IntPtr)
         Dim x As Dictionary(Of String, Layers) = ActiveDoc1.Layers.Items
         For Each layer As Layers In x.Values
             For Each ent1 As IntPtr In layer.CollectionEntities
                 Dim e = GCHandle.FromIntPtr(ent1).Target
-                purgezeroentity_alt(e, gggg)
+                purgezeroentity_alt(e, silinecekentities)
             Next
         Next
         For Each block As Block In ActiveDoc1.Blocks
             For Each ent1 As IntPtr In block.Objects
                 Dim e = GCHandle.FromIntPtr(ent1).Target
-                purgezeroentity_alt(e, gggg)
+                purgezeroentity_alt(e, silinecekentities)
             Next
         Next
         ' The count covers every collected pointer, including any whose target is already Nothing
         ' and is skipped below.
-        sonuc &= CStr(gggg.Count) & " deleted empty entity" & Environment.NewLine
+        sonuc &= CStr(silinecekentities.Count) & " deleted empty entity" & Environment.NewLine
         ' Entities are only collected during the scans and removed here, so no layer's entity
         ' collection changes while it is being enumerated.
-        For Each entaddress As IntPtr In gggg
+        For Each entaddress As IntPtr In silinecekentities
             Dim ent = GCHandle.FromIntPtr(entaddress)
             Dim e As Object = ent.Target
             If e IsNot Nothing Then
@@ -77,7 +77,7 @@ Public Class PurgeForm
                 ent.Free()
             End If
         Next
-        gggg = Nothing
+        silinecekentities = Nothing
     End Sub
     ''' <summary>
     ''' ent1 is Object, so its members are resolved at run time. A type without the member used in
