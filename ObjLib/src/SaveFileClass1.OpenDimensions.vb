@@ -179,24 +179,24 @@ Partial Public Class SaveFileClass1
     Sub open_entities_dimention2(ByVal Fileno As Integer)
         Dim entcolor As New AciColor(256), Bl As Integer = GetGlID
         Dim dim1 As New Ver1Dimenion3
-        Dim kkkkk As Integer
+        Dim userTextBound As Integer
         Try
             ' If this read fails, the message is shown and the exception is passed on, so no
             ' record is read.
-            FileGet(Fileno, kkkkk)
+            FileGet(Fileno, userTextBound)
         Catch ex As Exception
             MsgBox(ex.Message)
             Throw
         End Try
-        ' kkkkk is an upper array bound, not a count, so -1 is the smallest valid value and means
+        ' userTextBound is an upper array bound, not a count, so -1 is the smallest valid value and means
         ' no text. A value that is not smaller than the file length cannot fit in the file, so it
         ' is rejected before any allocation.
-        If kkkkk < -1 OrElse CLng(kkkkk) >= LOF(Fileno) Then
+        If userTextBound < -1 OrElse CLng(userTextBound) >= LOF(Fileno) Then
             Throw New System.IO.InvalidDataException("Invalid dimension user text length.")
         End If
         ' ReDim x(n) makes n + 1 elements: 4 gives 5 bytes and -1 gives an empty array. Usertext
         ' is sized before the record read so that FileGet fills exactly that many text bytes.
-        ReDim dim1.Usertext(kkkkk)
+        ReDim dim1.Usertext(userTextBound)
         FileGet(Fileno, dim1)
         ' The bytes are decoded as UTF-8, and leading and trailing whitespace is removed before
         ' the text is stored on the dimension.
@@ -338,22 +338,22 @@ Partial Public Class SaveFileClass1
     Sub open_entities_dimention_yeni(ByVal Fileno As Integer)
         Dim entcolor As New AciColor(256), Bl As Integer = GetGlID
         Dim dim1 As New Ver1Dimenion4
-        Dim kkkkk As Integer
+        Dim userTextBound As Integer
         Try
             ' As in the second layout, a failed read is reported and the exception is passed on.
-            FileGet(Fileno, kkkkk)
+            FileGet(Fileno, userTextBound)
         Catch ex As Exception
             MsgBox(ex.Message)
             Throw
         End Try
         ' The same bound check applies: -1 means no text, and a bound at or past the file length
         ' is rejected.
-        If kkkkk < -1 OrElse CLng(kkkkk) >= LOF(Fileno) Then
+        If userTextBound < -1 OrElse CLng(userTextBound) >= LOF(Fileno) Then
             Throw New System.IO.InvalidDataException("Invalid dimension user text length.")
         End If
-        ' Sizing Usertext here fixes how many text bytes the following FileGet reads, kkkkk + 1 in
+        ' Sizing Usertext here fixes how many text bytes the following FileGet reads, userTextBound + 1 in
         ' all.
-        ReDim dim1.Usertext(kkkkk)
+        ReDim dim1.Usertext(userTextBound)
         FileGet(Fileno, dim1)
         Dim Usercomment As String = System.Text.Encoding.UTF8.GetString(dim1.Usertext).Trim
         ' A negative color index falls back to AciColor(256), as in the second layout.
