@@ -49,16 +49,16 @@ Public Class PrintPreview
             Label3.Text = PrintDocument1.PrinterSettings.DefaultPageSettings.PrinterSettings.PrinterName
             ' PaperSize is in hundredths of an inch, so multiplying by 0.0254 gives centimetres;
             ' an A4 width of 827 gives 21.0 cm.
-            Dim woodthpx As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width * 0.0254
-            Dim hhh As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Height * 0.0254
+            Dim paperWidthCm As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width * 0.0254
+            Dim paperHeightCm As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Height * 0.0254
 
-            Label4.Text = Math.Round(woodthpx, 1) & "cm x " & Math.Round(hhh, 1) & "cm - " & PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.PaperName
+            Label4.Text = Math.Round(paperWidthCm, 1) & "cm x " & Math.Round(paperHeightCm, 1) & "cm - " & PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.PaperName
             If RadioButtonPortrait.Checked Then
                 ' Times 10 stores millimetres with X across the page, so landscape swaps width and
                 ' height: A4 becomes 297 x 210.
-                PrinterPaperSize = New Vector(woodthpx * 10, hhh * 10, 0)
+                PrinterPaperSize = New Vector(paperWidthCm * 10, paperHeightCm * 10, 0)
             Else
-                PrinterPaperSize = New Vector(hhh * 10, woodthpx * 10, 0)
+                PrinterPaperSize = New Vector(paperHeightCm * 10, paperWidthCm * 10, 0)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -363,14 +363,14 @@ Public Class PrintPreview
         PrintDocument1.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("自訂", 1142, 1142)
 
         PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("自訂", 1142, 1142)
-        Dim woodthpx As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width * 0.0254
-        Dim hhh As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Height * 0.0254
-        Label4.Text = Math.Round(woodthpx, 1) & "cm x " & Math.Round(hhh, 1) & "cm - " & PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.PaperName
+        Dim paperWidthCm As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Width * 0.0254
+        Dim paperHeightCm As Double = PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.Height * 0.0254
+        Label4.Text = Math.Round(paperWidthCm, 1) & "cm x " & Math.Round(paperHeightCm, 1) & "cm - " & PrintDocument1.PrinterSettings.DefaultPageSettings.PaperSize.PaperName
 
         If RadioButtonPortrait.Checked Then
-            PrinterPaperSize = New Vector(woodthpx, hhh, 0)
+            PrinterPaperSize = New Vector(paperWidthCm, paperHeightCm, 0)
         Else
-            PrinterPaperSize = New Vector(hhh, woodthpx, 0)
+            PrinterPaperSize = New Vector(paperHeightCm, paperWidthCm, 0)
         End If
     End Sub
 
