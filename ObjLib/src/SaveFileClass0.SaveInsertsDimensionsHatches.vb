@@ -144,9 +144,9 @@ Partial Public Class SaveFileClass0
         ' record.
         Dim dd(0) As PolylineVertex
         l4.Points = dd
-        Dim ttt() As Byte = System.Text.Encoding.UTF8.GetBytes(objehatch._PatternName + ama.amq.aEm())
-        Dim count = ttt.Count - 1
-        l4.PatternName = ttt
+        Dim patternNameBytes() As Byte = System.Text.Encoding.UTF8.GetBytes(objehatch._PatternName + ama.amq.aEm())
+        Dim count = patternNameBytes.Count - 1
+        l4.PatternName = patternNameBytes
         l4.Origin = objehatch.Origin
         l4.HatchAngle = objehatch.HatchAngle
         l4.HatchScale = objehatch.HatchScale
@@ -328,14 +328,14 @@ Partial Public Class SaveFileClass0
     Public Sub save_header(Fileno As Integer)
         ' Now is turned into text with the current culture, so the stored date format depends on
         ' the machine.
-        Dim ttt() As Byte = System.Text.Encoding.UTF8.GetBytes(ama.amq.aFb() & Now)
-        Dim count = ttt.Count - 1
+        Dim headerBytes() As Byte = System.Text.Encoding.UTF8.GetBytes(ama.amq.aFb() & Now)
+        Dim count = headerBytes.Count - 1
         ' Only the first piece of the split major version is stored, preceded by its upper bound.
         Dim versitart As String() = Split(My.Application.Info.Version.Major.ToString, ama.amq.eE)
         Dim ver() As Byte = System.Text.Encoding.UTF8.GetBytes(versitart(0))
         Dim count2 = ver.Count - 1
         FilePut(Fileno, count)
-        FilePut(Fileno, ttt)
+        FilePut(Fileno, headerBytes)
         FilePut(Fileno, count2)
 
         FilePut(Fileno, ver)
