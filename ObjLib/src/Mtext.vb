@@ -53,7 +53,7 @@ Public Class Mtext
                    TextStyle1 As TextStylesInfo, fontSize1 As Single, StringText As String, angle1 As Vector, MLineWidth1 As Double, lineSpacing1 As Double, AttachmentPoint1 As Integer)
         ReDim satirlarrMText(0)
         Me.Origin = Pt
-        Me.Type = 8
+        Me.Type = EntityType.MText
         Me.ID = ID
         Me._Layer = LayerName
         Me.FontSize = fontSize1
