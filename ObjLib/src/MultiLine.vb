@@ -35,7 +35,7 @@ Public Class MultiLine
     End Sub
     Public Sub New(Type As Integer, ID As Integer, Points() As PolylineVertex, Closed As Boolean, LayerName As Layers, colors As AciColor, PolygonMode As Boolean, CizgiTip As CizgiTipi, lineweight1 As LineWeight)
         ' Type is always 13, whatever is passed in.
-        Me.Type = 13
+        Me.Type = EntityType.MultiLine
         Me.ID = ID
         Me._closed = Closed
         Me.Points = Points
