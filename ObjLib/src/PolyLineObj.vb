@@ -35,7 +35,7 @@ Partial Public Class PolyLineObj
  ByVal PolygonMode As Boolean, ByVal CizgiTip As CizgiTipi, Optional ByVal lineweight1 As LineWeight = LineWeight.ByLayer)
         ' Type is set to 3 for every polyline, and the object registers itself with InitEntity
         ' while it is being constructed.
-        Me.Type = 3
+        Me.Type = EntityType.PolyLine
         Me.ID = ID
         Me._Closed = Closed
         Me.Points = Points
