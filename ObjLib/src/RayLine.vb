@@ -20,7 +20,7 @@ Public Class RayLine
         Me.EndPt = EndPt
         ' Type is always set to 41 here, whatever Tp holds. MoveGrip draws a ray for 41 and a line
         ' running both ways for 42.
-        Me.Type = 41
+        Me.Type = EntityType.Ray
         Me.ID = ID
         Me._Layer = LayerName
         Me._Color = colors
