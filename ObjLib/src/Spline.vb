@@ -27,7 +27,7 @@ Public Class Spline
 
     End Sub
     Sub New(ByVal Type As Integer, ByVal ID As Integer, ByVal Points() As PolylineVertex, ByVal Closed As Boolean, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal PolygonMode As Boolean, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
-        Me.Type = 14
+        Me.Type = EntityType.Spline
         Me.ID = ID
 
         _Closed = Closed
