@@ -36,7 +36,7 @@ Public Class TesisatOda : Inherits PolyLineObj
     Sub New(ByVal Type As Integer, ByVal ID As Integer, ByVal Points() As PolylineVertex, _
             ByVal Closed As Boolean, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal PolygonMode As Boolean, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As Integer)
         ' Type is always 505 for rooms, and the Type argument is not used.
-        Me.Type = 505
+        Me.Type = EntityType.TesisatOda
         Me.ID = ID
         Me._Closed = Closed
         Me.Points = Points
