@@ -1345,7 +1345,7 @@ Public Module ReadBlockList
                 ' stored geometry gives back the original position.
                 obje1.MoveEnd(-hatch1.Origin.X, -hatch1.Origin.Y, 0)
 
-                If obje1.Type = 3 Then
+                If obje1.Type = EntityType.PolyLine Then
                     Dim pl1o As PolyLineObj = CType(obje1, PolyLineObj)
                     pl1o.regenVertex()
                     obje1 = pl1o
@@ -1568,7 +1568,7 @@ Public Module ReadBlockList
                     ' Any other path is read as edges once its code-93 edge count arrives.
                     If flag.HasFlag(HatchBoundaryPathTypeFlag.Polyline) Then
                         Dim pl1h As New PolyLineObj
-                        pl1h.Type = 3
+                        pl1h.Type = EntityType.PolyLine
                         pl1h.Points = ReadEdgePolylineBoundaryPath()
                         GroupNo += 1
                         pl1h.regenVertex()
@@ -1628,7 +1628,7 @@ Public Module ReadBlockList
                 Call readRecord()
 
                 Dim l1 As New Line
-                l1.Type = 1
+                l1.Type = EntityType.Line
                 l1.StartPt = New Vector(sx10, sx20, 0)
                 l1.EndPt = New Vector(sx11, sx21, 0)
                 Dim segmentlers As New SegmentlerStr
@@ -1657,7 +1657,7 @@ Public Module ReadBlockList
 
                 ' arc paths
                 Dim L2 As New Arc
-                L2.Type = 44
+                L2.Type = EntityType.Arc
                 L2.Center = New Vector(ddx101, ddx201, 0)
                 L2._StartAngle = ddx50 * Math.PI / 180
                 L2._EndAngle = ddx51 * Math.PI / 180
@@ -1722,7 +1722,7 @@ Public Module ReadBlockList
                 ' Ellipse edge fields, all taken by position: center, major axis end point, axis
                 ' ratio, start and end angle in degrees, then a counterclockwise flag.
                 Dim ell3 As New Ellipse
-                ell3.Type = 45
+                ell3.Type = EntityType.Ellipse
                 ell3.m_center = New Vector(ec10, ec20, 0)
                 ' The axis is doubled and the ratio halved, the same inputs ReadEntity_Ellipse
                 ' gives the Ellipse constructor.
@@ -1774,7 +1774,7 @@ Public Module ReadBlockList
                 ' The sampled ellipse is stored as a polyline (Type 3), so code reading the
                 ' segments later sees a polyline, not an ellipse.
                 Dim pl2 As New PolyLineObj
-                pl2.Type = 3
+                pl2.Type = EntityType.PolyLine
                 ReDim pl2.Points(ell3.vertexler.Count - 1)
                 For j = 0 To ell3.vertexler.Count - 1
                     pl2.Points(j) = New PolylineVertex
@@ -1832,7 +1832,7 @@ Public Module ReadBlockList
                 ' Control points are turned into a spline (TypeAlt 1), sampled, and stored as a
                 ' polyline, the same way as the ellipse edge.
                 Dim Spline1 As New Spline
-                Spline1.Type = 14
+                Spline1.Type = EntityType.Spline
                 Spline1.TypeAlt = 1
                 ReDim Spline1.Points(YeniPts.Count - 1)
 
@@ -1843,7 +1843,7 @@ Public Module ReadBlockList
                 Spline1.regenVertex()
 
                 Dim pl2 As New PolyLineObj
-                pl2.Type = 3
+                pl2.Type = EntityType.PolyLine
                 ReDim pl2.Points(Spline1.vertexler.Count - 1)
                 For j = 0 To Spline1.vertexler.Count - 1
                     pl2.Points(j) = New PolylineVertex
@@ -2020,7 +2020,7 @@ Public Module ReadBlockList
                 gh1 = Runtime.InteropServices.GCHandle.Alloc(l1)
                 l1.Handle = Runtime.InteropServices.GCHandle.ToIntPtr(gh1)
                 gh1 = Nothing
-                l1.Type = 1
+                l1.Type = EntityType.Line
                 l1.BBoxupdate()
                 Blok1.Objects.Add(l1.Handle)
                 l1 = Nothing
