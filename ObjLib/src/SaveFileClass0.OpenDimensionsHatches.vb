@@ -435,7 +435,7 @@ Partial Public Class SaveFileClass0
                 Select Case sclassID
                     Case 1
                         Dim pLine1 As New Line()
-                        pLine1.Type = 1
+                        pLine1.Type = EntityType.Line
                         FileGet(Fileno, pLine1.StartPt)
                         FileGet(Fileno, pLine1.EndPt)
                         segment.Obje = pLine1
@@ -444,7 +444,7 @@ Partial Public Class SaveFileClass0
                         pline.Segments.Add(segment, segment.SecimID.ToString)
                     Case 3
                         Dim pPoly As New PolyLineObj()
-                        pPoly.Type = 3
+                        pPoly.Type = EntityType.PolyLine
                         Dim ptcount As Integer
 
                         FileGet(Fileno, ptcount)
@@ -465,7 +465,7 @@ Partial Public Class SaveFileClass0
                         pline.Segments.Add(segment, segment.SecimID.ToString)
                     Case 44
                         Dim cArc As New Arc()
-                        cArc.Type = 44
+                        cArc.Type = EntityType.Arc
                         FileGet(Fileno, cArc.Center)
                         FileGet(Fileno, cArc._Radius)
                         FileGet(Fileno, cArc._StartAngle)
@@ -483,7 +483,7 @@ Partial Public Class SaveFileClass0
                         pline.Segments.Add(segment, segment.SecimID.ToString)
                     Case 4
                         Dim cCircle As New Circle()
-                        cCircle.Type = 4
+                        cCircle.Type = EntityType.Circle
 
                         FileGet(Fileno, cCircle.Center)
                         FileGet(Fileno, cCircle._radius)
