@@ -73,20 +73,20 @@ Partial Public Class SaveFileClass0
         Dim objdim As Object = Nothing
 
         Select Case objee1.Type
-            Case 19
+            Case EntityType.DimentionLinear
                 objdim = New DimentionLinear
                 objdim = objee1
-            Case 190
+            Case EntityType.DimentionAligned
                 objdim = New DimentionAligned
                 objdim = objee1
-            Case 191
+            Case EntityType.DimentionRadius
                 objdim = New DimentionRadius
                 objdim = objee1
-            Case 192
+            Case EntityType.DimentionDiameter
 
                 objdim = New DimentionDiameter
                 objdim = objee1
-            Case 193
+            Case EntityType.DimentionAngular
 
                 objdim = New DimentionAngular
                 objdim = objee1
@@ -101,7 +101,7 @@ Partial Public Class SaveFileClass0
         l2.FirstLineEndPt = New Vector(0, 0, 0)
         l2.SecondLineStrtPt = New Vector(0, 0, 0)
         l2.SecondLineEndPt = New Vector(0, 0, 0)
-        If objee1.Type = 193 Then
+        If objee1.Type = EntityType.DimentionAngular Then
             l2.FirstLineStrtPt = objdim.getDimFirstStartPt()
             l2.FirstLineEndPt = objdim.getDimFirstEndPt()
             l2.SecondLineStrtPt = objdim.getDimSecondStartPt()
