@@ -90,7 +90,7 @@ Partial Public Class SaveFileClass0
 
                     Dim _newLine As New Line
 
-                    _newLine.Type = 1
+                    _newLine.Type = EntityType.Line
                     FileGet(Fileno, _newLine.StartPt)
                     FileGet(Fileno, _newLine.EndPt)
 
@@ -103,7 +103,7 @@ Partial Public Class SaveFileClass0
                 Case 3 ' Çok Noktalı Cizgiler
 
                     Dim _newPline As New PolyLineObj
-                    _newPline.Type = 3
+                    _newPline.Type = EntityType.PolyLine
 
                     Dim newpointsChain As Integer
                     FileGet(Fileno, newpointsChain, -1)
@@ -127,7 +127,7 @@ Partial Public Class SaveFileClass0
 
                 Case 4
                     Dim _newCircle As New Circle
-                    _newCircle.Type = 4
+                    _newCircle.Type = EntityType.Circle
                     FileGet(Fileno, _newCircle.Center)
                     FileGet(Fileno, _newCircle._radius)
                     Segmentler0.Obje = _newCircle
@@ -141,7 +141,7 @@ Partial Public Class SaveFileClass0
 
 
                     Dim newArc As New Arc
-                    newArc.Type = 44
+                    newArc.Type = EntityType.Arc
                     FileGet(Fileno, newArc.Center)
                     FileGet(Fileno, newArc._Radius)
                     FileGet(Fileno, newArc._StartAngle)
@@ -289,7 +289,7 @@ Partial Public Class SaveFileClass0
 
                     Dim _newLine As New Line
 
-                    _newLine.Type = 1
+                    _newLine.Type = EntityType.Line
                     FileGet(Fileno, _newLine.StartPt)
                     FileGet(Fileno, _newLine.EndPt)
 
@@ -302,7 +302,7 @@ Partial Public Class SaveFileClass0
                 Case 3 ' Çok Noktalı Cizgiler
 
                     Dim _newPline As New PolyLineObj
-                    _newPline.Type = 3
+                    _newPline.Type = EntityType.PolyLine
 
                     Dim newpointsChain As Integer
                     FileGet(Fileno, newpointsChain, -1)
@@ -325,7 +325,7 @@ Partial Public Class SaveFileClass0
 
                 Case 4
                     Dim _newCircle As New Circle
-                    _newCircle.Type = 4
+                    _newCircle.Type = EntityType.Circle
                     FileGet(Fileno, _newCircle.Center)
                     FileGet(Fileno, _newCircle._radius)
                     Segmentler0.Obje = _newCircle
@@ -337,7 +337,7 @@ Partial Public Class SaveFileClass0
 
 
                     Dim newArc As New Arc
-                    newArc.Type = 44
+                    newArc.Type = EntityType.Arc
                     FileGet(Fileno, newArc.Center)
                     FileGet(Fileno, newArc._Radius)
                     FileGet(Fileno, newArc._StartAngle)
