@@ -287,9 +287,9 @@ Public Class PropForm
             If ent Is Nothing Then Exit Sub
             Select Case ent.Type
 
-                Case 12
+                Case EntityType.Solid
 
-                Case 9
+                Case EntityType.Insert
                     Dim bi As BlockInsert = CType(ent, BlockInsert)
                     If bi.Attributes IsNot Nothing Then
                         If bi.Attributes.Count > 0 Then
@@ -367,9 +367,9 @@ Public Class PropForm
                             bi.regen()
                         End If
                     End If
-                Case 3
+                Case EntityType.PolyLine
                     Select Case ent.TypeAlt
-                        Case 756
+                        Case EntityType.iletken
                             Dim pl2 As PolyLineObj = CType(ent, PolyLineObj)
                             If pl2.Attributes IsNot Nothing Then
                                 If pl2.Attributes.Count > 0 Then
@@ -462,7 +462,7 @@ Public Class PropForm
                 Dim ent As Entity = CustomObject_selected
                 Select Case ent.Type
 
-                    Case 3
+                    Case EntityType.PolyLine
                         Dim eng As PolyLineObj = CType(ent, PolyLineObj)
 
                         If eng.Attributes IsNot Nothing Then
@@ -500,7 +500,7 @@ Public Class PropForm
                         If e.ChangedItem.Label = "Parça Uzunluğu Göster" Then
                             eng.ShowLabel = e.ChangedItem.Value
                         End If
-                    Case 9
+                    Case EntityType.Insert
                         Dim biklmn As BlockInsert = CType(ent, BlockInsert)
                         If biklmn.Attributes IsNot Nothing Then
                             If biklmn.Attributes.Count > 0 Then
