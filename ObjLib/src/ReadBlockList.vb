@@ -1305,24 +1305,24 @@ Public Module ReadBlockList
                 Select Case SegObj.Type
                     ' Segments of Type 2 add no point to the mean.
                     Case 2 'Ellipse
-                    Case 1 'line
+                    Case EntityType.Line 'line
                         Dim lin1 As Line = CType(SegObj, Line)
                         hatch1.Origin += lin1.StartPt
                         hatchlerinSegmentSayisi += 1
 
                         hatch1.Origin += lin1.EndPt
                         hatchlerinSegmentSayisi += 1
-                    Case 3 'polyline
+                    Case EntityType.PolyLine 'polyline
                         Dim pl1 As PolyLineObj = CType(SegObj, PolyLineObj)
                         For j = 0 To pl1.Points.Count - 1
                             hatch1.Origin += pl1.Points(j).Location
                             hatchlerinSegmentSayisi += 1
                         Next
-                    Case 4 'circle
+                    Case EntityType.Circle 'circle
                         Dim cir1 As Circle = CType(SegObj, Circle)
                         hatch1.Origin += cir1.Center
                         hatchlerinSegmentSayisi += 1
-                    Case 44
+                    Case EntityType.Arc
                         Dim Arc1 As Arc = CType(SegObj, Arc)
                         hatch1.Origin += Arc1.Center
                         hatchlerinSegmentSayisi += 1
