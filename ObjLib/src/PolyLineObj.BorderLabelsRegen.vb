@@ -416,7 +416,7 @@ Partial Public Class PolyLineObj
                                 If Not en Is Nothing Then
                                     Select Case en.Type
                                         Case ObjType.TEXT
-                                            If en.TypeAlt = 769 Then
+                                            If en.TypeAlt = EntityType.planlama_text_etiket Then
                                                 Dim yz As TextObj = en
                                                 If CLng(yz.Uniqid) = projeid Then
                                                     ' Labels share this AciColor instance; TypeAlt 769
