@@ -373,7 +373,7 @@ Partial Public Class SaveFileClass1
 
         ' For TypeAlt 756, an attribute named dil.aEL with no default value is added before the
         ' stored attributes, so it always comes first.
-        If newline.TypeAlt = 756 Then
+        If newline.TypeAlt = EntityType.iletken Then
             Dim attrb As New AttributeStructureShort
             attrb.Name = dil.aEL
             attrb.DefaultValue = Nothing
