@@ -159,7 +159,7 @@ Partial Public Class SaveFileClass0
 
         ' TypeAlt 756 gets one extra attribute with no default value. It is added before the
         ' attributes stored in the file, so it comes first.
-        If plv.TypeAlt = 756 Then
+        If plv.TypeAlt = EntityType.iletken Then
             Dim nitem As New AttributeStructureShort
             nitem.Name = ama.amq.aEL()
             nitem.DefaultValue = Nothing
