@@ -17,7 +17,7 @@ Partial Public Class PolyLineObj
         If TypeAlt <> 0 Then
             ' For channel types, a selected shape is drawn by kanal_ciz instead. Every path here
             ' exits early, so fill, border and labels are never drawn for these types.
-            If TypeAlt = 767 OrElse TypeAlt = 768 OrElse TypeAlt = 770 OrElse TypeAlt = 771 Then
+            If TypeAlt = EntityType.planlama_kanal_toprak OrElse TypeAlt = EntityType.planlama_kanal_tuvanen OrElse TypeAlt = EntityType.planlama_yatay_delgi OrElse TypeAlt = EntityType.planlama_yon_yatay_delgi Then
                 If Selected Then
                     kanal_ciz(TypeAlt)
                     Exit Sub
@@ -49,7 +49,7 @@ Partial Public Class PolyLineObj
                 End If
                 Exit Sub
 
-            ElseIf TypeAlt = 780 Then
+            ElseIf TypeAlt = EntityType.Salt_icmal_tablosu Then
 
                 Dim xm As Double = Points(0).Location.X
                 Dim ym As Double = Points(0).Location.Y
