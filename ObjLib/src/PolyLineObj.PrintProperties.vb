@@ -139,7 +139,7 @@ Partial Public Class PolyLineObj
             Select Case TypeAlt
                 ' These types are drawn through the raw Points without interpolation. A short
                 ' perpendicular mark is added at each end.
-                Case 767, 768, 770, 771
+                Case EntityType.planlama_kanal_toprak, EntityType.planlama_kanal_tuvanen, EntityType.planlama_yatay_delgi, EntityType.planlama_yon_yatay_delgi
                     'no ınterpolation for this type
                     curvcollection.Clear()
                     For i = 0 To Points.Count - 1
