@@ -4,7 +4,6 @@ Imports ObjLib.ObjRenkTablosu
 Imports Tao.OpenGl.Gl
 Imports System.Windows.Forms
 Imports ObjLib.PropertyGridOzellik
-Imports obHidtype = ObjLib.EntityType
 Imports System.ComponentModel
 Imports System.Drawing
 Imports DotNetCoords
@@ -125,9 +124,9 @@ Partial Public Class PolyLineObj
             textObj.Origin = origin
 
             Select Case TypeAlt
-                Case obHidtype.sondizi, obHidtype.sondizi_alt
+                Case EntityType.sondizi, EntityType.sondizi_alt
                     textObj.FontSize = 1.5 / scale_fonts
-                Case obHidtype.talvegcizgisi
+                Case EntityType.talvegcizgisi
                     textObj.FontSize = 1.3 / scale_fonts
                 Case Else
                     textObj.FontSize = 2 / scale_fonts
