@@ -62,7 +62,7 @@ Partial Public Class SaveFileClass0
 
                         ' When cji is set, header values are still read to keep the file position
                         ' but are not applied to the open form or document.
-                        If Not CType(cji, Boolean) AndAlso Class1.ActiveMainform1.db1 IsNot Nothing Then
+                        If Not cji AndAlso Class1.ActiveMainform1.db1 IsNot Nothing Then
 
                             Class1.ActiveMainform1.db1.Zlength = dguv
                         End If
@@ -76,7 +76,7 @@ Partial Public Class SaveFileClass0
 
                         FileGet(Fileno, d6)
 
-                        If Not CType(cji, Boolean) AndAlso Class1.ActiveMainform1.db1 IsNot Nothing Then
+                        If Not cji AndAlso Class1.ActiveMainform1.db1 IsNot Nothing Then
 
                             Class1.ActiveMainform1.db1.caltype = d6
                         End If
@@ -85,7 +85,7 @@ Partial Public Class SaveFileClass0
                         FileGet(Fileno, idx)
                         ' Applied only when tag 996 came earlier with a non-zero block count.
                         ' Indexes outside 0 to 7 fall back to the 1x1 style.
-                        If blocksobjcnt <> 0 AndAlso Not CType(cji, Boolean) Then
+                        If blocksobjcnt <> 0 AndAlso Not cji Then
 
 
                             Select Case idx
@@ -127,7 +127,7 @@ Partial Public Class SaveFileClass0
         Loop
         ' The counts and drawing properties are applied together only after the whole header is
         ' read, so tag order does not affect them.
-        If Not CType(cji, Boolean) Then
+        If Not cji Then
             Class1.ActiveDoc1.BlocksObjCnt = blocksobjcnt
             Class1.ActiveDoc1.LinetypeObjCnt = linesobjcnt
             Class1.ActiveDoc1.StylesObjCnt = stylesobjcnt
