@@ -72,7 +72,7 @@ Public Class ThemeColorPicker
         FillcolorDictionary()
         ' The Size is set after dic is filled, so the Resize it raises rebuilds the buffer at
         ' 205x270. The bitmap made above still has the size from before.
-        Me.Size = New Size(CInt(205), CInt(270))
+        Me.Size = New Size(205, 270)
         Me.MinimumSize = Me.Size
 
         DrawMe()
@@ -170,7 +170,7 @@ Public Class ThemeColorPicker
             For j As Integer = 1 To 6
                 ' Each cell is 22 px apart. Rows 1 to 5 start at y 67, 89, 111, 133 and 155, which
                 ' is the band mmove tests against 67 and 170.
-                Dim nextPoint = New Drawing.Point(CInt(i * 22 + 5), CInt(j * 22 + 45))
+                Dim nextPoint = New Drawing.Point(i * 22 + 5, j * 22 + 45)
                 If j = 6 Then
                     ' Row 6 is pushed 25 px down to y 202, the standard-color row that mmove
                     ' treats as 203 to 220.
@@ -180,8 +180,8 @@ Public Class ThemeColorPicker
                 Colorrow0 = nextPoint
                 ' Both indices are single digits, so the keys cannot collide. For example, column
                 ' 3 in row 2 gives LayuoutStr & "32".
-                If dic.Contains(ama.LayuoutStr & CInt(i) & CInt(j)) Then
-                    Dim kv = dic.Item(ama.LayuoutStr & CInt(i) & CInt(j))
+                If dic.Contains(ama.LayuoutStr & i & j) Then
+                    Dim kv = dic.Item(ama.LayuoutStr & i & j)
                     Dim myColor As Color = kv
                     g.FillRectangle(New SolidBrush(myColor), New RectangleF(nextPoint.X, nextPoint.Y, 15, 15))
                     g.DrawRectangle(Pens.LightGray, New Rectangle(nextPoint.X - 1, nextPoint.Y - 1, 16, 16))
@@ -355,7 +355,7 @@ Public Class ThemeColorPicker
             ElseIf e.Y > 203 And e.Y < 203 + 17 AndAlso (e.X > 5 And e.X < 203) Then
                 hoverArea = 4
                 Dim u = Int((e.Location.X - 5) / 22)
-                last_ground = New Drawing.Point(CInt(u * 22 + 5), CInt(202))
+                last_ground = New Drawing.Point(CInt(u * 22 + 5), 202)
                 ' The x range 5 to 203 gives u 0 to 8. The hovered color is taken from this table,
                 ' not from dic.
                 Select Case u
@@ -398,7 +398,7 @@ Public Class ThemeColorPicker
                                 Dim kv = ColorDictionaryCustom.Item(i)
                                 activecolor = kv
                                 hoverArea = 5
-                                last_ground = New Drawing.Point(CInt(u * 22 + 5), CInt(250))
+                                last_ground = New Drawing.Point(CInt(u * 22 + 5), 250)
                                 Me.Invalidate()
                                 ' Returning here skips the button test below, which would reset
                                 ' hoverArea.
@@ -414,7 +414,7 @@ Public Class ThemeColorPicker
                 ' colors.
                 If e.X > 181 And e.X < 203 Then
                     hoverArea = 7
-                    last_ground = New Drawing.Point(CInt(181), CInt(250))
+                    last_ground = New Drawing.Point(181, 250)
                     Me.Invalidate()
                 Else
                     hoverArea = 0
@@ -423,7 +423,7 @@ Public Class ThemeColorPicker
 
             ElseIf e.Y > 250 Then
                 hoverArea = 6
-                last_ground = New Drawing.Point(CInt(5), CInt(250))
+                last_ground = New Drawing.Point(5, 250)
                 Me.Invalidate()
             Else
                 hoverArea = 0
