@@ -478,13 +478,13 @@ Namespace Drafting
                     If Not EnhProfil.EnhProfil.ayirimvar Then
                         ' The pole's x is read from its Line start point, so every Direk here must
                         ' be a Line or DirectCast throws.
-                        DrawLabel(Dirk.DirekNo + 1, DirectCast(Dirk, Line).StartPt.X - 1, -52, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                        DrawLabel(Dirk.DirekNo + 1, Dirk.StartPt.X - 1, -52, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
                     Else
-                        DrawLabel(Dirk.DirekNo, DirectCast(Dirk, Line).StartPt.X - 1, -52, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                        DrawLabel(Dirk.DirekNo, Dirk.StartPt.X - 1, -52, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
                     End If
                     Dim kstr As String = ProjectText.TextResources.dK
                     If Dirk.ikizDirek > 0 Then kstr = ProjectText.TextResources.ox
-                    DrawLabel(kstr & Dirk.DirekTipi, DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 1, -58, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                    DrawLabel(kstr & Dirk.DirekTipi, Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 1, -58, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
 
                     Dim itkitip = ProjectText.TextResources.dK
                     Dim tentip = Dirk.TraversTipi
@@ -509,42 +509,42 @@ Namespace Drafting
                             End If
                         End If
 
-                        DrawLabel(tentip, DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -63, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                        DrawLabel(tentip, Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -63, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
                     End If
-                    If izolator <> ProjectText.TextResources.dK Then DrawLabel(izolator, DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -66, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
-                    If itkitip <> ProjectText.TextResources.dK Then DrawLabel(itkitip, DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -69, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                    If izolator <> ProjectText.TextResources.dK Then DrawLabel(izolator, Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -66, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                    If itkitip <> ProjectText.TextResources.dK Then DrawLabel(itkitip, Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -69, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
 
 
                     If Dirk.BransmanTravers Then
 
 
-                        DrawLabel(Dirk.BransmanTraversTipi, DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -69, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                        DrawLabel(Dirk.BransmanTraversTipi, Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -69, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
                     End If
 
                     If Dirk.TraversTipiAlt <> ProjectText.TextResources.dK Then
-                        DrawLabel(Dirk.TraversTipiAlt, DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -69, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                        DrawLabel(Dirk.TraversTipiAlt, Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -69, 1.5, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
                     End If
 
 
                     ' The first pole has no left span. The span label is centred by stepping back
                     ' half the span in drawing units.
                     If Nok > 0 Then
-                        DrawLabel(Math.Round(Dirk.DirekSolAciklik, 2).ToString.Replace(ProjectText.TextResources.fS, ProjectText.TextResources.dW), DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - (Dirk.DirekSolAciklik * yatay_olcek / 2) - 1.5, -75, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                        DrawLabel(Math.Round(Dirk.DirekSolAciklik, 2).ToString.Replace(ProjectText.TextResources.fS, ProjectText.TextResources.dW), Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - (Dirk.DirekSolAciklik * yatay_olcek / 2) - 1.5, -75, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
                     End If
                     ' DirekBastanMesafe is in drawing units, so dividing by yatay_olcek gives
                     ' metres. Example: 2500 at scale 2 is 1250 m, which is written as "1", the eV
                     ' separator, then "250".
                     Dim tam As Integer = Math.Floor(Dirk.DirekBastanMesafe / yatay_olcek / 1000)
                     Dim art As Double = Dirk.DirekBastanMesafe / yatay_olcek - (tam * 1000)
-                    DrawLabel(tam & ProjectText.TextResources.eV & Math.Round(art, 2).ToString.Replace(ProjectText.TextResources.fS, ProjectText.TextResources.dW), DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -81, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                    DrawLabel(tam & ProjectText.TextResources.eV & Math.Round(art, 2).ToString.Replace(ProjectText.TextResources.fS, ProjectText.TextResources.dW), Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -81, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
 
                     ' The angle is shown in degrees and in grads, at 400/360. Example: 90 degrees
                     ' prints as 100.00.
-                    DrawLabel(FormatNumber(Dirk.DirekAci, 2) & ProjectText.TextResources.GW & FormatNumber((400 * Dirk.DirekAci) / 360, 2) & ProjectText.TextResources.Gw, DirectCast(Dirk, Line).StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -87, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
+                    DrawLabel(FormatNumber(Dirk.DirekAci, 2) & ProjectText.TextResources.GW & FormatNumber((400 * Dirk.DirekAci) / 360, 2) & ProjectText.TextResources.Gw, Dirk.StartPt.X - CallByName(CallByName(CallByName(AppSession.ActiveDoc1, ProjectText.TextResources.dX, CallType.Get), ProjectText.TextResources.fR, CallType.Get), ProjectText.TextResources.fr, CallType.Get) / 2 - 3, -87, 2, 0, cur_intlayer, kotlayer, cur_ltype, cur_Textstyle)
 
                     ' Tick mark at the pole inside the span row, from -71 to -77.
-                    p1 = New Vector(DirectCast(Dirk, Line).StartPt.X, -71, 0)
-                    p2 = New Vector(DirectCast(Dirk, Line).StartPt.X, -77, 0)
+                    p1 = New Vector(Dirk.StartPt.X, -71, 0)
+                    p2 = New Vector(Dirk.StartPt.X, -77, 0)
                     Dim ln1 As New Line(p1, p2, 0, AppSession.GetGlID(), cur_intlayer, kotlayer, cur_ltype, LineWeight.ByLayer)
                     ln1.regen()
                     ln1.BBoxupdate()
