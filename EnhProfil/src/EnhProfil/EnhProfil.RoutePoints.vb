@@ -58,7 +58,7 @@ Namespace EnhProfil
 
                         ' The pole line's StartPt.X is its position along the profile in drawing
                         ' units.
-                        Dim x_coord_direkx = CType(seciliDirek, Line).StartPt.X
+                        Dim x_coord_direkx = seciliDirek.StartPt.X
 
                         Dim bulundu As Boolean = False
                         Dim paftayeri As New Vector
@@ -139,7 +139,7 @@ Namespace EnhProfil
                                     ' The pole's StartPt.Y is passed as the elevation and is
                                     ' divided by DikeyOlcek there.
                                     GuzergahPtEkle_nokta(secilipolyline, kotpntEnt,
-                                                         enhObj, CType(seciliDirek, Line).StartPt.Y)
+                                                         enhObj, seciliDirek.StartPt.Y)
 
                                     CallByName(CallByName(AppSession.ActiveDoc1, TextResources.RoutesMember(), CallType.Get), TextResources.FillRoutesMember(), CallType.Method)
                                     CallByName(CallByName(AppSession.ActiveDoc1, TextResources.RoutesMember(), CallType.Get), TextResources.AddMember(), CallType.Method, secilipolyline)
