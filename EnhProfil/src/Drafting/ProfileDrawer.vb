@@ -59,7 +59,7 @@ Partial Module ProfileDrawer
             satir(2) = Math.Round(d.SomeNokta.utm.Y, 2)
             ' Converts the drawn start point back to ground elevation: e.g. Y 250 at vertical
             ' scale 10 with starting elevation 1000 gives 1025.
-            satir(3) = Math.Round(CType(d, Line).StartPt.Y / dikeyOlcek + e.TabiiZeminKotuBaslangic, 2)
+            satir(3) = Math.Round(d.StartPt.Y / dikeyOlcek + e.TabiiZeminKotuBaslangic, 2)
 
             Dim KoordinatListesi = New Double() {d.SomeNokta.utm.X, d.SomeNokta.utm.Y}
             Dim x(0) As Double
