@@ -221,7 +221,7 @@ Namespace Drafting
             Dim hatch1 As Hatch
             ' The centre of the box becomes the hatch origin. For example, X = 10 and Width = 40
             ' give 30.
-            Dim vect1 As New Vector(DirectCast(plnln, Entity).BOundingBox.X + DirectCast(plnln, Entity).BOundingBox.Width / 2, DirectCast(plnln, Entity).BOundingBox.Y + DirectCast(plnln, Entity).BOundingBox.Height / 2, 0)
+            Dim vect1 As New Vector(plnln.BOundingBox.X + plnln.BOundingBox.Width / 2, plnln.BOundingBox.Y + plnln.BOundingBox.Height / 2, 0)
             Dim Vertekslerm(0) As PolylineVertex
             hatch1 = New Hatch(10, AppSession.GetGlID(), New Vector(0, 0, 0), Vertekslerm, KtLayer, KtAci, KtType, TextResources.Pb(), 0, 0.5, CType(-1, LineWeight))
 
