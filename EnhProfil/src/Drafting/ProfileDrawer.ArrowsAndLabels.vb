@@ -150,7 +150,7 @@ Partial Module ProfileDrawer
         ' uses the stretched width. With width 8, x = 100 and _horizontalScale = 5 the origin
         ' lands at x = 101. The second BBoxupdate follows because moving the origin shifts the
         ' box.
-        label.Origin = New Vector(x + _horizontalScale - CDbl(CType(label, Entity).BOundingBox.Width / 2), y, 0)
+        label.Origin = New Vector(x + _horizontalScale - CDbl(label.BOundingBox.Width / 2), y, 0)
         label.BBoxupdate()
         label.regen()
     End Sub
