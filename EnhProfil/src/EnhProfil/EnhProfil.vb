@@ -195,13 +195,13 @@ Partial Public Class EnhProfil
             lt = CType(CallByName(CallByName(ObjLib.AppSession.ActiveDoc1, ProjectText.TextResources.Fu(), CallType.Get), ProjectText.TextResources.LF(), CallType.Get), ObjLib.CizgiTipi)
             lw = CType(CallByName(CallByName(ObjLib.AppSession.ActiveDoc1, ProjectText.TextResources.Fu(), CallType.Get), ProjectText.TextResources.Lf(), CallType.Get), ObjLib.LineWeight)
 
-            Dim itm2 As New ObjLib.Enhsablon(0, New ObjLib.Vector(0, 0, 0), lay, c, lw, iletkentip, CInt(bolge), aort, 1, 1, mesnet_zincir)
+            Dim itm2 As New ObjLib.Enhsablon(0, New ObjLib.Vector(0, 0, 0), lay, c, lw, iletkentip, bolge, aort, 1, 1, mesnet_zincir)
 
             ' regen runs before Name and ID are assigned, so it sees only the constructor's
             ' values.
             itm2.regen()
             itm2.Name = pname
-            CType(itm2, ObjLib.Entity).ID = id
+            itm2.ID = id
             enhSablonCollection.Add(itm2, pname)
 
         End If
