@@ -204,7 +204,7 @@ Partial Public Class EnhTab
     Public Function getPt(id As String, EnhObj As Object) As MapNokta
         For Each nokta As MapNokta In ActiveDoc1.fo.fP
             ' The id is compared as a number. Returns Nothing when no point matches.
-            If CType(nokta.NoktaEnt, Entity).ID = CDbl(id) Then
+            If nokta.NoktaEnt.ID = CDbl(id) Then
                 Return nokta
             End If
         Next
