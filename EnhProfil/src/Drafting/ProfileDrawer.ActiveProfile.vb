@@ -34,7 +34,7 @@ Namespace Drafting
                         kotpt.utm = New Vector(CDbl(mynokta.NoktaEnt._x + CallByName(ofset, TextResources.OffsetXName(), CallType.Get)), CDbl(mynokta.NoktaEnt._y + CallByName(ofset, TextResources.OffsetYName(), CallType.Get)), 0)
                         kotpt.z = mynokta.utmCoord.Z
                         kotpt.label = mynokta.NoktaEnt.label
-                        kotpt.Kotmapid = CType(mynokta.NoktaEnt, Entity).ID
+                        kotpt.Kotmapid = mynokta.NoktaEnt.ID
                         templist.Add(kotpt)
                     End If
                 Next
