@@ -609,8 +609,8 @@ Partial Public Class EnhTab
                             ' Every symbol reaching this cast must be a PolyLineObj, or CType
                             ' throws InvalidCastException. Etiket must also contain '|', because
                             ' element 1 of the split is read.
-                            If (CType(sembolListesi(kk), PolyLineObj).Etiket.Contains(TextResources.GV)) Then
-                                kesenszzr &= sembolListesi(kk).KesisimhatiAdi & TextResources.no & CType(sembolListesi(kk), PolyLineObj).Etiket.Split(New Char() {"|"c})(1) & TextResources.sY
+                            If (sembolListesi(kk).Etiket.Contains(TextResources.GV)) Then
+                                kesenszzr &= sembolListesi(kk).KesisimhatiAdi & TextResources.no & sembolListesi(kk).Etiket.Split(New Char() {"|"c})(1) & TextResources.sY
                             End If
                         End If
                     End If
