@@ -60,10 +60,8 @@ Namespace Drafting
             For n = 0 To e.enhsembollist.Count - 1
                 Dim sym = e.enhsembollist(n)
 
-                ' Every entry of enhsembollist must be a PolyLineObj, or DirectCast throws
-                ' InvalidCastException.
-                For k = 0 To DirectCast(sym, PolyLineObj).Points.Count - 1
-                    Dim p = DirectCast(sym, PolyLineObj).Points(k).Location - p0
+                For k = 0 To sym.Points.Count - 1
+                    Dim p = sym.Points(k).Location - p0
                     vertexObj = New PolylineVertex
                     CallByName(vertexObj, TextResources.[Or](), CallType.Set, New Vector(p.X, p.Y, 0))
                     pointlist.Add(CType(vertexObj, PolylineVertex))
