@@ -32,7 +32,7 @@ Partial Public Class EnhProfil
             ' Drops the last 10 characters of path1 to get the folder prefix for the backup. For
             ' example, C:\p\abcdef.xml becomes C:\p\, so the backup is
             ' C:\p\TempCoordSystemSettings.xml.
-            xmldosya = Left(path1, path1.ToString.Length - 10)
+            xmldosya = Left(path1, path1.Length - 10)
             ' File.Copy without the overwrite flag throws if the target exists, so any earlier
             ' backup is deleted first.
             If System.IO.File.Exists(xmldosya & "TempCoordSystemSettings.xml") Then System.IO.File.Delete(xmldosya & "TempCoordSystemSettings.xml")
