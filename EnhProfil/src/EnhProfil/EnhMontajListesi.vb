@@ -579,12 +579,12 @@ Public Class EnhMontajListesi
 
                     Else
                         Dim deger = CDbl(elemn1(1)) * 100
-                        textyaz(FormatNumber(deger, 2).ToString, tx + (asayi) * kol_gen, anahtar, textFontsize, 0)
+                        textyaz(FormatNumber(deger, 2), tx + (asayi) * kol_gen, anahtar, textFontsize, 0)
 
                         'eğer yazilmali 
                         If excelstr1(1) = TextResources.eg() & teminmax And baslik_yazilmali = True Then
                             Dim deger11 = CDbl(excelstr1(al - 1).Split("=")(1))
-                            textyaz(TextResources.EZ() & dirsay & TextResources.Ez() & FormatNumber(deger11, 2).ToString, tx - 35, anahtar, textFontsize, 0)
+                            textyaz(TextResources.EZ() & dirsay & TextResources.Ez() & FormatNumber(deger11, 2), tx - 35, anahtar, textFontsize, 0)
                             t_bıy = (excelstr1.Count - 1 - 2) / 2
                             textyaz(dirsay & TextResources.Ey() & dirsay + 1, tx - 47, anahtar, textFontsize, 0)
                             dirsay = dirsay + 1
@@ -602,7 +602,7 @@ Public Class EnhMontajListesi
                         textyaz(TextResources.eh(), tx - 12, anahtar - (t_bıy - 1) * a_aralık_sabit / 2, textFontsize, 0)
 
                         Dim deger11 = CDbl(excelstr1(0).Split("=")(1))
-                        textyaz(TextResources.eI() & FormatNumber(deger11, 2).ToString, tx - 35, anahtar + a_aralık_sabit, textFontsize, 0)
+                        textyaz(TextResources.eI() & FormatNumber(deger11, 2), tx - 35, anahtar + a_aralık_sabit, textFontsize, 0)
 
                         Gl.glBegin(Gl.GL_LINES) 'iletkentablosu kısmı
 
