@@ -173,8 +173,7 @@ Partial Public Class ENH_profil
     Private Function GetPlanarDirection(ByVal a As Direk, ByVal b As Direk) As Vector
         Dim aPt As Vector = a.SomeNokta.utm : Dim bPt As Vector = b.SomeNokta.utm
         aPt.Z = 0 : bPt.Z = 0 '2 boyutlu vektor
-        Dim aPt_next As Vector = (aPt - bPt).norm()
-        Return aPt_next
+        Return (aPt - bPt).norm()
     End Function
 
     ''' <summary>
