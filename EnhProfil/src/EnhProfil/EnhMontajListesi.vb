@@ -765,12 +765,10 @@ Public Class EnhMontajListesi
 
         iletkenlistesi.Clear()   'iletkenlist yenilensin
 
-        Dim loopTo As Integer = profilobj.Direkler.Count - 1
-        For j As Integer = 0 To loopTo
+        For j As Integer = 0 To profilobj.Direkler.Count - 1
             Dim direk1 = profilobj.Direkler(j)
             Dim bulundu As Boolean = False
-            Dim loopTo1 As Integer = iletkenlistesi.Count - 1
-            For i1 As Integer = 0 To loopTo1
+            For i1 As Integer = 0 To iletkenlistesi.Count - 1
                 If iletkenlistesi(i1).aortDirek.ID = direk1.ID Then
                     bulundu = True
                     Exit For
@@ -784,8 +782,7 @@ Public Class EnhMontajListesi
                 aaaa.aortDirek = direk1
                 aaaa.a_list = New List(Of Direk)
 
-                Dim loopTo2 As Integer = profilobj.Direkler.Count - 1
-                For i1 As Integer = 0 To loopTo2
+                For i1 As Integer = 0 To profilobj.Direkler.Count - 1
                     Dim direk2 = profilobj.Direkler(i1)
                     If direk2.DirekAort < 0 Then
 
