@@ -417,11 +417,10 @@ Partial Public Class EnhProfil
                             Direk1.SablonBoyuOzel = strValue
 
                         Case "DirekTaO"
-                            Dim st0 As String = strValue
                             ' Names that match no enum value leave the pole's default carrier
                             ' type. The same holds for the cross-arm and foundation selections
                             ' below.
-                            Select Case st0
+                            Select Case strValue
                                 Case direktasimatip.Bilye.ToString
                                     Direk1.Direktasiyicitip = direktasimatip.Bilye
                                 Case direktasimatip.BuzlanmaHalkasi.ToString
@@ -441,8 +440,7 @@ Partial Public Class EnhProfil
                             End Select
 
                         Case "traversTertip"
-                            Dim st As String = strValue
-                            Select Case st
+                            Select Case strValue
                                 Case TraversTertipTip.F.ToString
                                     Direk1.TraversTertipTipi = TraversTertipTip.F
                                 Case TraversTertipTip.Fh.ToString
@@ -482,8 +480,7 @@ Partial Public Class EnhProfil
                         Case "YTKablo"
                             Direk1.YeraltiKabloKesiti = strValue
                         Case "TemelTipi"
-                            Dim st As String = strValue
-                            Select Case st
+                            Select Case strValue
                                 Case enhZeminTip.BuNed.ToString
                                     Direk1.TemelZeminTip = enhZeminTip.BuNed
                                 Case enhZeminTip.Kaya.ToString
