@@ -383,11 +383,10 @@ Partial Public Class EnhProfil
                         Case "Y"
                             Direk1.StartPt.Y = Double.Parse(strValue)
                         Case "TipProje"
-                            Dim st1 As String = strValue
                             ' When a type or template is not found, a message box is shown for
                             ' each pole and the pole is still created without it.
-                            If enhTipProjeCollection.Contains(st1) Then
-                                Direk1.TipProje = enhTipProjeCollection.Item(st1)
+                            If enhTipProjeCollection.Contains(strValue) Then
+                                Direk1.TipProje = enhTipProjeCollection.Item(strValue)
                             Else
                                 MsgBox(strValue & " isminde bir direk tipi bulunamadı.")
                             End If
