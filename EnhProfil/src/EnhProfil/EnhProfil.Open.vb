@@ -359,7 +359,7 @@ Partial Public Class EnhProfil
             Dim newGlIDPl = AppSession.GetGlID()
 
             Dim POLObj As PolyLineObj = New PolyLineObj(0, newGlIDPl, vertexListe.ToArray, False, yazi, New AciColor(1, 1, 0), False, cz, 70)
-            POLObj.TypeAlt = 765
+            POLObj.TypeAlt = EntityType.enh_guzergah
             POLObj.BBoxupdate()
             POLObj.regen()
         End If
@@ -500,7 +500,7 @@ Partial Public Class EnhProfil
             Next w1
             ' Each pole gets a new GL ID. It is added to its layer only when that ID is positive.
             Direk1.ID = AppSession.GetGlID()
-            Direk1.Type = 48
+            Direk1.Type = EntityType.ENH_Direk
             Direk1.TextObj.TextStyle = AppSession.ActiveDoc1.TextStyleCollection.Standard
             Direk1._Layer = AppSession.ActiveDoc1.System_Variables.ElektrikSembolLayer
 
