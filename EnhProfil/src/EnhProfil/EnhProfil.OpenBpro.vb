@@ -435,7 +435,7 @@ Namespace EnhProfil
 
                         Direk_.ID = AppSession.GetGlID()
 
-                        Direk_.Type = 48
+                        Direk_.Type = EntityType.ENH_Direk
 
                         Direk_.TextObj.TextStyle = AppSession.ActiveDoc1.TextStyles.Normal
 
