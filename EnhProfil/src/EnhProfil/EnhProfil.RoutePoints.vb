@@ -199,11 +199,11 @@ Namespace EnhProfil
                                             ' resolved back to their objects here.
                                             Dim tnt = CType(GCHandle.FromIntPtr(ent).Target, Entity)
                                             Select Case tnt.Type
-                                                Case 3
+                                                Case EntityType.PolyLine
                                                     ' Exit For only leaves the entity loop. The Nothing
                                                     ' check keeps later layers from replacing the first
                                                     ' match.
-                                                    If altProfilePoly Is Nothing AndAlso tnt.TypeAlt = 765 Then
+                                                    If altProfilePoly Is Nothing AndAlso tnt.TypeAlt = EntityType.enh_guzergah Then
                                                         altProfilePoly = tnt
                                                         Exit For
                                                     End If
