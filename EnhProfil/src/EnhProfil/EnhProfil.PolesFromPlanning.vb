@@ -28,7 +28,7 @@ Namespace EnhProfil
                         Dim mEnt As ObjLib.Entity = x.Target
                         ' Only entities with Type 9 and TypeAlt 761 reach the BlockInsert cast on
                         ' the next line, and that cast relies on this filter.
-                        If mEnt.Type = 9 AndAlso mEnt.TypeAlt = 761 Then
+                        If mEnt.Type = EntityType.Insert AndAlso mEnt.TypeAlt = EntityType.planlama_direk Then
                             Dim myIns As ObjLib.BlockInsert = CType(mEnt, ObjLib.BlockInsert)
                             ' This attribute is read without a ContainsKey check, so every block
                             ' that passes the type filter must carry it.
@@ -314,7 +314,7 @@ Namespace EnhProfil
                                                 ' here and is not read from the block.
                                                 myDirek.TemelZeminTip = enhZeminTip.NoVan
                                                 myDirek.ID = AppSession.GetGlID()
-                                                myDirek.Type = 48
+                                                myDirek.Type = EntityType.ENH_Direk
                                                 ' Text style, layer, color, line type, scale and
                                                 ' weight all come from the current drawing settings
                                                 ' rather than from the block.
