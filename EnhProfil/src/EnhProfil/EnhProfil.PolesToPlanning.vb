@@ -47,12 +47,12 @@ Namespace EnhProfil
                     For Each ptr As IntPtr In x.CollectionEntities
                         Dim e As ObjLib.Entity = CType(GCHandle.FromIntPtr(ptr).Target, ObjLib.Entity)
                         Select Case e.Type
-                            Case 3
+                            Case ObjLib.EntityType.PolyLine
                                 ' A type 3 entity with TypeAlt 756 is removed when it has an NJ
                                 ' attribute or its Ni value equals mh. Its labels (type 7, TypeAlt
                                 ' 769) are matched by Uniqid against the Nj value. When Nj is
                                 ' missing, gosid stays 0 and labels with Uniqid 0 are removed.
-                                If e.TypeAlt = 756 Then
+                                If e.TypeAlt = ObjLib.EntityType.iletken Then
                                     Dim goster As String = TextResources.dK()
                                     If e.Attributes.ContainsKey(TextResources.Ni()) Then
                                         goster = CStr(e.Attributes(TextResources.Ni()).DefaultValue)
@@ -68,15 +68,15 @@ Namespace EnhProfil
                                                 Dim e2 As ObjLib.Entity = CType(GCHandle.FromIntPtr(ptr2).Target, ObjLib.Entity)
                                                 ' AndAlso keeps the TextObj cast from running on
                                                 ' entities that are not type 7 with TypeAlt 769.
-                                                If e2.Type = 7 AndAlso e2.TypeAlt = 769 AndAlso CType(e2, ObjLib.TextObj).Uniqid = gosid Then
+                                                If e2.Type = ObjLib.EntityType.Text AndAlso e2.TypeAlt = ObjLib.EntityType.planlama_text_etiket AndAlso CType(e2, ObjLib.TextObj).Uniqid = gosid Then
                                                     slist.Add(e2.Handle)
                                                 End If
                                             Next
                                         Next
                                     End If
                                 End If
-                            Case 9
-                                If e.TypeAlt = 761 AndAlso e.Attributes.ContainsKey(TextResources.NJ()) Then
+                            Case ObjLib.EntityType.Insert
+                                If e.TypeAlt = ObjLib.EntityType.planlama_direk AndAlso e.Attributes.ContainsKey(TextResources.NJ()) Then
                                     slist.Add(e.Handle)
                                     ' Old pole blocks are kept in pro after removal, so their
                                     ' position and attributes can be matched to the new poles at
@@ -90,14 +90,14 @@ Namespace EnhProfil
                                         For Each ptr2 As IntPtr In x2.CollectionEntities
                                             Dim e2 As ObjLib.Entity = CType(GCHandle.FromIntPtr(ptr2).Target, ObjLib.Entity)
                                             Select Case e2.Type
-                                                Case 7
-                                                    If e2.TypeAlt = 769 Then
+                                                Case ObjLib.EntityType.Text
+                                                    If e2.TypeAlt = ObjLib.EntityType.planlama_text_etiket Then
                                                         If CType(e2, ObjLib.TextObj).Uniqid = gosid Then
                                                             slist.Add(e2.Handle)
                                                         End If
                                                     End If
-                                                Case 9
-                                                    If e2.TypeAlt = 769 Then
+                                                Case ObjLib.EntityType.Insert
+                                                    If e2.TypeAlt = ObjLib.EntityType.planlama_text_etiket Then
                                                         If e2.Attributes IsNot Nothing Then
                                                             If e2.Attributes.ContainsKey(TextResources.Nj()) Then
                                                                 Dim secid As Object = e2.Attributes(TextResources.Nj()).DefaultValue
@@ -267,7 +267,7 @@ Namespace EnhProfil
                             ' The block is created with unit scale and no rotation. TypeAlt 761
                             ' makes the clearing pass recognise it on the next run.
                             blockkkk = New ObjLib.BlockInsert(yd - CType(bou, ObjLib.Vector), New ObjLib.Vector(1, 1, 1), New ObjLib.Vector(0, 0, 0), blockAdi, AppSession.GetGlID(), direklayer, New ObjLib.AciColor(256), CType(dirlayer, ObjLib.CizgiTipi), ObjLib.LineWeight.ByLayer)
-                            blockkkk.TypeAlt = 761
+                            blockkkk.TypeAlt = ObjLib.EntityType.planlama_direk
                             blockkkk.BBoxupdate()
                             blockkkk.regen()
                             blockkkk.ShowLabel = True
