@@ -30,8 +30,8 @@ Partial Public Class EnhProfil
                 For Each ent1Ptr As IntPtr In lay1.CollectionEntities
                     Dim handle1 As GCHandle = GCHandle.FromIntPtr(ent1Ptr)
                     Dim ent1 As Entity = handle1.Target
-                    If ent1.Type = 9 Then
-                        If ent1.TypeAlt = 769 Then
+                    If ent1.Type = EntityType.Insert Then
+                        If ent1.TypeAlt = EntityType.planlama_text_etiket Then
                             Dim blockinsert1 As BlockInsert = ent1
                             If blockinsert1.blok1.Name = TextResources.nP Then
                                 Dim direk__topraklama__kot_id2 As Integer = blockinsert1.Attributes(TextResources.Nj).DefaultValue
@@ -112,8 +112,8 @@ Partial Public Class EnhProfil
                 For Each ent1Ptr As IntPtr In lay1.CollectionEntities
                     Dim handle1 As GCHandle = GCHandle.FromIntPtr(ent1Ptr)
                     Dim ent1 As Entity = handle1.Target
-                    If ent1.Type = 9 Then
-                        If ent1.TypeAlt = 761 Then
+                    If ent1.Type = EntityType.Insert Then
+                        If ent1.TypeAlt = EntityType.planlama_direk Then
                             Dim blockinsert1 As BlockInsert = ent1
 
                             Dim InsertTipi As String = blockinsert1.Attributes(TextResources.mH).DefaultValue
@@ -229,7 +229,7 @@ Partial Public Class EnhProfil
                     Dim ent1 As Entity = handle1.Target
                     ' An id is added once per matching point entity. Vertices with no matching
                     ' point are dropped, and the order follows the polyline.
-                    If ent1.Type = 2 AndAlso ent1.ID = ptId Then
+                    If ent1.Type = EntityType.Point AndAlso ent1.ID = ptId Then
                         Dim pointEnt1 As PointEnt = CType(ent1, PointEnt)
                         guzergah1.myPtIDs.Add(ent1.ID)
                     End If
