@@ -190,13 +190,13 @@ Namespace Drafting
                     myentity = hpntr.Target
 
                     Select Case myentity.Type
-                        Case 51
+                        Case EntityType.ENH_AraziSembol
                             yenilines.Add(myentity.Handle)
-                        Case 48
+                        Case EntityType.ENH_Direk
                             yenilines.Add(myentity.Handle)
-                        Case 46
+                        Case EntityType.ENH_Profile
                             yenilines.Add(myentity.Handle)
-                        Case 49
+                        Case EntityType.ENH_Sablon
                             yenilines.Add(myentity.Handle)
                     End Select
                 Next
@@ -245,7 +245,7 @@ Namespace Drafting
                 Dim plln As Entity = rr.Obje
                 ' Only type 3 objects are treated as polylines and have their vertices regenerated
                 ' before being stored back.
-                If plln.Type = 3 Then
+                If plln.Type = EntityType.PolyLine Then
                     Dim newplln As PolyLineObj = plln
 
                     newplln.regenVertex()
@@ -301,7 +301,7 @@ Namespace Drafting
                         For Each entityKey As IntPtr In profileLayer.CollectionEntities
                             Dim entityHandle As GCHandle = GCHandle.FromIntPtr(entityKey)
                             Dim layerEntity As Entity = entityHandle.Target
-                            If layerEntity.Type = 46 Then
+                            If layerEntity.Type = EntityType.ENH_Profile Then
                                 Dim profile As ENH_profil = layerEntity
                                 CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Let, profile)
                                 ' Exit For leaves only the inner loop. The outer loop goes on, and
@@ -338,8 +338,8 @@ Namespace Drafting
                         For Each entityKey As IntPtr In routeLayer.CollectionEntities
                             Dim entityHandle As GCHandle = GCHandle.FromIntPtr(entityKey)
                             Dim layerEntity As Entity = entityHandle.Target
-                            If layerEntity.Type = 3 Then
-                                If layerEntity.TypeAlt = 765 Then
+                            If layerEntity.Type = EntityType.PolyLine Then
+                                If layerEntity.TypeAlt = EntityType.enh_guzergah Then
                                     routeLine = layerEntity
                                 End If
                             End If
