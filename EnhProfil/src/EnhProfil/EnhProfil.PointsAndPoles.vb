@@ -238,7 +238,7 @@ Partial Public Class EnhProfil
                 Dim ent As Entity = sahne.Target
                 Select Case ent.Type
 
-                    Case 48
+                    Case EntityType.ENH_Direk
                         directoclist.Add(ent.Handle)
                 End Select
             Next
