@@ -74,7 +74,7 @@ Namespace Drafting
                     Dim entHandle As GCHandle = GCHandle.FromIntPtr(entPtr)
                     Dim ent As Entity = entHandle.Target
                     Select Case ent.Type
-                        Case 46
+                        Case EntityType.ENH_Profile
                             Dim pilotobj As EnhProfil.ENH_profil = CType(CObj(ent), EnhProfil.ENH_profil)
                             CallByName(AppSession.ActiveDoc1, TextResources.ActiveProfileName(), CallType.Set, pilotobj)
                             Exit For
@@ -91,7 +91,7 @@ Namespace Drafting
                         Dim entHandle As GCHandle = GCHandle.FromIntPtr(entPtr)
                         Dim ent As Entity = entHandle.Target
                         Select Case ent.Type
-                            Case 46
+                            Case EntityType.ENH_Profile
                                 ' Every type 46 entity except the active profile is removed,
                                 ' leaving at most one profile in the model.
                                 If ent.ID <> CallByName(CallByName(AppSession.ActiveDoc1, TextResources.ActiveProfileName(), CallType.Get), TextResources.ProfileIdName(), CallType.Get) Then
@@ -138,7 +138,7 @@ Namespace Drafting
                         Dim entHandle As GCHandle = GCHandle.FromIntPtr(entPtr)
                         Dim ent As Entity = entHandle.Target
                         Select Case ent.Type
-                            Case 46
+                            Case EntityType.ENH_Profile
                                 Dim pilotobj As EnhProfil.ENH_profil = CType(CObj(ent), EnhProfil.ENH_profil)
                                 CallByName(AppSession.ActiveDoc1, TextResources.ActiveProfileName(), CallType.Set, pilotobj)
                                 Exit For
