@@ -35,7 +35,7 @@ Public Class Enh_Direk_Listesi
         Me._LineWeight = lineweight1
         ' Late-bound lookup. A missing member throws at run time rather than at compile time.
         Me.TextObj.TextStyle = CallByName(CallByName(ActiveDoc1, TextResources.dX(), CallType.Get), TextResources.dx(), CallType.Get)
-        Me.Type = 50
+        Me.Type = EntityType.ENH_Direk_Listesi
         Drafting.ProfileDrawer.InitializeEntity(Me)
     End Sub
 
