@@ -31,7 +31,7 @@ Partial Public Class ENH_profil
     Public Sub New(ID As Integer, Origin As Vector, ByVal LayerName As Layers, ByVal colors As AciColor,
                    ByVal lineweight1 As LineWeight)
 
-        Type = 46
+        Type = EntityType.ENH_Profile
         Me.ID = ID
         _Layer = LayerName
         _Color = colors
