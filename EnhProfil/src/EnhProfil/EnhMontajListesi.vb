@@ -78,7 +78,7 @@ Public Class EnhMontajListesi
 
 
         TextObj.TextStyle = CallByName(CallByName(AppSession.ActiveDoc1, TextResources.dX(), CallType.Get), TextResources.dx(), CallType.Get)
-        Type = 52
+        Type = EntityType.ENH_Montaj_Listesi
         ProfileDrawer.InitializeEntity(Me)
 
     End Sub
