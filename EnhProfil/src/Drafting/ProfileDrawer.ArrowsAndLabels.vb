@@ -13,9 +13,9 @@ Partial Module ProfileDrawer
         ' unit off the tip along the normal, spread 0.3 either way along the direction.
         If angle = 90 Then
 
-            Dim vbnmnb As Vector = tipPoint + normal
-            leftPoint = vbnmnb + (direction * (3 / 10))
-            rightPoint = vbnmnb - (direction * (3 / 10))
+            Dim baseCenter As Vector = tipPoint + normal
+            leftPoint = baseCenter + (direction * (3 / 10))
+            rightPoint = baseCenter - (direction * (3 / 10))
         End If
         If angle = 0 Then
             ' At 0 the base sits one unit back from the tip, giving an arrowhead one unit long and
