@@ -315,7 +315,7 @@ Partial Public Class ENH_profil
                                     lstflpolptsf = Nothing
                                     Dim rgn As New Region(gps)
 
-                                    Dim gpsaaas As New System.Drawing.Drawing2D.GraphicsPath
+                                    Dim featurePath As New System.Drawing.Drawing2D.GraphicsPath
                                     lstflpolptsf = New List(Of PointF)
 
 
@@ -325,9 +325,9 @@ Partial Public Class ENH_profil
 
                                     ' AddPolygon closes the outline, so a polyline feature is
                                     ' treated as a closed area here.
-                                    gpsaaas.AddPolygon(lstflpolptsf.ToArray)
+                                    featurePath.AddPolygon(lstflpolptsf.ToArray)
                                     lstflpolptsf = Nothing
-                                    rgn.Intersect(gpsaaas)
+                                    rgn.Intersect(featurePath)
 
                                     If rgn.IsEmpty(g) = False Then
 
