@@ -908,9 +908,9 @@ Partial Public Class EnhTab
                             Dim yy1 As Double = 0.0
                             Dim yx1 As Double = 0.0
                             For Each ecr In direklerarasi_aorte_dozgunluk
-                                Dim xxx As Double = CType(ecr, Direk).DirekSolAciklik
-                                yy1 = yy1 + Math.Pow(xxx, 3)
-                                yx1 = yx1 + xxx
+                                Dim leftSpan As Double = CType(ecr, Direk).DirekSolAciklik
+                                yy1 = yy1 + Math.Pow(leftSpan, 3)
+                                yx1 = yx1 + leftSpan
                             Next
                             Dim aorte As Double = Math.Sqrt(yy1 / yx1)
                             ' Every pole in the group is first marked with the negative of the
