@@ -890,14 +890,14 @@ Partial Public Class EnhTab
                                 Exit For
                             End If
                         Next
-                        Dim aorteeeler_toplamikix As Double = 0
+                        Dim sectionAort As Double = 0
                         ' A group with one member (no delta poles behind it) uses the left span
                         ' directly. It leaves DirekAort of the other poles untouched.
                         If (direklerarasi_aorte_dozgunluk.Count = 1) Then
                             Dim aorte As Double = direk.DirekSolAciklik
                             direk.DirekAort = aorte
                             If (kblsn > 0) Then
-                                aorteeeler_toplamikix = aorte
+                                sectionAort = aorte
                             End If
                         End If
                         ' Equivalent span = sqrt(sum of L^3 / sum of L) over the collected left
@@ -922,7 +922,7 @@ Partial Public Class EnhTab
                             Next
                             direk.DirekAort = aorte
                             If (kblsn > 0) Then
-                                aorteeeler_toplamikix = aorte
+                                sectionAort = aorte
                             End If
                         End If
                         direklerarasi_aorte_dozgunluk = Nothing
@@ -938,7 +938,7 @@ Partial Public Class EnhTab
                         ' The value is passed as a rounded Double and is not concatenated with
                         ' TextResources.Er. This column therefore receives a number, while the
                         ' other columns receive strings.
-                        CallByName(rng, TextResources.EE, CallType.Let, Math.Round(aorteeeler_toplamikix, 2))
+                        CallByName(rng, TextResources.EE, CallType.Let, Math.Round(sectionAort, 2))
 
                         ' Remembers the last row of this section so the next section's cell starts
                         ' right below it.
