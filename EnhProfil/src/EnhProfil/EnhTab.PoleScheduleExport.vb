@@ -793,11 +793,11 @@ Partial Public Class EnhTab
             CallByName(rng, TextResources.Eq, CallType.Method)
             CallByName(rng, TextResources.EE, CallType.Let, TextResources.Er & eleman.TraversTertipTipi.ToString)
 
-            ' ssds must hold at least two items, each separated by '-'. Item 0 holds up to three
+            ' traversParts must hold at least two items, each separated by '-'. Item 0 holds up to three
             ' integers and item 1 up to three matching texts. CInt throws on a part that is not a
             ' number. Missing parts leave the integers at 0 and the texts at TextResources.dK.
-            Dim ssds() As String = CType(CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV, CallType.Get), TextResources.Fz, CallType.Get, eleman), String())
-            Dim y1() As String = ssds(0).Split("-"c)
+            Dim traversParts() As String = CType(CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV, CallType.Get), TextResources.Fz, CallType.Get, eleman), String())
+            Dim y1() As String = traversParts(0).Split("-"c)
             Dim traversa As Integer
             Dim traversp As Integer
             Dim travers_tertip As Integer
@@ -813,7 +813,7 @@ Partial Public Class EnhTab
             Dim phazp As String
             Dim tertip As String
 
-            Dim y2() As String = ssds(1).Split("-"c)
+            Dim y2() As String = traversParts(1).Split("-"c)
             phaza = TextResources.dK
             phazp = TextResources.dK
             tertip = TextResources.dK
