@@ -146,7 +146,7 @@ Namespace EnhProfil
                 dlist = CType(CallByName(CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get), TextResources.fD(), CallType.Get), ObjLib.KotPtStructure())
                 Dim ayirimvar As Boolean = False
                 For Each c As ObjLib.Direk In CallByName(CallByName(AppSession.ActiveDoc1, TextResources.Dr(), CallType.Get), TextResources.Lh(), CallType.Get)
-                    Dim blockkkk As ObjLib.BlockInsert = Nothing
+                    Dim poleBlock As ObjLib.BlockInsert = Nothing
                     iki = c
                     ' Once pole 0 is seen as a separation pole, ayirimvar stays True for every
                     ' pole visited after it. Those poles are numbered DirekNo instead of DirekNo +
@@ -176,7 +176,7 @@ Namespace EnhProfil
                             End If
                         End If
                     Next
-                    If blockkkk Is Nothing Then
+                    If poleBlock Is Nothing Then
                         Dim vgodlu As Boolean = False
                         For Each di As ObjLib.KotPtStructure In dlist
                             If Math.Abs(di.utm.X - c.SomeNokta.utm.X) < 0.01 AndAlso Math.Abs(di.utm.Y - c.SomeNokta.utm.Y) < 0.01 Then
@@ -266,62 +266,62 @@ Namespace EnhProfil
                             CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.Nq(), CallType.Let, traversdici)
                             ' The block is created with unit scale and no rotation. TypeAlt 761
                             ' makes the clearing pass recognise it on the next run.
-                            blockkkk = New ObjLib.BlockInsert(yd - CType(bou, ObjLib.Vector), New ObjLib.Vector(1, 1, 1), New ObjLib.Vector(0, 0, 0), blockAdi, AppSession.GetGlID(), direklayer, New ObjLib.AciColor(256), CType(dirlayer, ObjLib.CizgiTipi), ObjLib.LineWeight.ByLayer)
-                            blockkkk.TypeAlt = ObjLib.EntityType.planlama_direk
-                            blockkkk.BBoxupdate()
-                            blockkkk.regen()
-                            blockkkk.ShowLabel = True
-                            CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.NR(), CallType.Method, blockkkk)
-                            CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.Nr(), CallType.Method, blockkkk)
-                            blockkkk.direk_etiket_ekle(blockkkk)
-                            blockkkk.BBoxupdate()
+                            poleBlock = New ObjLib.BlockInsert(yd - CType(bou, ObjLib.Vector), New ObjLib.Vector(1, 1, 1), New ObjLib.Vector(0, 0, 0), blockAdi, AppSession.GetGlID(), direklayer, New ObjLib.AciColor(256), CType(dirlayer, ObjLib.CizgiTipi), ObjLib.LineWeight.ByLayer)
+                            poleBlock.TypeAlt = ObjLib.EntityType.planlama_direk
+                            poleBlock.BBoxupdate()
+                            poleBlock.regen()
+                            poleBlock.ShowLabel = True
+                            CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.NR(), CallType.Method, poleBlock)
+                            CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.Nr(), CallType.Method, poleBlock)
+                            poleBlock.direk_etiket_ekle(poleBlock)
+                            poleBlock.BBoxupdate()
 
-                            If blockkkk IsNot Nothing Then
+                            If poleBlock IsNot Nothing Then
 
                                 ' The clearing pass at 67 only removes TypeAlt 761 blocks that
                                 ' have an NJ attribute. Adding NJ when the template lacks it lets
                                 ' the next run find and remove this block.
-                                If Not blockkkk.Attributes.ContainsKey(TextResources.NJ()) Then
+                                If Not poleBlock.Attributes.ContainsKey(TextResources.NJ()) Then
                                     Dim attr As ObjLib.AttributeStructureShort = Nothing
                                     attr.Name = TextResources.NJ()
                                     attr.DefaultValue = TextResources.dq()
-                                    blockkkk.Attributes.Add(TextResources.NJ(), attr)
+                                    poleBlock.Attributes.Add(TextResources.NJ(), attr)
                                 End If
 
                                 Dim dDirektasiyicitip As ObjLib.DirekCesitType = CType(CallByName(c.TipProje, TextResources.Gu(), CallType.Get), ObjLib.DirekCesitType)
                                 Dim ozelsablonum As Boolean = False
                                 Select Case dDirektasiyicitip
                                     Case ObjLib.DirekCesitType.AGTesisatTipProjesi
-                                        attribueUpdate(TextResources.mk(), TextResources.fW(), blockkkk)
+                                        attribueUpdate(TextResources.mk(), TextResources.fW(), poleBlock)
                                     Case ObjLib.DirekCesitType.Tesis
-                                        attribueUpdate(TextResources.mk(), TextResources.fU(), blockkkk)
+                                        attribueUpdate(TextResources.mk(), TextResources.fU(), poleBlock)
                                     Case ObjLib.DirekCesitType.Hat
                                         If pb.projeDirekTipstr = TextResources.MJ() Then
-                                            attribueUpdate(TextResources.mk(), TextResources.fv(), blockkkk)
+                                            attribueUpdate(TextResources.mk(), TextResources.fv(), poleBlock)
                                             ozelsablonum = True
                                         Else
-                                            attribueUpdate(TextResources.mk(), TextResources.fu(), blockkkk)
+                                            attribueUpdate(TextResources.mk(), TextResources.fu(), poleBlock)
 
                                         End If
                                     Case ObjLib.DirekCesitType.YgTrafoTipProjesi_
-                                        attribueUpdate(TextResources.mk(), TextResources.fv(), blockkkk)
+                                        attribueUpdate(TextResources.mk(), TextResources.fv(), poleBlock)
                                         ozelsablonum = True
                                     Case ObjLib.DirekCesitType.Yok
-                                        attribueUpdate(TextResources.mk(), TextResources.Nl(), blockkkk)
+                                        attribueUpdate(TextResources.mk(), TextResources.Nl(), poleBlock)
 
                                 End Select
                                 ' For the special templates, the pole type gets the NS prefix and
                                 ' every Ey is removed from it.
                                 If Not ozelsablonum Then
-                                    attribueUpdate(TextResources.mJ(), c.DirekTipi, blockkkk)
+                                    attribueUpdate(TextResources.mJ(), c.DirekTipi, poleBlock)
                                 Else
-                                    attribueUpdate(TextResources.mJ(), TextResources.NS() + c.DirekTipi.Replace(TextResources.Ey(), TextResources.dK()), blockkkk)
+                                    attribueUpdate(TextResources.mJ(), TextResources.NS() + c.DirekTipi.Replace(TextResources.Ey(), TextResources.dK()), poleBlock)
 
                                 End If
                                 If Not ayirimvar Then
-                                    attribueUpdate(TextResources.mM(), CStr(c.DirekNo + 1), blockkkk)
+                                    attribueUpdate(TextResources.mM(), CStr(c.DirekNo + 1), poleBlock)
                                 Else
-                                    attribueUpdate(TextResources.mM(), CStr(c.DirekNo), blockkkk)
+                                    attribueUpdate(TextResources.mM(), CStr(c.DirekNo), poleBlock)
                                 End If
                                 Dim sabstrr As String = TextResources.dK()
 
@@ -338,57 +338,57 @@ Namespace EnhProfil
                                 ' therefore always get Direk_Tesis_Durumu, while only the Nq value
                                 ' given to dV before the block was built carries the override.
                                 traversdici = c.Direk_Tesis_Durumu
-                                attribueUpdate(TextResources.mL(), CStr(c.SablonEgrisi.bolgeno), blockkkk)
+                                attribueUpdate(TextResources.mL(), CStr(c.SablonEgrisi.bolgeno), poleBlock)
 
-                                attribueUpdate(TextResources.mK(), CStr(c.DirekBoyu), blockkkk)
+                                attribueUpdate(TextResources.mK(), CStr(c.DirekBoyu), poleBlock)
                                 ' Val yields 0 for text that does not start with a number, so a
                                 ' non-numeric value is written as "0" instead of raising an error.
-                                attribueUpdate(TextResources.mi(), CStr(Val(CallByName(c.TipProje, TextResources.iI(), CallType.Get))), blockkkk)
-                                attribueUpdate(TextResources.ml(), sabstrr, blockkkk)
-                                attribueUpdate(TextResources.mn(), CStr(c.SablonBoyu), blockkkk)
-                                attribueUpdate(TextResources.mN(), CStr(c.SablonBoyuOzel), blockkkk)
-                                attribueUpdate(TextResources.mj(), CStr(c.Direktasiyicitip), blockkkk)
-                                attribueUpdate(TextResources.Ns(), CStr(c.Direktasiyicitip), blockkkk)
+                                attribueUpdate(TextResources.mi(), CStr(Val(CallByName(c.TipProje, TextResources.iI(), CallType.Get))), poleBlock)
+                                attribueUpdate(TextResources.ml(), sabstrr, poleBlock)
+                                attribueUpdate(TextResources.mn(), CStr(c.SablonBoyu), poleBlock)
+                                attribueUpdate(TextResources.mN(), CStr(c.SablonBoyuOzel), poleBlock)
+                                attribueUpdate(TextResources.mj(), CStr(c.Direktasiyicitip), poleBlock)
+                                attribueUpdate(TextResources.Ns(), CStr(c.Direktasiyicitip), poleBlock)
 
-                                attribueUpdate(TextResources.mP(), CStr(c.TraversTertipTipi), blockkkk)
-                                attribueUpdate(TextResources.mp(), c.TraversTipi, blockkkk)
-                                attribueUpdate(TextResources.mQ(), c.TraversTipiOrta, blockkkk)
-                                attribueUpdate(TextResources.mq(), c.TraversTipiAlt, blockkkk)
+                                attribueUpdate(TextResources.mP(), CStr(c.TraversTertipTipi), poleBlock)
+                                attribueUpdate(TextResources.mp(), c.TraversTipi, poleBlock)
+                                attribueUpdate(TextResources.mQ(), c.TraversTipiOrta, poleBlock)
+                                attribueUpdate(TextResources.mq(), c.TraversTipiAlt, poleBlock)
 
-                                attribueUpdate(TextResources.mR(), c.izolatorTipi_sol, blockkkk)
-                                attribueUpdate(TextResources.mr(), c.izolatorTipi_orta, blockkkk)
-                                attribueUpdate(TextResources.mS(), c.izolatorTipi_sag, blockkkk)
-                                attribueUpdate(TextResources.ms(), CStr(c.TemelTipNo), blockkkk)
-                                attribueUpdate(TextResources.mt(), CStr(c.GevsekBag), blockkkk)
-                                attribueUpdate(TextResources.mT(), CStr(c.ayirimMesafe), blockkkk)
+                                attribueUpdate(TextResources.mR(), c.izolatorTipi_sol, poleBlock)
+                                attribueUpdate(TextResources.mr(), c.izolatorTipi_orta, poleBlock)
+                                attribueUpdate(TextResources.mS(), c.izolatorTipi_sag, poleBlock)
+                                attribueUpdate(TextResources.ms(), CStr(c.TemelTipNo), poleBlock)
+                                attribueUpdate(TextResources.mt(), CStr(c.GevsekBag), poleBlock)
+                                attribueUpdate(TextResources.mT(), CStr(c.ayirimMesafe), poleBlock)
 
-                                attribueUpdate(TextResources.mw(), CStr(c.BransmanTraversTepe), blockkkk)
-                                attribueUpdate(TextResources.mX(), CStr(c.BransmanTravers), blockkkk)
-                                attribueUpdate(TextResources.mx(), c.BransmanTraversTipi, blockkkk)
+                                attribueUpdate(TextResources.mw(), CStr(c.BransmanTraversTepe), poleBlock)
+                                attribueUpdate(TextResources.mX(), CStr(c.BransmanTravers), poleBlock)
+                                attribueUpdate(TextResources.mx(), c.BransmanTraversTipi, poleBlock)
 
-                                attribueUpdate(TextResources.mU(), CStr(c.TrafoGucu), blockkkk)
-                                attribueUpdate(TextResources.mv(), CStr(c.YeraltiGecisi), blockkkk)
-                                attribueUpdate(TextResources.mW(), c.YeraltiKabloKesiti, blockkkk)
+                                attribueUpdate(TextResources.mU(), CStr(c.TrafoGucu), poleBlock)
+                                attribueUpdate(TextResources.mv(), CStr(c.YeraltiGecisi), poleBlock)
+                                attribueUpdate(TextResources.mW(), c.YeraltiKabloKesiti, poleBlock)
 
-                                attribueUpdate(TextResources.mY(), CStr(c.Seksiyoner), blockkkk)
-                                attribueUpdate(TextResources.my(), CStr(c.SeksiyonerTipi), blockkkk)
-                                attribueUpdate(TextResources.mZ(), CStr(c.SeksiyonerBoyu), blockkkk)
+                                attribueUpdate(TextResources.mY(), CStr(c.Seksiyoner), poleBlock)
+                                attribueUpdate(TextResources.my(), CStr(c.SeksiyonerTipi), poleBlock)
+                                attribueUpdate(TextResources.mZ(), CStr(c.SeksiyonerBoyu), poleBlock)
 
-                                attribueUpdate(TextResources.mZ(), CStr(c.SeksiyonerBoyu), blockkkk)
-                                attribueUpdate(TextResources.NA(), CStr(CInt(traversdici)), blockkkk)
+                                attribueUpdate(TextResources.mZ(), CStr(c.SeksiyonerBoyu), poleBlock)
+                                attribueUpdate(TextResources.NA(), CStr(CInt(traversdici)), poleBlock)
 
-                                attribueUpdate(TextResources.Na(), CStr(c.Direk_Travers_Tesis_Durumu), blockkkk)
-                                attribueUpdate(TextResources.NB(), CStr(c.Direk_iletken_Tesis_Durumu), blockkkk)
-                                attribueUpdate(TextResources.mz(), CStr(CInt(traversdici)), blockkkk)
-                                attribueUpdate(TextResources.Nb(), CStr(c.DirekTraversTolerans), blockkkk)
+                                attribueUpdate(TextResources.Na(), CStr(c.Direk_Travers_Tesis_Durumu), poleBlock)
+                                attribueUpdate(TextResources.NB(), CStr(c.Direk_iletken_Tesis_Durumu), poleBlock)
+                                attribueUpdate(TextResources.mz(), CStr(CInt(traversdici)), poleBlock)
+                                attribueUpdate(TextResources.Nb(), CStr(c.DirekTraversTolerans), poleBlock)
 
                                 ' The flags start from the matched old block's value, or YokBirsey
                                 ' when nothing matched. Kilitli is added when c.Kilitli is
                                 ' nonzero. Both multi-pole flags are cleared, then ikizDirek 1
                                 ' sets Çift_direk, 2 sets iç_çoklu_direk, and any other value sets
                                 ' neither.
-                                If blockkkk.Attributes.ContainsKey(TextResources.mO()) Then
-                                    Dim direkozel As ObjLib.AttributeStructureShort = blockkkk.Attributes(TextResources.mO())
+                                If poleBlock.Attributes.ContainsKey(TextResources.mO()) Then
+                                    Dim direkozel As ObjLib.AttributeStructureShort = poleBlock.Attributes(TextResources.mO())
                                     Dim secim As ObjLib.DirekOzellikFlag = direkozell
                                     If Not c.Kilitli = 0 Then
                                         If Not secim.HasFlag(ObjLib.DirekOzellikFlag.Kilitli) Then
@@ -426,47 +426,47 @@ Namespace EnhProfil
 
                                     ' Written back so the attributes dictionary holds the changed
                                     ' flag value.
-                                    blockkkk.Attributes(TextResources.mO()) = direkozel
+                                    poleBlock.Attributes(TextResources.mO()) = direkozel
                                 End If
 
 
                                 ' The transformer attributes are written only when the block name
                                 ' contains NT.
                                 If blockAdi.Contains(TextResources.NT()) Then
-                                    attribueUpdate(TextResources.Nt(), CStr(c.Direk_Tesis_Durumu), blockkkk)
-                                    attribueUpdate(TextResources.mu(), CStr(c.TrafoGucu), blockkkk)
+                                    attribueUpdate(TextResources.Nt(), CStr(c.Direk_Tesis_Durumu), poleBlock)
+                                    attribueUpdate(TextResources.mu(), CStr(c.TrafoGucu), poleBlock)
 
-                                    attribueUpdate(TextResources.NU(), TextResources.Nu(), blockkkk)
-                                    attribueUpdate(TextResources.NV(), TextResources.Nv(), blockkkk)
-                                    attribueUpdate(TextResources.NW(), TextResources.Nw(), blockkkk)
-                                    attribueUpdate(TextResources.NX(), TextResources.Nx(), blockkkk)
-                                    attribueUpdate(TextResources.NY(), TextResources.Ny(), blockkkk)
-                                    attribueUpdate(TextResources.NZ(), TextResources.NP(), blockkkk)
-                                    attribueUpdate(TextResources.Nz(), TextResources.Np(), blockkkk)
+                                    attribueUpdate(TextResources.NU(), TextResources.Nu(), poleBlock)
+                                    attribueUpdate(TextResources.NV(), TextResources.Nv(), poleBlock)
+                                    attribueUpdate(TextResources.NW(), TextResources.Nw(), poleBlock)
+                                    attribueUpdate(TextResources.NX(), TextResources.Nx(), poleBlock)
+                                    attribueUpdate(TextResources.NY(), TextResources.Ny(), poleBlock)
+                                    attribueUpdate(TextResources.NZ(), TextResources.NP(), poleBlock)
+                                    attribueUpdate(TextResources.Nz(), TextResources.Np(), poleBlock)
 
                                 End If
 
-                                If Not blockkkk Is Nothing Then
+                                If Not poleBlock Is Nothing Then
 
                                     ' nA is held at -1000 only while topraklamagonder runs. If
                                     ' that call throws, the reset to 0 is skipped, and the outer
                                     ' Catch ends the whole transfer.
                                     CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.nA(), CallType.Let, -1000)
 
-                                    topraklamagonder(blockkkk, c)
+                                    topraklamagonder(poleBlock, c)
                                     CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.nA(), CallType.Let, 0)
                                 End If
-                                blockkkk.direk_etiket_guncelle()
-                                blockkkk.regen()
-                                CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.na(), CallType.Method, c, blockkkk)
+                                poleBlock.direk_etiket_guncelle()
+                                poleBlock.regen()
+                                CallByName(CallByName(AppSession.ActiveMainform1, TextResources.dV(), CallType.Get), TextResources.na(), CallType.Method, c, poleBlock)
                                 ' A pole matched to a locked old block keeps its previous NK text.
                                 ' This overrides what direk_etiket_guncelle produced at 379.
                                 If bulundu Then
-                                    If blockkkk.Attributes IsNot Nothing Then
-                                        Dim dirkozel As ObjLib.AttributeStructureShort = blockkkk.Attributes(TextResources.NK())
+                                    If poleBlock.Attributes IsNot Nothing Then
+                                        Dim dirkozel As ObjLib.AttributeStructureShort = poleBlock.Attributes(TextResources.NK())
                                         If direkozell.HasFlag(ObjLib.DirekOzellikFlag.Kilitli) Then
                                             dirkozel.DefaultValue = direkostr
-                                            blockkkk.Attributes(TextResources.NK()) = dirkozel
+                                            poleBlock.Attributes(TextResources.NK()) = dirkozel
                                         End If
                                     End If
 
