@@ -162,12 +162,12 @@ Namespace EnhProfil
                         Dim t = CStr(d2.Attributes(TextResources.mH()).DefaultValue)
 
                         If t = TextResources.mh() Or t = TextResources.mI() Then
-                            Dim ddd As ObjLib.Vector = d2.Origin + CType(bou, ObjLib.Vector)
+                            Dim oldBlockPos As ObjLib.Vector = d2.Origin + CType(bou, ObjLib.Vector)
                             ' A surveyed pole reuses an earlier block's NK text and flags only
                             ' when that block's mH attribute is mh or mI. Its position, after
                             ' adding bou, must also lie within 1 unit in both X and Y. The first
                             ' match wins.
-                            If Math.Abs(ddd.X - yd.X) < 1 AndAlso Math.Abs(ddd.Y - yd.Y) < 1 Then
+                            If Math.Abs(oldBlockPos.X - yd.X) < 1 AndAlso Math.Abs(oldBlockPos.Y - yd.Y) < 1 Then
                                 direkostr = CStr(d2.Attributes(TextResources.NK()).DefaultValue)
 
                                 direkozell = CType(CInt(d2.Attributes(TextResources.mO()).DefaultValue), ObjLib.DirekOzellikFlag)
