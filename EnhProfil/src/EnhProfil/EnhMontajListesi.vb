@@ -778,9 +778,9 @@ Public Class EnhMontajListesi
             ' Only a pole with a positive DirekAort starts a section. A pole whose ID is already
             ' listed is skipped, so a repeated pole does not give a second section.
             If bulundu = False And direk1.DirekAort > 0 Then
-                Dim aaaa As New aortlisttype
-                aaaa.aortDirek = direk1
-                aaaa.a_list = New List(Of Direk)
+                Dim aortEntry As New aortlisttype
+                aortEntry.aortDirek = direk1
+                aortEntry.a_list = New List(Of Direk)
 
                 For i1 As Integer = 0 To profilobj.Direkler.Count - 1
                     Dim direk2 = profilobj.Direkler(i1)
@@ -790,15 +790,15 @@ Public Class EnhMontajListesi
                         ' Direkler equals −DirekAort after CInt rounding. This is the list index,
                         ' not DirekNo.
                         If CInt(direk2.DirekAort * -1) = j Then
-                            aaaa.a_list.Add(direk2)
+                            aortEntry.a_list.Add(direk2)
                         End If
 
                     End If
                 Next
                 ' The section's own pole is added last, so a_list(0) is its first member pole.
                 ' Drawing and export take the pole numbering from a_list(0).DirekNo.
-                aaaa.a_list.Add(direk1)
-                iletkenlistesi.Add(aaaa)
+                aortEntry.a_list.Add(direk1)
+                iletkenlistesi.Add(aortEntry)
             End If
         Next
 
