@@ -1114,7 +1114,7 @@ Public Class EnhMontajListesi
 
         ' Kr applies only from 200 onward. For example 400 gives 0.6 + 80/400 = 0.8.
         Kr = 0.6 + 80 / aw_ruzgaracikligi
-        Dim ddd = getDinamikRuzgarBasincKatsayisi(7, cap)
+        Dim basincKatsayisi = getDinamikRuzgarBasincKatsayisi(7, cap)
         Dim rvm = aw_ruzgaracikligi
         ' Height is fixed at 20, which falls in the 15–40 band (53). In that band the span does
         ' not change the pressure.
@@ -1122,10 +1122,10 @@ Public Class EnhMontajListesi
 
         If aw_ruzgaracikligi < 200 Then
             ' For example D = 16 with span below 200 gives 1.0 · 53 · 16 · 0.001 = 0.848.
-            Ruzgaryuku = ddd * qaw * cap * 0.001
+            Ruzgaryuku = basincKatsayisi * qaw * cap * 0.001
 
         Else
-            Ruzgaryuku = Kr * ddd * qaw * cap * 0.001
+            Ruzgaryuku = Kr * basincKatsayisi * qaw * cap * 0.001
 
         End If
 
