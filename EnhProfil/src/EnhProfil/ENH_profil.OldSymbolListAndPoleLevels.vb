@@ -14,8 +14,8 @@ Partial Public Class ENH_profil
         If ListeAdres Is Nothing Then Exit Sub
         If ListeAdres.Count = 0 Then Exit Sub
 
-        Dim nnn As LatLng = New LatLng(ListeAdres(0).Lat, ListeAdres(0).Lng)
-        Dim utm As UTMRef = nnn.ToUtmRef
+        Dim firstLatLng As LatLng = New LatLng(ListeAdres(0).Lat, ListeAdres(0).Lng)
+        Dim utm As UTMRef = firstLatLng.ToUtmRef
         Dim LngZone As Integer = utm.LngZone
         Dim latzone As String = utm.LatZone.ToString
 
