@@ -394,8 +394,7 @@ Partial Public Class ENH_profil
             For Each handle As IntPtr In ly.CollectionEntities
                 Dim gch As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(handle)
                 Dim ent As Entity = gch.Target
-                Dim aa As Integer = ent.Type
-                Select Case aa
+                Select Case ent.Type
                     Case ObjLib.EntityType.ENH_Direk
                         ent.BBoxupdate()
                 End Select
