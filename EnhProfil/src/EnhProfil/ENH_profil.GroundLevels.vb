@@ -378,7 +378,7 @@ Partial Public Class ENH_profil
                 Dim p2 As Vector = KotPtler(sayi2).utm
                 ' Plane distance in map X/Y only, with Z ignored. It is added up point to point in
                 ' list order, so (0,0) then (3,4) puts the second point at 5.
-                Dim tmpdist As Double = CDbl(Math.Sqrt((p2.X - p1.X) ^ 2 + (p2.Y - p1.Y) ^ 2))
+                Dim tmpdist As Double = Math.Sqrt((p2.X - p1.X) ^ 2 + (p2.Y - p1.Y) ^ 2)
 
 
                 ToplamMesafe += tmpdist
