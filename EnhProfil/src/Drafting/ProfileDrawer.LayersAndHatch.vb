@@ -68,13 +68,13 @@ Namespace Drafting
             CreateStyledLayer(TextResources.oU(), BaslikKatmanintypebase, MyLayerPropertiesColor, 30)
 
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.ou(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.ou(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.oV(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.oV(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.OS(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.OS(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(7S)
             CreateStyledLayer(TextResources.oK(), Basliklineztip2, MyLayerPropertiesColor, 25)
@@ -98,47 +98,47 @@ Namespace Drafting
             CreateStyledLayer(TextResources.oj(), Basliklineztip2, MyLayerPropertiesColor, 30)
 
             MyLayerPropertiesColor = New AciColor(204 / 255, 204 / 255, 204 / 255)
-            CreateStyledLayer(TextResources.ol(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.ol(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
             MyLayerPropertiesColor = New AciColor(0, 1, 1)
-            CreateStyledLayer(TextResources.oM(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.oM(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             'renkli aci olmayacak
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.oO(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.oO(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(7S)
             CreateStyledLayer(TextResources.eC(), BaslikKatmanintypebase, MyLayerPropertiesColor, 40)
 
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.om(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.om(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.on(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
-
-
-            MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.Pa(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.on(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
 
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.oo(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.Pa(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
+
+
+            MyLayerPropertiesColor = New AciColor(7S)
+            CreateStyledLayer(TextResources.oo(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             'renkli aci olmayacak
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.oP(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.oP(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(0, 0, 1)
             CreateStyledLayer(TextResources.On(), BaslikKatmanintypebase, MyLayerPropertiesColor, 35)
 
             'renkli aci olmayacak
             MyLayerPropertiesColor = New AciColor(7S)
-            CreateStyledLayer(TextResources.Op(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.Op(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(1, 1, 1)
-            CreateStyledLayer(TextResources.OO(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.OO(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(0, 0, 1)
-            CreateStyledLayer(TextResources.OR(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.OR(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             'renkli aci olmayacak
             MyLayerPropertiesColor = New AciColor(7S)
@@ -147,10 +147,10 @@ Namespace Drafting
             CreateStyledLayer(TextResources.OP(), Basliklineztip2, MyLayerPropertiesColor, 30)
 
             MyLayerPropertiesColor = New AciColor(1, 0, 0)
-            CreateStyledLayer(TextResources.OQ(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.OQ(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
             MyLayerPropertiesColor = New AciColor(1, 0, 1)
-            CreateStyledLayer(TextResources.Oq(), BaslikKatmanintypebase, MyLayerPropertiesColor, CType(-3, LineWeight))
+            CreateStyledLayer(TextResources.Oq(), BaslikKatmanintypebase, MyLayerPropertiesColor, LineWeight.Default1)
 
 
             MyLayerPropertiesColor = New AciColor(1, 0, 0)
@@ -223,7 +223,7 @@ Namespace Drafting
             ' give 30.
             Dim vect1 As New Vector(plnln.BOundingBox.X + plnln.BOundingBox.Width / 2, plnln.BOundingBox.Y + plnln.BOundingBox.Height / 2, 0)
             Dim Vertekslerm(0) As PolylineVertex
-            hatch1 = New Hatch(10, AppSession.GetGlID(), New Vector(0, 0, 0), Vertekslerm, KtLayer, KtAci, KtType, TextResources.Pb(), 0, 0.5, CType(-1, LineWeight))
+            hatch1 = New Hatch(10, AppSession.GetGlID(), New Vector(0, 0, 0), Vertekslerm, KtLayer, KtAci, KtType, TextResources.Pb(), 0, 0.5, LineWeight.ByLayer)
 
             hatch1.Origin = vect1
 
