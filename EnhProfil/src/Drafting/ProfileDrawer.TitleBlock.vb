@@ -164,7 +164,7 @@ Partial Module ProfileDrawer
         v1 = New PolylineVertex
         v1.Location = (New Vector(corner1.X, corner2.Y, 0.0)) * scale + New Vector(_horizontalScale, 0, 0)
         A1.Add(v1)
-        Dim obj1 As PolyLineObj = New PolyLineObj(0, AppSession.GetGlID(), A1.ToArray, True, layer, color, False, lineType, CType(-1, LineWeight))
+        Dim obj1 As PolyLineObj = New PolyLineObj(0, AppSession.GetGlID(), A1.ToArray, True, layer, color, False, lineType, LineWeight.ByLayer)
         obj1.BBoxupdate()
         obj1.regen()
         A1 = Nothing
@@ -175,7 +175,7 @@ Partial Module ProfileDrawer
     ''' </summary>
     Public Sub DrawLine(ByVal scale As Double, ByVal startPoint As Vector, ByVal endPoint As Vector, ByVal layer As Layers, ByVal color As AciColor, ByVal lineType As CizgiTipi)
         Dim Ln1 As ObjLib.Line = New ObjLib.Line(startPoint * scale + New Vector(_horizontalScale, 0, 0), endPoint * scale + New Vector(_horizontalScale, 0, 0), _
-                            0, AppSession.GetGlID(), layer, color, lineType, CType(-1, LineWeight))
+                            0, AppSession.GetGlID(), layer, color, lineType, LineWeight.ByLayer)
         Ln1.regen()
         Ln1.BBoxupdate()
 
