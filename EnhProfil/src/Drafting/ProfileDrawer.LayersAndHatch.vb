@@ -223,7 +223,7 @@ Namespace Drafting
             ' give 30.
             Dim vect1 As New Vector(plnln.BOundingBox.X + plnln.BOundingBox.Width / 2, plnln.BOundingBox.Y + plnln.BOundingBox.Height / 2, 0)
             Dim Vertekslerm(0) As PolylineVertex
-            hatch1 = New Hatch(10, AppSession.GetGlID(), New Vector(0, 0, 0), Vertekslerm, KtLayer, KtAci, KtType, TextResources.Pb(), 0, 0.5, LineWeight.ByLayer)
+            hatch1 = New Hatch(EntityType.Hatch, AppSession.GetGlID(), New Vector(0, 0, 0), Vertekslerm, KtLayer, KtAci, KtType, TextResources.Pb(), 0, 0.5, LineWeight.ByLayer)
 
             hatch1.Origin = vect1
 
