@@ -179,7 +179,7 @@ Partial Public Class EnhProfil
         Dim lay As ObjLib.Layers = Nothing
         Dim c As ObjLib.AciColor = Nothing
         Dim lt As ObjLib.CizgiTipi = Nothing
-        Dim lw As ObjLib.LineWeight = -1
+        Dim lw As ObjLib.LineWeight = ObjLib.LineWeight.ByLayer
 
         ' When this lookup returns Nothing, no curve is created and the call returns without
         ' adding anything.
