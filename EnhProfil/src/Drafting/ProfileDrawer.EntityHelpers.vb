@@ -77,7 +77,7 @@ Partial Module ProfileDrawer
     Public Sub SetEntityThickness(entity As Entity, layer As Layers, lineWeight As Integer)
         ' -1 means the entity takes its thickness from the layer. A layer thickness of 0 is
         ' written back to the layer as 1.
-        If lineWeight = -1 Then
+        If lineWeight = ObjLib.LineWeight.ByLayer Then
             If layer.Kalinlik = 0 Then layer.Kalinlik = 1
             entity.kalinlik = layer.Kalinlik
         Else
