@@ -134,7 +134,7 @@ Partial Module ProfileDrawer
         ' _horizontalScale is added to x, not multiplied, so it shifts every label sideways by the
         ' same amount.
         Dim and1 As New Vector(x + _horizontalScale, y, 0)
-        Dim tx2 As New TextObj(and1, 0, AppSession.GetGlID, layer, textColor, lineType, -1, textStyle, CSng(tybu), textstr, vctr, False)
+        Dim tx2 As New TextObj(and1, 0, AppSession.GetGlID, layer, textColor, lineType, LineWeight.ByLayer, textStyle, CSng(tybu), textstr, vctr, False)
 
         tx2.regen()
         tx2.BBoxupdate()
@@ -143,7 +143,7 @@ Partial Module ProfileDrawer
     Private Sub DrawScaledLabel(ByVal text As String, ByVal x As Double, ByVal y As Double, ByVal textHeight As Double, ByVal rotation As Double, ByVal scaleX As Double, ByVal layer As ObjLib.Layers, ByVal textColor As ObjLib.AciColor, ByVal lineType As ObjLib.CizgiTipi, ByVal textStyle As TextStylesInfo)
         Dim rotationVector As Vector
         rotationVector.Z = rotation
-        Dim label As New TextObj(New Vector(0, 0, 0), 0, AppSession.GetGlID, layer, textColor, lineType, -1, textStyle, CSng(textHeight), text, rotationVector, False)
+        Dim label As New TextObj(New Vector(0, 0, 0), 0, AppSession.GetGlID, layer, textColor, lineType, LineWeight.ByLayer, textStyle, CSng(textHeight), text, rotationVector, False)
         label.Scale.X = scaleX
         label.BBoxupdate()
         ' The box width is read only after the scale is applied and the box refreshed, so centring
