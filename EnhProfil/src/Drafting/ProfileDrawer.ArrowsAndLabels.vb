@@ -44,7 +44,7 @@ Partial Module ProfileDrawer
 
         vertices.Add(thirdVertex)
 
-        Dim arrow As New PolyLineObj(0, AppSession.GetGlID, vertices.ToArray, True, layer, lineColor, False, lineType, -1)
+        Dim arrow As New PolyLineObj(0, AppSession.GetGlID, vertices.ToArray, True, layer, lineColor, False, lineType, LineWeight.ByLayer)
         arrow._Fillcolor = New AciColor(0.5, 0.5, 0.5)
         arrow._Filled = True
         arrow._Border = True
@@ -116,7 +116,7 @@ Partial Module ProfileDrawer
         tmpvtx.Location = New Vector(-1, 0, 0) + origin
         vertices.Add(tmpvtx)
 
-        Dim pl As New PolyLineObj(0, AppSession.GetGlID, vertices.ToArray, False, layer, New AciColor(7), False, lineType, -1)
+        Dim pl As New PolyLineObj(0, AppSession.GetGlID, vertices.ToArray, False, layer, New AciColor(7), False, lineType, LineWeight.ByLayer)
         pl.regen()
         pl.BBoxupdate()
 
