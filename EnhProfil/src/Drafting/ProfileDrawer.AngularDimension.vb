@@ -46,7 +46,7 @@ Partial Module ProfileDrawer
         PLVertex = Nothing
         PLVertex.Location = New Vector(fe.X, fe.Y, 0)
         VerticesList.Add(PLVertex)
-        pl = New PolyLineObj(0, AppSession.GetGlID(), VerticesList.ToArray(), True, lay, Color1, False, LT2, -1)
+        pl = New PolyLineObj(0, AppSession.GetGlID(), VerticesList.ToArray(), True, lay, Color1, False, LT2, LineWeight.ByLayer)
         CallByName(pl, TextResources.fH(), CallType.Method)
         CallByName(pl, TextResources.dR(), CallType.Method)
         VerticesList.Clear()
@@ -62,7 +62,7 @@ Partial Module ProfileDrawer
         p5.Z = 0
         ' p1 is the angle's vertex, and every point below is stored relative to it.
         p1.Z = 0
-        Dim Dim2 As DimentionAngular = New DimentionAngular(p4 - p1, p3 - p1, 0, p2, 0, AppSession.GetGlID(), lay, Color1, LT2, -1)
+        Dim Dim2 As DimentionAngular = New DimentionAngular(p4 - p1, p3 - p1, 0, p2, 0, AppSession.GetGlID(), lay, Color1, LT2, LineWeight.ByLayer)
         With Dim2
             .MyDimStyle = CallByName(CallByName(AppSession.ActiveDoc1, TextResources.oH(), CallType.Get), TextResources.Fv(), CallType.Get, CallByName(CallByName(AppSession.ActiveDoc1, TextResources.oh(), CallType.Get), TextResources.lQ(), CallType.Get))
             .midTextPoint = p2 - p1
