@@ -158,7 +158,7 @@ Namespace Drafting
                                 drsbootpt = New Vector(direklabelpt.X * Yatay_Olcek, 0, 0)
                                 drstoppt = New Vector(direklabelpt.X * Yatay_Olcek, direklabelpt.Y * DikeyOlcek + 18, 0)
 
-                                Dim drsbooyzi As New Line(drsbootpt, drstoppt, 0, AppSession.GetGlID, ust_gostergrubu, kotcolor, kotProfilicizgitipi, -1)
+                                Dim drsbooyzi As New Line(drsbootpt, drstoppt, 0, AppSession.GetGlID, ust_gostergrubu, kotcolor, kotProfilicizgitipi, LineWeight.ByLayer)
                                 drsbooyzi._LineTypeScale = 0.5
                                 drsbooyzi.regen()
                                 drsbooyzi.BBoxupdate()
@@ -204,7 +204,7 @@ Namespace Drafting
                                 drsbootpt = New Vector(direklabelpt.X * Yatay_Olcek, direklabelpt.Y * DikeyOlcek + 12, 0)
                                 drstoppt = New Vector(direklabelpt.X * Yatay_Olcek + 5 * drssayi, direklabelpt.Y * DikeyOlcek + 15, 0)
 
-                                Dim drslinelabel As New Line(drsbootpt, drstoppt, 0, AppSession.GetGlID, ust_gostergrubu, kotcolor, kotProfilicizgitipi, -1)
+                                Dim drslinelabel As New Line(drsbootpt, drstoppt, 0, AppSession.GetGlID, ust_gostergrubu, kotcolor, kotProfilicizgitipi, LineWeight.ByLayer)
                                 drslinelabel._LineTypeScale = 0.5
                                 drslinelabel.regen()
                                 drslinelabel.BBoxupdate()
@@ -251,7 +251,7 @@ Namespace Drafting
                     End Select
 
 
-                    Dim direkcizgisi As New Line(drsbootpt, drstoppt, 0, AppSession.GetGlID, iletkencizgi_gostergrubu, iletkenkotcolor, kotProfilicizgitipi, -1)
+                    Dim direkcizgisi As New Line(drsbootpt, drstoppt, 0, AppSession.GetGlID, iletkencizgi_gostergrubu, iletkenkotcolor, kotProfilicizgitipi, LineWeight.ByLayer)
                     direkcizgisi.regen()
                     direkcizgisi.BBoxupdate()
 
