@@ -127,14 +127,12 @@ Partial Module ProfileDrawer
     End Sub
     Private Function DrawLabel(ByVal text As String, ByVal x As Double, ByVal y As Double, ByVal textHeight As Double, ByVal rotation As Double, ByVal layer As ObjLib.Layers, ByVal textColor As ObjLib.AciColor, ByVal lineType As ObjLib.CizgiTipi, ByVal textStyle As TextStylesInfo) As TextObj
         Dim vctr As Vector
-        Dim tybu As Double = textHeight
         ' The rotation travels in the Z component of this vector.
         vctr.Z = rotation
-        Dim textstr As String = text
         ' _horizontalScale is added to x, not multiplied, so it shifts every label sideways by the
         ' same amount.
         Dim and1 As New Vector(x + _horizontalScale, y, 0)
-        Dim tx2 As New TextObj(and1, 0, AppSession.GetGlID, layer, textColor, lineType, LineWeight.ByLayer, textStyle, CSng(tybu), textstr, vctr, False)
+        Dim tx2 As New TextObj(and1, 0, AppSession.GetGlID, layer, textColor, lineType, LineWeight.ByLayer, textStyle, CSng(textHeight), text, vctr, False)
 
         tx2.regen()
         tx2.BBoxupdate()
