@@ -131,8 +131,8 @@ Partial Module ProfileDrawer
         vctr.Z = rotation
         ' _horizontalScale is added to x, not multiplied, so it shifts every label sideways by the
         ' same amount.
-        Dim and1 As New Vector(x + _horizontalScale, y, 0)
-        Dim tx2 As New TextObj(and1, 0, AppSession.GetGlID, layer, textColor, lineType, LineWeight.ByLayer, textStyle, CSng(textHeight), text, vctr, False)
+        Dim textOrigin As New Vector(x + _horizontalScale, y, 0)
+        Dim tx2 As New TextObj(textOrigin, 0, AppSession.GetGlID, layer, textColor, lineType, LineWeight.ByLayer, textStyle, CSng(textHeight), text, vctr, False)
 
         tx2.regen()
         tx2.BBoxupdate()
