@@ -263,7 +263,7 @@ Public Class BlockDefinition
                             objcls._Layer.CollectionEntities.Remove(objcls.Handle)
                             'Eventlist'de varsa sil de 
                             For Each Event1 As EventItem In ActiveDoc1.Doc.EventList.Values
-                                If CType(Event1.ObjeID, IntPtr) = objcls.Handle Then
+                                If Event1.ObjeID = objcls.Handle Then
                                     ActiveDoc1.Doc.EventList.Remove(Event1.index.ToString)
                                     ' Exit For stops after the first matching event, so the
                                     ' dictionary is never enumerated again after Remove changes
@@ -282,7 +282,7 @@ Public Class BlockDefinition
                             objcls._Layer.CollectionEntities.Remove(objcls.Handle)
                             'Eventlist'de varsa sil de 
                             For Each Event1 As EventItem In ActiveDoc1.Doc.EventList.Values
-                                If CType(Event1.ObjeID, IntPtr) = objcls.Handle Then
+                                If Event1.ObjeID = objcls.Handle Then
                                     ActiveDoc1.Doc.EventList.Remove(Event1.index.ToString)
                                     Exit For
                                 End If
