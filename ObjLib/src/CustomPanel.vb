@@ -326,7 +326,7 @@ Public Class CustomPanel
                 panelLocationChange()
 
                 MouseMoving = False
-            ElseIf CBool(_MoreButton) And Me.Width = PanelDefaultWidth Then
+            ElseIf _MoreButton And Me.Width = PanelDefaultWidth Then
                 DrawMoreButtonForm()
             ElseIf _MoreButton Or Me.Width <> PanelDefaultWidth Then
                 DrawAllButtonForm()
@@ -786,7 +786,7 @@ Public Class CustomPanel
     ''' Reflows the panel row only while a drag is in progress, and always ends it.
     ''' </summary>
     Public Sub panelLocationChange()
-        If CBool(MouseMoving) Then Class1.panelLocationUpdate() 'padinglere göre paneller duzenleniyor
+        If MouseMoving Then Class1.panelLocationUpdate() 'padinglere göre paneller duzenleniyor
         MouseMoving = False
 
     End Sub
