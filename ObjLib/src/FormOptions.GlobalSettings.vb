@@ -476,7 +476,7 @@ Partial Public Class FormOptions
         If e.KeyCode = Keys.Enter Then
             ' The text is lowercased before matching, so both parts in TextKeys must be lowercase
             ' or they never match.
-            If CStr(Me.Drive_BlutoothText.Text).ToLower.Contains(TextKeys.BluetoothDrivePart1) And Me.Drive_BlutoothText.Text.ToLower.Contains(TextKeys.BluetoothDrivePart2) Then
+            If Me.Drive_BlutoothText.Text.ToLower.Contains(TextKeys.BluetoothDrivePart1) And Me.Drive_BlutoothText.Text.ToLower.Contains(TextKeys.BluetoothDrivePart2) Then
                 ' SaveSetting stores the value in the current user's registry area for VB
                 ' programs.
                 SaveSetting(TextKeys.RegistryAppName, TextKeys.RegistrySection, TextKeys.BluetoothDriveKey, Me.Drive_BlutoothText.Text)
