@@ -2985,7 +2985,7 @@ ileriat:
     Public Shared Sub OpenTextures()
         If ActiveDoc1 IsNot Nothing Then
             For Each TextureFile As String In Directory.GetFiles(Application.StartupPath & "\Textures")
-                If TextureFile.ToString.ToLower.Contains(".jpg") Or TextureFile.ToString.ToLower.Contains(".jpeg") Or TextureFile.ToString.ToLower.Contains(".png") Or TextureFile.ToString.ToLower.Contains(".bmp") Then
+                If TextureFile.ToLower.Contains(".jpg") Or TextureFile.ToLower.Contains(".jpeg") Or TextureFile.ToLower.Contains(".png") Or TextureFile.ToLower.Contains(".bmp") Then
                     Try
                         Dim TextureName As String = Path.GetFileName(TextureFile)
                         Dim ImageStr As New InstalledImageStructure
