@@ -1914,7 +1914,7 @@ Public Class Hatch
             ' entry for "solid", the name stays lower case and the pattern branch draws that
             ' entry.
             If _PatternName = "SOLID" Then _PatternName = "solid"
-            Dim leftstr As String = _PatternName.ToString.ToLower
+            Dim leftstr As String = _PatternName.ToLower
             If Class1.HatchPatternsCollection.Contains(_PatternName) = False And HatchImage = False Then _PatternName = "SOLID"
 
 
