@@ -614,14 +614,13 @@ Public Class DimentionAligned : Inherits Entity
 
     End Sub
     Private Function nokta_simetrigi(ByVal nokta As Vector, ByVal line1 As Vector, ByVal line2 As Vector) As Vector
-        Dim aaa As Vector = DirectCast(nokta, Vector)
         ' u is the projection of the point onto line p1 to p2. The result is the foot point plus
         ' the foot minus the point. Example: line (0,0) to (1,0) and point (2,3) give foot (2,0)
         ' and result (2,-3). With p1 equal to p2 the Double division gives NaN and does not throw.
-        Dim u As Double = (((aaa.X - line1.X) * (line2.X - line1.X)) + ((aaa.Y - line1.Y) * (line2.Y - line1.Y)) + ((aaa.Z - line1.Z) * (line2.Z - line1.Z))) / (((line2.X - line1.X) * (line2.X - line1.X)) + ((line2.Y - line1.Y) * (line2.Y - line1.Y)) + ((line2.Z - line1.Z) * (line2.Z - line1.Z)))
+        Dim u As Double = (((nokta.X - line1.X) * (line2.X - line1.X)) + ((nokta.Y - line1.Y) * (line2.Y - line1.Y)) + ((nokta.Z - line1.Z) * (line2.Z - line1.Z))) / (((line2.X - line1.X) * (line2.X - line1.X)) + ((line2.Y - line1.Y) * (line2.Y - line1.Y)) + ((line2.Z - line1.Z) * (line2.Z - line1.Z)))
         Dim kes_pt As Vector = New Vector(line1.X + u * (line2.X - line1.X), line1.Y + u * (line2.Y - line1.Y), line1.Z + u * (line2.Z - line1.Z))
-        Dim dist As Double = ((aaa - kes_pt).norm2)
-        Dim yondeg As Vector = (kes_pt - (aaa)).norm
+        Dim dist As Double = ((nokta - kes_pt).norm2)
+        Dim yondeg As Vector = (kes_pt - (nokta)).norm
         Return kes_pt + yondeg * dist
     End Function
     Public Overrides Sub LineWeightUpdate()
