@@ -115,7 +115,7 @@ Partial Public Class BlockInsert
 
 
                                         If TextEntity._Layer.Name <> _Layer.Name Then
-                                            entitylist.Add(DirectCast(TextEntity, Entity))
+                                            entitylist.Add(TextEntity)
                                         End If
 
                                         ' Colours are compared by Index only. A different colour
@@ -328,7 +328,7 @@ Partial Public Class BlockInsert
                                         End If
 
                                         If TextEntity._Layer.Name <> _Layer.Name Then
-                                            entitylist.Add(DirectCast(TextEntity, Entity))
+                                            entitylist.Add(TextEntity)
                                         End If
 
                                         If TextEntity._Color.Index <> _Color.Index Then
@@ -350,7 +350,7 @@ Partial Public Class BlockInsert
                                             TextEntity.textStr = dxfatt.Mod_adi_yok
                                         End If
                                         If TextEntity._Layer.Name <> _Layer.Name Then
-                                            entitylist.Add(DirectCast(TextEntity, Entity))
+                                            entitylist.Add(TextEntity)
                                         End If
 
                                         If TextEntity._Color.Index <> _Color.Index Then
@@ -369,7 +369,7 @@ Partial Public Class BlockInsert
                                             TextEntity.textStr = dxfatt.Mod_adi_yok
                                         End If
                                         If TextEntity._Layer.Name <> _Layer.Name Then
-                                            entitylist.Add(DirectCast(TextEntity, Entity))
+                                            entitylist.Add(TextEntity)
                                         End If
 
                                         If TextEntity._Color.Index <> _Color.Index Then
@@ -420,7 +420,7 @@ Partial Public Class BlockInsert
                                                         End If
 
                                                         If TextEntity._Layer.Name <> _Layer.Name Then
-                                                            entitylist.Add(DirectCast(TextEntity, Entity))
+                                                            entitylist.Add(TextEntity)
                                                         End If
 
                                                         If TextEntity._Color.Index <> _Color.Index Then
@@ -447,7 +447,7 @@ Partial Public Class BlockInsert
                                                 TextEntity.textStr = dxfatt.Mod_adi_yok
                                             End If
                                             If TextEntity._Layer.Name <> _Layer.Name Then
-                                                entitylist.Add(DirectCast(TextEntity, Entity))
+                                                entitylist.Add(TextEntity)
                                             End If
                                             If TextEntity._Color.Index <> _Color.Index Then
                                                 TextEntity._Color = _Color
@@ -514,7 +514,7 @@ Partial Public Class BlockInsert
                                                 TextEntity.textStr = dxfatt.Mod_adi_yok
                                             End If
                                             If TextEntity._Layer.Name <> _Layer.Name Then
-                                                entitylist.Add(DirectCast(TextEntity, Entity))
+                                                entitylist.Add(TextEntity)
                                             End If
                                             If TextEntity._Color.Index <> _Color.Index Then
                                                 TextEntity._Color = _Color
@@ -536,7 +536,7 @@ Partial Public Class BlockInsert
                                             TextEntity.textStr = dxfatt.Mod_adi_yok
                                         End If
                                         If TextEntity._Layer.Name <> _Layer.Name Then
-                                            entitylist.Add(DirectCast(TextEntity, Entity))
+                                            entitylist.Add(TextEntity)
                                         End If
                                         If TextEntity._Color.Index <> _Color.Index Then
                                             TextEntity._Color = _Color
@@ -560,7 +560,7 @@ Partial Public Class BlockInsert
                                         TextEntity.Height = Etiketyazi_boyutu
 
                                         If TextEntity._Layer.Name <> _Layer.Name Then
-                                            entitylist.Add(DirectCast(TextEntity, Entity))
+                                            entitylist.Add(TextEntity)
                                         End If
                                         If TextEntity._Color.Index <> _Color.Index Then
                                             TextEntity._Color = _Color
