@@ -124,7 +124,7 @@ Public Class DimentionLinear
             dirconst = -1
             dirconst2 = -1
         End If
-        Dim aaa As Boolean = False
+        Dim YonVec1Flipped As Boolean = False
         Select Case Rotation
             Case 0 'Yatay
                 DimVector = New Vector(1, 0, 0)
@@ -137,15 +137,15 @@ Public Class DimentionLinear
                 ' The dimension line lies between the two reference points, so the first extension
                 ' line must run the opposite way to the second. Example: first Y=0, second Y=10,
                 ' text Y=5 gives offset -5 and dirconst -1. YonVec1 becomes (0,-1), so extension 1
-                ' grows upward from 0 while extension 2 grows downward from 10. aaa records the
+                ' grows upward from 0 while extension 2 grows downward from 10. YonVec1Flipped records the
                 ' flip.
                 If UzantiPt2.Y > firstreferencepoint.Y And UzantiPt2.Y < secondreferencepoint.Y Then
                     YonVec1 *= -1
-                    aaa = True
+                    YonVec1Flipped = True
                 End If
                 If UzantiPt2.Y < firstreferencepoint.Y And UzantiPt2.Y > secondreferencepoint.Y Then
                     YonVec1 *= -1
-                    aaa = True
+                    YonVec1Flipped = True
                 End If
 
                 UzantiPt1 = firstreferencepoint + (YonVec1 * doffset)
@@ -165,11 +165,11 @@ Public Class DimentionLinear
 
                 If UzantiPt2.X > firstreferencepoint.X And UzantiPt2.X < secondreferencepoint.X Then
                     YonVec1 *= -1
-                    aaa = True
+                    YonVec1Flipped = True
                 End If
                 If UzantiPt2.X < firstreferencepoint.X And UzantiPt2.X > secondreferencepoint.X Then
                     YonVec1 *= -1
-                    aaa = True
+                    YonVec1Flipped = True
                 End If
 
                 UzantiPt1 = firstreferencepoint + (YonVec1 * doffset)
@@ -195,7 +195,7 @@ Public Class DimentionLinear
 
         UzantiBasPt2 = secondreferencepoint + YonVec2 * dirconst2 * MyDimStyle.ExtLineOffset * MyDimStyle.DimScaleOverall
         UzantiSonPt2 = UzantiPt2 + YonVec2 * dirconst2 * MyDimStyle.ExtLineExtend * MyDimStyle.DimScaleOverall
-        If aaa = False Then
+        If YonVec1Flipped = False Then
             If Rotation = 0 Then
                 UzantiSonPt1.Y = UzantiSonPt2.Y
             Else
