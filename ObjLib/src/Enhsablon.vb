@@ -197,14 +197,6 @@ Public Class Enhsablon
 
     Public Overrides Sub regen()
 
-        Dim xxx = tmax
-        Dim xxx1 = S
-        Dim xxx2 = MyParam.P1
-        Dim xxxh = MyParam.T1
-        Dim xxx4 = k
-        Dim xxx5 = MyParam.E
-        Dim xxx6 = MyParam.Pn
-
         ' Minimum curve: own weight only (mode 0) at the region's minimum temperature, with E from
         ' IEs (E_Mode 0). The coefficient is mid-span sag f = Pn·a²/(8·T).
         MyParam = Get_Param(Me, bolgeno - 1, 0, 0)
