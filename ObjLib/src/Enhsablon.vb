@@ -203,8 +203,8 @@ Public Class Enhsablon
 
         ' bolgeno is 1-based (1..5) while the per-region arrays are 0-based, so a value outside
         ' 1..5 throws IndexOutOfRangeException.
-        Dim ddd = Get_Tn(Me, MyParam, Sizaklik_Min(bolgeno - 1), a_ort)
-        Me.minimum_egri_katsayisi = MyParam.Pn * a_ort ^ 2 / (8 * ddd)
+        Dim TnDegeri = Get_Tn(Me, MyParam, Sizaklik_Min(bolgeno - 1), a_ort)
+        Me.minimum_egri_katsayisi = MyParam.Pn * a_ort ^ 2 / (8 * TnDegeri)
 
         ' Maximum curve: ice plus own weight (mode 4), by default at −5 °C. Region 1 uses its
         ' maximum temperature, and a special template overrides both because that check comes
@@ -218,8 +218,8 @@ Public Class Enhsablon
 
         ' Get_Tn takes the temperature as Integer, so ozel_sicaklik and the array temperatures are
         ' rounded to whole degrees, half to even.
-        ddd = Get_Tn(Me, MyParam, maximum_nitelik_temp, a_ort)
-        maximum_egri_katsayisi = MyParam.Pn * a_ort ^ 2 / (8 * ddd)
+        TnDegeri = Get_Tn(Me, MyParam, maximum_nitelik_temp, a_ort)
+        maximum_egri_katsayisi = MyParam.Pn * a_ort ^ 2 / (8 * TnDegeri)
 
         Dim L1 As Integer = 400
 
