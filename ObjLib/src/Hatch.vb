@@ -1048,14 +1048,14 @@ Public Class Hatch
         Dim Hassasiyet1 As Double = 0.00000000001
         spt = Seg1.points(1)
         ept = Seg1.points(Seg1.points.Count)
-        Dim ccc As Integer = segmentsayisi
+        Dim parcaSayisi As Integer = segmentsayisi
 
         Dim farkvec As Vector = spt - ept
         If farkvec.Lenght < 0.0001 And Seg1.Obje.type = EntityType.Circle Then
 
             Dim ayy As Circle = Seg1.Obje
 
-            Dim acidilimi1 As Double = 2 * Math.PI / ccc
+            Dim acidilimi1 As Double = 2 * Math.PI / parcaSayisi
 
             ' Rounding decides whether the loop reaches 2π, so the end point is added explicitly.
             ' The resulting near-duplicate is removed later by the 0.01 filter in HatchRegionBul.
@@ -1094,7 +1094,7 @@ Public Class Hatch
         ' Example: 4 pieces over an arc from 0 to 90 degrees give points at 0, 22.5, 45 and 67.5
         ' from the loop, with 90 added below, five points in all.
         If arcbaslangicAcisi > arcbitisAcisi Then arcbitisAcisi += 2 * Math.PI
-        Dim acidilimi As Double = Math.Abs(arcbaslangicAcisi - arcbitisAcisi) / ccc
+        Dim acidilimi As Double = Math.Abs(arcbaslangicAcisi - arcbitisAcisi) / parcaSayisi
         For ayacisi1 As Double = arcbaslangicAcisi To arcbitisAcisi - acidilimi Step acidilimi
             pt1.X = mycenter1.X + myarcrad1 * Math.Cos(ayacisi1)
             pt1.Y = mycenter1.Y + myarcrad1 * Math.Sin(ayacisi1)
