@@ -460,13 +460,13 @@ Public Class LineTypeForm
                 ' stay equal to the name.
                 If Not LTypeTumListe.Contains(TextBox1.Text) Then
 
-                    Dim tmp70 As CizgiTipi = LTypeTumListe(ListBox1.SelectedItem)
-                    LTypeTumListe.Remove(tmp70.name)
-                    tmp70.name = TextBox1.Text
+                    Dim secilenCizgiTipi As CizgiTipi = LTypeTumListe(ListBox1.SelectedItem)
+                    LTypeTumListe.Remove(secilenCizgiTipi.name)
+                    secilenCizgiTipi.name = TextBox1.Text
                     If ListBox1.SelectedIndex < LTypeTumListe.Count Then
-                        LTypeTumListe.Add(tmp70, TextBox1.Text, ListBox1.SelectedIndex + 1)
+                        LTypeTumListe.Add(secilenCizgiTipi, TextBox1.Text, ListBox1.SelectedIndex + 1)
                     Else
-                        LTypeTumListe.Add(tmp70, TextBox1.Text)
+                        LTypeTumListe.Add(secilenCizgiTipi, TextBox1.Text)
                     End If
                     Dim myindex = ListBox1.SelectedIndex
                     listboxlistele()
@@ -542,8 +542,8 @@ Public Class LineTypeForm
         Try
             ListBox1.Items.Clear()
 
-            For Each tmp125 As CizgiTipi In LTypeTumListe
-                ListBox1.Items.Add(tmp125.name)
+            For Each tip As CizgiTipi In LTypeTumListe
+                ListBox1.Items.Add(tip.name)
             Next
 
 
@@ -650,8 +650,8 @@ Public Class LineTypeForm
             ChangeType.Lenght = 0
 
             For Each asks As Object In ChangeType.segments
-                Dim tmp12 As CizgiTipiSegType = asks
-                ChangeType.Lenght += Math.Abs(tmp12.length)
+                Dim seg As CizgiTipiSegType = asks
+                ChangeType.Lenght += Math.Abs(seg.length)
             Next
 
             NesneCizgiTipiGuncelle(ChangeType.name)
