@@ -205,7 +205,6 @@ Partial Public Class BlockInsert
                 Dim presit As Vector = ins.Origin
                 Dim dondvc As Vector = New Vector(1, 0, 0)
                 Dim EntityInfoOBJ As String = .Attributes(ColumnNames.EntityInfoString).DefaultValue
-                Dim asd() As String = {EntityInfoOBJ}
 
                 If EntityInfoOBJ.Contains(InstallEnginApp.eklebolst) = True Then
                     Dim satsta() As String = EntityInfoOBJ.Split(CType("|", Char))
