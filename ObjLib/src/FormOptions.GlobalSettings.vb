@@ -4,7 +4,7 @@
 Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
 
-    Dim cbd As Boolean
+    Dim RefillingList As Boolean
     Dim cbe As GlobalSettingsStructure
 
     Private Sub DropBoxSelectedIndexChanged(sender As Object, e As EventArgs) Handles GlobalSettings_Window.SelectedIndexChanged
@@ -178,13 +178,13 @@ Partial Public Class FormOptions
         ' a nmegváltztóját példányát nem rakjuk vissza szal néki
         GlobalSettingsCollection = newcol
         newcol = Nothing
-        ' While cbd is True, the colour handlers return without writing into cbe.
-        Me.cbd = True
+        ' While RefillingList is True, the colour handlers return without writing into cbe.
+        Me.RefillingList = True
         GlobalSettings_Window.Items.Clear()
         For Each ale As GlobalSettingsStructure In GlobalSettingsCollection
             GlobalSettings_Window.Items.Add(ale.Name)
         Next
-        Me.cbd = False
+        Me.RefillingList = False
         ' After a delete, the dialog always falls back to the first profile.
         GlobalSettings_Window.SelectedIndex = 0
         Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.Items(0))
@@ -316,7 +316,7 @@ Partial Public Class FormOptions
 
     Private Sub Combo_Solid_Color_BOrder_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder.SelectedIndexChanged
 
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
 
         Dim f As ListViewItem
@@ -340,7 +340,7 @@ Partial Public Class FormOptions
 
     End Sub
     Private Sub Combo_Solid_Color_Box_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder2.SelectedIndexChanged
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
 
         Dim f As ListViewItem
@@ -360,7 +360,7 @@ Partial Public Class FormOptions
 
     End Sub
     Private Sub Combo_Solid_Color_Box_CrossingSelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder3.SelectedIndexChanged
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
 
         Dim f As ListViewItem
@@ -381,7 +381,7 @@ Partial Public Class FormOptions
     End Sub
     Private Sub Combo_Solid_Color_Box_AlphaIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_Box_Alpha.SelectedIndexChanged
 
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
         ' Val reads only the leading number. For example, "50 %" gives 50, and text without a
         ' leading number gives 0.
@@ -389,7 +389,7 @@ Partial Public Class FormOptions
 
     End Sub
     Private Sub Combo_Solid_Grip_Unselected_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Unselected.SelectedIndexChanged
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
 
         Dim f As ListViewItem
@@ -409,7 +409,7 @@ Partial Public Class FormOptions
 
     End Sub
     Private Sub Combo_Solid_Grip_Selected_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Selected.SelectedIndexChanged
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
 
         Dim f As ListViewItem
@@ -431,7 +431,7 @@ Partial Public Class FormOptions
 
     Private Sub Combo_Solid_Grip_Hover_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Hover.SelectedIndexChanged
 
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
 
         Dim f As ListViewItem
@@ -452,7 +452,7 @@ Partial Public Class FormOptions
     End Sub
     Private Sub Combo_Solid_Grip_Border_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Border.SelectedIndexChanged
 
-        If cbd = True Then Exit Sub
+        If RefillingList = True Then Exit Sub
 
 
         Dim f As ListViewItem
