@@ -5,7 +5,7 @@ Partial Public Class FormOptions
     Inherits System.Windows.Forms.Form
 
     Dim RefillingList As Boolean
-    Dim cbe As GlobalSettingsStructure
+    Dim LoadedProfile As GlobalSettingsStructure
 
     Private Sub DropBoxSelectedIndexChanged(sender As Object, e As EventArgs) Handles GlobalSettings_Window.SelectedIndexChanged
 
@@ -19,12 +19,12 @@ Partial Public Class FormOptions
             End If
             ' SelectedItem is a String, so Item treats it as a key. An Integer here would be read
             ' as a 1-based position instead.
-            Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
-            Me.LoadDataToForm(cbe)
-            Me.Name_Global_Settings1.Text = cbe.Name
+            Me.LoadedProfile = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
+            Me.LoadDataToForm(LoadedProfile)
+            Me.Name_Global_Settings1.Text = LoadedProfile.Name
             ' The chosen profile becomes active as soon as it is selected, not only when the
             ' dialog closes.
-            ActiveGlobalSettings = cbe
+            ActiveGlobalSettings = LoadedProfile
         Catch ex As Exception
 
         End Try
@@ -72,8 +72,8 @@ Partial Public Class FormOptions
         GlobalSettingsCollection.Add(pg, pg.Name)
         GlobalSettings_Window.Items.Add(pg.Name)
         GlobalSettings_Window.SelectedItem = GlobalSettings_Window.Items(GlobalSettings_Window.Items.Count - 1)
-        Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
-        Me.LoadDataToForm(cbe)
+        Me.LoadedProfile = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
+        Me.LoadDataToForm(LoadedProfile)
     End Sub
     Private Sub Drop_Box1_Rename_Click(sender As Object, e As EventArgs) Handles Drop_Box1_Rename.Click
         ' The first profile can never be renamed.
@@ -141,10 +141,10 @@ Partial Public Class FormOptions
             If GlobalSettings_Window.SelectedItem Is Nothing Then
                 GlobalSettings_Window.SelectedItem = GlobalSettings_Window.Items(0)
             End If
-            Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
-            Me.LoadDataToForm(cbe)
-            Me.Name_Global_Settings1.Text = cbe.Name
-            ActiveGlobalSettings = cbe
+            Me.LoadedProfile = GlobalSettingsCollection.Item(GlobalSettings_Window.SelectedItem)
+            Me.LoadDataToForm(LoadedProfile)
+            Me.Name_Global_Settings1.Text = LoadedProfile.Name
+            ActiveGlobalSettings = LoadedProfile
         Catch ex As Exception
 
         End Try
@@ -152,9 +152,9 @@ Partial Public Class FormOptions
     End Sub
 
     Private Sub FormOptions_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        ' Whatever profile was last loaded into cbe becomes the active one on close, including any
+        ' Whatever profile was last loaded into LoadedProfile becomes the active one on close, including any
         ' colour edits made to it.
-        ActiveGlobalSettings = cbe
+        ActiveGlobalSettings = LoadedProfile
         ' The method is looked up by name at run time, so renaming it on the document object
         ' breaks only at run time, when the dialog closes.
         CallByName(ActiveDoc1, TextKeys.ClosingDocumentMethod, CallType.Method)
@@ -178,7 +178,7 @@ Partial Public Class FormOptions
         ' a nmegváltztóját példányát nem rakjuk vissza szal néki
         GlobalSettingsCollection = newcol
         newcol = Nothing
-        ' While RefillingList is True, the colour handlers return without writing into cbe.
+        ' While RefillingList is True, the colour handlers return without writing into LoadedProfile.
         Me.RefillingList = True
         GlobalSettings_Window.Items.Clear()
         For Each ale As GlobalSettingsStructure In GlobalSettingsCollection
@@ -187,10 +187,10 @@ Partial Public Class FormOptions
         Me.RefillingList = False
         ' After a delete, the dialog always falls back to the first profile.
         GlobalSettings_Window.SelectedIndex = 0
-        Me.cbe = GlobalSettingsCollection.Item(GlobalSettings_Window.Items(0))
-        Me.LoadDataToForm(cbe)
-        Me.Name_Global_Settings1.Text = cbe.Name
-        ActiveGlobalSettings = cbe
+        Me.LoadedProfile = GlobalSettingsCollection.Item(GlobalSettings_Window.Items(0))
+        Me.LoadDataToForm(LoadedProfile)
+        Me.Name_Global_Settings1.Text = LoadedProfile.Name
+        ActiveGlobalSettings = LoadedProfile
     End Sub
 
     ''' <summary>
@@ -336,7 +336,7 @@ Partial Public Class FormOptions
         Dim co As New Vector(col.R, col.G, col.B)
         co /= 255
 
-        Me.cbe.Selection_Modes_SelectionColor = co
+        Me.LoadedProfile.Selection_Modes_SelectionColor = co
 
     End Sub
     Private Sub Combo_Solid_Color_Box_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder2.SelectedIndexChanged
@@ -356,7 +356,7 @@ Partial Public Class FormOptions
         Dim co As New Vector(col.R, col.G, col.B)
         co /= 255
 
-        Me.cbe.Selection_Window_SelectionColor = co
+        Me.LoadedProfile.Selection_Window_SelectionColor = co
 
     End Sub
     Private Sub Combo_Solid_Color_Box_CrossingSelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_BOrder3.SelectedIndexChanged
@@ -376,7 +376,7 @@ Partial Public Class FormOptions
         Dim co As New Vector(col.R, col.G, col.B)
         co /= 255
 
-        Me.cbe.Selection_Window_CrossingSelectionColor = co
+        Me.LoadedProfile.Selection_Window_CrossingSelectionColor = co
 
     End Sub
     Private Sub Combo_Solid_Color_Box_AlphaIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Color_Box_Alpha.SelectedIndexChanged
@@ -385,7 +385,7 @@ Partial Public Class FormOptions
 
         ' Val reads only the leading number. For example, "50 %" gives 50, and text without a
         ' leading number gives 0.
-        Me.cbe.Selection_Window_SelectionAreaOpacity = Val(Me.Combo_Solid_Color_Box_Alpha.SelectedItem)
+        Me.LoadedProfile.Selection_Window_SelectionAreaOpacity = Val(Me.Combo_Solid_Color_Box_Alpha.SelectedItem)
 
     End Sub
     Private Sub Combo_Solid_Grip_Unselected_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Unselected.SelectedIndexChanged
@@ -405,7 +405,7 @@ Partial Public Class FormOptions
         Dim co As New Vector(col.R, col.G, col.B)
         co /= 255
 
-        Me.cbe.Selection_GripUnselectedColor = co
+        Me.LoadedProfile.Selection_GripUnselectedColor = co
 
     End Sub
     Private Sub Combo_Solid_Grip_Selected_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Selected.SelectedIndexChanged
@@ -425,7 +425,7 @@ Partial Public Class FormOptions
         Dim co As New Vector(col.R, col.G, col.B)
         co /= 255
 
-        Me.cbe.Selection_GripSelectedColor = co
+        Me.LoadedProfile.Selection_GripSelectedColor = co
 
     End Sub
 
@@ -447,7 +447,7 @@ Partial Public Class FormOptions
         Dim co As New Vector(col.R, col.G, col.B)
         co /= 255
 
-        Me.cbe.Selection_GripHoverColor = co
+        Me.LoadedProfile.Selection_GripHoverColor = co
 
     End Sub
     Private Sub Combo_Solid_Grip_Border_SelectIndexCHanged(sender As Object, e As EventArgs) Handles Combo_Solid_Grip_Border.SelectedIndexChanged
@@ -468,7 +468,7 @@ Partial Public Class FormOptions
         Dim co As New Vector(col.R, col.G, col.B)
         co /= 255
 
-        Me.cbe.Selection_GripBorderColor = co
+        Me.LoadedProfile.Selection_GripBorderColor = co
 
     End Sub
 
