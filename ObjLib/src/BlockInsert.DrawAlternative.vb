@@ -209,8 +209,8 @@ Partial Public Class BlockInsert
                                 Gl.glEnable(Gl.GL_TEXTURE_2D)
                                 Gl.glBindTexture(Gl.GL_TEXTURE_2D, im1.ID)
                             End If
-                            ' cfm binds the texture even when the colour path above did not.
-                            If cfm Then
+                            ' CompilingDisplayList binds the texture even when the colour path above did not.
+                            If CompilingDisplayList Then
                                 Gl.glEnable(Gl.GL_TEXTURE_2D)
                                 Gl.glBindTexture(Gl.GL_TEXTURE_2D, im1.ID)
                             End If

@@ -3,7 +3,7 @@ Imports Tao.OpenGl
 Partial Public Class BlockInsert
     Inherits Entity
 
-    Dim cfm As Boolean
+    Dim CompilingDisplayList As Boolean
     Public Overrides Sub Mirror(ByVal p1 As Vector, ByVal p2 As Vector)
         Dim originTemp As Vector
         Dim npoint1 As Vector
@@ -202,15 +202,15 @@ Partial Public Class BlockInsert
                     direk_etiket_armatur_guncelle()
 
                 End If
-                cfm = True
+                CompilingDisplayList = True
                 ' The display list named by this entity's ID is deleted and then recompiled from
-                ' drawalt. GL_COMPILE records it without drawing now, and cfm is True only during
+                ' drawalt. GL_COMPILE records it without drawing now, and CompilingDisplayList is True only during
                 ' that compile.
                 Gl.glDeleteLists(Me.ID, 1)
                 Gl.glNewList(Me.ID, Gl.GL_COMPILE)
                 drawalt()
                 Gl.glEndList()
-                cfm = False
+                CompilingDisplayList = False
                 ColorDrawing = False
 
 
