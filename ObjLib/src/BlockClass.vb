@@ -84,7 +84,7 @@ Public Class Block
             qw.ID = 0
 
             Select Case qw.Type
-                Case 3
+                Case EntityType.PolyLine
                     Dim ppoo As PolyLineObj
                     ppoo = CType(qw, PolyLineObj)
 
@@ -101,7 +101,7 @@ Public Class Block
                     End If
 
                     Gl.glPopMatrix()
-                Case 7
+                Case EntityType.Text
 
                     Dim tx As TextObj
                     tx = CType(qw, TextObj)
@@ -111,7 +111,7 @@ Public Class Block
                     End If
 
 
-                Case 9
+                Case EntityType.Insert
 
                     Dim st As BlockInsert
                     st = CType(qw, BlockInsert)
@@ -132,7 +132,7 @@ Public Class Block
 
                     st.ID = 0
 
-                Case 40
+                Case EntityType.Image
                     ' DrawImage
                     Dim qx As Images
                     qx = CType(qw, Images)
@@ -212,7 +212,7 @@ Public Class Block
             Dim restoreFill As Boolean = False
             Dim oldFill As AciColor = Nothing
 
-            If qw.Type = 3 Then
+            If qw.Type = EntityType.PolyLine Then
                 Dim ppoo As PolyLineObj
                 ppoo = CType(qw, PolyLineObj)
                 ' This overwrites the polyline's stored fill colour with the pen colour. The
@@ -260,7 +260,7 @@ Public Class Block
 
 
                     ' Text (type 7) never widens the block's extent.
-                    If qw.Type <> 7 Then
+                    If qw.Type <> EntityType.Text Then
                         ' Example: child boxes spanning x 2 to 5 with Origin.x = 1 give BBox1.x =
                         ' 1, a far corner of 4 and BBoxGen.x = 3.
                         Dim p1 As Vector = New Vector(qw.BOundingBox.x, qw.BOundingBox.y, 0) - Me.Origin
