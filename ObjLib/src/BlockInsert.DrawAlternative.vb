@@ -70,7 +70,7 @@ Partial Public Class BlockInsert
                 End If
             End If
             Select Case ent.Type
-                Case 7 'text
+                Case EntityType.Text 'text
                     Try
                         Dim ohk As TextObj = ent
                         Dim Memo As Vector = ohk.Origin
@@ -161,7 +161,7 @@ Partial Public Class BlockInsert
                         ' next entity. The message appears again on every redraw.
                         MsgBox(ex.Message)
                     End Try
-                Case 9
+                Case EntityType.Insert
                     Gl.glPolygonMode(Gl.GL_FRONT, Gl.GL_LINE)
                     Dim Block1 As BlockInsert = ent
                     ' ID is 1 only while this nested reference draws its own contents.
@@ -177,14 +177,14 @@ Partial Public Class BlockInsert
                     Block1.drawalt()
                     Gl.glPopMatrix()
                     Block1.ID = 0
-                Case 10
+                Case EntityType.Hatch
                     ' Type 10 is drawn with Draw rather than drawalt.
                     If fr = 1 Then ColorDrawing = False
                     Gl.glPushMatrix()
                     ent.Draw()
                     Gl.glPopMatrix()
                     If fr = 1 Then ColorDrawing = True
-                Case 40 'image
+                Case EntityType.Image 'image
                     Dim imageBlock As Images = ent
                     Gl.glPushMatrix()
                     Gl.glTranslated(imageBlock._origin.X, imageBlock._origin.Y, 0)
@@ -232,10 +232,10 @@ Partial Public Class BlockInsert
                     Gl.glDisable(Gl.GL_ALPHA_TEST)
 
                     Gl.glPopMatrix()
-                Case 3, 4, 44
+                Case EntityType.PolyLine, EntityType.Circle, EntityType.Arc
                     If ent.ID = 0 Then
                         Select Case ent.Type
-                            Case 4
+                            Case EntityType.Circle
                                 Dim ohk As Circle = ent
                                 ' Alpha is reset to 1 on every draw of a circle or arc inside a
                                 ' block.
@@ -265,7 +265,7 @@ Partial Public Class BlockInsert
                                         ColorFillDrawing.gl_g = ohk._Fillcolor.gl_g
                                         ColorFillDrawing.gl_b = ohk._Fillcolor.gl_b
                                 End Select
-                            Case 44
+                            Case EntityType.Arc
                                 Dim ohk As Arc = ent
                                 ohk._alpha = 1
                                 Select Case ohk._Fillcolor.Index
@@ -292,7 +292,7 @@ Partial Public Class BlockInsert
                                 End Select
                             ' Polylines follow the same fill rule, but their alpha is left as it
                             ' is.
-                            Case 3
+                            Case EntityType.PolyLine
                                 Dim ohk As PolyLineObj = ent
                                 Select Case ohk._Fillcolor.Index
                                     Case 0, 256
