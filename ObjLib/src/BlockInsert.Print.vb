@@ -39,7 +39,7 @@ Partial Public Class BlockInsert
                 ' Each member gets its own saved state, so rotations and translations from one
                 ' member never reach the next.
                 Dim Save2 As System.Drawing.Drawing2D.GraphicsState = Gr.Save
-                If ent1.Type <> 9 Then
+                If ent1.Type <> EntityType.Insert Then
                     Dim tmpcolor As Color
 
                     If ActiveDoc1.borlandc.SIYAHEKRAN = True Then
@@ -94,12 +94,12 @@ Partial Public Class BlockInsert
                     ' Only polylines, circles and arcs with ID 0 set a fill colour. It is written
                     ' to ColorFillDrawing, not to the member, and other members leave the last
                     ' values there.
-                    If ent1.Type = 3 Or ent1.Type = 4 Or ent1.Type = 44 Then
+                    If ent1.Type = EntityType.PolyLine Or ent1.Type = EntityType.Circle Or ent1.Type = EntityType.Arc Then
 
                         If ent1.ID = 0 Then
 
                             Select Case ent1.Type
-                                Case 3 'polyline
+                                Case EntityType.PolyLine 'polyline
 
                                     Dim tmpDSect As PolyLineObj = DirectCast(ent1, PolyLineObj)
                                     Select Case tmpDSect._Fillcolor.Index
@@ -133,7 +133,7 @@ Partial Public Class BlockInsert
 
                                     End Select
 
-                                Case 4 'circle
+                                Case EntityType.Circle 'circle
                                     Dim tmpcircle As Circle = DirectCast(ent1, Circle)
                                     Select Case tmpcircle._Fillcolor.Index
                                         Case &H0S, 256
@@ -163,7 +163,7 @@ Partial Public Class BlockInsert
 
                                     End Select
 
-                                Case 44 'arc
+                                Case EntityType.Arc 'arc
                                     Dim tmparc As Arc = DirectCast(ent1, Arc)
                                     Select Case tmparc._Fillcolor.Index
                                         Case &H0S, 256
@@ -217,7 +217,7 @@ Partial Public Class BlockInsert
                     pen1 = New System.Drawing.Pen(tmpcolor, pen1.Width)
                     If oldpen IsNot pen0 Then oldpen.Dispose()
 
-                    If ent1.Type <> 7 Then
+                    If ent1.Type <> EntityType.Text Then
                         ' Child scale is the view scale times the insert scale on X and Y. Z takes
                         ' only the insert scale. For example, scale1 (2, 2) with scaleins (2, 2,
                         ' 2) gives (4, 4, 2).
@@ -401,7 +401,7 @@ Partial Public Class BlockInsert
 
             If drawentity = True Then
                 Dim Save2 As System.Drawing.Drawing2D.GraphicsState = Gr.Save
-                If ent1.Type <> 9 Then
+                If ent1.Type <> EntityType.Insert Then
 
                     Dim tmpcolor As Color
                     If ActiveDoc1.borlandc.SIYAHEKRAN = True Then
@@ -430,7 +430,7 @@ Partial Public Class BlockInsert
                     pen1 = New System.Drawing.Pen(tmpcolor, pen1.Width)
                     If oldpen IsNot pen0 Then oldpen.Dispose()
 
-                    If ent1.Type <> 7 Then
+                    If ent1.Type <> EntityType.Text Then
                         ent1.Print(Gr, pen1, New Vector(0, 0, 0), New Vector(scale1.X * scaleins.X, scale1.Y * scaleins.Y, 1.0# * scaleins.Z))
                     Else
                         Dim textent As TextObj = DirectCast(ent1, TextObj)
