@@ -17,7 +17,7 @@ Public Class BlockEditTabForm
                         ' Every entity on every layer is deselected, whatever its type.
                         entity.Selected = False
                         Select Case entity.Type
-                            Case 9
+                            Case EntityType.Insert
                                 Dim iblock As BlockInsert = CType(entity, BlockInsert)
                                 ' Inserts are matched by block name, so only inserts of the edited
                                 ' block are regenerated.
