@@ -285,7 +285,7 @@ Partial Public Class BlockInsert
                                 Select Case en.Type
 
 
-                                    Case 7
+                                    Case EntityType.Text
                                         ' Only the Type 7 / TypeAlt 769 pair is cast to TextObj.
                                         ' Any other entity is left alone.
                                         If en.TypeAlt = 769 Then

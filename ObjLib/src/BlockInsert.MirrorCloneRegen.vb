@@ -310,7 +310,7 @@ Partial Public Class BlockInsert
                             If item IsNot Nothing Then
 
                                 Select Case item.Type
-                                    Case Is = 7
+                                    Case Is = EntityType.Text
                                         If item.TypeAlt = 769 Then
                                             Dim obj1 As TextObj = DirectCast(CObj(item), TextObj)
                                             If CLng(obj1.Uniqid) = cizgitip Then
@@ -355,7 +355,7 @@ Partial Public Class BlockInsert
 
                                 Dim item As Entity = gc.Target
 
-                                If item.Type = 9 Then
+                                If item.Type = EntityType.Insert Then
 
                                     If item.TypeAlt = 761 Then
                                         If item.Attributes.ContainsKey(VeriTipleri.AttributeUniqID) Then
