@@ -30,7 +30,7 @@ Public Class Arc
     ''' </summary>
     Sub New(ByVal Type As Integer, ByVal ID As Integer, ByVal Center As Vector, ByVal _radius1 As Double, ByVal _StartAngle1 As Double, _
             ByVal _EndAngle1 As Double, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
-        Me.Type = 44
+        Me.Type = EntityType.Arc
         TypeAlt = Type
         Me.ID = ID
         Me.Center = Center
