@@ -34,7 +34,7 @@ Partial Public Class BlockInsert
     End Sub
     Sub New(ByVal Origin As Vector, ByVal Scale As Vector, ByVal Rotate As Vector, ByVal BlockName1 As String, ByVal ID As Integer, ByVal LayerName As Layers _
                 , ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
-        Me.Type = 9
+        Me.Type = EntityType.Insert
         Me.Origin = Origin
         Me.Scale = Scale
         Me.Angle = Rotate
