@@ -33,7 +33,7 @@ Public Class Ellipse
     End Sub
 
     Public Sub New(ByVal CenterPt As Vector, ByVal startAngle As Double, ByVal endAngle As Double, ByVal MajorAxisPt1 As Vector, ByVal Ratio As Double, ByVal [Type] As Integer, ByVal ID As Integer, ByVal LayerName As Layers, ByVal colors As AciColor, ByVal CizgiTip As CizgiTipi, ByVal lineweight1 As LineWeight)
-        Me.Type = 45
+        Me.Type = EntityType.Ellipse
         ' ID is also used as the OpenGL display list name in regen and Draw.
         Me.ID = ID
         Me._Closed = True
