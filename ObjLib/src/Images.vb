@@ -61,7 +61,7 @@ Inherits Entity
                     Optional ByVal lineweight1 As LineWeight = LineWeight.ByLayer)
 
         Me.Points = points
-        Type = 40
+        Type = EntityType.Image
         ID = ID1
         _Layer = LayerName
         Ratio = factor1
