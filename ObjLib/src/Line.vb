@@ -22,7 +22,7 @@ Public Class Line
         Me.StartPt = StartPt
         Me.EndPt = EndPt
         ' Type is always 1 for lines, and the given Tp goes into TypeAlt.
-        Me.Type = 1
+        Me.Type = EntityType.Line
         Me.TypeAlt = Tp
         Me.ID = ID
         Me._Layer = LayerName
