@@ -28,16 +28,16 @@ Public Class Block
     ''' The other fields are copied member by member.
     ''' </summary>
     Function Clone() As Block
-        Dim daf As Block
-        daf = CType(Me.MemberwiseClone, Block)
-        daf.Objects = New List(Of IntPtr)
+        Dim kopya As Block
+        kopya = CType(Me.MemberwiseClone, Block)
+        kopya.Objects = New List(Of IntPtr)
         For Each Mn As IntPtr In Me.Objects
-            Dim tttt As Entity
+            Dim ent As Entity
             ' Every entry in Objects must be an IntPtr from GCHandle.ToIntPtr for an Entity.
             ' FromIntPtr on any other value fails.
-            tttt = CType(GCHandle.FromIntPtr(Mn).Target, Entity)
+            ent = CType(GCHandle.FromIntPtr(Mn).Target, Entity)
             Dim clon As Entity = Nothing
-            tttt.Clone(clon)
+            ent.Clone(clon)
             Dim x As Runtime.InteropServices.GCHandle
             x = New Runtime.InteropServices.GCHandle
             ' The new handle keeps the cloned entity reachable until that handle is freed. Its
@@ -46,11 +46,11 @@ Public Class Block
             clon.Handle = GCHandle.ToIntPtr(x)
             ' Clearing the local does not release the handle allocated above.
             x = Nothing
-            daf.Objects.Add(clon.Handle)
+            kopya.Objects.Add(clon.Handle)
 
         Next
 
-        Clone = daf
+        Clone = kopya
     End Function
 
     Public Sub Draw()
