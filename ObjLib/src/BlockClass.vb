@@ -74,19 +74,19 @@ Public Class Block
 
         For Each Mn As IntPtr In Me.Objects
 
-            Dim qw As Entity
+            Dim ent As Entity
 
             Dim hg As Runtime.InteropServices.GCHandle = GCHandle.FromIntPtr(Mn)
-            qw = CType(hg.Target, Entity)
+            ent = CType(hg.Target, Entity)
 
             ' Every child's ID is reset before drawing. A nested insert gets ID 1 only while it
             ' draws, and 0 again after.
-            qw.ID = 0
+            ent.ID = 0
 
-            Select Case qw.Type
+            Select Case ent.Type
                 Case EntityType.PolyLine
                     Dim ppoo As PolyLineObj
-                    ppoo = CType(qw, PolyLineObj)
+                    ppoo = CType(ent, PolyLineObj)
 
                     Gl.glPushMatrix()
 
@@ -104,7 +104,7 @@ Public Class Block
                 Case EntityType.Text
 
                     Dim tx As TextObj
-                    tx = CType(qw, TextObj)
+                    tx = CType(ent, TextObj)
                     If tx.AttributeName <> "x" Then
 
 
@@ -114,7 +114,7 @@ Public Class Block
                 Case EntityType.Insert
 
                     Dim st As BlockInsert
-                    st = CType(qw, BlockInsert)
+                    st = CType(ent, BlockInsert)
                     st.ID = 1
                     Gl.glPushMatrix()
                     ' GL applies these in reverse to the vertices: scale, then rotate about Z in
@@ -135,7 +135,7 @@ Public Class Block
                 Case EntityType.Image
                     ' DrawImage
                     Dim qx As Images
-                    qx = CType(qw, Images)
+                    qx = CType(ent, Images)
 
                     Gl.glPushMatrix()
 
@@ -194,7 +194,7 @@ Public Class Block
                     Dim cc As Boolean = ColorDrawing
                     ColorDrawing = True
                     Gl.glPushMatrix()
-                    qw.drawalt()
+                    ent.drawalt()
                     Gl.glPopMatrix()
                     ColorDrawing = cc
             End Select
@@ -204,17 +204,17 @@ Public Class Block
     Sub Print(ByVal Gr As Drawing.Graphics,
                ByVal pen1 As Drawing.Pen, ByVal Panpt As Vector, scale1 As Vector)
         For Each Mn As IntPtr In Me.Objects
-            Dim qw As Entity
+            Dim ent As Entity
             Dim hg As Runtime.InteropServices.GCHandle = GCHandle.FromIntPtr(Mn)
-            qw = CType(hg.Target, Entity)
+            ent = CType(hg.Target, Entity)
 
             ' leggo l'oggetto priancipale  dalla fiugura.
             Dim restoreFill As Boolean = False
             Dim oldFill As AciColor = Nothing
 
-            If qw.Type = EntityType.PolyLine Then
+            If ent.Type = EntityType.PolyLine Then
                 Dim ppoo As PolyLineObj
-                ppoo = CType(qw, PolyLineObj)
+                ppoo = CType(ent, PolyLineObj)
                 ' This overwrites the polyline's stored fill colour with the pen colour. The
                 ' original colour is put back after printing.
                 If ppoo.Filled = True Then
@@ -227,8 +227,8 @@ Public Class Block
 
             End If
             ' Children print with a zero offset, and scale1 is passed on unchanged.
-            qw.Print(Gr, pen1, New Vector(0, 0, 0), scale1)
-            If restoreFill Then CType(qw, PolyLineObj)._Fillcolor = oldFill
+            ent.Print(Gr, pen1, New Vector(0, 0, 0), scale1)
+            If restoreFill Then CType(ent, PolyLineObj)._Fillcolor = oldFill
         Next
 
     End Sub
@@ -254,22 +254,22 @@ Public Class Block
 
 
                 For Each Mn As IntPtr In Me.Objects
-                    Dim qw As Entity
+                    Dim ent As Entity
                     Dim hg As Runtime.InteropServices.GCHandle = GCHandle.FromIntPtr(Mn)
-                    qw = CType(hg.Target, Entity)
+                    ent = CType(hg.Target, Entity)
 
 
                     ' Text (type 7) never widens the block's extent.
-                    If qw.Type <> EntityType.Text Then
+                    If ent.Type <> EntityType.Text Then
                         ' Example: child boxes spanning x 2 to 5 with Origin.x = 1 give BBox1.x =
                         ' 1, a far corner of 4 and BBoxGen.x = 3.
-                        Dim p1 As Vector = New Vector(qw.BOundingBox.x, qw.BOundingBox.y, 0) - Me.Origin
+                        Dim p1 As Vector = New Vector(ent.BOundingBox.x, ent.BOundingBox.y, 0) - Me.Origin
 
                         Dim p2 As New Vector
 
 
-                        p2.x = qw.BOundingBox.x + qw.BOundingBox.Width - Me.Origin.x
-                        p2.y = qw.BOundingBox.y + qw.BOundingBox.Height - Me.Origin.y
+                        p2.x = ent.BOundingBox.x + ent.BOundingBox.Width - Me.Origin.x
+                        p2.y = ent.BOundingBox.y + ent.BOundingBox.Height - Me.Origin.y
                         If p1.x < BBox1.x Then BBox1.x = p1.x
                         If p1.y < BBox1.y Then BBox1.y = p1.y
                         If p1.x > BBox2.x Then BBox2.x = p1.x
