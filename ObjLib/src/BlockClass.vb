@@ -85,19 +85,19 @@ Public Class Block
 
             Select Case ent.Type
                 Case EntityType.PolyLine
-                    Dim ppoo As PolyLineObj
-                    ppoo = CType(ent, PolyLineObj)
+                    Dim pline As PolyLineObj
+                    pline = CType(ent, PolyLineObj)
 
                     Gl.glPushMatrix()
 
 
                     ' Filled polylines draw the fill first, then the outline only when _Border is
                     ' set, so the border stays on top.
-                    If ppoo._Filled = False Then
-                        ppoo.drawalt()
+                    If pline._Filled = False Then
+                        pline.drawalt()
                     Else
-                        ppoo.Drawaltfilled()
-                        If ppoo._Border Then ppoo.drawalt()
+                        pline.Drawaltfilled()
+                        If pline._Border Then pline.drawalt()
                     End If
 
                     Gl.glPopMatrix()
@@ -134,35 +134,35 @@ Public Class Block
 
                 Case EntityType.Image
                     ' DrawImage
-                    Dim qx As Images
-                    qx = CType(ent, Images)
+                    Dim img As Images
+                    img = CType(ent, Images)
 
                     Gl.glPushMatrix()
 
-                    Gl.glTranslated(qx._origin.X, qx._origin.Y, 0)
-                    Gl.glRotated(qx._Rotation, 0, 0, 1)
+                    Gl.glTranslated(img._origin.X, img._origin.Y, 0)
+                    Gl.glRotated(img._Rotation, 0, 0, 1)
 
                     ' Alpha test is enabled for the whole image case and disabled after it, even
                     ' when no texture is drawn.
                     Gl.glEnable(Gl.GL_ALPHA_TEST)
                     ' Only a Nothing name is skipped here. Any other name still has to be found
                     ' among the installed images.
-                    If qx._ImageName IsNot vbNullString Then
-                        Dim Ii As New InstalledImageStructure
+                    If img._ImageName IsNot vbNullString Then
+                        Dim imgInfo As New InstalledImageStructure
 
-                        If ActiveDoc1.ImageManager.InstalledImages(qx._ImageName) Then
+                        If ActiveDoc1.ImageManager.InstalledImages(img._ImageName) Then
 
 
-                            Ii = ActiveDoc1.ImageManager.GetImageinfo(qx._ImageName)
+                            imgInfo = ActiveDoc1.ImageManager.GetImageinfo(img._ImageName)
 
                             ' Map images in monochrome mode are tinted white with alpha
                             ' mapcoloralpha. Otherwise the current colour is kept.
-                            If Ii.MapImage = True And ColorDrawing = False Then
+                            If imgInfo.MapImage = True And ColorDrawing = False Then
                                 Gl.glColor4f(1.0, 1.0, 1.0, mapcoloralpha)
                             End If
 
                             Gl.glEnable(Gl.GL_TEXTURE_2D)
-                            Gl.glBindTexture(Gl.GL_TEXTURE_2D, Ii.ID)
+                            Gl.glBindTexture(Gl.GL_TEXTURE_2D, imgInfo.ID)
 
 
                             Gl.glBegin(Gl.GL_POLYGON)
@@ -171,11 +171,11 @@ Public Class Block
 
                             ' TextCoordinate is indexed by position in Points, so both must hold
                             ' at least the same number of entries.
-                            For I = 0 To qx.Points.Count - 1
+                            For I = 0 To img.Points.Count - 1
                                 ' Scaling the texture coordinates by ImageScaleX and ImageScaley
                                 ' tiles or stretches the texture across the polygon.
-                                Gl.glTexCoord2f(qx.TextCoordinate(I).X * qx.ImageScaleX, qx.TextCoordinate(I).Y * qx.ImageScaley)
-                                Gl.glVertex3f(qx.Points(I).X, qx.Points(I).Y, 0)
+                                Gl.glTexCoord2f(img.TextCoordinate(I).X * img.ImageScaleX, img.TextCoordinate(I).Y * img.ImageScaley)
+                                Gl.glVertex3f(img.Points(I).X, img.Points(I).Y, 0)
 
                             Next
 
@@ -213,14 +213,14 @@ Public Class Block
             Dim oldFill As AciColor = Nothing
 
             If ent.Type = EntityType.PolyLine Then
-                Dim ppoo As PolyLineObj
-                ppoo = CType(ent, PolyLineObj)
+                Dim pline As PolyLineObj
+                pline = CType(ent, PolyLineObj)
                 ' This overwrites the polyline's stored fill colour with the pen colour. The
                 ' original colour is put back after printing.
-                If ppoo.Filled = True Then
-                    oldFill = ppoo._Fillcolor
+                If pline.Filled = True Then
+                    oldFill = pline._Fillcolor
                     restoreFill = True
-                    ppoo._Fillcolor = New AciColor(pen1.Color.R, pen1.Color.G, pen1.Color.B)
+                    pline._Fillcolor = New AciColor(pen1.Color.R, pen1.Color.G, pen1.Color.B)
 
                 End If
 
