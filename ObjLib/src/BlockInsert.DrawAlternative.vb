@@ -72,35 +72,35 @@ Partial Public Class BlockInsert
             Select Case ent.Type
                 Case EntityType.Text 'text
                     Try
-                        Dim ohk As TextObj = ent
-                        Dim Memo As Vector = ohk.Origin
+                        Dim txt As TextObj = ent
+                        Dim Memo As Vector = txt.Origin
                         ' Texts whose AttributeName is the default hmlanguage.BH are drawn as plain
                         ' text with Draw. The rest are drawn only when both this reference's
                         ' Attributes and the document's layouts hold the name.
-                        If ohk.AttributeName <> hmlanguage.BH Then
+                        If txt.AttributeName <> hmlanguage.BH Then
                             If Attributes IsNot Nothing Then
-                                If Attributes.ContainsKey(ohk.AttributeName) Then
+                                If Attributes.ContainsKey(txt.AttributeName) Then
                                     If ActiveDoc1.layouts IsNot Nothing Then
-                                        If ActiveDoc1.layouts.ContainsKey(ohk.AttributeName) Then
+                                        If ActiveDoc1.layouts.ContainsKey(txt.AttributeName) Then
                                             Dim attr1 As AttributeStructure
-                                            attr1 = ActiveDoc1.layouts.Item(ohk.AttributeName)
+                                            attr1 = ActiveDoc1.layouts.Item(txt.AttributeName)
                                             ' A zero height is treated as 2.5.
                                             If attr1.TextHeight = 0 Then attr1.TextHeight = 2.5
                                             ' Invisible attributes are skipped entirely rather
                                             ' than drawn blank.
                                             If attr1.Invisible = False Then
-                                                Dim ttti As AttributeStructureShort = Attributes(ohk.AttributeName)
+                                                Dim ttti As AttributeStructureShort = Attributes(txt.AttributeName)
                                                 Dim defalt As Object = ttti.DefaultValue
                                                 ' The shown text is this reference's value for the
                                                 ' same attribute name.
-                                                ohk.textStr = defalt
-                                                ohk.FontSize = CSng(attr1.TextHeight)
-                                                ohk.Angle.X = 0
-                                                ohk.Angle.Y = 0
-                                                ohk.Angle.Z = attr1.TextRotation
-                                                ohk.Origin += ttti.InsertPt
-                                                If ohk.Scale.X = 0 Then ohk.Scale.X = 1
-                                                If ohk.Scale.Y = 0 Then ohk.Scale.Y = 1
+                                                txt.textStr = defalt
+                                                txt.FontSize = CSng(attr1.TextHeight)
+                                                txt.Angle.X = 0
+                                                txt.Angle.Y = 0
+                                                txt.Angle.Z = attr1.TextRotation
+                                                txt.Origin += ttti.InsertPt
+                                                If txt.Scale.X = 0 Then txt.Scale.X = 1
+                                                If txt.Scale.Y = 0 Then txt.Scale.Y = 1
                                                 ' Val returns 0 for a non-numeric justification.
                                                 ' That matches no case and leaves the text
                                                 ' unshifted, like case 1.
@@ -113,39 +113,39 @@ Partial Public Class BlockInsert
                                                         ' again. A box 10 wide under Scale.X of 2 moves the
                                                         ' origin back 2.5 for centre justification, which
                                                         ' becomes 5 after scaling.
-                                                        ohk.Origin -= New Vector((ohk.BOundingBox.Width / 2) / System.Math.Abs(Scale.X), 0, 0)
+                                                        txt.Origin -= New Vector((txt.BOundingBox.Width / 2) / System.Math.Abs(Scale.X), 0, 0)
                                                     Case 3 'right
-                                                        ohk.Origin -= New Vector((ohk.BOundingBox.Width) / System.Math.Abs(Scale.X), 0, 0)
+                                                        txt.Origin -= New Vector((txt.BOundingBox.Width) / System.Math.Abs(Scale.X), 0, 0)
                                                     Case 4 'middle left
-                                                        ohk.Origin -= New Vector(0, (ohk.BOundingBox.Height / 2) / System.Math.Abs(Scale.Y), 0)
+                                                        txt.Origin -= New Vector(0, (txt.BOundingBox.Height / 2) / System.Math.Abs(Scale.Y), 0)
                                                     Case 5 'middle center
-                                                        ohk.Origin -= New Vector((ohk.BOundingBox.Width / 2) / System.Math.Abs(Scale.X), (ohk.BOundingBox.Height / 2) / System.Math.Abs(Scale.Y), 0)
+                                                        txt.Origin -= New Vector((txt.BOundingBox.Width / 2) / System.Math.Abs(Scale.X), (txt.BOundingBox.Height / 2) / System.Math.Abs(Scale.Y), 0)
                                                     Case 6 'middle right
-                                                        ohk.Origin -= New Vector((ohk.BOundingBox.Width) / System.Math.Abs(Scale.X), (ohk.BOundingBox.Height / 2) / System.Math.Abs(Scale.Y), 0)
+                                                        txt.Origin -= New Vector((txt.BOundingBox.Width) / System.Math.Abs(Scale.X), (txt.BOundingBox.Height / 2) / System.Math.Abs(Scale.Y), 0)
                                                     Case 7 ' bottom left
-                                                        ohk.Origin -= New Vector(0, (ohk.BOundingBox.Height) / System.Math.Abs(Scale.Y), 0)
+                                                        txt.Origin -= New Vector(0, (txt.BOundingBox.Height) / System.Math.Abs(Scale.Y), 0)
                                                     Case 8 ' bottom center
-                                                        ohk.Origin -= New Vector((ohk.BOundingBox.Width / 2) / System.Math.Abs(Scale.X), (ohk.BOundingBox.Height) / System.Math.Abs(Scale.Y), 0)
+                                                        txt.Origin -= New Vector((txt.BOundingBox.Width / 2) / System.Math.Abs(Scale.X), (txt.BOundingBox.Height) / System.Math.Abs(Scale.Y), 0)
                                                     Case 9 ' bottom right
-                                                        ohk.Origin -= New Vector((ohk.BOundingBox.Width) / System.Math.Abs(Scale.X), (ohk.BOundingBox.Height) / System.Math.Abs(Scale.Y), 0)
+                                                        txt.Origin -= New Vector((txt.BOundingBox.Width) / System.Math.Abs(Scale.X), (txt.BOundingBox.Height) / System.Math.Abs(Scale.Y), 0)
 
                                                 End Select
-                                                ohk.BBoxupdate()
+                                                txt.BBoxupdate()
                                                 ' Only X mirroring changes the angles. A negative
                                                 ' Scale.Y leaves them as set above.
                                                 If Scale.X < 0 Then
-                                                    ohk.Angle.Z += -180
-                                                    ohk.Angle.Y = 180
-                                                    ohk.Angle.X = -180
+                                                    txt.Angle.Z += -180
+                                                    txt.Angle.Y = 180
+                                                    txt.Angle.X = -180
                                                 End If
                                                 Gl.glPushMatrix()
-                                                ohk.drawalt()
+                                                txt.drawalt()
                                                 Gl.glPopMatrix()
                                                 ' Only the origin is put back, so the insert-point
                                                 ' and justification shifts do not pile up across
                                                 ' redraws. The text, height, angle and scale written
                                                 ' above stay on the object.
-                                                ohk.Origin = Memo
+                                                txt.Origin = Memo
                                             End If
                                         End If
                                     End If
@@ -153,7 +153,7 @@ Partial Public Class BlockInsert
                             End If
                         Else
                             Gl.glPushMatrix()
-                            ohk.Draw()
+                            txt.Draw()
                             Gl.glPopMatrix()
                         End If
                     Catch ex As Exception
@@ -236,14 +236,14 @@ Partial Public Class BlockInsert
                     If ent.ID = 0 Then
                         Select Case ent.Type
                             Case EntityType.Circle
-                                Dim ohk As Circle = ent
+                                Dim circ As Circle = ent
                                 ' Alpha is reset to 1 on every draw of a circle or arc inside a
                                 ' block.
-                                ohk._alpha = 1
+                                circ._alpha = 1
                                 ' Fill index 0 or 256 takes the reference's colour, falling back
                                 ' to its layer colour when the reference itself is 0 or 256. Any
                                 ' other index uses the shape's own fill colour.
-                                Select Case ohk._Fillcolor.Index
+                                Select Case circ._Fillcolor.Index
                                     Case 0, 256
                                         If _Color.UseTrueColor Then
                                             ColorFillDrawing.gl_r = _Color.gl_r
@@ -261,14 +261,14 @@ Partial Public Class BlockInsert
                                             End If
                                         End If
                                     Case Else
-                                        ColorFillDrawing.gl_r = ohk._Fillcolor.gl_r
-                                        ColorFillDrawing.gl_g = ohk._Fillcolor.gl_g
-                                        ColorFillDrawing.gl_b = ohk._Fillcolor.gl_b
+                                        ColorFillDrawing.gl_r = circ._Fillcolor.gl_r
+                                        ColorFillDrawing.gl_g = circ._Fillcolor.gl_g
+                                        ColorFillDrawing.gl_b = circ._Fillcolor.gl_b
                                 End Select
                             Case EntityType.Arc
-                                Dim ohk As Arc = ent
-                                ohk._alpha = 1
-                                Select Case ohk._Fillcolor.Index
+                                Dim arc1 As Arc = ent
+                                arc1._alpha = 1
+                                Select Case arc1._Fillcolor.Index
                                     Case 0, 256
                                         If _Color.UseTrueColor Then
                                             ColorFillDrawing.gl_r = _Color.gl_r
@@ -286,15 +286,15 @@ Partial Public Class BlockInsert
                                             End If
                                         End If
                                     Case Else
-                                        ColorFillDrawing.gl_r = ohk._Fillcolor.gl_r
-                                        ColorFillDrawing.gl_g = ohk._Fillcolor.gl_g
-                                        ColorFillDrawing.gl_b = ohk._Fillcolor.gl_b
+                                        ColorFillDrawing.gl_r = arc1._Fillcolor.gl_r
+                                        ColorFillDrawing.gl_g = arc1._Fillcolor.gl_g
+                                        ColorFillDrawing.gl_b = arc1._Fillcolor.gl_b
                                 End Select
                             ' Polylines follow the same fill rule, but their alpha is left as it
                             ' is.
                             Case EntityType.PolyLine
-                                Dim ohk As PolyLineObj = ent
-                                Select Case ohk._Fillcolor.Index
+                                Dim pline As PolyLineObj = ent
+                                Select Case pline._Fillcolor.Index
                                     Case 0, 256
                                         If _Color.UseTrueColor Then
                                             ColorFillDrawing.gl_r = _Color.gl_r
@@ -312,9 +312,9 @@ Partial Public Class BlockInsert
                                             End If
                                         End If
                                     Case Else
-                                        ColorFillDrawing.gl_r = ohk._Fillcolor.gl_r
-                                        ColorFillDrawing.gl_g = ohk._Fillcolor.gl_g
-                                        ColorFillDrawing.gl_b = ohk._Fillcolor.gl_b
+                                        ColorFillDrawing.gl_r = pline._Fillcolor.gl_r
+                                        ColorFillDrawing.gl_g = pline._Fillcolor.gl_g
+                                        ColorFillDrawing.gl_b = pline._Fillcolor.gl_b
                                 End Select
                         End Select
                     End If
