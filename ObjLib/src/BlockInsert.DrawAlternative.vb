@@ -89,8 +89,8 @@ Partial Public Class BlockInsert
                                             ' Invisible attributes are skipped entirely rather
                                             ' than drawn blank.
                                             If attr1.Invisible = False Then
-                                                Dim ttti As AttributeStructureShort = Attributes(txt.AttributeName)
-                                                Dim defalt As Object = ttti.DefaultValue
+                                                Dim attrValue As AttributeStructureShort = Attributes(txt.AttributeName)
+                                                Dim defalt As Object = attrValue.DefaultValue
                                                 ' The shown text is this reference's value for the
                                                 ' same attribute name.
                                                 txt.textStr = defalt
@@ -98,14 +98,14 @@ Partial Public Class BlockInsert
                                                 txt.Angle.X = 0
                                                 txt.Angle.Y = 0
                                                 txt.Angle.Z = attr1.TextRotation
-                                                txt.Origin += ttti.InsertPt
+                                                txt.Origin += attrValue.InsertPt
                                                 If txt.Scale.X = 0 Then txt.Scale.X = 1
                                                 If txt.Scale.Y = 0 Then txt.Scale.Y = 1
                                                 ' Val returns 0 for a non-numeric justification.
                                                 ' That matches no case and leaves the text
                                                 ' unshifted, like case 1.
-                                                Dim darcdf As Double = Val(attr1.TextJustification)
-                                                Select Case darcdf
+                                                Dim justification As Double = Val(attr1.TextJustification)
+                                                Select Case justification
                                                     Case 1 'left up
                                                     Case 2 'center
                                                         ' Offsets are divided by the reference's absolute
