@@ -13,14 +13,14 @@ Partial Public Class BlockInsert
     Overrides Sub drawalt()
         Dim fr As Integer = 0
         Dim rnm As Boolean = ColorDrawing
-        Dim MmA As Boolean = False
+        Dim showLineWeight As Boolean = False
         If blok1 Is Nothing Then
             ' An unknown block name draws nothing and leaves blok1 empty, so the lookup runs again
             ' on the next draw.
             If Not ActiveDoc1.Blocks.ContainsKey(BlockName) Then Exit Sub
             blok1 = ActiveDoc1.Blocks.Item(BlockName)
         End If
-        If ActiveDoc1.KalinlikGoster = True Then MmA = True
+        If ActiveDoc1.KalinlikGoster = True Then showLineWeight = True
         ' The block's base point is moved to the origin so that the caller's insertion transform
         ' places it. This translation is not popped here, so the caller must wrap the call in
         ' glPushMatrix and glPopMatrix, as the nested-reference case below does.
@@ -59,7 +59,7 @@ Partial Public Class BlockInsert
                 fr = 1
                 ColorDrawing = False
             End If
-            If MmA = True Then
+            If showLineWeight = True Then
                 If ent._LineWeight <> LineWeight.ByLayer Then
                     ' An entity with an explicit weight always sets its own width.
                     Gl.glLineWidth(CType(ent.kalinlik, Single))
