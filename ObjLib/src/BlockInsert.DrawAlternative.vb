@@ -12,7 +12,7 @@ Partial Public Class BlockInsert
     ''' </summary>
     Overrides Sub drawalt()
         Dim fr As Integer = 0
-        Dim rnm As Boolean = ColorDrawing
+        Dim entryColorDrawing As Boolean = ColorDrawing
         Dim showLineWeight As Boolean = False
         If blok1 Is Nothing Then
             ' An unknown block name draws nothing and leaves blok1 empty, so the lookup runs again
@@ -333,7 +333,7 @@ Partial Public Class BlockInsert
             ' Restores the flag to its value on entry, so nothing a child drawing does to it
             ' reaches the next entity. Because of this, fr is 1 only when the flag was False on
             ' entry.
-            ColorDrawing = rnm
+            ColorDrawing = entryColorDrawing
         Next
         If fr = 1 Then ColorDrawing = False
         ' Width and point size go back to 1 after every reference, nested ones included.
