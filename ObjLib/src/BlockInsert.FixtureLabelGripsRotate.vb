@@ -212,9 +212,9 @@ Partial Public Class BlockInsert
 
         Dim Angle1 As Vector = New Vector(Me.Angle.X, Me.Angle.Y, Me.Angle.Z)
         Dim xDir = New Vector(1, 0, 0)
-        Dim ADFA = Me.Origin - p1
+        Dim originFromPivot = Me.Origin - p1
 
-        Me.Origin = RotateVectorAxis(ADFA, EksenPt2, Aci) + p1
+        Me.Origin = RotateVectorAxis(originFromPivot, EksenPt2, Aci) + p1
 
 
         ' A block with negative X scale turns the other way, so the preview angle is subtracted
@@ -257,9 +257,9 @@ Partial Public Class BlockInsert
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
         Dim xDir = New Vector(1, 0, 0)
 
-        Dim ADFA = Me.Origin - p1
+        Dim originFromPivot = Me.Origin - p1
 
-        Me.Origin = RotateVectorAxis(ADFA, EksenPt2, Aci) + p1
+        Me.Origin = RotateVectorAxis(originFromPivot, EksenPt2, Aci) + p1
 
 
         ' This commits the rotation that Rotate only previewed, then refreshes the bounds and the
