@@ -99,16 +99,16 @@ Partial Public Class BlockInsert
                     glColor3f(renk.X, renk.Y, renk.Z)
                     ' Draws 30 segments. The loop stops one step early and the exact end vertex is
                     ' added after it, so rounding cannot overshoot or miss the arc end.
-                    Dim dsd As Double = (E2 - E1) / 30
+                    Dim aciAdimi As Double = (E2 - E1) / 30
                     glBegin(GL_LINE_STRIP)
-                    For j As Double = E1 To E2 - dsd Step dsd
+                    For j As Double = E1 To E2 - aciAdimi Step aciAdimi
                         glVertex2f(Origin.X + direkBuyuklugu * Cos(j), Origin.Y + direkBuyuklugu * Sin(j))
                     Next
                     glVertex2f(Origin.X + direkBuyuklugu * Cos(E2), Origin.Y + direkBuyuklugu * Sin(E2))
                     glEnd()
 
                     ' Step 15 of 30 puts the angle label at the middle of the arc.
-                    Dim akisAciOrtasi As New Vector(Origin.X + direkBuyuklugu * Cos(E1 + 15 * dsd), Origin.Y + direkBuyuklugu * Sin(E1 + 15 * dsd), 0)
+                    Dim akisAciOrtasi As New Vector(Origin.X + direkBuyuklugu * Cos(E1 + 15 * aciAdimi), Origin.Y + direkBuyuklugu * Sin(E1 + 15 * aciAdimi), 0)
                     Dim sfeAci As Double = (E2 - E1) * 180 / PI
                     Dim aciTxt As String = Math.Round(sfeAci, 1).ToString
 
