@@ -274,8 +274,8 @@ Public Class DimentionRadius
             ' by the overall arrow size.
             Gl.glRotatef(DimAngle, 0.0F, 0.0F, 1.0F)
 
-            Dim arwer As Double = MyDimStyle.ArrowSize * MyDimStyle.DimScaleOverall
-            Gl.glScalef(arwer, arwer, arwer)
+            Dim arrowScale As Double = MyDimStyle.ArrowSize * MyDimStyle.DimScaleOverall
+            Gl.glScalef(arrowScale, arrowScale, arrowScale)
 
             ' ColorDrawing is raised only for the arrow call and lowered right after. When it was
             ' already raised on entry, the arrow is not drawn.
