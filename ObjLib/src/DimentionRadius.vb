@@ -419,8 +419,8 @@ Public Class DimentionRadius
         ' shared with the copy.
         Obj = Me.MemberwiseClone
         Dim aPix1 As New Size
-        Dim hj As New TextObj
-        CType(Obj, DimentionRadius).TextObj = hj
+        Dim newText As New TextObj
+        CType(Obj, DimentionRadius).TextObj = newText
         If Me._Color IsNot Nothing Then CType(Obj, DimentionRadius)._Color = If(Me._Color.UseTrueColor, New AciColor(Me._Color.R, Me._Color.G, Me._Color.B), New AciColor(Me._Color.Index))
         CType(Obj, DimentionRadius).DimDataUpdate()
         ' The cached text size on the copy is reset.
