@@ -100,9 +100,9 @@ Public Class DimentionDiameter
             TextObj.textStr = acadstrings.dimdia & userText
         End If
         TextAngle = DimAngle
-        Dim sal As Double = MyDimStyle.TextStyle.FontSize
-        If sal = 0 Then sal = MyDimStyle.TextHeight
-        TextObj.FontSize = sal * MyDimStyle.DimScaleOverall
+        Dim fontHeight As Double = MyDimStyle.TextStyle.FontSize
+        If fontHeight = 0 Then fontHeight = MyDimStyle.TextHeight
+        TextObj.FontSize = fontHeight * MyDimStyle.DimScaleOverall
         TextObj.TextStyle = MyDimStyle.TextStyle
         TextObj._Layer = _Layer
         TextObj._Color = New AciColor(256S)
