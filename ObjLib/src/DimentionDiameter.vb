@@ -144,18 +144,18 @@ Public Class DimentionDiameter
             End If
         End If
 
-        Dim cfds2 As Double
-        cfds2 = (midTextPoint - firstreferencepoint).norm2
-        Dim cf2s2 As Vector
-        cf2s2 = (secondreferencepoint - firstreferencepoint).norm
+        Dim textDistance As Double
+        textDistance = (midTextPoint - firstreferencepoint).norm2
+        Dim dimDirection As Vector
+        dimDirection = (secondreferencepoint - firstreferencepoint).norm
         ' This re-projects the text point onto the ray from the first reference point, as the
         ' constructor does. A point on the far side flips over, and a typed text position is
         ' therefore not stored as entered.
-        midTextPoint = firstreferencepoint + cfds2 * cf2s2
+        midTextPoint = firstreferencepoint + textDistance * dimDirection
 
         ' definitionPoint is rebuilt from the reference points on every update, so assigning it
         ' directly does not last.
-        definitionPoint = firstreferencepoint - cf2s2 * (firstreferencepoint - secondreferencepoint).norm2
+        definitionPoint = firstreferencepoint - dimDirection * (firstreferencepoint - secondreferencepoint).norm2
         TextObj.regen()
 
     End Sub
@@ -374,11 +374,11 @@ Public Class DimentionDiameter
             Case 3
                 midTextPoint = rawcoord
         End Select
-        Dim cfds2 As Double
-        cfds2 = (midTextPoint - firstreferencepoint).norm2
-        Dim cf2s2 As Vector
-        cf2s2 = (secondreferencepoint - firstreferencepoint).norm
-        midTextPoint = firstreferencepoint + cfds2 * cf2s2
+        Dim textDistance As Double
+        textDistance = (midTextPoint - firstreferencepoint).norm2
+        Dim dimDirection As Vector
+        dimDirection = (secondreferencepoint - firstreferencepoint).norm
+        midTextPoint = firstreferencepoint + textDistance * dimDirection
         DimDataUpdate()
         ' A zero move draws the entity once at its current place as the grip preview.
         Move(0, 0, 0)
