@@ -631,36 +631,36 @@ Public Class DimentionOption
             glClearColor(0.0, 0.0, 0.0, 1.0)
 
             ' The preview dimension's reference points lie 20 units apart on the x axis.
-            Dim DIm5 As New DimentionLinear
+            Dim previewDim As New DimentionLinear
 
-            DIm5.MyDimStyle = DimStylesNew
-            DIm5.firstreferencepoint = New Vector(-10.0, 0.0, 0.0)
-            DIm5.secondreferencepoint = New Vector(10.0, 0.0, 0.0)
+            previewDim.MyDimStyle = DimStylesNew
+            previewDim.firstreferencepoint = New Vector(-10.0, 0.0, 0.0)
+            previewDim.secondreferencepoint = New Vector(10.0, 0.0, 0.0)
 
-            DIm5.Rotation = 0
-            DIm5.midTextPoint = New Vector(0.0, 10.0, 0.0)
+            previewDim.Rotation = 0
+            previewDim.midTextPoint = New Vector(0.0, 10.0, 0.0)
 
-            DIm5.offset = 5.0
+            previewDim.offset = 5.0
 
             ' The "#0.00" format keeps two decimals and at least one integer digit, and its
             ' decimal mark follows the current culture.
-            DIm5.DimText = Format((DIm5.secondreferencepoint - DIm5.firstreferencepoint).norm2(), "#0.00")
+            previewDim.DimText = Format((previewDim.secondreferencepoint - previewDim.firstreferencepoint).norm2(), "#0.00")
             fontName = DimStylesNew.TextStyle.FontName
             fnt = DimStylesNew.TextHeight
             ' The Font constructor throws for a size of zero or less. A TextHeight of 0 or below
             ' therefore ends the update here through the Catch, and no buffer swap happens.
             Dim MyFont As New System.Drawing.Font(fontName, fnt, FontStyle.Regular)
-            DIm5.DimTextsize = TextRenderer.MeasureText(DIm5.DimText, MyFont)
+            previewDim.DimTextsize = TextRenderer.MeasureText(previewDim.DimText, MyFont)
             MyFont.Dispose()
             MyFont = Nothing
 
-            DIm5.MyDimStyle = DimStylesNew
-            DIm5.Layer = "0"
+            previewDim.MyDimStyle = DimStylesNew
+            previewDim.Layer = "0"
 
-            Class1.TextObj.TextStyle = DIm5.MyDimStyle.TextStyle
+            Class1.TextObj.TextStyle = previewDim.MyDimStyle.TextStyle
 
-            Class1.TextObj.Angle.Z = DIm5.TextAngle - 90
-            Class1.TextObj.textStr = DIm5.DimText
+            Class1.TextObj.Angle.Z = previewDim.TextAngle - 90
+            Class1.TextObj.textStr = previewDim.DimText
 
             ' Example: TextHeight 0.18 with DimScaleOverall 1 gives a font size of 0.18.
             Class1.TextObj.FontSize = DimStylesNew.TextHeight * DimStylesNew.DimScaleOverall
@@ -679,17 +679,17 @@ Public Class DimentionOption
             ' Draws a grey base line between the reference points, plus a 3-unit stub down from
             ' each.
             glBegin(GL_LINES)
-            glVertex3f(DIm5.firstreferencepoint.X, DIm5.firstreferencepoint.Y, DIm5.firstreferencepoint.Z)
-            glVertex3f(DIm5.secondreferencepoint.X, DIm5.secondreferencepoint.Y, DIm5.secondreferencepoint.Z)
+            glVertex3f(previewDim.firstreferencepoint.X, previewDim.firstreferencepoint.Y, previewDim.firstreferencepoint.Z)
+            glVertex3f(previewDim.secondreferencepoint.X, previewDim.secondreferencepoint.Y, previewDim.secondreferencepoint.Z)
 
-            glVertex3f(DIm5.firstreferencepoint.X, DIm5.firstreferencepoint.Y, DIm5.firstreferencepoint.Z)
-            glVertex3f(DIm5.firstreferencepoint.X, DIm5.firstreferencepoint.Y - 3, DIm5.firstreferencepoint.Z)
+            glVertex3f(previewDim.firstreferencepoint.X, previewDim.firstreferencepoint.Y, previewDim.firstreferencepoint.Z)
+            glVertex3f(previewDim.firstreferencepoint.X, previewDim.firstreferencepoint.Y - 3, previewDim.firstreferencepoint.Z)
 
-            glVertex3f(DIm5.secondreferencepoint.X, DIm5.secondreferencepoint.Y, DIm5.secondreferencepoint.Z)
-            glVertex3f(DIm5.secondreferencepoint.X, DIm5.secondreferencepoint.Y - 3, DIm5.secondreferencepoint.Z)
+            glVertex3f(previewDim.secondreferencepoint.X, previewDim.secondreferencepoint.Y, previewDim.secondreferencepoint.Z)
+            glVertex3f(previewDim.secondreferencepoint.X, previewDim.secondreferencepoint.Y - 3, previewDim.secondreferencepoint.Z)
 
             glEnd()
-            DIm5.Draw()
+            previewDim.Draw()
 
             ' Text with index 0 or ByLayer is drawn white on the black preview.
             If DimStyle1.TextColor.Index = 0 Or DimStyle1.TextColor.Index = ColorType.ByLayer Then
@@ -712,23 +712,23 @@ Public Class DimentionOption
             End Select
 
             glPushMatrix()
-            glTranslatef(DIm5.DimP1.x, DIm5.DimP1.y, DIm5.DimP1.z)
+            glTranslatef(previewDim.DimP1.x, previewDim.DimP1.y, previewDim.DimP1.z)
             ' Arrow 1 is turned 180 degrees more than arrow 2, so the two heads point opposite
             ' ways along the dimension line.
-            glRotatef(DIm5.DimAngle + 180, 0, 0, 1.0)
+            glRotatef(previewDim.DimAngle + 180, 0, 0, 1.0)
 
             ' Arrow blocks are drawn at ArrowSize times DimScaleOverall, e.g. 0.18 × 1 = 0.18
             ' units.
-            Dim rayscale As Double = DIm5.MyDimStyle.ArrowSize * DIm5.MyDimStyle.DimScaleOverall
+            Dim rayscale As Double = previewDim.MyDimStyle.ArrowSize * previewDim.MyDimStyle.DimScaleOverall
             glScalef(rayscale, rayscale, rayscale)
-            DrawBlokk(DIm5.MyDimStyle.DimArrow1)
+            DrawBlokk(previewDim.MyDimStyle.DimArrow1)
             glPopMatrix()
             glPushMatrix()
-            glTranslatef(DIm5.DimP2.x, DIm5.DimP2.y, DIm5.DimP2.z)
-            glRotatef(DIm5.DimAngle, 0, 0, 1.0)
+            glTranslatef(previewDim.DimP2.x, previewDim.DimP2.y, previewDim.DimP2.z)
+            glRotatef(previewDim.DimAngle, 0, 0, 1.0)
 
             glScalef(rayscale, rayscale, rayscale)
-            DrawBlokk(DIm5.MyDimStyle.DimArrow2)
+            DrawBlokk(previewDim.MyDimStyle.DimArrow2)
             glPopMatrix()
 
             SimpleOpenGlControl1.SwapBuffers()
