@@ -574,55 +574,55 @@ Public Class CustomPanelControl
         If SelectedMenuItem + 1 <= Class1.ActiveDoc1.Document.Layers.Count Then
 
 
-            Dim Labn1 = CType(Class1.ActiveDoc1.Document.Layers, Dictionary(Of String, Layers)).Values.ElementAtOrDefault(SelectedMenuItem)
+            Dim selectedLayer = CType(Class1.ActiveDoc1.Document.Layers, Dictionary(Of String, Layers)).Values.ElementAtOrDefault(SelectedMenuItem)
             ' The click X decides the action. 3-19 is visibility, 23-39 freeze, 43-59 lock, 70-86
             ' colour, and anything past 86 picks the layer. All bounds are exclusive, so X values
             ' between these ranges do nothing.
             If curpos.X > 3 And curpos.X < 19 Then ' Visibility toggle, and then redraw the menu
-                If Labn1.IsVisible Then
+                If selectedLayer.IsVisible Then
 
                     ' Hiding the current layer asks for confirmation first. Other layers toggle
                     ' without asking.
-                    If Labn1.Name = Class1.ActiveDoc1.Document.CurrentLayer.name Then
+                    If selectedLayer.Name = Class1.ActiveDoc1.Document.CurrentLayer.name Then
                         MessageBoxVar = True
                         If MessageBox.Show(Class1.GetStr("AskOff1"), Class1.GetStr("AskOff2"), MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-                            Labn1.IsVisible = Not Labn1.IsVisible
+                            selectedLayer.IsVisible = Not selectedLayer.IsVisible
                             Class1.ActiveDoc1.regen()
                         End If
                         MessageBoxVar = False
                     Else
-                        Labn1.IsVisible = Not Labn1.IsVisible
+                        selectedLayer.IsVisible = Not selectedLayer.IsVisible
                     End If
                 Else
-                    Labn1.IsVisible = Not Labn1.IsVisible
+                    selectedLayer.IsVisible = Not selectedLayer.IsVisible
                 End If
                 Class1.ActiveDoc1.regen()
                 DrawmeLayer()
             ElseIf curpos.X > 23 And curpos.X < 39 Then
                 ' Thawing is always allowed. The current layer can't be frozen; a message is shown
                 ' instead.
-                If Labn1.isFrozen Then
-                    Labn1.isFrozen = Not Labn1.isFrozen
-                ElseIf Labn1.Name = Class1.ActiveDoc1.Document.CurrentLayer.name Then
+                If selectedLayer.isFrozen Then
+                    selectedLayer.isFrozen = Not selectedLayer.isFrozen
+                ElseIf selectedLayer.Name = Class1.ActiveDoc1.Document.CurrentLayer.name Then
                     MessageBoxVar = True
                     MessageBox.Show(Class1.GetStr("AskFreeze1"), Class1.GetStr("AskOff2"))
                     MessageBoxVar = False
                 Else
-                    Labn1.isFrozen = Not Labn1.isFrozen
+                    selectedLayer.isFrozen = Not selectedLayer.isFrozen
                 End If
 
                 DrawmeLayer()
 
             ElseIf curpos.X > 43 And curpos.X < 59 Then
-                If Labn1.IsLocked Then
-                    Labn1.IsLocked = False
+                If selectedLayer.IsLocked Then
+                    selectedLayer.IsLocked = False
                 Else
-                    Labn1.IsLocked = True
+                    selectedLayer.IsLocked = True
                 End If
                 DrawmeLayer()
             ElseIf curpos.X > 70 And curpos.X < 86 Then
                 MessageBoxVar = True
-                CustomColorFormShow(Labn1)
+                CustomColorFormShow(selectedLayer)
                 Class1.ActiveDoc1.regen()
                 DrawmeLayer()
                 MessageBoxVar = False
@@ -631,9 +631,9 @@ Public Class CustomPanelControl
                 ' objects are moved onto it.
                 ExternalForm.Close()
 
-                Class1.ActiveDoc1.Document.CurrentLayer = Labn1
-                Class1.ActiveDoc1.setProperty(Labn1, Nothing)
-                ObjeLayerDegistir(Labn1)
+                Class1.ActiveDoc1.Document.CurrentLayer = selectedLayer
+                Class1.ActiveDoc1.setProperty(selectedLayer, Nothing)
+                ObjeLayerDegistir(selectedLayer)
 
             End If
         End If
