@@ -469,10 +469,10 @@ Public Class CustomPanelControl
     Public Sub LineTypeDraw(ByVal graph As System.Drawing.Graphics, ByVal LineTypetname As String, ByVal rect1 As System.Drawing.RectangleF)
 
         Dim pen1 As New Pen(Color.White, 1)
-        Dim onmm = 55
+        Dim sampleWidth = 55
         ' byblock always draws as a plain solid line and is never looked up in LineTypes.
         If LineTypetname = "byblock" Then
-            graph.DrawLine(pen1, New Point(rect1.X + 5, rect1.Top + rect1.Height / 2), New Point(rect1.X + onmm, rect1.Top + rect1.Height / 2))
+            graph.DrawLine(pen1, New Point(rect1.X + 5, rect1.Top + rect1.Height / 2), New Point(rect1.X + sampleWidth, rect1.Top + rect1.Height / 2))
             pen1.Dispose()
             Exit Sub
         End If
@@ -516,7 +516,7 @@ Public Class CustomPanelControl
         ' and -0.25, tlength is 0.75 and the factor is about 29.33, giving 14.67 and 7.33. With no
         ' segments, tlength stays 0 and the line is drawn solid.
         If tlength > 0 Then
-            Dim customFactor = onmm * 0.4 / tlength
+            Dim customFactor = sampleWidth * 0.4 / tlength
 
             For i As Integer = 0 To newDashElements.Count - 1
                 newDashElements(i) *= customFactor
@@ -525,7 +525,7 @@ Public Class CustomPanelControl
         End If
 
 
-        graph.DrawLine(pen1, New Point(rect1.X + 5, rect1.Top + rect1.Height / 2), New Point(rect1.X + onmm, rect1.Top + rect1.Height / 2))
+        graph.DrawLine(pen1, New Point(rect1.X + 5, rect1.Top + rect1.Height / 2), New Point(rect1.X + sampleWidth, rect1.Top + rect1.Height / 2))
         pen1.Dispose()
     End Sub
 
