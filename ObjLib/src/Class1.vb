@@ -3162,9 +3162,9 @@ ileriat:
                 ObjPoly.Points(ObjPoly.Points.Count - 1).Location = New Vector(ptler(0).Location.X, ptler(0).Location.Y, ptler(0).Location.Z)
                 ObjPoly.Type = ObjectType.pline
 
-                Dim gh As New SegmentlerStr
-                gh.Obje = ObjPoly
-                Hatch1.Segments.Add(gh, "1")
+                Dim seg As New SegmentlerStr
+                seg.Obje = ObjPoly
+                Hatch1.Segments.Add(seg, "1")
 
             End If
 
