@@ -3192,7 +3192,7 @@ ileriat:
                 HatchDef = HatchPatternsCollection(PatternName)
 
                 ' Pattern lines are laid out from the centre of the hatch's bounding box.
-                Dim gyeni As Vector = New Vector(Hatch1.BOundingBox.X + Hatch1.BOundingBox.Width / 2.0F, Hatch1.BOundingBox.Y + Hatch1.BOundingBox.Height / 2.0F, 0)
+                Dim hatchCenter As Vector = New Vector(Hatch1.BOundingBox.X + Hatch1.BOundingBox.Width / 2.0F, Hatch1.BOundingBox.Y + Hatch1.BOundingBox.Height / 2.0F, 0)
                 Dim accumlate As Double = 0
                 Dim Hultiplier = Hatch1.HatchScale
                 For x = 1 To HatchDef.PatternItems.Count
@@ -3206,7 +3206,7 @@ ileriat:
                     If accumlate <> 0 Then
                         relativpickpoint = RotateVectorAxis(relativpickpoint, New Vector(0, 0, 1), accumlate)
                     End If
-                    relativpickpoint += gyeni
+                    relativpickpoint += hatchCenter
                     fulllenght = ItmHach.dashes.Length
                     If ItmHach.dashes.Length > 0 Then
                         gecicidash = ItmHach.dashes(0)
