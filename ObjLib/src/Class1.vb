@@ -3194,7 +3194,7 @@ ileriat:
                 ' Pattern lines are laid out from the centre of the hatch's bounding box.
                 Dim hatchCenter As Vector = New Vector(Hatch1.BOundingBox.X + Hatch1.BOundingBox.Width / 2.0F, Hatch1.BOundingBox.Y + Hatch1.BOundingBox.Height / 2.0F, 0)
                 Dim accumlate As Double = 0
-                Dim Hultiplier = Hatch1.HatchScale
+                Dim Multiplier = Hatch1.HatchScale
                 For x = 1 To HatchDef.PatternItems.Count
                     Dim ItmHach As HatcDefinitionDetailStructure = HatchDef.PatternItems(x)
                     angle = accumlate + ItmHach.angle * PI / 180
@@ -3202,7 +3202,7 @@ ileriat:
                     Dim xdirvec = direct.norm
                     Dim ydirvec = xdirvec.crossProduct(xdirvec, New Vector(0, 0, 1)) * -1
 
-                    Dim relativpickpoint = (New Vector(ItmHach.x, ItmHach.y, 0)) * Hultiplier
+                    Dim relativpickpoint = (New Vector(ItmHach.x, ItmHach.y, 0)) * Multiplier
                     If accumlate <> 0 Then
                         relativpickpoint = RotateVectorAxis(relativpickpoint, New Vector(0, 0, 1), accumlate)
                     End If
@@ -3232,24 +3232,24 @@ ileriat:
                     ' width divided by 100. Example: width 40 and scale 2 give 40 / 200 = 0.2,
                     ' times 2 = 0.4 per piece. With deep2 = 160 / 2 = 80, X6 runs from -32 to 32.
                     If fulllenght = 0 Then
-                        fulllenght = Hatch1.BOundingBox.Width / (100 * Hultiplier)
-                        deep1 = Math.Ceiling(Width * 2 / (1 + Math.Abs(ItmHach.dy) * Hultiplier))
-                        deep2 = Math.Ceiling(Width * 4 / Hultiplier)
+                        fulllenght = Hatch1.BOundingBox.Width / (100 * Multiplier)
+                        deep1 = Math.Ceiling(Width * 2 / (1 + Math.Abs(ItmHach.dy) * Multiplier))
+                        deep2 = Math.Ceiling(Width * 4 / Multiplier)
                     Else
-                        deep1 = Math.Ceiling(Width * 3 / (1 + Math.Abs(ItmHach.dy) * Hultiplier))
-                        deep2 = Math.Ceiling(Width * 2.5 / (1 + fulllenght * Hultiplier))
+                        deep1 = Math.Ceiling(Width * 3 / (1 + Math.Abs(ItmHach.dy) * Multiplier))
+                        deep2 = Math.Ceiling(Width * 2.5 / (1 + fulllenght * Multiplier))
                     End If
                     ' Each pattern line draws at most 401 parallel copies (i from -200 to 200),
                     ' and the repeats along a line are capped the same way.
                     If deep1 > 200 Then deep1 = 200
                     If deep2 > 200 Then deep2 = 200
-                    fulllenght *= Hultiplier
+                    fulllenght *= Multiplier
                     For i = -deep1 To deep1
                         ' Copy i is shifted by i * dy across the line direction and by i * dx
                         ' along it, both times the scale.
-                        p2 = ItmHach.dy * Hultiplier * ydirvec * i
+                        p2 = ItmHach.dy * Multiplier * ydirvec * i
 
-                        baglangicnoktasi = ItmHach.dx * Hultiplier * xdirvec * i
+                        baglangicnoktasi = ItmHach.dx * Multiplier * xdirvec * i
                         Dim outhatchnoktasi As Vector = baglangicnoktasi + p2 + relativpickpoint
 
                         If ItmHach.dashes.Length = 0 Then
@@ -3267,7 +3267,7 @@ ileriat:
                                 outh = outhatchnoktasi + (X6 * xdirvec)
 
                                 For j = 0 To ItmHach.dashes.Length - 1
-                                    gecicidash = ItmHach.dashes(j) * Hultiplier
+                                    gecicidash = ItmHach.dashes(j) * Multiplier
 
                                     ' Positive dashes are drawn, negative ones move the pen as
                                     ' gaps, and zero draws a dot as a stroke 0.1 long.
