@@ -1232,7 +1232,6 @@ Public Class LayerForm
 
         ActiveDoc1.layout.layers.Clear()
 
-        Dim df As New Dictionary(Of String, Layers)
         For i As Integer = 0 To Layerlist1.Count - 1
             ActiveDoc1.layout.layers.AddEditTable(Layerlist1.Item(i).Name, Layerlist1.Item(i))
         Next
