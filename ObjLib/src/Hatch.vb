@@ -469,16 +469,16 @@ Public Class Hatch
         ' moves to ERarr1, so ERarr1 ends up ordered along the line.
         While ERarr.Count <> 0
             Dim dis1 As Double = 10000000000000
-            Dim sndx As Integer = 0
+            Dim nearestIndex As Integer = 0
             For i = 0 To ERarr.Count - 1
                 Dim vec2 = (cpt1 - ERarr(i))
                 Dim vec3 = vec2.norm2
-                If vec3 < dis1 Then dis1 = vec3 : sndx = i
+                If vec3 < dis1 Then dis1 = vec3 : nearestIndex = i
             Next
-            ERarr1.Add(ERarr(sndx))
+            ERarr1.Add(ERarr(nearestIndex))
             ' List.Remove drops the first equal item. Duplicates were kept out, so that is the
             ' item just copied.
-            ERarr.Remove(ERarr(sndx))
+            ERarr.Remove(ERarr(nearestIndex))
         End While
         ' ERarr1 is 1-based, so span i runs from item i to item i + 1. With a single crossing
         ' there is no span and nothing is drawn.
@@ -600,14 +600,14 @@ Public Class Hatch
         Dim cpt1 = cizgNok_Start
         While ERarr.Count <> 0
             Dim dis1 As Double = 10000000000000
-            Dim sndx As Integer = 0
+            Dim nearestIndex As Integer = 0
             For i = 0 To ERarr.Count - 1
                 Dim vec2 = (cpt1 - ERarr(i))
                 Dim vec3 = vec2.norm2
-                If vec3 < dis1 Then dis1 = vec3 : sndx = i
+                If vec3 < dis1 Then dis1 = vec3 : nearestIndex = i
             Next
-            ERarr1.Add(ERarr(sndx))
-            ERarr.Remove(ERarr(sndx))
+            ERarr1.Add(ERarr(nearestIndex))
+            ERarr.Remove(ERarr(nearestIndex))
         End While
 
         For i = 1 To ERarr1.Count - 1
