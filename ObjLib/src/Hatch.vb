@@ -772,7 +772,7 @@ Public Class Hatch
     ''' Regions, so holes are reachable only through ChildRegions.
     ''' </summary>
     Sub HatchRegionSirala()
-        Dim ETYcoll As New Collection
+        Dim outerRegions As New Collection
         ' RegionNo is set first because IrtibatBul uses it to skip comparing a region with itself.
         For i = 1 To Regions.Count
             Regions(i).RegionNo = i
@@ -783,10 +783,10 @@ Public Class Hatch
         Next i
         For i = 1 To Regions.Count
             Dim reg1 As reginfo = Regions(i)
-            If reg1.Counter = False Then ETYcoll.Add(reg1)
+            If reg1.Counter = False Then outerRegions.Add(reg1)
         Next
-        Regions = ETYcoll
-        ETYcoll = Nothing
+        Regions = outerRegions
+        outerRegions = Nothing
     End Sub
 
     Private Sub IrtibatBul(ByVal Region1 As reginfo, ByRef CRTRegion As reginfo)
