@@ -1156,14 +1156,14 @@ Public Class Hatch
     ''' commits the offset.
     ''' </summary>
     Public Overrides Sub Move(ByVal dx As Double, ByVal dy As Double, ByVal dz As Double)
-        Dim bsp As New Vector(Origin.X, Origin.Y, Origin.Z)
+        Dim savedOrigin As New Vector(Origin.X, Origin.Y, Origin.Z)
         Origin.X = Origin.X + dx
         Origin.Y = Origin.Y + dy
         Origin.Z = Origin.Z + dz
         Try
             Draw()
         Finally
-            Origin = bsp
+            Origin = savedOrigin
         End Try
     End Sub
 
