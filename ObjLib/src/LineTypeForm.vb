@@ -279,17 +279,17 @@ Public Class LineTypeForm
                     ' kept so "]" can split the shape fields. The last character flushes the final
                     ' length as type 0.
                     For i As Integer = 1 To Len(TextBox3.Text)
-                        Dim hh As String = Mid(TextBox3.Text, i, 1)
-                        If hh = "," And Not shape And strshape <> "" Then
+                        Dim ch As String = Mid(TextBox3.Text, i, 1)
+                        If ch = "," And Not shape And strshape <> "" Then
                             Dim nSegment As New CizgiTipiSegType
                             nSegment.length = Double.Parse(Replace(strshape, ".", myDP, 1)) * globalscale
                             nSegment.type = 1
                             array.Add(nSegment)
                             strshape = ""
                             shape = False
-                        ElseIf hh = "[" Then
+                        ElseIf ch = "[" Then
                             shape = True
-                        ElseIf hh = "]" Then
+                        ElseIf ch = "]" Then
                             shape = False
                             Dim ShapeMetin() As String = Split(strshape, ",")
                             Dim shp As New CizgiTipiSegType
@@ -324,7 +324,7 @@ Public Class LineTypeForm
                             strshape = ""
 
                         ElseIf i = Len(TextBox3.Text) Then
-                            strshape = strshape & hh
+                            strshape = strshape & ch
                             Dim nSegment As New CizgiTipiSegType
                             nSegment.length = Double.Parse(Replace(strshape, ".", myDP, 1)) * globalscale
                             nSegment.type = 0
@@ -332,8 +332,8 @@ Public Class LineTypeForm
                             strshape = ""
                             shape = False
                         Else
-                            If hh = "," And shape Then strshape = strshape & hh
-                            If hh <> "," Then strshape = strshape & hh
+                            If ch = "," And shape Then strshape = strshape & ch
+                            If ch <> "," Then strshape = strshape & ch
                         End If
                     Next
 
