@@ -28,13 +28,9 @@ Partial Public Class BlockInsert
                                         Case EntityType.[Text]
                                             If acEnt.TypeAlt = EntityType.planlama_text_etiket Then
                                                 Dim newtxt As ObjLib.TextObj = CType(acEnt, TextObj)
-                                                Dim metin = newtxt.textStr
-                                                Dim fontsize = CType(newtxt.FontSize, Double)
                                                 ' The label belongs to this block when its Uniqid
                                                 ' equals the fixture type id stored on the block.
                                                 If CLng(newtxt.Uniqid) = armid Then
-                                                    Dim orginobj = Me.Origin
-                                                    Dim xDir = New Vector(1, 0, 0)
                                                     Select Case newtxt.EtiketTipi
                                                         Case EtiketType.ArmGucu
                                                             Dim text = CType(Attributes(IDmaneger.armourid).DefaultValue, String)
@@ -211,7 +207,6 @@ Partial Public Class BlockInsert
         Dim Origin1 As Vector = New Vector(Me.Origin.X, Me.Origin.Y, Me.Origin.Z)
 
         Dim Angle1 As Vector = New Vector(Me.Angle.X, Me.Angle.Y, Me.Angle.Z)
-        Dim xDir = New Vector(1, 0, 0)
         Dim originFromPivot = Me.Origin - p1
 
         Me.Origin = RotateVectorAxis(originFromPivot, EksenPt2, Aci) + p1
@@ -255,7 +250,6 @@ Partial Public Class BlockInsert
     End Sub
 
     Public Overrides Sub RotateEnd(ByVal p1 As Vector, ByVal EksenPt2 As Vector, ByVal Aci As Double)
-        Dim xDir = New Vector(1, 0, 0)
 
         Dim originFromPivot = Me.Origin - p1
 
