@@ -159,7 +159,7 @@ Partial Public Class BlockInsert
                             mufVec2 = Origin - (yadVec * 2.5)
                         End If
                         glEnable(GL_POLYGON_STIPPLE)
-                        glPolygonStipple(Global.A.h.cib)
+                        glPolygonStipple(Global.A.HatchStipple.DiagonalPattern)
                         glPolygonMode(GL_FRONT, GL_FILL)
                         glColor3f(0.5F, 0.5F, 0.5F)
 
