@@ -216,7 +216,7 @@ Partial Module CableCalculator
             'junction box siyah noktadır. kaçıcı hattı taranır.
             If junctionBox.Type = 9 Then
                 If junctionBox.TypeAlt = 761 Then ' JUNCTİON BOX
-                    Dim box = DirectCast(junctionBox, BlockInsert)
+                    Dim box = junctionBox
                     If box.Attributes.ContainsKey("TİPİ") Then
                         Dim boxType As String = box.Attributes("TİPİ").DefaultValue
                         If boxType = "EDS" Then
@@ -290,7 +290,7 @@ Partial Module CableCalculator
                                 Dim handle = Runtime.InteropServices.GCHandle.FromIntPtr(handlePtr)
                                 Dim drawingEntity As Entity = DirectCast(handle.Target, Entity)
                                 If drawingEntity IsNot Nothing Then
-                                    Dim entityType = DirectCast(drawingEntity, Entity).Type
+                                    Dim entityType = drawingEntity.Type
                                     If entityType = 9 Then
                                         If drawingEntity.TypeAlt = 769 Then ' pano tablo
                                             Dim panel As BlockInsert = DirectCast(drawingEntity, BlockInsert)
