@@ -316,7 +316,7 @@ Public Class TaslakForm1
                             TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                             Dim YeniTrSembol As New BlockInsert
 
-                            DirectCast(TrSembol1, BlockInsert).Clone(YeniTrSembol)
+                            TrSembol1.Clone(YeniTrSembol)
 
                             ' Each copy gets its own id from GetGlID instead of the template
                             ' insert's id.
@@ -780,7 +780,7 @@ Public Class TaslakForm1
                             TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                             Dim YeniTrSembol As New BlockInsert
 
-                            DirectCast(TrSembol1, BlockInsert).Clone(YeniTrSembol)
+                            TrSembol1.Clone(YeniTrSembol)
 
                             Dim gid1 As Integer = GetGlID()
                             YeniTrSembol.ID = gid1
@@ -1160,7 +1160,7 @@ Public Class TaslakForm1
                             Dim TrSembol1 As BlockInsert = gObject
                             TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                             Dim YeniTrSembol As New BlockInsert
-                            DirectCast(TrSembol1, BlockInsert).Clone(YeniTrSembol)
+                            TrSembol1.Clone(YeniTrSembol)
                             Dim gid1 As Integer = GetGlID()
                             YeniTrSembol.ID = gid1
                             ' Origin is set absolutely; the template insert's own position is not
@@ -1388,7 +1388,7 @@ Public Class TaslakForm1
                                 Dim TrSembol1 As BlockInsert = gObject
                                 TrSembol1.blok1 = BlokCollection.Item(TrSembol1.BlockName)
                                 Dim YeniTrSembol As New BlockInsert
-                                DirectCast(TrSembol1, BlockInsert).Clone(YeniTrSembol)
+                                TrSembol1.Clone(YeniTrSembol)
                                 Dim gid1 As Integer = GetGlID()
                                 YeniTrSembol.ID = gid1
                                 ' Placed at (dx, dy); the template position is dropped.
