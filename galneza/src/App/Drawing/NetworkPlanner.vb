@@ -614,7 +614,7 @@ Namespace App.Drawing
                         Dim entityObj = CType(entityHandle.Target, Entity)
                         If entityObj.Type = 9 AndAlso entityObj.TypeAlt = 761 Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
-                            If blok.Attributes.ContainsKey(AttributeKeys.df()) AndAlso ((CType(blok.Attributes(AttributeKeys.df()).DefaultValue, Object) = edsClass.secilenID)) Then
+                            If blok.Attributes.ContainsKey(AttributeKeys.df()) AndAlso ((blok.Attributes(AttributeKeys.df()).DefaultValue = edsClass.secilenID)) Then
                                 secilenBlok = blok
                                 ' Exit For leaves only the entity loop, so a match on a later
                                 ' layer replaces one found earlier.
@@ -671,7 +671,7 @@ Namespace App.Drawing
                         Dim entityObj = CType(entityHandle.Target, Entity)
                         If entityObj.Type = 9 AndAlso entityObj.TypeAlt = 761 Then
                             Dim ayiriciBlok As BlockInsert = CType(entityObj, BlockInsert)
-                            If ayiriciBlok.Attributes.ContainsKey(AttributeKeys.By()) AndAlso (CType(ayiriciBlok.Attributes(AttributeKeys.By()).DefaultValue, Object) = AttributeKeys.bJ()) Then
+                            If ayiriciBlok.Attributes.ContainsKey(AttributeKeys.By()) AndAlso (ayiriciBlok.Attributes(AttributeKeys.By()).DefaultValue = AttributeKeys.bJ()) Then
                                 feederSwitchBlocks.Add(ayiriciBlok)
                             End If
                         End If
@@ -1258,7 +1258,7 @@ Namespace App.Drawing
                         Dim entityObj = CType(entityHandle.Target, Entity)
                         If (entityObj.Type = 9) Then
                             Dim ayirici As BlockInsert = CType(entityObj, BlockInsert)
-                            If ((ayirici.Attributes.ContainsKey(AttributeKeys.df()) AndAlso (entityID = CType(ayirici.Attributes(AttributeKeys.df()).DefaultValue, Object)))) Then
+                            If ((ayirici.Attributes.ContainsKey(AttributeKeys.df()) AndAlso (entityID = ayirici.Attributes(AttributeKeys.df()).DefaultValue))) Then
                                 Return ayirici
                             End If
                         End If
@@ -1296,7 +1296,7 @@ Namespace App.Drawing
                             Dim entityObj = CType(entityHandle.Target, Entity)
                             If entityObj.Type = 9 Then
                                 Dim ayirici As BlockInsert = CType(entityObj, BlockInsert)
-                                If ((ayirici.Attributes.ContainsKey(AttributeKeys.df()) AndAlso (CType(ayirici.Attributes(AttributeKeys.df()).DefaultValue, Object) = edsClass.secilenID))) Then
+                                If ((ayirici.Attributes.ContainsKey(AttributeKeys.df()) AndAlso (ayirici.Attributes(AttributeKeys.df()).DefaultValue = edsClass.secilenID))) Then
                                     secilenAyirici = ayirici
                                     Exit For
                                 End If
@@ -1436,8 +1436,8 @@ Namespace App.Drawing
                 edsClass.secilenID = CType(entity.Attributes(AttributeKeys.df()).DefaultValue, String)
 
                 ' Bus marks and paths are recorded only for blocks whose By value is bJ.
-                If CType(entity.Attributes(AttributeKeys.By()).DefaultValue, Object) = AttributeKeys.bJ() Then
-                    Dim blockid As Object = CType(entity.Attributes(AttributeKeys.df()).DefaultValue, Object)
+                If entity.Attributes(AttributeKeys.By()).DefaultValue = AttributeKeys.bJ() Then
+                    Dim blockid As Object = entity.Attributes(AttributeKeys.df()).DefaultValue
 
                     Dim linegrafik As PlanlamaOgHat = Nothing
 
