@@ -1640,7 +1640,7 @@ Namespace App.Drawing
 
 
             Dim koordinatSatiri = AttributeKeys.ai()
-            Dim sayac = CInt(0)
+            Dim sayac = 0
             Dim dicpointid As New Dictionary(Of String, Integer)
             Dim linelist As New List(Of String)
             For Each kayit As KeyValuePair(Of Integer, String) In beslemedekiTrafolar
