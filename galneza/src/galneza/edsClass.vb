@@ -137,11 +137,11 @@ Public Class edsClass
                                 If info.Enerjili Then
                                     Gl.glLineWidth(1)
                                     If ent._Color.UseTrueColor Then
-                                        Gl.glColor3f(CSng(ent._Color.gl_r), CSng(ent._Color.gl_g), CSng(ent._Color.gl_b))
+                                        Gl.glColor3f(ent._Color.gl_r, ent._Color.gl_g, ent._Color.gl_b)
                                     ElseIf ent._Color.Index = 256 Or ent._Color.Index = 0 Then
-                                        Gl.glColor3f(CSng(ent._Layer.color.gl_r), CSng(ent._Layer.color.gl_g), CSng(ent._Layer.color.gl_b))
+                                        Gl.glColor3f(ent._Layer.color.gl_r, ent._Layer.color.gl_g, ent._Layer.color.gl_b)
                                     Else
-                                        Gl.glColor3f(CSng(ent._Color.gl_r), CSng(ent._Color.gl_g), CSng(ent._Color.gl_b))
+                                        Gl.glColor3f(ent._Color.gl_r, ent._Color.gl_g, ent._Color.gl_b)
                                     End If
                                     Gl.glBegin(Gl.GL_LINE_STRIP)
                                     For i As Integer = 0 To poly.Points.Count - 1
@@ -165,11 +165,11 @@ Public Class edsClass
                             If kesit = AttributeKeys.Lo() Then
                                 Gl.glColor4f(0, 1, 0, 0.7F)
                             ElseIf line._Color.UseTrueColor Then
-                                Gl.glColor3f(CSng(line._Color.gl_r), CSng(line._Color.gl_g), CSng(line._Color.gl_b))
+                                Gl.glColor3f(line._Color.gl_r, line._Color.gl_g, line._Color.gl_b)
                             ElseIf line._Color.Index = 256 Or line._Color.Index = 0 Then
-                                Gl.glColor3f(CSng(line._Layer.color.gl_r), CSng(line._Layer.color.gl_g), CSng(line._Layer.color.gl_b))
+                                Gl.glColor3f(line._Layer.color.gl_r, line._Layer.color.gl_g, line._Layer.color.gl_b)
                             Else
-                                Gl.glColor3f(CSng(line._Color.gl_r), CSng(line._Color.gl_g), CSng(line._Color.gl_b))
+                                Gl.glColor3f(line._Color.gl_r, line._Color.gl_g, line._Color.gl_b)
                             End If
                         Else
                             Gl.glColor3f(0.1F, 0.1F, 0.1F)
@@ -802,7 +802,7 @@ Public Class edsClass
                                                     End If
                                                     Dim cableType As ObjLib.kablotipleri = CType(downLine.Attributes(AttributeKeys.CT()).DefaultValue, ObjLib.kablotipleri)
                                                     Dim loadSum As Double = loads.MinX + loads.MaxY + loads.MaxX + lineLoad
-                                                    Dim lineLength As Double = CDbl(downLine.Lenght)
+                                                    Dim lineLength As Double = downLine.Lenght
                                                     Dim moment As Double = loadSum * lineLength * 0.0000001
                                                     Dim impedance As ObjLib.Vector
                                                     If cableText <> AttributeKeys.hp() Then
