@@ -20,7 +20,7 @@ Partial Module AngleDimensionTools
                 ' Any layer whose name contains EDS_BITIRME is skipped, not only an exact match.
                 If tLayer.Name.Contains("EDS_BITIRME") = False Then
                     For Each ptr As IntPtr In tLayer.CollectionEntities
-                        Dim gch = CType(Runtime.InteropServices.GCHandle.FromIntPtr(ptr), Runtime.InteropServices.GCHandle)
+                        Dim gch = Runtime.InteropServices.GCHandle.FromIntPtr(ptr)
                         Dim ent = CType(gch.Target, ObjLib.Entity)
                         If ent.TypeAlt = ObjLib.EntityType.Insert Then
                             Dim tBlock As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
