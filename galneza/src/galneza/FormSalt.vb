@@ -387,8 +387,8 @@ Public Class FormSalt
             ' 780, then returns before the block-insert steps.
             If sembolName = App2.AttributeKeys.Gi Then
                 ActiveDocumentHost.ActiveDoc1.IsBlocksAttributesAreFixed = False
-                ActiveDocumentHost.ActiveDoc1.ActiveDrawObject = CType(3, DrawType)
-                ActiveDocumentHost.ActiveDoc1.NextObjectType = CType(780, EntityType)
+                ActiveDocumentHost.ActiveDoc1.ActiveDrawObject = DrawType.Polyline
+                ActiveDocumentHost.ActiveDoc1.NextObjectType = EntityType.Salt_icmal_tablosu
                 ActiveDocumentHost.ActiveMainform1.BtnAddEntites()
                 Exit Sub
             End If
@@ -402,7 +402,7 @@ Public Class FormSalt
                 BlockInsertForm.mBlkScale = New Vector(1, 1, 1)
                 ActiveDocumentHost.ActiveDoc1.IsBlocksAttributesAreFixed = False
                 ActiveDocumentHost.ActiveDoc1.FunctionKeyF8()
-                ActiveDocumentHost.ActiveDoc1.ActiveDrawObject = CType(9, EntityType)
+                ActiveDocumentHost.ActiveDoc1.ActiveDrawObject = EntityType.Insert
                 ' Holds the komutSayac chosen above; it stays 0 for keys that set no variant.
                 ActiveDocumentHost.ActiveDoc1.NextObjectType = komutSayac
                 ActiveDocumentHost.ActiveMainform1.BtnAddEntites()
