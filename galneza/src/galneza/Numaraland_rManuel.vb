@@ -21,9 +21,9 @@ Public Class NumaralandırManuel
             edsClass.Numaralandir_mevcut_direk = False
         End If
 
-        CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.GR(), CallType.Set, CType(50002, DrawType))
-        CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.Gr(), CallType.Set, CType(50002, DrawType))
-        CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.JX(), CallType.Set, CType(50002, DrawType))
+        CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.GR(), CallType.Set, DrawType.NumaralandirPickPoint)
+        CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.Gr(), CallType.Set, DrawType.NumaralandirPickPoint)
+        CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.JX(), CallType.Set, DrawType.NumaralandirPickPoint)
         ' The start value is the prefix, then Label2's text, then the chosen count. ComboHarf is
         ' editable, so the prefix can be any typed text.
         edsClass.NumaraBaslangic = Me.ComboHarf.Text & App2.AttributeKeys.hb() & Me.ComboBoxSay.Text
