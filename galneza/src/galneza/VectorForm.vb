@@ -18,7 +18,7 @@ Public Class VectorForm
         Try
             CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.jD(), CallType.Method, App2.AttributeKeys.jd())
 
-            CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.Gr(), CallType.Set, CType(40004, DrawType))
+            CallByName(ActiveDocumentHost.ActiveDoc1, App2.AttributeKeys.Gr(), CallType.Set, DrawType.EdsVectorPickPoint)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             Return
