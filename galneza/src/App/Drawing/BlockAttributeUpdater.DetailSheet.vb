@@ -169,8 +169,8 @@ Partial Module BlockAttributeUpdater
 
             Dim katman_rengi As New AciColor(7)
             ' Both layers must exist before the lookups at 154 and 155.
-            EnsureLayer(cizim_katmani, sabit_cizgi, katman_rengi, CType(15, LineWeight))
-            EnsureLayer(yazi_katmani, sabit_cizgi, katman_rengi, CType(15, LineWeight))
+            EnsureLayer(cizim_katmani, sabit_cizgi, katman_rengi, LineWeight.W15)
+            EnsureLayer(yazi_katmani, sabit_cizgi, katman_rengi, LineWeight.W15)
 
             Dim yazi_stili_ As Object = ActiveDocumentHost.ActiveDoc1.TextStyles.Item(yazi_stili)
             ' ACI 256 is ByLayer, so entities take the layer colour (7).
