@@ -196,7 +196,7 @@ Partial Module BlockAttributeUpdater
         SY.LayerCollection = New Dictionary(Of String, Layers)
         SY.SecilenCizgiler = New List(Of IntPtr)
         Dim ctyt As CizgiTipi = TS.LineTypesCollection(App2.AttributeKeys.rx())
-        Dim SyLayer As New Layers(App2.AttributeKeys.aJ(), New AciColor(7), False, False, True, ctyt, CType(-3, LineWeight), True)
+        Dim SyLayer As New Layers(App2.AttributeKeys.aJ(), New AciColor(7), False, False, True, ctyt, LineWeight.Default_Value, True)
         SyLayer.Owner = TS.activePage.id
         SY.LayerCollection.Add(App2.AttributeKeys.aJ(), SyLayer)
         SyLayer = Nothing
