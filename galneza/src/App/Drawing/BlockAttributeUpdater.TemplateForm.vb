@@ -42,7 +42,7 @@ Namespace App.Drawing
             prop.DrawingUnits_AngleType = 0
             prop.DrawingUnits_AnglePrecision = 0
             prop.DrawingUnits_AngleClockwise = 0
-            prop.DrawingUnits_insertionScale = CType(4, DrawingUnits)
+            prop.DrawingUnits_insertionScale = DrawingUnits.Millimeters
             cyziform.DrawingProperties = prop
 
             If cyziform.activePage.activeViewPortSay = 0 Then
