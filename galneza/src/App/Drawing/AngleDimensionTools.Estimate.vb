@@ -54,7 +54,7 @@ Namespace App.Drawing
                             Dim ent2 As ObjLib.Entity = handle_ent.Target
                             ' Only entities with these type codes are cast to BlockInsert on the
                             ' next line.
-                            If ent2.Type = 9 And ent2.TypeAlt = 761 Then
+                            If ent2.Type = EntityType.Insert And ent2.TypeAlt = EntityType.planlama_direk Then
                                 Dim insertos As ObjLib.BlockInsert = ent2
 
 
