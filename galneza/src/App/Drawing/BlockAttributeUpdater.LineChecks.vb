@@ -42,7 +42,7 @@ Namespace App.Drawing
                             ' entity.
                             Select Case i3.Type
                                 Case 3
-                                    If i3.TypeAlt = 756 Then
+                                    If i3.TypeAlt = EntityType.iletken Then
                                         Dim poly As PolyLineObj = i3
                                         allLines.Add(poly)
                                         ' Lines labelled "haricihat" are left out of the RISim
@@ -85,7 +85,7 @@ Namespace App.Drawing
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
                             Case 3
-                                If i3.TypeAlt = 756 Then
+                                If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     ' These reads have no ContainsKey guard, so every matching
                                     ' line must carry cap, gerilim, topary and kablotipi.
@@ -170,7 +170,7 @@ Namespace App.Drawing
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
                             Case 3
-                                If i3.TypeAlt = 756 Then
+                                If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     If Not (c.Contains(poly)) Then
 
@@ -213,7 +213,7 @@ Namespace App.Drawing
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
                             Case 3
-                                If i3.TypeAlt = 756 Then
+                                If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     Dim XB As Integer = poly.Points.Count - 1
                                     Dim XC As Vector = poly.Points(0).Location
@@ -250,7 +250,7 @@ Namespace App.Drawing
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
                             Case 3
-                                If i3.TypeAlt = 756 Then
+                                If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     Dim XB As Integer = poly.Points.Count - 1
                                     Dim XC As Vector = poly.Points(0).Location
