@@ -14,7 +14,7 @@ Partial Module BlockAttributeUpdater
                 If lyr.Name.Contains(ELEKTRIK) Then
                     For Each enty As IntPtr In lyr.CollectionEntities
                         Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                        If ent.TypeAlt = 761 Then
+                        If ent.TypeAlt = EntityType.planlama_direk Then
                             Dim blk_eleman As BlockInsert = ent
                             Dim blk_bina As BlockInsert = FindBlockInOtherLayers(blk_eleman, ELEKTRIK)
 
@@ -49,8 +49,8 @@ Partial Module BlockAttributeUpdater
                     ' blocks.
                     For Each enty As IntPtr In lyr.CollectionEntities
                         Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                        If ent.Type = 3 Then
-                            If ent.TypeAlt = 756 Then
+                        If ent.Type = EntityType.PolyLine Then
+                            If ent.TypeAlt = EntityType.iletken Then
                                 Dim plin_eleman As PolyLineObj = ent
                                 Dim hes_tip As HesaplaTipi = CType(plin_eleman.Attributes(HESAPLA_TIPI).DefaultValue, Integer)
                                 Dim plin_bina As PolyLineObj = FindPolyLineInOtherLayers(plin_eleman, ELEKTRIK)
@@ -166,7 +166,7 @@ Partial Module BlockAttributeUpdater
 
                 For Each enty As IntPtr In lyr.CollectionEntities
                     Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                    If ent.TypeAlt = 761 Then
+                    If ent.TypeAlt = EntityType.planlama_direk Then
                         Dim ust As BlockInsert = ent
                         Dim val1 As Long = Val(ust.Attributes(CAPRAZ_ID).DefaultValue)
                         If val1 = ust_id Then Return ust
@@ -189,7 +189,7 @@ Partial Module BlockAttributeUpdater
 
                 For Each enty As IntPtr In lyr.CollectionEntities
                     Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                    If ent.TypeAlt = 756 Then
+                    If ent.TypeAlt = EntityType.iletken Then
                         Dim ust As PolyLineObj = ent
                         Dim val1 As Long = Val(ust.Attributes(CAPRAZ_ID).DefaultValue)
                         If val1 = ust_id Then Return ust
@@ -212,7 +212,7 @@ Partial Module BlockAttributeUpdater
 
                 For Each enty As IntPtr In lyr.CollectionEntities
                     Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                    If ent.TypeAlt = 761 Then
+                    If ent.TypeAlt = EntityType.planlama_direk Then
                         Dim ust As BlockInsert = ent
                         Dim val1 As Long = Val(ust.Attributes(CAPRAZ_ID).DefaultValue)
                         If val1 = ust_id Then Return ust
@@ -230,7 +230,7 @@ Partial Module BlockAttributeUpdater
             If lyr.Name.Contains(notStr) Then
                 For Each enty As IntPtr In lyr.CollectionEntities
                     Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                    If ent.TypeAlt = 756 Then
+                    If ent.TypeAlt = EntityType.iletken Then
                         Dim ust As PolyLineObj = ent
                         Dim val1 As Long = Val(ust.Attributes(CAPRAZ_ID).DefaultValue)
                         If val1 = ust_id Then Return ust
@@ -250,8 +250,8 @@ Partial Module BlockAttributeUpdater
         For Each lyr As Layers In ActiveDocumentHost.ActiveDoc1.Layers.CollectionLayers
             For Each enty As IntPtr In lyr.CollectionEntities
                 Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                If ent.Type = 9 Then
-                    If ent.TypeAlt = 761 Then
+                If ent.Type = EntityType.Insert Then
+                    If ent.TypeAlt = EntityType.planlama_direk Then
                         Dim blk As BlockInsert = ent
 
                         Dim pers_name_attr As String = blk.Attributes("Anahtar").DefaultValue
@@ -289,7 +289,7 @@ Partial Module BlockAttributeUpdater
             If Not lyr.Name.ToUpper.Contains("YARDIMCI") Then
                 For Each enty As IntPtr In lyr.CollectionEntities
                     Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                    If (ent.Type = 9 Or ent.Type = 3) AndAlso ent.TypeAlt = 756 Then
+                    If (ent.Type = EntityType.Insert Or ent.Type = EntityType.PolyLine) AndAlso ent.TypeAlt = EntityType.iletken Then
 
                         Dim plin As PolyLineObj = ent
                         If plin.Attributes.ContainsKey(EDS_Hat_Bilgi_Key) Then
@@ -342,7 +342,7 @@ Partial Module BlockAttributeUpdater
             If lyr.Name.ToUpper.Contains("YARDIMCI") Then Continue For
             For Each enty As IntPtr In lyr.CollectionEntities
                 Dim ent As Entity = GCHandle.FromIntPtr(enty).Target
-                If ent.Type = 3 AndAlso ent.TypeAlt = 756 Then
+                If ent.Type = EntityType.PolyLine AndAlso ent.TypeAlt = EntityType.iletken Then
                     Dim plin As PolyLineObj = ent
                     If plin.Attributes.ContainsKey(EDS_Hat_Bilgi_Key) Then
                         Dim temp As AttributeStructureShort = plin.Attributes(EDS_Hat_Bilgi_Key)
