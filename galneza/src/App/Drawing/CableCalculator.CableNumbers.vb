@@ -16,7 +16,7 @@ Partial Module CableCalculator
                 If lay1.Name.ToUpper.Contains(App2.AttributeKeys.LayerIncludeText()) And Not lay1.Name.ToUpper.Contains(App2.AttributeKeys.LayerExcludeText()) Then
                     For Each ptff As IntPtr In lay1.CollectionEntities
                         Dim en As Entity = Runtime.InteropServices.GCHandle.FromIntPtr(ptff).Target
-                        If en.Type = 9 And en.TypeAlt = 761 Then
+                        If en.Type = EntityType.Insert And en.TypeAlt = EntityType.planlama_direk Then
                             Dim blin As BlockInsert = en
                             sablon.Add(blin)
                         End If
