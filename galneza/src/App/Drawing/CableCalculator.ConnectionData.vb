@@ -22,7 +22,7 @@ Partial Module CableCalculator
                         Dim _ent As Entity = gc.Target
                         ' Only this type pair is read as a block insert, and the cast below relies
                         ' on that.
-                        If _ent.Type = 9 AndAlso _ent.TypeAlt = 761 Then
+                        If _ent.Type = EntityType.Insert AndAlso _ent.TypeAlt = EntityType.planlama_direk Then
                             Dim _ins As BlockInsert = _ent
                             If _ins.Attributes IsNot Nothing Then
                                 ' Only inserts with EtiketOffset are collected, but direkNO is
@@ -52,7 +52,7 @@ Partial Module CableCalculator
                         Dim gc = Runtime.InteropServices.GCHandle.FromIntPtr(h)
                         Dim _ent As Entity = gc.Target
                         ' TypeAlt 756 goes to PrimaryLines and 774 goes to SecondaryLines.
-                        If _ent.Type = 3 AndAlso (_ent.TypeAlt = 756 Or _ent.TypeAlt = 774) Then
+                        If _ent.Type = EntityType.PolyLine AndAlso (_ent.TypeAlt = EntityType.iletken Or _ent.TypeAlt = EntityType.planlama_load) Then
                             Dim plo As PolyLineObj = _ent
                             If _ent.Attributes.ContainsKey(edsAtt.direkBagliHat) Then
                                 ' These layer tests do not upper-case the name. A name matching
@@ -77,7 +77,7 @@ Partial Module CableCalculator
                             ' empty EdsHatBagliBilgi if it had none, so later code can cast it
                             ' without checks.
                             If plo.Attributes.ContainsKey(edsAtt.direkHatBagliBilgi) Then
-                                If _ent.TypeAlt = 756 Then
+                                If _ent.TypeAlt = EntityType.iletken Then
                                     PrimaryLines.Add(plo)
                                 Else
                                     SecondaryLines.Add(plo)
@@ -88,7 +88,7 @@ Partial Module CableCalculator
                                 at.Name = edsAtt.direkHatBagliBilgi
                                 at.DefaultValue = New EdsHatBagliBilgi
                                 plo.Attributes(edsAtt.direkHatBagliBilgi) = at
-                                If _ent.TypeAlt = 756 Then
+                                If _ent.TypeAlt = EntityType.iletken Then
                                     PrimaryLines.Add(plo)
                                 Else
                                     SecondaryLines.Add(plo)
