@@ -149,8 +149,8 @@ Partial Module CableCalculator
                 Dim drawingEntity As Entity = DirectCast(handle.Target, Entity)
                 ' Only Type 3 entities with TypeAlt 756 are considered, across all layers. The
                 ' first with a matching ID is returned, and Nothing when none matches.
-                If drawingEntity.Type = 3 Then
-                    If drawingEntity.TypeAlt = 756 Then
+                If drawingEntity.Type = EntityType.PolyLine Then
+                    If drawingEntity.TypeAlt = EntityType.iletken Then
                         If drawingEntity.ID = id Then
                             Return DirectCast(drawingEntity, PolyLineObj)
                         End If
@@ -167,8 +167,8 @@ Partial Module CableCalculator
                 Dim handle = Runtime.InteropServices.GCHandle.FromIntPtr(handlePtr)
                 Dim drawingEntity As Entity = DirectCast(handle.Target, Entity)
                 ' Same search for junction boxes, Type 9 with TypeAlt 761.
-                If drawingEntity.Type = 9 Then
-                    If drawingEntity.TypeAlt = 761 Then ' JUNCTİON BOX
+                If drawingEntity.Type = EntityType.Insert Then
+                    If drawingEntity.TypeAlt = EntityType.planlama_direk Then ' JUNCTİON BOX
                         If drawingEntity.ID = id Then
                             Return DirectCast(drawingEntity, BlockInsert)
                         End If
@@ -191,8 +191,8 @@ Partial Module CableCalculator
             For Each handlePtr In layer.CollectionEntities
                 Dim handle = Runtime.InteropServices.GCHandle.FromIntPtr(handlePtr)
                 Dim drawingEntity As Entity = DirectCast(handle.Target, Entity)
-                If drawingEntity.Type = 9 Then
-                    If drawingEntity.TypeAlt = 761 Then ' JUNCTİON BOX
+                If drawingEntity.Type = EntityType.Insert Then
+                    If drawingEntity.TypeAlt = EntityType.planlama_direk Then ' JUNCTİON BOX
                         Dim block As BlockInsert = DirectCast(drawingEntity, BlockInsert)
                         Dim offset = block.Origin - junctionPoint
                         ' A box is taken when the point lies within half its bounding-box width of
@@ -214,8 +214,8 @@ Partial Module CableCalculator
         Dim result As Bounds : result = New Bounds
         If junctionBox IsNot Nothing Then
             'junction box siyah noktadır. kaçıcı hattı taranır.
-            If junctionBox.Type = 9 Then
-                If junctionBox.TypeAlt = 761 Then ' JUNCTİON BOX
+            If junctionBox.Type = EntityType.Insert Then
+                If junctionBox.TypeAlt = EntityType.planlama_direk Then ' JUNCTİON BOX
                     Dim box = junctionBox
                     If box.Attributes.ContainsKey("TİPİ") Then
                         Dim boxType As String = box.Attributes("TİPİ").DefaultValue
@@ -291,8 +291,8 @@ Partial Module CableCalculator
                                 Dim drawingEntity As Entity = DirectCast(handle.Target, Entity)
                                 If drawingEntity IsNot Nothing Then
                                     Dim entityType = drawingEntity.Type
-                                    If entityType = 9 Then
-                                        If drawingEntity.TypeAlt = 769 Then ' pano tablo
+                                    If entityType = ObjLib.EntityType.Insert Then
+                                        If drawingEntity.TypeAlt = ObjLib.EntityType.planlama_text_etiket Then ' pano tablo
                                             Dim panel As BlockInsert = DirectCast(drawingEntity, BlockInsert)
                                             If panel.Attributes.ContainsKey("AG_DB_ID") Then
                                                 Dim panelDbId As Integer = panel.Attributes("AG_DB_ID").DefaultValue
@@ -399,8 +399,8 @@ Partial Module CableCalculator
                 Dim handle = Runtime.InteropServices.GCHandle.FromIntPtr(handlePtr)
                 Dim drawingEntity As Entity = DirectCast(handle.Target, Entity)
                 ' toplu yükler kenarda
-                If drawingEntity.Type = 3 Then
-                    If drawingEntity.TypeAlt = 774 Then '  "TOPLU_YUKLER"
+                If drawingEntity.Type = EntityType.PolyLine Then
+                    If drawingEntity.TypeAlt = EntityType.planlama_load Then '  "TOPLU_YUKLER"
                         Dim loadLine As PolyLineObj = DirectCast(drawingEntity, PolyLineObj)
                         Dim startPoint = loadLine.Points(0).Location
                         '   noktayı buluyoruz toplu yük  başlangıç noktasını
