@@ -351,7 +351,7 @@ Partial Module CableCalculator
                 For Each entt_ptr As IntPtr In lyr.CollectionEntities
                     Dim entt As GCHandle = GCHandle.FromIntPtr(entt_ptr)
                     Dim Entt1 As ObjLib.Entity = entt.Target
-                    If Entt1.Type = 9 AndAlso Entt1.TypeAlt = 761 Then
+                    If Entt1.Type = EntityType.Insert AndAlso Entt1.TypeAlt = EntityType.planlama_direk Then
                         Dim blk As ObjLib.BlockInsert = Entt1
                         Dim konmum As ObjLib.Vector = blk.Origin
                         ' Z is dropped from the origin so that height does not add to the
@@ -391,7 +391,7 @@ Partial Module CableCalculator
                     Dim entt As GCHandle = GCHandle.FromIntPtr(entt_ptr)
                     Dim entt1 As ObjLib.Entity = entt.Target
                     If entt1.ID <> cizgi_id Then
-                        If entt1.Type = 3 AndAlso entt1.TypeAlt = 756 Then
+                        If entt1.Type = EntityType.PolyLine AndAlso entt1.TypeAlt = EntityType.iletken Then
                             Dim hatt As ObjLib.PolyLineObj = entt1
                             Dim ilknokta As Vector = hatt.Points(0).Location, sonnokta As Vector = hatt.Points(hatt.Points.Count - 1).Location
                             If (ilknokta - noktaa).Lenght < 0.01 Then
@@ -422,7 +422,7 @@ Partial Module CableCalculator
                 For Each entt_ptr As IntPtr In lyr.CollectionEntities
                     Dim entt As GCHandle = GCHandle.FromIntPtr(entt_ptr)
                     Dim Entt1 As ObjLib.Entity = entt.Target
-                    If Entt1.Type = 3 AndAlso Entt1.TypeAlt = 756 Then
+                    If Entt1.Type = EntityType.PolyLine AndAlso Entt1.TypeAlt = EntityType.iletken Then
                         Dim hatt As ObjLib.PolyLineObj = Entt1
                         Dim ilknokta As Vector = hatt.Points(0).Location, sonnokta As Vector = hatt.Points(hatt.Points.Count - 1).Location
                         If sirdaki_blok.BOundingBox.Contains(New System.Drawing.PointF(ilknokta.X, ilknokta.Y)) Then
@@ -451,7 +451,7 @@ Partial Module CableCalculator
 
                         Dim Entt1 As ObjLib.Entity = entt.Target
 
-                        If Entt1.Type = 9 AndAlso Entt1.TypeAlt = 761 Then
+                        If Entt1.Type = EntityType.Insert AndAlso Entt1.TypeAlt = EntityType.planlama_direk Then
 
                             Dim blk As ObjLib.BlockInsert = Entt1
 
@@ -488,7 +488,7 @@ Partial Module CableCalculator
                     For Each entt_ptr As IntPtr In lyr.CollectionEntities
                         Dim entt As GCHandle = GCHandle.FromIntPtr(entt_ptr)
                         Dim Entt1 As ObjLib.Entity = entt.Target
-                        If Entt1.Type = 3 AndAlso (Entt1.TypeAlt = 756 Or Entt1.TypeAlt = 774) Then
+                        If Entt1.Type = EntityType.PolyLine AndAlso (Entt1.TypeAlt = EntityType.iletken Or Entt1.TypeAlt = EntityType.planlama_load) Then
                             Dim hatt As ObjLib.PolyLineObj = Entt1
                             If Not hatt.Attributes Is Nothing Then
                                 If Not hatt.Attributes.ContainsKey(s.Bw2) Then
@@ -509,7 +509,7 @@ Partial Module CableCalculator
                                 Dim bbgng As Integer = CInt(Val(hatt.Attributes(s.Bw2).DefaultValue))
                                 ' TypeAlt 756 lines go to PrimaryLines and 774 lines go to
                                 ' SecondaryLines. Lines with no attributes are left out.
-                                If Entt1.TypeAlt = 756 Then
+                                If Entt1.TypeAlt = EntityType.iletken Then
                                     PrimaryLines.Add(hatt)
                                 Else
                                     SecondaryLines.Add(hatt)
