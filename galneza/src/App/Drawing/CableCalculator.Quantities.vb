@@ -84,8 +84,8 @@ Namespace App.Drawing
                         ' through Target.
                         Dim H1 As GCHandle = GCHandle.FromIntPtr(ptr)
                         Dim E1 As Entity = H1.Target
-                        If E1.Type = 9 Then
-                            If E1.TypeAlt = 761 Then
+                        If E1.Type = EntityType.Insert Then
+                            If E1.TypeAlt = EntityType.planlama_direk Then
                                 Dim AK1 As BlockInsert = E1
                                 ' A block matches when the point lies within half its bounding-box
                                 ' width of its origin. Every block on a matching layer that meets
@@ -161,8 +161,8 @@ Namespace App.Drawing
                 For Each ptr As IntPtr In layer1.CollectionEntities
                     Dim H1 As GCHandle = GCHandle.FromIntPtr(ptr)
                     Dim E1 As Entity = H1.Target
-                    If E1.Type = 9 Then
-                        If E1.TypeAlt = 761 Then
+                    If E1.Type = EntityType.Insert Then
+                        If E1.TypeAlt = EntityType.planlama_direk Then
                             Dim AK1 As BlockInsert = E1
                             If (AK1.Origin - point).Lenght < E1.BOundingBox.Width / 2 Then
                                 TopBlock = AK1
