@@ -57,14 +57,14 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 9 Then
+                        If entityObj.Type = EntityType.Insert Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
 
                             'FİDER ENTERRUPTERLERİ BURADA EKLENİYOR
                             If (blok.Attributes IsNot Nothing AndAlso blok.Attributes.ContainsKey(AttributeKeys.By())) Then
                                 Dim tipDegeri = blok.Attributes(AttributeKeys.By()).DefaultValue
                                 If (liste.Contains(CType(tipDegeri, String)) AndAlso (blok.blok1.Name.Contains(AttributeKeys.Qk()) Or blok.blok1.Name.Contains(AttributeKeys.Ci()) Or blok.blok1.Name.Contains(AttributeKeys.lA()) Or blok.blok1.Name.Contains(AttributeKeys.QL()) Or blok.blok1.Name.Contains(AttributeKeys.bF()))) Then
-                                    If (blok.Attributes IsNot Nothing AndAlso entityObj.TypeAlt = 761) Then
+                                    If (blok.Attributes IsNot Nothing AndAlso entityObj.TypeAlt = EntityType.planlama_direk) Then
                                         CableCalculator.SpareBlocks.Add(blok)                                            'FİDER BAĞLANTISI
                                     End If
                                 End If
@@ -92,14 +92,14 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 9 Then
+                        If entityObj.Type = EntityType.Insert Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
 
                             'FİDER ENTERRUPTERLERİ BURADA EKLENİYOR
                             If (blok.Attributes IsNot Nothing AndAlso blok.Attributes.ContainsKey(AttributeKeys.By())) Then
                                 Dim tipDegeri = blok.Attributes(AttributeKeys.By()).DefaultValue
                                 If (liste.Contains(CType(tipDegeri, String)) AndAlso (blok.blok1.Name.Contains(AttributeKeys.Qk()) Or blok.blok1.Name.Contains(AttributeKeys.Ci()) Or blok.blok1.Name.Contains(AttributeKeys.lA()) Or blok.blok1.Name.Contains(AttributeKeys.QL()) Or blok.blok1.Name.Contains(AttributeKeys.bF()))) Then
-                                    If (blok.Attributes IsNot Nothing AndAlso entityObj.TypeAlt = 761) Then
+                                    If (blok.Attributes IsNot Nothing AndAlso entityObj.TypeAlt = EntityType.planlama_direk) Then
                                         CableCalculator.SpareBlocks.Add(blok)                                            'FİDER BAĞLANTISI
                                     End If
                                 End If
@@ -161,7 +161,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 3 AndAlso entityObj.TypeAlt = 756 Then
+                        If entityObj.Type = EntityType.PolyLine AndAlso entityObj.TypeAlt = EntityType.iletken Then
                             Dim hat As PolyLineObj = CType(entityObj, PolyLineObj)
 
                             Dim ilkNokta As Vector = hat.Points(0).Location
@@ -203,7 +203,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 3 AndAlso entityObj.TypeAlt = 756 Then
+                        If entityObj.Type = EntityType.PolyLine AndAlso entityObj.TypeAlt = EntityType.iletken Then
                             ' First pass: gives each line a df attribute and counts the lines for
                             ' the progress bar. An existing df that Val reads as 0 takes the Qm
                             ' value, and a missing one is created from BR. The attribute is
@@ -230,7 +230,7 @@ Namespace App.Drawing
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
 
-                        If entityObj.Type = 3 AndAlso entityObj.TypeAlt = 756 Then
+                        If entityObj.Type = EntityType.PolyLine AndAlso entityObj.TypeAlt = EntityType.iletken Then
                             Dim hat As PolyLineObj = CType(entityObj, PolyLineObj)
 
                             ' The percent is computed before the count is raised, so the bar shows
@@ -348,7 +348,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 9 Then
+                        If entityObj.Type = EntityType.Insert Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
                             Dim konum As Vector = blok.Origin
                             ' The breaker reads the MK key and the switch below reads Mk; the two
@@ -376,7 +376,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 9 Then
+                        If entityObj.Type = EntityType.Insert Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
 
                             Dim konum As Vector = blok.Origin
@@ -412,7 +412,7 @@ Namespace App.Drawing
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
 
-                        If entityObj.Type = 9 AndAlso entityObj.TypeAlt = 761 Then
+                        If entityObj.Type = EntityType.Insert AndAlso entityObj.TypeAlt = EntityType.planlama_direk Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
 
                             If (blok.Attributes IsNot Nothing AndAlso blok.Attributes.ContainsKey(AttributeKeys.By())) Then
@@ -469,7 +469,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 9 AndAlso entityObj.TypeAlt = 761 Then
+                        If entityObj.Type = EntityType.Insert AndAlso entityObj.TypeAlt = EntityType.planlama_direk Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
 
                             If (blok.Attributes IsNot Nothing AndAlso blok.Attributes.ContainsKey(AttributeKeys.By())) Then
@@ -569,7 +569,7 @@ Namespace App.Drawing
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
                         entityObj.Selected = False
-                        If entityObj.Type = 3 Then
+                        If entityObj.Type = EntityType.PolyLine Then
                             Dim hat As PolyLineObj = CType(entityObj, PolyLineObj)
                             hat._Filled = False
 
@@ -612,7 +612,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 9 AndAlso entityObj.TypeAlt = 761 Then
+                        If entityObj.Type = EntityType.Insert AndAlso entityObj.TypeAlt = EntityType.planlama_direk Then
                             Dim blok As BlockInsert = CType(entityObj, BlockInsert)
                             If blok.Attributes.ContainsKey(AttributeKeys.df()) AndAlso ((blok.Attributes(AttributeKeys.df()).DefaultValue = edsClass.secilenID)) Then
                                 secilenBlok = blok
@@ -669,7 +669,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If entityObj.Type = 9 AndAlso entityObj.TypeAlt = 761 Then
+                        If entityObj.Type = EntityType.Insert AndAlso entityObj.TypeAlt = EntityType.planlama_direk Then
                             Dim ayiriciBlok As BlockInsert = CType(entityObj, BlockInsert)
                             If ayiriciBlok.Attributes.ContainsKey(AttributeKeys.By()) AndAlso (ayiriciBlok.Attributes(AttributeKeys.By()).DefaultValue = AttributeKeys.bJ()) Then
                                 feederSwitchBlocks.Add(ayiriciBlok)
@@ -1256,7 +1256,7 @@ Namespace App.Drawing
                     For Each entityPtr As IntPtr In katman.CollectionEntities
                         Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                         Dim entityObj = CType(entityHandle.Target, Entity)
-                        If (entityObj.Type = 9) Then
+                        If (entityObj.Type = EntityType.Insert) Then
                             Dim ayirici As BlockInsert = CType(entityObj, BlockInsert)
                             If ((ayirici.Attributes.ContainsKey(AttributeKeys.df()) AndAlso (entityID = ayirici.Attributes(AttributeKeys.df()).DefaultValue))) Then
                                 Return ayirici
@@ -1294,7 +1294,7 @@ Namespace App.Drawing
                         For Each entityPtr As IntPtr In katman.CollectionEntities
                             Dim entityHandle = GCHandle.FromIntPtr(entityPtr)
                             Dim entityObj = CType(entityHandle.Target, Entity)
-                            If entityObj.Type = 9 Then
+                            If entityObj.Type = EntityType.Insert Then
                                 Dim ayirici As BlockInsert = CType(entityObj, BlockInsert)
                                 If ((ayirici.Attributes.ContainsKey(AttributeKeys.df()) AndAlso (ayirici.Attributes(AttributeKeys.df()).DefaultValue = edsClass.secilenID))) Then
                                     secilenAyirici = ayirici
