@@ -89,7 +89,7 @@ Public Class FormJ
                     Dim handle As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(handlePtr)
                     Dim obj As ObjLib.Entity = handle.Target
 
-                    If obj.Selected AndAlso obj.Type = ObjLib.EntityType.otPolyLine AndAlso obj.TypeAlt = 756 Then
+                    If obj.Selected AndAlso obj.Type = ObjLib.EntityType.otPolyLine AndAlso obj.TypeAlt = EntityType.iletken Then
 
                         Dim polyline As ObjLib.PolyLineObj
                         polyline = obj
