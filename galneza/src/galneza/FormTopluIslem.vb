@@ -310,7 +310,7 @@ Public Class FormTopluIslem
 
                         Select Case ent.Type
                             Case EntityType.BlockInsert
-                                If ent.TypeAlt = 761 Then
+                                If ent.TypeAlt = EntityType.planlama_direk Then
                                     Dim trafoblock1 As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                     'burada mod_list_type attribute varmi kontrol et
                                     If ent.Attributes.ContainsKey(My.Resources.DORVALIX_LIB_TRAFO_GRUBU_MODUL_LISTESI_TIPI_PREDICTIVE) Then
