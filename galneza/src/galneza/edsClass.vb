@@ -130,7 +130,7 @@ Public Class edsClass
                     For Each ptr As IntPtr In lay.CollectionEntities
                         Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                         Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                        If ent.Type = 3 AndAlso ent.TypeAlt = 756 Then
+                        If ent.Type = EntityType.PolyLine AndAlso ent.TypeAlt = EntityType.iletken Then
                             Dim poly As ObjLib.PolyLineObj = CType(ent, ObjLib.PolyLineObj)
                             If poly.Attributes.ContainsKey(AttributeKeys.Cp()) Then
                                 Dim info As ObjLib.EdsHatBagliBilgi = CType(poly.Attributes(AttributeKeys.Cp()).DefaultValue, ObjLib.EdsHatBagliBilgi)
@@ -323,7 +323,7 @@ Public Class edsClass
                 For Each ptr As IntPtr In lay.CollectionEntities
                     Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                     Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                    If ent.Type = 9 AndAlso ent.TypeAlt = 761 AndAlso ent.Selected Then
+                    If ent.Type = EntityType.Insert AndAlso ent.TypeAlt = EntityType.planlama_direk AndAlso ent.Selected Then
                         Dim box As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                         If box.blok1.Name.Contains(AttributeKeys.BU()) Then
                             boxes.Add(box)
@@ -371,7 +371,7 @@ Public Class edsClass
                 For Each ptr As IntPtr In lay.CollectionEntities
                     Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                     Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                    If ent.Type = 9 AndAlso ent.TypeAlt = 761 AndAlso ent.Selected Then
+                    If ent.Type = EntityType.Insert AndAlso ent.TypeAlt = EntityType.planlama_direk AndAlso ent.Selected Then
                         Dim trafo As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                         If trafo.blok1.Name.Contains(AttributeKeys.Ci()) Or trafo.blok1.Name.Contains(AttributeKeys.lA()) Then
                             trafos.Add(trafo)
@@ -423,7 +423,7 @@ Public Class edsClass
                 For Each ptr As IntPtr In lay.CollectionEntities
                     Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                     Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                    If ent.Type = 9 AndAlso ent.TypeAlt = 761 AndAlso ent.Selected Then
+                    If ent.Type = EntityType.Insert AndAlso ent.TypeAlt = EntityType.planlama_direk AndAlso ent.Selected Then
                         Dim trafo As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                         If trafo.blok1.Name.Contains(AttributeKeys.Ci()) Then
                             trafos.Add(trafo)
@@ -451,7 +451,7 @@ Public Class edsClass
                 For Each ptr As IntPtr In lay.CollectionEntities
                     Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                     Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                    If ent.Type = 9 AndAlso ent.TypeAlt = 761 AndAlso ent.Selected Then
+                    If ent.Type = EntityType.Insert AndAlso ent.TypeAlt = EntityType.planlama_direk AndAlso ent.Selected Then
                         Dim trafo As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                         If trafo.blok1.Name.Contains(AttributeKeys.lA()) Then
                             trafos.Add(trafo)
@@ -519,7 +519,7 @@ Public Class edsClass
                         For Each ptr As IntPtr In lay.CollectionEntities
                             Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                             Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                            If ent.Type = 9 AndAlso ent.TypeAlt = 761 AndAlso ent.ID = trafoId Then
+                            If ent.Type = EntityType.Insert AndAlso ent.TypeAlt = EntityType.planlama_direk AndAlso ent.ID = trafoId Then
                                 Dim trafo As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                 CableCalculator.SpareBlocks.Add(trafo)
                                 sourceNo = CInt(trafo.Attributes(AttributeKeys.BR()).DefaultValue)
@@ -550,7 +550,7 @@ Public Class edsClass
                         For Each ptr As IntPtr In lay.CollectionEntities
                             Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                             Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                            If ent.ID = trafoId AndAlso ent.TypeAlt = 761 Then
+                            If ent.ID = trafoId AndAlso ent.TypeAlt = EntityType.planlama_direk Then
                                 Dim trafo As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                 CableCalculator.SpareBlocks.Add(trafo)
                                 sourceNo = CInt(trafo.Attributes(AttributeKeys.BR()).DefaultValue)
@@ -564,7 +564,7 @@ Public Class edsClass
                         For Each ptr As IntPtr In lay.CollectionEntities
                             Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                             Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                            If ent.Type = 9 Then
+                            If ent.Type = EntityType.Insert Then
                                 Dim pole As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                 If pole.Attributes IsNot Nothing Then
                                     If pole.Attributes.ContainsKey(AttributeKeys.Bw()) Then
@@ -618,7 +618,7 @@ Public Class edsClass
                         For Each ptr As IntPtr In lay.CollectionEntities
                             Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                             Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                            If ent.Type = 9 AndAlso ent.ID = trafoId Then
+                            If ent.Type = EntityType.Insert AndAlso ent.ID = trafoId Then
                                 Dim trafo As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                 If trafo.Attributes.ContainsKey(AttributeKeys.BR()) Then
                                     found = CInt(trafo.Attributes.ContainsKey(AttributeKeys.BR()))
@@ -640,7 +640,7 @@ Public Class edsClass
                             For Each ptr As IntPtr In lay.CollectionEntities
                                 Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                                 Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
-                                If ent.Type = 9 AndAlso ent.ID = trafoId AndAlso ent.TypeAlt = 761 Then
+                                If ent.Type = EntityType.Insert AndAlso ent.ID = trafoId AndAlso ent.TypeAlt = EntityType.planlama_direk Then
                                     Dim trafo As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                     CableCalculator.SpareBlocks.Add(trafo)
                                 End If
@@ -660,14 +660,14 @@ Public Class edsClass
                                         Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
                                         Select Case ent.Type
                                             Case 7
-                                                If ent.TypeAlt = 769 Then
+                                                If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                                     Dim txt As ObjLib.TextObj = CType(ent, ObjLib.TextObj)
                                                     If txt.Uniqid = uniqId Then
                                                         txt.regen()
                                                     End If
                                                 End If
                                             Case 9
-                                                If ent.TypeAlt = 769 Then
+                                                If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                                     Dim labelBlock As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                                     If labelBlock.Attributes.ContainsKey(AttributeKeys.BR()) AndAlso CInt(labelBlock.Attributes(AttributeKeys.BR()).DefaultValue) = uniqId Then
                                                         labelBlock.regen()
@@ -895,18 +895,18 @@ Public Class edsClass
                             Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
                             Select Case ent.Type
                                 Case 7
-                                    If ent.TypeAlt = 769 Then
+                                    If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                         ent.regen()
                                     End If
                                 Case 3
-                                    If ent.TypeAlt = 756 Then
+                                    If ent.TypeAlt = EntityType.iletken Then
                                         ent.regen()
                                     End If
                                 Case 9
-                                    If ent.TypeAlt = 769 Then
+                                    If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                         ent.regen()
                                     End If
-                                    If ent.TypeAlt = 761 Then
+                                    If ent.TypeAlt = EntityType.planlama_direk Then
                                         ent.regen()
                                     End If
                             End Select
