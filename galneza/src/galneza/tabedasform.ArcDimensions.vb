@@ -144,7 +144,7 @@ Partial Public Class tabedasform
                     If ent.Selected Then
                         Select Case ent.Type
                             Case 9
-                                If ent.TypeAlt = 761 Then
+                                If ent.TypeAlt = EntityType.planlama_direk Then
                                     selectedIds.Add(handle)
                                 End If
                         End Select
