@@ -23,7 +23,7 @@ Partial Public Class tabedasform
                 For Each objemz In curlayer.CollectionEntities
                     Dim eachgchdl As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(objemz)
                     Dim eachobj As Entity = eachgchdl.Target
-                    If eachobj.TypeAlt = 761 Then
+                    If eachobj.TypeAlt = EntityType.planlama_direk Then
                         Dim ablockinsert As BlockInsert = eachobj
                         If Not ablockinsert.Attributes Is Nothing Then
                             If ablockinsert.Attributes.ContainsKey(My.Resources.attrkullanici) Then
@@ -79,7 +79,7 @@ Partial Public Class tabedasform
                             If Not alaeachobj Is Nothing Then
                                 Select Case alaeachobj.Type
                                     Case 3
-                                        If alaeachobj.TypeAlt = 756 Then
+                                        If alaeachobj.TypeAlt = EntityType.iletken Then
                                             Dim alobjPolyline As PolyLineObj = alaeachobj
                                             ' These two attributes are read without a ContainsKey
                                             ' check. Every polyline of this kind on a searched
@@ -131,7 +131,7 @@ Partial Public Class tabedasform
                         For Each hatobjptr In hatlayer.CollectionEntities
                             Dim hatgchdl As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(hatobjptr)
                             Dim hatobj As Entity = hatgchdl.Target
-                            If hatobj.Type = 3 AndAlso hatobj.TypeAlt = 756 Then
+                            If hatobj.Type = EntityType.PolyLine AndAlso hatobj.TypeAlt = EntityType.iletken Then
                                 Dim hatPolyline As PolyLineObj = hatobj
                                 Dim mesafe As Vector = hatPolyline.Points(0).Location - dobj.Origin
                                 ' An end point counts as near if it is closer to the block origin
