@@ -26,7 +26,7 @@ Partial Public Class tabedasform
                 ' Each entry is a GCHandle pointer, and Target gives back the entity it holds.
                 Dim gch As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(item2)
                 Dim e1 As Entity = DirectCast(gch.Target, Entity)
-                If e1.TypeAlt <> 761 Then Continue For 'blok değilse
+                If e1.TypeAlt <> EntityType.planlama_direk Then Continue For 'blok değilse
                 ' This conversion from Entity to BlockInsert happens at runtime. It relies on the
                 ' TypeAlt filter above so that only block entities get here.
                 Dim blockRef As BlockInsert = e1
