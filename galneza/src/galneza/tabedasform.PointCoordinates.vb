@@ -22,7 +22,7 @@ Partial Public Class tabedasform
 					Dim entity As ObjLib.Entity = CType(entityHandle.Target, ObjLib.Entity)
 					' Only Type 2 entities are cast to PointEnt, so DirectCast throws if another
 					' class carries that type code.
-					If entity.Type = 2 Then
+					If entity.Type = EntityType.Point Then
 						Dim point As ObjLib.PointEnt = DirectCast(entity, ObjLib.PointEnt)
 						points.Add(point)
 						' The handle is appended after the label so that points with the same
@@ -80,7 +80,7 @@ Partial Public Class tabedasform
 					Dim entityHandle As GCHandle = GCHandle.FromIntPtr(entityPointer)
 					Dim entity As ObjLib.Entity = CType(entityHandle.Target, ObjLib.Entity)
 					' Only Type 18 entities whose TypeAlt is above 2 count as exportable leaders.
-					If entity.Type = 18 AndAlso entity.TypeAlt > 2 Then
+					If entity.Type = EntityType.Leader AndAlso entity.TypeAlt > 2 Then
 						Dim leader As ObjLib.Leader = DirectCast(entity, ObjLib.Leader)
 						leaders.Add(leader)
 						keys.Add(leader.DimText & App2.AttributeKeys.cc() & DirectCast(leader, ObjLib.Entity).Handle.ToString())
@@ -127,7 +127,7 @@ Partial Public Class tabedasform
 				For Each entityPointer As IntPtr In layer.CollectionEntities
 					Dim entityHandle As GCHandle = GCHandle.FromIntPtr(entityPointer)
 					Dim entity As ObjLib.Entity = CType(entityHandle.Target, ObjLib.Entity)
-					If entity.Type = 18 AndAlso entity.TypeAlt > 2 Then
+					If entity.Type = EntityType.Leader AndAlso entity.TypeAlt > 2 Then
 						Dim leader As ObjLib.Leader = DirectCast(entity, ObjLib.Leader)
 						leaders.Add(leader)
 						keys.Add(leader.DimText & App2.AttributeKeys.cc() & DirectCast(leader, ObjLib.Entity).Handle.ToString())
