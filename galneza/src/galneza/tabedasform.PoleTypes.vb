@@ -37,7 +37,7 @@ Partial Public Class tabedasform
                     For Each entityHandle As IntPtr In layer.CollectionEntities
                         Dim ent As Entity = CType(GCHandle.FromIntPtr(entityHandle).Target, Entity)
                         ' The BlockInsert cast below relies on this TypeAlt check.
-                        If ent.TypeAlt = 761 Then
+                        If ent.TypeAlt = EntityType.planlama_direk Then
                             Dim blk As BlockInsert = CType(ent, BlockInsert)
                             If blk.Attributes IsNot Nothing Then
                                 If blk.Attributes.ContainsKey(YG_DIREK_ETIKET_TANIM_GRUBU) Then
