@@ -29,7 +29,7 @@ Partial Public Class tabedasform
                     ' below skips.
                     Dim handle As GCHandle = GCHandle.FromIntPtr(ActiveDocumentHost.ActiveDoc1.Document.BlockInserts(i))
                     Dim ent As Entity = handle.Target
-                    If ent IsNot Nothing AndAlso ent.TypeAlt = 761 Then
+                    If ent IsNot Nothing AndAlso ent.TypeAlt = EntityType.planlama_direk Then
                         trafoMerkezi = ent
                         Exit For
                     End If
@@ -165,7 +165,7 @@ Partial Public Class tabedasform
                 Dim satir As New List(Of String)
                 For Each item As Entity In enyakınhatlar
                     ' Type 9 is read as a block; every other entity is cast to PolyLineObj.
-                    If item.Type = 9 Then
+                    If item.Type = EntityType.Insert Then
                         Dim tso As BlockInsert = item
                         Dim AType As String = tso.Attributes(dil.hatTipi2).DefaultValue
                         If AType = dil.Blok Then
