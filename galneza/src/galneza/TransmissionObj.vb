@@ -30,7 +30,7 @@ Public Class TransmissionObj
     Public Sub New()
     End Sub
     Public Sub New(ByVal Type As Integer, ByVal ID As Integer, ByVal Points() As ObjLib.PolylineVertex, ByVal Closed As Boolean, ByVal LayerName As ObjLib.Layers, ByVal colors As ObjLib.AciColor, ByVal PolygonMode As Boolean, ByVal CizgiTip As ObjLib.CizgiTipi, Optional ByVal lineweight1 As Integer = ObjLib.LineWeight.ByLayer)
-        Me.Type = 47
+        Me.Type = EntityType.TransmissionObj
         Me.ID = ID
         _Closed = Closed
         Me.Points = Points
