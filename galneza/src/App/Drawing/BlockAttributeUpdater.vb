@@ -52,10 +52,10 @@ Partial Module BlockAttributeUpdater
                     ' Only types 3 and 9 push their attributes to the panel. Other types leave it
                     ' showing its previous content.
                     Select Case entity.Type
-                        Case 3
+                        Case EntityType.PolyLine
                             Dim k As PolyLineObj = CType(entity, PolyLineObj)
                             CallByName(CallByName(ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.CH(), CallType.Get), App2.AttributeKeys.RK(), CallType.Let, k.Attributes)
-                        Case 9
+                        Case EntityType.Insert
                             Dim m As BlockInsert = CType(entity, BlockInsert)
                             CallByName(CallByName(ActiveDocumentHost.ActiveMainform1, App2.AttributeKeys.CH(), CallType.Get), App2.AttributeKeys.RK(), CallType.Let, m.Attributes)
                     End Select
