@@ -41,7 +41,7 @@ Namespace App.Drawing
                             ' PolyLineObj that follows relies on it and fails for any other
                             ' entity.
                             Select Case i3.Type
-                                Case 3
+                                Case EntityType.PolyLine
                                     If i3.TypeAlt = EntityType.iletken Then
                                         Dim poly As PolyLineObj = i3
                                         allLines.Add(poly)
@@ -84,7 +84,7 @@ Namespace App.Drawing
                         Dim i1 As GCHandle = GCHandle.FromIntPtr(ptr)
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
-                            Case 3
+                            Case EntityType.PolyLine
                                 If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     ' These reads have no ContainsKey guard, so every matching
@@ -169,7 +169,7 @@ Namespace App.Drawing
                         Dim i1 As GCHandle = GCHandle.FromIntPtr(ptr)
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
-                            Case 3
+                            Case EntityType.PolyLine
                                 If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     If Not (c.Contains(poly)) Then
@@ -212,7 +212,7 @@ Namespace App.Drawing
                         Dim i1 As GCHandle = GCHandle.FromIntPtr(ptr)
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
-                            Case 3
+                            Case EntityType.PolyLine
                                 If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     Dim XB As Integer = poly.Points.Count - 1
@@ -249,7 +249,7 @@ Namespace App.Drawing
                         Dim i1 As GCHandle = GCHandle.FromIntPtr(ptr)
                         Dim i3 As Entity = i1.Target
                         Select Case i3.Type
-                            Case 3
+                            Case EntityType.PolyLine
                                 If i3.TypeAlt = EntityType.iletken Then
                                     Dim poly As PolyLineObj = i3
                                     Dim XB As Integer = poly.Points.Count - 1
