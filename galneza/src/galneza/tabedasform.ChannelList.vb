@@ -78,7 +78,7 @@ Partial Public Class tabedasform
                             Dim alaeachobj As Entity = alaeachgchdl.Target
                             If Not alaeachobj Is Nothing Then
                                 Select Case alaeachobj.Type
-                                    Case 3
+                                    Case EntityType.PolyLine
                                         If alaeachobj.TypeAlt = EntityType.iletken Then
                                             Dim alobjPolyline As PolyLineObj = alaeachobj
                                             ' These two attributes are read without a ContainsKey
