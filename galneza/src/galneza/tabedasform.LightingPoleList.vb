@@ -31,7 +31,7 @@ Namespace galneza
                             Dim gp1Handle As GCHandle = GCHandle.FromIntPtr(gp1entla)
                             Dim gp1En As Entity = gp1Handle.Target
                             Select Case gp1En.TypeAlt
-                                Case 761
+                                Case EntityType.planlama_direk
                                     Dim BlockIns As BlockInsert = gp1En
                                     If Not BlockIns.Attributes Is Nothing Then
                                         If BlockIns.Attributes.ContainsKey(adxblockname) Then
