@@ -28,9 +28,9 @@ Public Class FormHata
                                 Dim h As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(iObjptr)
                                 Dim obj As Entity = h.Target
                                 Select Case obj.Type
-                                    Case 7
+                                    Case EntityType.Text
                                         Select Case obj.TypeAlt
-                                            Case 769 ' TextObj
+                                            Case EntityType.planlama_text_etiket ' TextObj
                                                 Dim objTxt As TextObj = obj
                                                 If objTxt.Uniqid = IdName Then
                                                     ' Matches are only collected here, so no layer
