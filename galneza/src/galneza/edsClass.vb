@@ -485,8 +485,8 @@ Public Class edsClass
 
     Public Shared Sub Renklendir(Ent As ObjLib.Entity)
         Select Case Ent.Type
-            Case 3
-            Case 9
+            Case EntityType.PolyLine
+            Case EntityType.Insert
                 BlockAttributeUpdater.MoveConnectedLines(Ent)
         End Select
     End Sub
@@ -659,14 +659,14 @@ Public Class edsClass
                                         Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                                         Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
                                         Select Case ent.Type
-                                            Case 7
+                                            Case EntityType.Text
                                                 If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                                     Dim txt As ObjLib.TextObj = CType(ent, ObjLib.TextObj)
                                                     If txt.Uniqid = uniqId Then
                                                         txt.regen()
                                                     End If
                                                 End If
-                                            Case 9
+                                            Case EntityType.Insert
                                                 If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                                     Dim labelBlock As ObjLib.BlockInsert = CType(ent, ObjLib.BlockInsert)
                                                     If labelBlock.Attributes.ContainsKey(AttributeKeys.BR()) AndAlso CInt(labelBlock.Attributes(AttributeKeys.BR()).DefaultValue) = uniqId Then
@@ -894,15 +894,15 @@ Public Class edsClass
                             Dim entHandle As GCHandle = GCHandle.FromIntPtr(ptr)
                             Dim ent As ObjLib.Entity = CType(entHandle.Target, ObjLib.Entity)
                             Select Case ent.Type
-                                Case 7
+                                Case EntityType.Text
                                     If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                         ent.regen()
                                     End If
-                                Case 3
+                                Case EntityType.PolyLine
                                     If ent.TypeAlt = EntityType.iletken Then
                                         ent.regen()
                                     End If
-                                Case 9
+                                Case EntityType.Insert
                                     If ent.TypeAlt = EntityType.planlama_text_etiket Then
                                         ent.regen()
                                     End If
