@@ -143,7 +143,7 @@ Partial Public Class tabedasform
                     Dim ent As ObjLib.Entity = CType(gch.Target, ObjLib.Entity)
                     If ent.Selected Then
                         Select Case ent.Type
-                            Case 9
+                            Case EntityType.Insert
                                 If ent.TypeAlt = EntityType.planlama_direk Then
                                     selectedIds.Add(handle)
                                 End If
