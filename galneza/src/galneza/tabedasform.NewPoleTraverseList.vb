@@ -121,10 +121,10 @@ Partial Public Class tabedasform
                         ' The loop does not stop on a match, so the last polyline whose block type
                         ' is MakineGrubu sets the label. If none matches, the default stays.
                         For igs As Integer = 0 To liste17.Count - 1
-                            Dim abbb As PolyLineObj = liste17(igs)
-                            If abbb.Attributes.ContainsKey(POLYLINEBLOKTIPI) Then
-                                If abbb.Attributes(POLYLINEBLOKTIPI).DefaultValue = MakineGrubu Then
-                                    istasyonbilgisistr = abbb.Attributes(POLYLINEISTASYONETIKET).DefaultValue.ToString.Replace(DataStrings.VirtualLineSplit, "_grubu")
+                            Dim hat As PolyLineObj = liste17(igs)
+                            If hat.Attributes.ContainsKey(POLYLINEBLOKTIPI) Then
+                                If hat.Attributes(POLYLINEBLOKTIPI).DefaultValue = MakineGrubu Then
+                                    istasyonbilgisistr = hat.Attributes(POLYLINEISTASYONETIKET).DefaultValue.ToString.Replace(DataStrings.VirtualLineSplit, "_grubu")
                                 End If
                             End If
                         Next
@@ -284,13 +284,13 @@ Partial Public Class tabedasform
                                 Dim kodlar() As String = {DataStrings.YeniKod01, DataStrings.YeniKod02, DataStrings.YeniKod03, DataStrings.YeniKod04, DataStrings.YeniKod05, DataStrings.YeniKod06, DataStrings.YeniKod07, DataStrings.YeniKod08, DataStrings.YeniKod09, DataStrings.YeniKod10, DataStrings.YeniKod11, DataStrings.YeniKod12, DataStrings.YeniKod13, DataStrings.YeniKod14, DataStrings.YeniKod15, DataStrings.YeniKod16, DataStrings.YeniKod17, DataStrings.YeniKod18, DataStrings.YeniKod19, DataStrings.YeniKod20, DataStrings.YeniKod21, DataStrings.YeniKod22, DataStrings.YeniKod23, DataStrings.YeniKod24, DataStrings.YeniKod25, DataStrings.YeniKod26, DataStrings.YeniKod27, DataStrings.YeniKod28, DataStrings.YeniKod29, DataStrings.YeniKod30, DataStrings.YeniKod31, DataStrings.YeniKod32}
                                 Dim vrstr As String = vrparr2(2).Split(" ")(0).Replace(DataStrings.KaldirilacakKarakter, DataStrings.NotBelirlenmisStr)
                                 Dim error15 As Boolean = False
-                                Dim aaaa As String = vrstr.ToUpper.Split("(")(0)
-                                If Strings.Left(aaaa, 1) = DataStrings.KodOnEki Then aaaa = Mid(aaaa, 2, Len(aaaa))
+                                Dim kod As String = vrstr.ToUpper.Split("(")(0)
+                                If Strings.Left(kod, 1) = DataStrings.KodOnEki Then kod = Mid(kod, 2, Len(kod))
                                 For irpp As Integer = 0 To kodlar.Count - 1
                                     ' Contains also matches partial codes, so the first code in
-                                    ' kodlar that contains the text wins. An empty aaaa is
+                                    ' kodlar that contains the text wins. An empty kod is
                                     ' contained in every code and picks the first one.
-                                    If kodlar(irpp).ToUpper.Contains(aaaa) Then
+                                    If kodlar(irpp).ToUpper.Contains(kod) Then
                                         vrstr = kodlar(irpp)
                                         error15 = True
                                         Exit For
