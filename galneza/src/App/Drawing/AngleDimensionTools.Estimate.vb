@@ -104,11 +104,11 @@ Namespace App.Drawing
                     'bu iki .. tane elemanı için yap
                     For i1 = 2 To jnctions7.Count - 2
                         ' Every connected entry must be numeric, or the Integer conversion throws.
-                        Dim jnxtt As Integer = jnctions7(i1)
+                        Dim junctionId As Integer = jnctions7(i1)
                         ' A line reached through several poles is counted once, so its length and
                         ' loads are not added twice.
-                        If ConnectedJunctions.Contains(jnxtt) = False Then
-                            ConnectedJunctions.Add(jnxtt)
+                        If ConnectedJunctions.Contains(junctionId) = False Then
+                            ConnectedJunctions.Add(junctionId)
 
                         End If
                     Next
@@ -146,16 +146,16 @@ Namespace App.Drawing
                 'set ht lenght attribute
                 If objj IsNot Nothing Then
                     If objj.Attributes.ContainsKey(g_str_vb_toplamuzunluk) = False Then
-                        Dim aas As New ObjLib.AttributeStructureShort
-                        aas.Name = g_str_vb_toplamuzunluk
-                        objj.Attributes.Add(g_str_vb_toplamuzunluk, aas)
+                        Dim uzunlukAttr As New ObjLib.AttributeStructureShort
+                        uzunlukAttr.Name = g_str_vb_toplamuzunluk
+                        objj.Attributes.Add(g_str_vb_toplamuzunluk, uzunlukAttr)
                     End If
 
                     If objj.Attributes.ContainsKey(g_str_vb_toplamuzunluk) = True Then
-                        Dim asss As ObjLib.AttributeStructureShort = objj.Attributes(g_str_vb_toplamuzunluk)
+                        Dim uzunlukAttr As ObjLib.AttributeStructureShort = objj.Attributes(g_str_vb_toplamuzunluk)
                         'totallenght|tx|ty|ebat
-                        asss.DefaultValue = lenOht1 & g_str_ayrac & shortmv & g_str_ayrac & longmv & g_str_ayrac & cabletype & g_str_ayrac & lenagcabletotal
-                        objj.Attributes(g_str_vb_toplamuzunluk) = asss
+                        uzunlukAttr.DefaultValue = lenOht1 & g_str_ayrac & shortmv & g_str_ayrac & longmv & g_str_ayrac & cabletype & g_str_ayrac & lenagcabletotal
+                        objj.Attributes(g_str_vb_toplamuzunluk) = uzunlukAttr
 
 
                     End If
