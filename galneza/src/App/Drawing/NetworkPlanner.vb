@@ -1332,8 +1332,8 @@ Namespace App.Drawing
                             Dim Pl As PolyLineObj = CType(hatHandle.Target, PolyLineObj)
                             If Not Pl Is Nothing Then
                                 Gl.glBegin(Gl.GL_LINE_STRIP)
-                                Dim klkkc As Integer = Pl.Points.Count - 1
-                                For i As Integer = 0 To klkkc
+                                Dim sonIndeks As Integer = Pl.Points.Count - 1
+                                For i As Integer = 0 To sonIndeks
                                     Gl.glVertex2f(CSng(Pl.Points(i).Location.X), CSng(Pl.Points(i).Location.Y))
                                 Next
                                 Gl.glEnd()
@@ -1352,8 +1352,8 @@ Namespace App.Drawing
                                 Dim yolHat As PolyLineObj = CType(yolHandle.Target, PolyLineObj)
                                 If Not yolHat Is Nothing Then
                                     Gl.glBegin(Gl.GL_LINE_STRIP)
-                                    Dim klkkc As Integer = yolHat.Points.Count - 1
-                                    For i As Integer = 0 To klkkc
+                                    Dim sonIndeks As Integer = yolHat.Points.Count - 1
+                                    For i As Integer = 0 To sonIndeks
                                         Gl.glVertex2f(CSng(yolHat.Points(i).Location.X), CSng(yolHat.Points(i).Location.Y))
                                     Next
                                     Gl.glEnd()
