@@ -154,7 +154,7 @@ Partial Public Class PowerAnaliz
                     Dim b1 As Object = BusTypes1(i - 1)
                     For j = 1 To nPQ
                         Dim b2 As Object = BusTypes1(j - 1)
-                        Dim ppp As Double = 0
+                        Dim toplam As Double = 0
                         For l = 0 To Buss(b1).ConnectedBuses.Count - 1
                             Dim b0 As Object = Buss(b1).ConnectedBuses.Item(l)
                             ' Diagonal entries (b1 = b2) sum over all neighbours; off-diagonal
@@ -164,37 +164,37 @@ Partial Public Class PowerAnaliz
                                 If b0 = b2 Then
                                     mult = -1
                                 End If
-                                ppp += mult * Buss(b1).V * Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
+                                toplam += mult * Buss(b1).V * Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
                             End If
                         Next
-                        dU(i - 1, j - 1) = ppp
+                        dU(i - 1, j - 1) = toplam
                     Next
                 Next
                 For i = 1 To nPQ
                     Dim B1 As Object = BusTypes1(i - 1)
                     For j = 1 To nPV
                         Dim b2 As Object = BusTypes2(j - 1)
-                        Dim ppp As Double = 0
+                        Dim toplam As Double = 0
                         For l = 0 To Buss(B1).ConnectedBuses.Count - 1
                             Dim b0 As Object = Buss(B1).ConnectedBuses.Item(l)
                             If b1 = b2 Or b2 = b0 Then
                                 If b1 <> b0 Then
-                                    ppp += Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Cos(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
+                                    toplam += Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Cos(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
                                 Else
-                                    ppp += 2 * Buss(b1).V * Ybus(i_get(b1, b1)).Magnitude * Cos(Ybus(i_get(b1, b1)).Phase)
+                                    toplam += 2 * Buss(b1).V * Ybus(i_get(b1, b1)).Magnitude * Cos(Ybus(i_get(b1, b1)).Phase)
                                 End If
                             End If
                         Next
                         Dim raw As Integer = i - 1
                         Dim col As Integer = j - 1 + nPQ
-                        dU(raw, col) = ppp
+                        dU(raw, col) = toplam
                     Next
                 Next
                 For i = 1 To nPV
                     Dim b1 As Object = BusTypes2(i - 1)
                     For j = 1 To nPQ
                         Dim b2 As Object = BusTypes1(j - 1)
-                        Dim ppp As Double = 0
+                        Dim toplam As Double = 0
                         For l = 0 To Buss(b1).ConnectedBuses.Count - 1
                             Dim b0 As Object = Buss(b1).ConnectedBuses.Item(l)
 
@@ -203,30 +203,30 @@ Partial Public Class PowerAnaliz
                                 If b2 = b0 Then
                                     mult = -1
                                 End If
-                                ppp += mult * Buss(b1).V * Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Cos(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
+                                toplam += mult * Buss(b1).V * Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Cos(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
                             End If
                         Next
-                        dU(i - 1 + nPQ, j - 1) = ppp
+                        dU(i - 1 + nPQ, j - 1) = toplam
                     Next
                 Next
                 For i = 1 To nPV
                     Dim b1 As Object = BusTypes2(i - 1)
                     For j = 1 To nPV
                         Dim b2 As Object = BusTypes2(j - 1)
-                        Dim ppp As Double = 0
+                        Dim toplam As Double = 0
                         For l = 0 To Buss(b1).ConnectedBuses.Count - 1
                             Dim b0 As Object = Buss(b1).ConnectedBuses.Item(l)
                             If b1 = b2 Or b2 = b0 Then
                                 If b1 <> b0 Then
-                                    ppp += -Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
+                                    toplam += -Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
                                 Else
-                                    ppp += -2 * Buss(b1).V * Ybus(i_get(b1, b1)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase)
+                                    toplam += -2 * Buss(b1).V * Ybus(i_get(b1, b1)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase)
                                 End If
                             End If
                         Next
                         Dim raw As Integer = i - 1 + nPQ
                         Dim col As Integer = j - 1 + nPQ
-                        dU(raw, col) = ppp
+                        dU(raw, col) = toplam
                     Next
                 Next
                 ' The mismatch vector must follow the dU row order, or corrections land on the
