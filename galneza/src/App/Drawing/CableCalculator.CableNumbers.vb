@@ -177,19 +177,19 @@ Partial Module CableCalculator
                             dizer.Add(uzaktaki_direk_cizgileri(en_uzaktaki_ind))
                             didizer.Add(en_uzaktaki_ind)
                         End If
-                        Dim spsq As Integer = 0
+                        Dim gecisSayisi As Integer = 0
                         Do
-                            spsq += 1
+                            gecisSayisi += 1
                             en_uzaktaki_ind = -1
                             ' Starts above any angle gap, so the first unpicked index always
                             ' qualifies.
-                            Dim asd As Double = 1000000
+                            Dim enKucukFark As Double = 1000000
                             For i1 As Integer = 0 To uzaklar.Count - 1
                                 ' The difference can go negative, so the largest unpicked angle
                                 ' wins each pass.
-                                If en_uzaktaki_uzaklik - uzaklar(i1) < asd Then
+                                If en_uzaktaki_uzaklik - uzaklar(i1) < enKucukFark Then
                                     If Not didizer.Contains(i1) Then
-                                        asd = en_uzaktaki_uzaklik - uzaklar(i1)
+                                        enKucukFark = en_uzaktaki_uzaklik - uzaklar(i1)
                                         en_uzaktaki_ind = i1
                                     End If
                                 End If
@@ -204,7 +204,7 @@ Partial Module CableCalculator
                                 didizer.Add(en_uzaktaki_ind)
                             End If
 
-                        Loop Until spsq > 1000
+                        Loop Until gecisSayisi > 1000
 
 
                         ' Labels2 is emptied for every pole that reaches this point.
