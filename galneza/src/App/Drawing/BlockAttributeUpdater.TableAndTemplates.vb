@@ -169,15 +169,15 @@ Partial Module BlockAttributeUpdater
         Dim nvc As New ObjLib.Vector
         nvc.Z = rot
 
-        Dim uui As New TextObj(New Vector(0, 0, 0) + BasePoint, 0, ActiveDocumentHost.GetGlID, al, actCL, actCLt, LineWeight.Default_Value, tst, CSng(z), t, nvc, False)
-        uui.Scale.X = boy
-        uui.BBoxupdate()
+        Dim yazi As New TextObj(New Vector(0, 0, 0) + BasePoint, 0, ActiveDocumentHost.GetGlID, al, actCL, actCLt, LineWeight.Default_Value, tst, CSng(z), t, nvc, False)
+        yazi.Scale.X = boy
+        yazi.BBoxupdate()
         ' Centres the text on origX by shifting it left by half its measured width. For example,
         ' width 10 at origX 50 gives origin X 45. The box is measured after the X scale is
         ' applied, and it is refreshed again after the move.
-        uui.Origin = New Vector(origX - CSng(uui.BOundingBox.Width / 2), origY, 0) + BasePoint
-        uui.BBoxupdate()
-        uui.regen()
+        yazi.Origin = New Vector(origX - CSng(yazi.BOundingBox.Width / 2), origY, 0) + BasePoint
+        yazi.BBoxupdate()
+        yazi.regen()
     End Sub
 
     Public Sub LoadTemplateDrawing()
