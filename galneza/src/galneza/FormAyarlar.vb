@@ -484,8 +484,7 @@ Public Class FormAyarlar
 
                                         End If
 
-                                        Dim iesentori As Integer = GetGlID()
-                                        Eskientori.ID = iesentori
+                                        Eskientori.ID = GetGlID()
                                         Dim tagH As Runtime.InteropServices.GCHandle = Nothing
                                         tagH = Runtime.InteropServices.GCHandle.Alloc(Eskientori)
                                         Eskientori.Handle = Runtime.InteropServices.GCHandle.ToIntPtr(tagH)
@@ -599,8 +598,7 @@ Public Class FormAyarlar
 
                                         End If
 
-                                        Dim iyentori As Integer = GetGlID()
-                                        Yenientori.ID = iyentori
+                                        Yenientori.ID = GetGlID()
                                         Dim tagH As Runtime.InteropServices.GCHandle = Nothing
                                         tagH = Runtime.InteropServices.GCHandle.Alloc(Yenientori)
                                         Yenientori.Handle = Runtime.InteropServices.GCHandle.ToIntPtr(tagH)
