@@ -78,8 +78,7 @@ Public Class FormAyarlar
 
     Private Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click
 
-        Dim secilen As String = ComboProjeTesisDurumu.Text
-        Select Case secilen
+        Select Case ComboProjeTesisDurumu.Text
             ' This state stores the current map opacity into MapOpacityYeni, then applies 0.5. The
             ' other branch restores MapOpacityYeni, so the two branches form a save/restore pair.
             Case My.Resources.mdlScriptstr00459
