@@ -334,8 +334,7 @@ Public Class FormAyarlar
                         If kbk.ID = kbbn.ID = False Then
 
                             If kbk.Attributes IsNot Nothing Then
-                                Dim newappp As AttributeStructureShort = kbk.Attributes(My.Resources.mdlScriptstr02486)
-                                Dim nummmmm As Integer = newappp.DefaultValue
+                                Dim nummmmm As Integer = kbk.Attributes(My.Resources.mdlScriptstr02486).DefaultValue
                                 If nummbbbr = nummmmm Then
                                     deddegistir = True
                                     Exit For
