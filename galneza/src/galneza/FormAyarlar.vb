@@ -323,7 +323,7 @@ Public Class FormAyarlar
         For Each kbbn As Entity In entityekleliste
             If kbbn.Attributes IsNot Nothing Then
                 Dim newa As AttributeStructureShort = kbbn.Attributes(My.Resources.mdlScriptstr02486)
-                Dim nummbbbr As Integer = newa.DefaultValue
+                Dim numara As Integer = newa.DefaultValue
                 Dim deddegistir As Boolean = False
                 For Each kbk As Entity In entityekleliste
 
@@ -334,8 +334,8 @@ Public Class FormAyarlar
                         If kbk.ID = kbbn.ID = False Then
 
                             If kbk.Attributes IsNot Nothing Then
-                                Dim nummmmm As Integer = kbk.Attributes(My.Resources.mdlScriptstr02486).DefaultValue
-                                If nummbbbr = nummmmm Then
+                                Dim digerNumara As Integer = kbk.Attributes(My.Resources.mdlScriptstr02486).DefaultValue
+                                If numara = digerNumara Then
                                     deddegistir = True
                                     Exit For
                                 End If
@@ -422,12 +422,12 @@ Public Class FormAyarlar
 
                                     For Each kbbn As Entity In silinecekler
                                         Dim newa As AttributeStructureShort = kbbn.Attributes(My.Resources.mdlScriptstr02486)
-                                        Dim nummbbbr As Integer = newa.DefaultValue
+                                        Dim numara As Integer = newa.DefaultValue
                                         Dim deddegistir As Boolean = False
                                         For Each kbk As Entity In silinecekler
                                             If kbk.ID <> kbbn.ID Then
-                                                Dim nummmmm As Integer = kbk.Attributes(My.Resources.mdlScriptstr02486).DefaultValue
-                                                If nummbbbr = nummmmm Then
+                                                Dim digerNumara As Integer = kbk.Attributes(My.Resources.mdlScriptstr02486).DefaultValue
+                                                If numara = digerNumara Then
                                                     deddegistir = True
                                                     Exit For
                                                 End If
