@@ -345,8 +345,7 @@ Partial Module AngleDimensionTools
             ' and its entry in the layer list. Setting the local to Nothing does not free the
             ' handle, so the clone stays reachable through it.
             e.Clone(Yildizb)
-            Dim id1 = ActiveDocumentHost.GetGlID
-            Yildizb.ID = id1
+            Yildizb.ID = ActiveDocumentHost.GetGlID
             Dim GChandle As New Runtime.InteropServices.GCHandle
 
             GChandle = Runtime.InteropServices.GCHandle.Alloc(Yildizb)
