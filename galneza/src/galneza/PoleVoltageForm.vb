@@ -331,7 +331,7 @@ Partial Public Class PoleVoltageForm
 
                 For Each n1 As TreeNode In bastanSecilenler
 
-                    Dim no As String = n1.Text.ToString.Split("|")(1)
+                    Dim no As String = n1.Text.Split("|")(1)
                     Dim direk As BlockInsert = Nothing
 
                     ' Exit For leaves only the entity loop, so a matching block on a later listed
@@ -562,7 +562,7 @@ Partial Public Class PoleVoltageForm
             Exit Sub
         End If
 
-        no = PoleTree.SelectedNode.Text.ToString.Split("|")(1)
+        no = PoleTree.SelectedNode.Text.Split("|")(1)
         Dim secilenoktano As Integer = 0
         'enerjili tepe trafosundan başlarsak gerilim düşümü
         If SecilenNoktaGerilimDusumu Then
@@ -758,7 +758,7 @@ NoktaBulundu:
         End If
 
         Cursor = Cursors.WaitCursor
-        Dim bulunannodestr As String = PoleTree.SelectedNode.Text.ToString.Split("|")(1)
+        Dim bulunannodestr As String = PoleTree.SelectedNode.Text.Split("|")(1)
 
         Dim no As Integer = 0
         For Each lay As Layers In ActiveDocumentHost.ActiveDoc1.ModelSpace.GetOwnerLayers()
@@ -1073,7 +1073,7 @@ NoktaBulundu:
 
         Dim bulunannodestr As Integer = PoleTree.SelectedNode.ToString.Split("|")(1)
         ' The ID is read again from Text, and this value is the one used below.
-        bulunannodestr = PoleTree.SelectedNode.Text.ToString.Split("|")(1)
+        bulunannodestr = PoleTree.SelectedNode.Text.Split("|")(1)
         Dim no As Integer = 0
 
         For Each lay As Layers In ActiveDocumentHost.ActiveDoc1.ModelSpace.GetOwnerLayers()
@@ -1412,7 +1412,7 @@ NoktaBulundu:
             ' The part after the first "|" must be the block ID. When the text has no "|", the
             ' index throws before SpareBlocks is cleared, and the Catch leaves everything as it
             ' was.
-            Dim bulunannodestr As String = PoleTree.SelectedNode.Text.ToString.Split("|")(1)
+            Dim bulunannodestr As String = PoleTree.SelectedNode.Text.Split("|")(1)
             CableCalculator.SpareBlocks.Clear()
             For Each lay As Layers In ActiveDocumentHost.ActiveDoc1.ModelSpace.GetOwnerLayers()
                 If lay.Name.ToUpper = ConstLar.LinePowerLayerName Or lay.Name.ToUpper = ConstLar.LineLVPowerLayerName Or lay.Name.ToUpper = LineAGPowerLayerName Or lay.Name.ToUpper = LineLVCBName Then
