@@ -298,7 +298,7 @@ Namespace App.Drawing
                         ' one with the most IDs becomes the main route, and a tie keeps the chain
                         ' found first. Example: "57|31|12" has 3 IDs and beats "31|12".
                         If sy = enerjiVerenin_baglandigi_direkID Then
-                            Dim sj = yol.ToString.Split("|").Count
+                            Dim sj = yol.Split("|").Count
                             If sj > en_cok_ameliyat Then
                                 orijinal_yol_sonbulunan = yol
                                 en_cok_ameliyat = sj
