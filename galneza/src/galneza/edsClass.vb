@@ -834,7 +834,7 @@ Public Class edsClass
                     If blk IsNot Nothing Then
                         Dim label As String = CableCalculator.ReadPrimaryLabel(blk)
                         Dim totalDrop As Double = 0
-                        Dim lineIds As String() = label.ToString.Split("|"c)
+                        Dim lineIds As String() = label.Split("|"c)
                         If lineIds(0) <> "" Then
                             For Each lineId As String In lineIds
                                 Dim line As ObjLib.PolyLineObj = CableCalculator.FindPolyLine(CInt(lineId))
