@@ -21,7 +21,7 @@ Namespace App.Drawing
             tSayfa.LayerCollection = New Dictionary(Of String, ObjLib.Layers)
             tSayfa.SecilenCizgiler = New List(Of IntPtr)
             Dim ct As CizgiTipi = cyziform.LineTypesCollection(App2.AttributeKeys.rx())
-            Dim lyr As New ObjLib.Layers(App2.AttributeKeys.aJ(), New ObjLib.AciColor(7), False, False, True, ct, -3, True)
+            Dim lyr As New ObjLib.Layers(App2.AttributeKeys.aJ(), New ObjLib.AciColor(7), False, False, True, ct, ObjLib.LineWeight.Default, True)
             ' The owner is the id of the form's original active page, read before activePage is
             ' switched to the new page further down.
             lyr.Owner = cyziform.activePage.id
