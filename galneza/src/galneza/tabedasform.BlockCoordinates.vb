@@ -209,7 +209,7 @@ Namespace galneza
             ' The labelling layer is created only once. Later calls reuse the existing layer by
             ' name.
             If ActiveDocumentHost.ActiveDoc1.LayerTable.CollectionLayers.ContainsKey(MY_ETIKET_GATE.KatmanAdi) = False Then
-                layer = New Layers(MY_ETIKET_GATE.KatmanAdi, New AciColor(0.5, 0.5, 0.5), False, False, True, cizgitipi, -3, True)
+                layer = New Layers(MY_ETIKET_GATE.KatmanAdi, New AciColor(0.5, 0.5, 0.5), False, False, True, cizgitipi, LineWeight.Default, True)
                 ' GlobalLayerId is incremented before it is assigned, so each new layer receives
                 ' an id not used before.
                 ActiveDocumentHost.ActiveDoc1.GlobalLayerId += 1
