@@ -30,7 +30,7 @@ Partial Public Class classplanlama
 
             ' 3 is a polyline, 1 a line and 9 a block insert. Each becomes one Placemark.
             Select Case AnEntity.Type
-                Case 3
+                Case EntityType.PolyLine
 
                     Dim obj As PolyLineObj = CType(AnEntity, PolyLineObj)
                     afile.WriteLine("<Placemark>")
@@ -65,7 +65,7 @@ Partial Public Class classplanlama
                     afile.WriteLine(" </LineString>")
                     afile.WriteLine("</Placemark>")
 
-                Case 1
+                Case EntityType.Line
                     Dim lineObj As Line = CType(AnEntity, Line)
                     afile.WriteLine("<Placemark>")
                     afile.WriteLine("   <Style><LineStyle><color>ffffffff</color></LineStyle><PolyStyle><fill>0</fill></PolyStyle></Style>")
@@ -96,7 +96,7 @@ Partial Public Class classplanlama
                     afile.WriteLine(" </LineString>")
                     afile.WriteLine("</Placemark>")
 
-                Case 9
+                Case EntityType.Insert
                     Dim biobj As BlockInsert = CType(AnEntity, BlockInsert)
                     Dim a_name As String = "        "
                     If biobj.Attributes IsNot Nothing Then

@@ -151,8 +151,8 @@ Partial Public Class classplanlama
                         Dim entitymemory As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(Handle)
                         Dim entity As ObjLib.Entity = entitymemory.Target
                         Select Case entity.Type
-                            Case 7
-                                If entity.TypeAlt = 769 Then
+                            Case EntityType.Text
+                                If entity.TypeAlt = EntityType.planlama_text_etiket Then
                                     Dim str As TextObj = entity
                                     If str.Uniqid = iletken_uniqid Then
                                         sectik.Add(str)
@@ -224,8 +224,8 @@ Partial Public Class classplanlama
                     Dim entitymemory As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(Handle)
                     Dim entity As ObjLib.Entity = entitymemory.Target
                     Select Case entity.Type
-                        Case 7
-                            If entity.TypeAlt = 769 Then
+                        Case EntityType.Text
+                            If entity.TypeAlt = EntityType.planlama_text_etiket Then
                                 Dim str As TextObj = entity
                                 If str.Uniqid = iletken_attr.DefaultValue Then
                                     Dim newetiket As EtiketType = str.EtiketTipi

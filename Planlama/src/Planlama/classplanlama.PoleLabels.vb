@@ -21,8 +21,8 @@ Partial Public Class classplanlama
                         Dim nesneonunde As GCHandle = GCHandle.FromIntPtr(nesneIsaretci)
                         Select Case CType(nesneonunde.Target, Entity).Type
 
-                            Case 9
-                                If CType(nesneonunde.Target, Entity).TypeAlt = 761 Then
+                            Case EntityType.Insert
+                                If CType(nesneonunde.Target, Entity).TypeAlt = EntityType.planlama_direk Then
                                     Dim direk1 As BlockInsert = CType(nesneonunde.Target, BlockInsert)
                                     ' A pole with no status attribute counts as normal, so it is
                                     ' processed.
@@ -68,15 +68,15 @@ Partial Public Class classplanlama
                     For Each nesneIsaretci As IntPtr In tabakalar1.CollectionEntities
                         Dim nesneonunde As GCHandle = GCHandle.FromIntPtr(nesneIsaretci)
                         Select Case CType(nesneonunde.Target, Entity).Type
-                            Case 3 'polyline ise
-                                If CType(nesneonunde.Target, Entity).TypeAlt = 756 Then
+                            Case EntityType.PolyLine 'polyline ise
+                                If CType(nesneonunde.Target, Entity).TypeAlt = EntityType.iletken Then
                                     Dim poline1 As PolyLineObj = CType(nesneonunde.Target, PolyLineObj)
                                     ' A line counts as connected when either end lies within 0.01
                                     ' of the pole origin in both X and Y. Both ends are checked
                                     ' separately.
                                     If Abs(poline1.Points(0).Location.X - direkÖnemliKoordinat1.X) < 0.01 AndAlso
                                 Abs(poline1.Points(0).Location.Y - direkÖnemliKoordinat1.Y) < 0.01 AndAlso
-                                (CType(poline1, Entity).TypeAlt = 756) AndAlso
+                                (CType(poline1, Entity).TypeAlt = EntityType.iletken) AndAlso
                                 Not (DocumentHost.ActiveMainform1.BaglantiBulucu Is Nothing) Then
                                         ' Far end minus pole end is the direction from the pole
                                         ' along the line. Each connected line adds one unit
@@ -87,15 +87,15 @@ Partial Public Class classplanlama
                                     End If
                                     If Abs(poline1.Points(poline1.Points.Count - 1).Location.X - direkÖnemliKoordinat1.X) < 0.01 AndAlso
                                 Abs(poline1.Points(poline1.Points.Count - 1).Location.Y - direkÖnemliKoordinat1.Y) < 0.01 AndAlso
-                                (CType(poline1, Entity).TypeAlt = 756) AndAlso
+                                (CType(poline1, Entity).TypeAlt = EntityType.iletken) AndAlso
                                 Not (DocumentHost.ActiveMainform1.BaglantiBulucu Is Nothing) Then
                                         Dim cizgi1 As Vector = poline1.Points(poline1.Points.Count - 1).Location - poline1.Points(0).Location
                                         Dim cizgi11 As Vector = cizgi1.norm
                                         ciziler1.Add(cizgi11 * -1)
                                     End If
                                 End If
-                            Case 7
-                                If CType(nesneonunde.Target, Entity).TypeAlt = 769 Then
+                            Case EntityType.Text
+                                If CType(nesneonunde.Target, Entity).TypeAlt = EntityType.planlama_text_etiket Then
                                     Dim yazi1 As TextObj = CType(nesneonunde.Target, TextObj)
                                     ' If several labels share the id, all of them are moved, but
                                     ' the direction comes from the last one found.

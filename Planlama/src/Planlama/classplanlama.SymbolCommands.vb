@@ -29,7 +29,7 @@ Partial Public Class classplanlama
                                 ' Only BlockInserts with TypeAlt 761 count toward the limit. This
                                 ' is the same 761 that the default placement branch passes to
                                 ' gP().
-                                If binst2.TypeAlt = 761 Then
+                                If binst2.TypeAlt = EntityType.planlama_direk Then
                                     kabininsSembolSayisi += 1
                                 End If
                         End Select
@@ -235,19 +235,19 @@ Partial Public Class classplanlama
                 ' TypeAlt 762 to 766 are listed with empty bodies and are never collected. 769 is
                 ' taken only when it is a BlockInsert.
                 Select Case ent.TypeAlt
-                    Case 762
-                    Case 763
-                    Case 764
-                    Case 765
+                    Case EntityType.planlama_trafo
+                    Case EntityType.planlama_kabin
+                    Case EntityType.planlama_pano
+                    Case EntityType.enh_guzergah
                     Case 766
-                    Case 756, 767, 768, 770, 771
+                    Case EntityType.iletken, EntityType.planlama_kanal_toprak, EntityType.planlama_kanal_tuvanen, EntityType.planlama_yatay_delgi, EntityType.planlama_yon_yatay_delgi
                         MetrajEntColl.Add(entPtr)
-                    Case 769
+                    Case EntityType.planlama_text_etiket
                         Select Case ent.Type
                             Case EntityType.BlockInsert
                                 MetrajEntColl.Add(entPtr)
                         End Select
-                    Case 761
+                    Case EntityType.planlama_direk
                         MetrajEntColl.Add(entPtr)
                 End Select
             Next
@@ -317,12 +317,12 @@ Partial Public Class classplanlama
                             ' point-in-polygon tests below make the final decision.
                             If poly1.BOundingBox.Contains(ent2.BOundingBox) Then
                                 Select Case ent2.TypeAlt
-                                    Case 762
-                                    Case 763
-                                    Case 764
-                                    Case 765
+                                    Case EntityType.planlama_trafo
+                                    Case EntityType.planlama_kabin
+                                    Case EntityType.planlama_pano
+                                    Case EntityType.enh_guzergah
                                     Case 766
-                                    Case 756, 767, 768, 770, 771
+                                    Case EntityType.iletken, EntityType.planlama_kanal_toprak, EntityType.planlama_kanal_tuvanen, EntityType.planlama_yatay_delgi, EntityType.planlama_yon_yatay_delgi
                                         ' TypeAlt 756, 767, 768, 770 and 771 are cast to
                                         ' PolyLineObj here. Such an entity of any other type
                                         ' throws InvalidCastException.
@@ -346,7 +346,7 @@ Partial Public Class classplanlama
                                                 PolyPtrColl.Add(entPtr2)
                                             End If
                                         End If
-                                    Case 769
+                                    Case EntityType.planlama_text_etiket
                                         Select Case ent2.Type
                                             Case EntityType.BlockInsert
                                                 Dim bins1 As BlockInsert = ent2
@@ -359,7 +359,7 @@ Partial Public Class classplanlama
                                                     End If
                                                 End If
                                         End Select
-                                    Case 761
+                                    Case EntityType.planlama_direk
                                         Dim bins2 As BlockInsert = ent2
                                         If TestPtinPolygon(PolyLineArea, bins2.Origin) = True Then
                                             If PolyPtrColl.Contains(entPtr2) = False Then

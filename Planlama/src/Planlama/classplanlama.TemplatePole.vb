@@ -28,7 +28,7 @@ Partial Public Class classplanlama
                             Select Case entityv.Type
                                 Case EntTypeEnum.AcBlockInsert
                                     Dim sl1 As BlockInsert = entityv
-                                    If entityv.TypeAlt = 761 Then
+                                    If entityv.TypeAlt = EntityType.planlama_direk Then
                                         TemplateTaslakdirek = entityv
                                         ' This leaves only this layer's entity loop. A selected
                                         ' pole on a later layer replaces this one.
@@ -58,7 +58,7 @@ Partial Public Class classplanlama
                         If Not entityv Is Nothing Then
                             Select Case entityv.Type
                                 Case EntTypeEnum.AcPolyline
-                                    If entityv.TypeAlt = 756 Then
+                                    If entityv.TypeAlt = EntityType.iletken Then
                                         Dim lw As PolyLineObj = entityv
                                         Dim basp As Vector = lw.Points(0).Location
                                         Dim sonp As Vector = lw.Points(lw.Points.Count - 1).Location
