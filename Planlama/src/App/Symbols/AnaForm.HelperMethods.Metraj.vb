@@ -34,7 +34,7 @@ Partial Module EntityExporter
             ' already added for that entity stay in the list.
             Try
                 Select Case ett.TypeAlt
-                    Case 767, 768
+                    Case EntityType.planlama_kanal_toprak, EntityType.planlama_kanal_tuvanen
 
                         recordcount = recordcount + 1
                         Dim ent1 = DirectCast(ett, ObjLib.PolyLineObj)
@@ -134,14 +134,14 @@ Partial Module EntityExporter
                         ' Types 767 and 768 differ only in the description prefix and the position
                         ' code; both use SiyirmaY as the quantity.
                         Select Case ett.TypeAlt
-                            Case 767
+                            Case EntityType.planlama_kanal_toprak
                                 PlanningState.AddMeasurementItems(Localization.UiStrings.bgM & SiyirmaH.Replace(Localization.UiStrings.Fe, Localization.UiStrings.Fd) & Localization.UiStrings.HM, Localization.UiStrings.bHx, SiyirmaY, False, False, HesaplaTipii, Localization.UiStrings.Bx, Localization.UiStrings.Bx, Localization.UiStrings.Bx)
                             Case Else
                                 PlanningState.AddMeasurementItems(Localization.UiStrings.bgN & SiyirmaH.Replace(Localization.UiStrings.Fe, Localization.UiStrings.Fd) & Localization.UiStrings.HM, Localization.UiStrings.bHY, SiyirmaY, False, False, HesaplaTipii, Localization.UiStrings.Bx, Localization.UiStrings.Bx, Localization.UiStrings.Bx)
                         End Select
 
 
-                    Case 770, 771
+                    Case EntityType.planlama_yatay_delgi, EntityType.planlama_yon_yatay_delgi
 
                         Dim ent = DirectCast(ett, ObjLib.PolyLineObj)
 
@@ -171,7 +171,7 @@ Partial Module EntityExporter
 
 
                                 If AttributeKey = Localization.UiStrings.lL Then
-                                    If ett.TypeAlt = 770 Then
+                                    If ett.TypeAlt = EntityType.planlama_yatay_delgi Then
 
                                         ' The substring tests run in order and the first hit wins.
                                         ' DuzeltmeKey is not reset per key, so when none matches
@@ -226,7 +226,7 @@ Partial Module EntityExporter
                             End If
                         Next
 
-                    Case 756
+                    Case EntityType.iletken
 
                         recordcount = recordcount + 1
 
@@ -251,11 +251,11 @@ Partial Module EntityExporter
                             End If
                         End If
 
-                    Case 769
+                    Case EntityType.planlama_text_etiket
                         ' For TypeAlt 769, only block inserts (Type 9) are read; other types add
                         ' nothing.
                         Select Case ett.Type
-                            Case 9
+                            Case EntityType.Insert
                                 Dim ent = DirectCast(ett, ObjLib.BlockInsert)
                                 If ent.Attributes IsNot Nothing AndAlso ent.Attributes.ContainsKey(Localization.UiStrings.Hd) Then
 
@@ -345,7 +345,7 @@ Partial Module EntityExporter
                                     Next
                                 End If
                         End Select
-                    Case 761
+                    Case EntityType.planlama_direk
                         Dim ent = DirectCast(ett, ObjLib.BlockInsert)
                         If ent.Attributes IsNot Nothing Then
                             If ent.Attributes.ContainsKey(Localization.UiStrings.Hd) Then
@@ -839,10 +839,10 @@ Partial Module EntityExporter
 
 
                     ' Types 762 to 766 add no items, the same as any type not listed.
-                    Case 762
-                    Case 763
-                    Case 764
-                    Case 765
+                    Case EntityType.planlama_trafo
+                    Case EntityType.planlama_kabin
+                    Case EntityType.planlama_pano
+                    Case EntityType.enh_guzergah
                     Case 766
                 End Select
             Catch ex As Exception

@@ -77,9 +77,9 @@ Namespace App.Symbols
                                     Dim nEnt1 As ObjLib.Entity = CType(nHndIc.Target, ObjLib.Entity)
                                     If nEnt1 IsNot Nothing Then
                                         Select Case nEnt1.Type
-                                            Case 9
+                                            Case EntityType.Insert
                                                 Select Case nEnt1.TypeAlt
-                                                    Case 769
+                                                    Case EntityType.planlama_text_etiket
                                                         Dim nBlk As ObjLib.BlockInsert = CType(nEnt1, ObjLib.BlockInsert)
                                                         If nBlk.Attributes.ContainsKey(Localization.UiStrings.NumberAttribute()) = True Then
                                                             Dim nPNOBlk As Integer = CInt(nBlk.Attributes(Localization.UiStrings.NumberAttribute()).DefaultValue)
@@ -176,8 +176,8 @@ Namespace App.Symbols
                 For Each nHandl As IntPtr In nLay.CollectionEntities
                     Dim nHndIc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(nHandl)
                     Dim nEnt1 As ObjLib.Entity = CType(nHndIc.Target, ObjLib.Entity)
-                    If k IsNot Nothing AndAlso nEnt1.Type = 3 Then
-                        If nEnt1.TypeAlt = 774 Then
+                    If k IsNot Nothing AndAlso nEnt1.Type = EntityType.PolyLine Then
+                        If nEnt1.TypeAlt = EntityType.planlama_load Then
                             Dim nPol As ObjLib.PolyLineObj = CType(nEnt1, ObjLib.PolyLineObj)
                             Dim nVert1 As ObjLib.Vector = nPol.Points(0).Location
                             Dim nVert2 As ObjLib.Vector = nPol.Points(nPol.Points.Count - 1).Location

@@ -189,7 +189,7 @@ Partial Module EntityExporter
         Next
 
         ent.regenVertex()
-        ent.TypeAlt = 756
+        ent.TypeAlt = EntityType.iletken
 
         Dim devre_adedi_etiket As String = bosdeger
         Dim devre_adedi_etiket_attr As String = bosdeger
@@ -313,7 +313,7 @@ Partial Module EntityExporter
         With ent
             ' With TypeAlt set to 756 above, the Case Else branch is the one taken.
             Select Case .TypeAlt
-                Case 767, 768, 770, 771
+                Case EntityType.planlama_kanal_toprak, EntityType.planlama_kanal_tuvanen, EntityType.planlama_yatay_delgi, EntityType.planlama_yon_yatay_delgi
                 Case Else
                     ' A pole label is added only while IsRunning is set and the label type value
                     ' is not empty.

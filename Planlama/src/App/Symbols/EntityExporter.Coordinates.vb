@@ -44,11 +44,11 @@ Partial Module EntityExporter
                         sayi += 1
 
                         Select Case yeni_entity.Type
-                            Case 2
+                            Case EntityType.Point
                                 Dim ptemp As PointEnt = yeni_entity
                                 Dim yeni_coord As ObjLib.Vector = TransformCoordinate(projDoc1, fromCS, New ObjLib.Vector(ptemp._x, ptemp._y, ptemp._z), epsg_degeri1, epsg_degeri2)
                                 dosya.WriteLine(ptemp.Etiket & vbTab & yeni_coord.X.ToString.Replace(gg.FW, gg.FY) & vbTab & yeni_coord.Y.ToString.Replace(gg.FW, gg.FY) & vbTab & yeni_coord.Z.ToString.Replace(gg.FW, gg.FY))
-                            Case 3304
+                            Case EntityType.PolyLine3
                                 Dim polylin1 As PolyLineObj = yeni_entity
 
                                 ' Each vertex gets its own line, and every line repeats the

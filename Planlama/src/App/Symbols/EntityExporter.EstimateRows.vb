@@ -18,7 +18,7 @@ Partial Friend Module EntityExporter
                     ' to its managed object before use.
                     Dim targetObject = Runtime.InteropServices.GCHandle.FromIntPtr(objh)
                     Dim ent As Entity = targetObject.Target
-                    If ent.TypeAlt = 761 Then
+                    If ent.TypeAlt = EntityType.planlama_direk Then
                         Dim b As BlockInsert = CType(ent, BlockInsert)
                         ' The bounding box width is the tolerance on both X and Y, so tall narrow
                         ' blocks are matched within their width, not their height. p1 is tested

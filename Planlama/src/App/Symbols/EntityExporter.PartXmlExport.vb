@@ -103,8 +103,8 @@ Partial Module EntityExporter
 
                                 Select Case et.Type
 
-                                    Case 9
-                                        If et.TypeAlt = 761 Then 'eğer blocks ise
+                                    Case EntityType.Insert
+                                        If et.TypeAlt = EntityType.planlama_direk Then 'eğer blocks ise
                                             Dim insertelmasExist = CType(et, BlockInsert)
                                             ' Only PartKeyAttribute is tested for presence. Every
                                             ' other attribute below is indexed directly without a
@@ -296,8 +296,8 @@ Partial Module EntityExporter
 
                                 Select Case et.Type
 
-                                    Case 9
-                                        If et.TypeAlt = 761 Then 'eğer blocks ise
+                                    Case EntityType.Insert
+                                        If et.TypeAlt = EntityType.planlama_direk Then 'eğer blocks ise
                                             Dim insertelmasExist = CType(et, BlockInsert)
                                             If insertelmasExist.Attributes.ContainsKey(UiStrings.PartKeyAttribute) Then
                                                 Dim PARCAKODU As String = insertelmasExist.Attributes(UiStrings.PartCodeAttribute).DefaultValue
@@ -540,8 +540,8 @@ Partial Module EntityExporter
 
                                     ' Only polylines with this Type and TypeAlt pair are exported
                                     ' in the line branch.
-                                    Case 3
-                                        If et.TypeAlt = 756 Then
+                                    Case EntityType.PolyLine
+                                        If et.TypeAlt = EntityType.iletken Then
                                             Dim pl2 = CType(et, PolyLineObj)
                                             ' The count line tells how many coordinate lines
                                             ' follow for this polyline. A polyline with no points

@@ -154,7 +154,7 @@ Namespace App.Symbols
                             Dim BirDEĞİŞKEN As String = AktifOlanRenkler((HTMLCOLOR2 + UiStrings.cy() + CStr(CInt(Agirliklar))).Replace(UiStrings.Hz(), UiStrings.Bx()))
 
                             Select Case ent.Type
-                                Case 3
+                                Case EntityType.PolyLine
                                     Dim Pline As PolyLineObj = CType(ent, PolyLineObj)
                                     If Deneme = True Then
                                         Select Case Pline.TypeAlt
@@ -240,7 +240,7 @@ Namespace App.Symbols
                                             End If
                                             writer1.WriteLine(UiStrings.Gf()) '' Pline Elemanını Oluşturuyoruz.
                                     End Select
-                                Case 1
+                                Case EntityType.Line
                                     Dim Pline As Line = CType(ent, Line)
                                     writer1.WriteLine(UiStrings.Ga()) '' Pline Elemanını Oluşturuyoruz.
                                     writer1.WriteLine(UiStrings.beX()) '' Pline Elemanını Oluşturuyoruz.
@@ -260,7 +260,7 @@ Namespace App.Symbols
                                     writer1.WriteLine(UiStrings.Gi()) '' Pline Elemanını Oluşturuyoruz.
                                     writer1.WriteLine(UiStrings.GJ()) '' Pline Elemanını Oluşturuyoruz.
                                     writer1.WriteLine(UiStrings.Gf()) '' Pline Elemanını Oluşturuyoruz.
-                                Case 9
+                                Case EntityType.Insert
                                     Dim tr As BlockInsert = ent
 
                                     ' An attribute that is missing, or a null Attributes

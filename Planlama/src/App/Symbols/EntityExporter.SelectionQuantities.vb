@@ -145,7 +145,7 @@ Partial Module EntityExporter
                             Case ObjType.KESFEBANT
                                 PlanningState.AddMeasurementItems(UiStrings.bgN() & BantGeometri.Replace(UiStrings.Fe(), UiStrings.Fd()) & UiStrings.HM(), UiStrings.bgn(), ToplamBeton, False, False, TReturnRefresh, UiStrings.Bx(), UiStrings.Bx(), UiStrings.Bx())
                         End Select
-                    Case 770, 771
+                    Case EntityType.planlama_yatay_delgi, EntityType.planlama_yon_yatay_delgi
                         Dim TSecilenEntity As PolyLineObj = SecilenEntity
                         Dim TReturnRefresh As HesaplaTipi = SecilenEntity.Attributes(UiStrings.Hd()).DefaultValue
                         Dim BandNot As String = TSecilenEntity.Attributes(UiStrings.HE()).DefaultValue
@@ -171,7 +171,7 @@ Partial Module EntityExporter
                                 If key = UiStrings.lL() Then
                                     key = tarr(0)
 
-                                    If SecilenEntity.TypeAlt = 770 Then
+                                    If SecilenEntity.TypeAlt = EntityType.planlama_yatay_delgi Then
                                         ' The first marker found wins, so a description containing
                                         ' several markers is typed by the earliest test. Subtypes
                                         ' 770 and 771 use two parallel tables of material types.
