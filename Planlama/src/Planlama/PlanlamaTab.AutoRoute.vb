@@ -69,15 +69,15 @@ Partial Class PlanlamaTab
                         Dim entHandle As GCHandle = GCHandle.FromIntPtr(entPtr)
                         Dim myEnt As Entity = entHandle.Target
                         Select Case myEnt.Type
-                            Case 2 'point
+                            Case EntityType.Point 'point
                                 secilinoktalarList.Add(myEnt)
 
-                            Case 3
+                            Case EntityType.PolyLine
 
                                 ' Only the first matching line entity is kept. Later ones are
                                 ' ignored.
                                 If seciliGuzergahEnt Is Nothing Then
-                                    If myEnt.TypeAlt = 765 Or myEnt.TypeAlt = 765 Then
+                                    If myEnt.TypeAlt = EntityType.enh_guzergah Or myEnt.TypeAlt = EntityType.enh_guzergah Then
                                         seciliGuzergahEnt = myEnt
                                     End If
                                 End If

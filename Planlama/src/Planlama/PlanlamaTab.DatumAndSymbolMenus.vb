@@ -215,7 +215,7 @@ Partial Public Class PlanlamaTab
                         Dim EntColl As Entity = CType(EntHandle.Target, Entity)
                         If EntColl.Selected Then
                             Select Case EntColl.Type
-                                Case 2
+                                Case EntityType.Point
                                     Dim Nokta As PointEnt = CType(EntColl, PointEnt)
                                     ' Only points whose Etiket equals the resource text used for
                                     ' the ED50 entry are labelled.

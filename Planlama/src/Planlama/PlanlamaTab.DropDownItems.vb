@@ -134,7 +134,7 @@ Partial Public Class PlanlamaTab
                         Dim hndl As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(handle)
                         Dim entity2 As Entity = CType(hndl.Target, Entity)
                         If entity2.Selected = True Then
-                            If entity2.Type = 3 And entity2.TypeAlt = EntityType.ModuleSyno Then
+                            If entity2.Type = EntityType.PolyLine And entity2.TypeAlt = EntityType.ModuleSyno Then
                                 DocumentHost.ActiveDoc1.Layers.OzelCizgiSembol.Add(entity2.Handle)
 
                             End If

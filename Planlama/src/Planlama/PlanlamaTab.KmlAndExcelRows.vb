@@ -130,10 +130,10 @@ Partial Public Class PlanlamaTab
                     Dim gch As GCHandle = GCHandle.FromIntPtr(vh)
                     Dim ent As ObjLib.Entity = DirectCast(gch.Target, ObjLib.Entity)
                     Select Case ent.Type
-                        Case 3
+                        Case EntityType.PolyLine
                             Dim ent2 = DirectCast(ent, PolyLineObj)
                             classplanlama.aktifattribute = ent2.Attributes
-                        Case 9
+                        Case EntityType.Insert
                             Dim ent2 = DirectCast(ent, ObjLib.BlockInsert)
                             classplanlama.aktifattribute = ent2.Attributes
                     End Select
@@ -233,7 +233,7 @@ Partial Public Class PlanlamaTab
                     ' are reset as well.
                     ent.cizilebilir = 0
                     Select Case ent.Type
-                        Case 3
+                        Case EntityType.PolyLine
                             Dim ent2 As PolyLineObj = DirectCast(ent, PolyLineObj)
                             ' Entities without attributes, or without the coordinate attribute,
                             ' are only reset.
@@ -250,7 +250,7 @@ Partial Public Class PlanlamaTab
                                     End If
                                 End If
                             End If
-                        Case 9
+                        Case EntityType.Insert
                             Dim ent2 As BlockInsert = DirectCast(ent, BlockInsert)
                             If ent2.Attributes IsNot Nothing Then
                                 If ent2.Attributes.ContainsKey(Localization.UiStrings.CoordinateAttribute()) Then

@@ -215,7 +215,7 @@ Partial Public Class PlanlamaTab
             seciliGuzergahEnt = New PolyLineObj
             Dim id = GetGlID()
             seciliGuzergahEnt = New PolyLineObj(3, id, lstvertex.ToArray, False, ActiveDoc1.Config.Layers.CreateNew("Guzergahlar"), New AciColor(256S), False, ActiveDoc1.CizgiTur(1), LineWeight.ByLineW80)
-            seciliGuzergahEnt.TypeAlt = 765
+            seciliGuzergahEnt.TypeAlt = EntityType.enh_guzergah
         Else
             seciliGuzergahEnt.Points = lstvertex.ToArray
         End If
@@ -249,7 +249,7 @@ Partial Public Class PlanlamaTab
         Dim seciliGuzergahEnt As New PolyLineObj
         Dim id1 = GetGlID()
         seciliGuzergahEnt = New PolyLineObj(3, id1, lstvertex.ToArray, False, ActiveDoc1.Config.Layers.CreateNew("Guzergahlar"), New AciColor(256S), False, ActiveDoc1.CizgiTur(1), LineWeight.ByLineW80)
-        seciliGuzergahEnt.TypeAlt = 765
+        seciliGuzergahEnt.TypeAlt = EntityType.enh_guzergah
 
         seciliGuzergahEnt._Color = New AciColor(1.0F, 1.0F, 0.0F)
         seciliGuzergahEnt._alpha = 0.5
