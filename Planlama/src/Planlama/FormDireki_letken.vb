@@ -65,7 +65,7 @@ Public Class FormDireki_letken
         Dim setlayerdirektaslak As ObjLib.Entity = taslakdirekblock
         ' 761 is the TypeAlt that the DirekProp overload of gbblocktipiboy counts when it limits
         ' draft poles. The two values must stay equal, or the limit stops counting these blocks.
-        setlayerdirektaslak.TypeAlt = 761
+        setlayerdirektaslak.TypeAlt = EntityType.planlama_direk
         taslakdirekblock.Scale = New ObjLib.Vector(1, 1, 1)
         ' The two gbblocktipiboy overloads are told apart by their first argument. The DirekProp
         ' overload runs first: it may set TesisDurumu on the object it receives, and it assigns
@@ -150,7 +150,7 @@ Public Class FormDireki_letken
 
                 ' 756 marks a draft conductor line. The same number is cast to ObjLib.EntityType
                 ' and passed to the document after the loop, so the two must match.
-                newiletken.TypeAlt = 756
+                newiletken.TypeAlt = EntityType.iletken
                 App.Symbols.EntityExporter.ApplyConductorAttributes(newiletken)
 
                 classplanlama.TemplateTaslakiletken.Add(newiletken)
@@ -347,8 +347,8 @@ Public Class FormDireki_letken
                         Dim entityhandle As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(entityptr)
                         Dim ent As ObjLib.Entity = DirectCast(entityhandle.Target, ObjLib.Entity)
                         Select Case ent.Type
-                            Case 9
-                                If DirectCast(ent, ObjLib.BlockInsert).TypeAlt = 761 Then
+                            Case EntityType.Insert
+                                If DirectCast(ent, ObjLib.BlockInsert).TypeAlt = EntityType.planlama_direk Then
                                     taslakdirekadedi += 1
                                 End If
                         End Select
