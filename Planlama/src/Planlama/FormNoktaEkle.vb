@@ -98,7 +98,7 @@ Public Class FormNoktaEkle
                     Dim entPointer As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.FromIntPtr(entHandle)
                     Dim ent As Entity = entPointer.Target
                     Select Case ent.Type
-                        Case 2 ' artık noktalar için kullanılıyor 
+                        Case EntityType.Point ' artık noktalar için kullanılıyor 
                             Dim pnt As PointEnt = CType(ent, PointEnt)
                             If pnt.label <> UiStrings.Bx() Then ' varsayılan etiket boş olduğunda kabul etme
                                 If noktaIsmi.Contains(pnt.label) Then
