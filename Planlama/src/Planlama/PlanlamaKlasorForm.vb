@@ -1544,7 +1544,7 @@ Public Class PlanlamaKlasorForm
                         ent2.cizilebilir = 0
                         Select Case ent2.Type
                             Case ObjLib.EntityType.ePolyline
-                                If ent2.TypeAlt = 756 Then
+                                If ent2.TypeAlt = EntityType.iletken Then
                                     Dim p As PolyLineObj
                                     p = CType(ent2, PolyLineObj)
                                     Dim executedrutbak As String = p.Etiket
