@@ -22,8 +22,8 @@ Partial Public Class Direk_travers_tipleri
                     Dim Sembols As Entity = EntityId1.Target
                     If Sembols IsNot Nothing Then
                         Select Case Sembols.Type
-                            Case 3
-                                If Sembols.TypeAlt = 756 Then
+                            Case EntityType.PolyLine
+                                If Sembols.TypeAlt = EntityType.iletken Then
 
                                     Dim iletken As PolyLineObj = Sembols
                                     Dim geomtipi As String = iletken.Attributes(AlanIsmi.aliGeom).DefaultValue
