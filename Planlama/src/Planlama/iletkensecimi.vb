@@ -370,8 +370,8 @@ Namespace Planlama
                                 Dim structentity_hndl As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(structentity_ptr)
                                 Dim structentity As ObjLib.Entity = DirectCast(structentity_hndl.Target, ObjLib.Entity)
                                 Select Case structentity.Type
-                                    Case 3
-                                        If structentity.TypeAlt = 756 Then
+                                    Case EntityType.PolyLine
+                                        If structentity.TypeAlt = EntityType.iletken Then
                                             Dim structpoly As ObjLib.PolyLineObj = CType(structentity, ObjLib.PolyLineObj)
                                             Dim structinsert2Otherway As ObjLib.Vector = structpoly.Points(0).Location
                                             Dim structinsert2 As ObjLib.Vector = structpoly.Points(structpoly.Points.Count - 1).Location
@@ -574,8 +574,8 @@ Namespace Planlama
                                         For Each bagliIletkenPtr As IntPtr In bagliIletkenLayeridLayers.CollectionEntities
                                             Dim bagliIletkenObjectid As System.Runtime.InteropServices.GCHandle = System.Runtime.InteropServices.GCHandle.FromIntPtr(bagliIletkenPtr)
                                             Dim bagliIletkeninKes2 As ObjLib.Entity = DirectCast(bagliIletkenObjectid.Target, ObjLib.Entity)
-                                            If bagliIletkeninKes2.Type = 3 Then
-                                                If bagliIletkeninKes2.TypeAlt = 756 Then
+                                            If bagliIletkeninKes2.Type = EntityType.PolyLine Then
+                                                If bagliIletkeninKes2.TypeAlt = EntityType.iletken Then
                                                     If bagliIletkeninKes2.ID = bagli_iletkenid Then
                                                         Dim Ağırlık As Object = CType(bagliIletkeninKes2, ObjLib.PolyLineObj).Attributes(UiStrings.mz()).DefaultValue
                                                         Dim bagliIletkenSecilenIletkeHatBilgs As ObjLib.EdsHatBagliBilgi = If(Ağırlık Is Nothing, New ObjLib.EdsHatBagliBilgi, DirectCast(Ağırlık, ObjLib.EdsHatBagliBilgi))
