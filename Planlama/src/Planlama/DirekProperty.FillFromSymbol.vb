@@ -849,7 +849,7 @@ Partial Public Class DirekProperty
 
 
                             Select Case ent1.Type
-                                Case 2
+                                Case EntityType.Point
                                     Dim oPntEnt As ObjLib.PointEnt = ent1
 
 
