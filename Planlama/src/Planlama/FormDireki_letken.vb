@@ -163,9 +163,9 @@ Public Class FormDireki_letken
         ' These late-bound document calls run only after both templates are built. The empty-list
         ' exit above skips them.
         CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.are, CallType.Method, Localization.UiStrings.arF)
-        CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.gP, CallType.Let, CType(756, ObjLib.EntityType))
+        CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.gP, CallType.Let, ObjLib.EntityType.iletken)
         CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.arf, CallType.Let, True)
-        CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.arG, CallType.Let, CType(756, ObjLib.EntityType))
+        CallByName(ObjLib.DocumentHost.ActiveDoc1, Localization.UiStrings.arG, CallType.Let, ObjLib.EntityType.iletken)
 
         ' Hide keeps this form instance and its conductor rows. The Load event runs only once per
         ' instance, so FormLoad does not run again when the form is shown again.
