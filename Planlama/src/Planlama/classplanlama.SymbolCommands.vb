@@ -191,14 +191,14 @@ Partial Public Class classplanlama
                 BlockInsertForm.mBlkScale = New Vector(SembolOlcek, SembolOlcek, 1)
                 CallByName(ActiveDoc1, gO(), CallType.Let, False)
                 CallByName(ActiveDoc1, go(), CallType.Let, EntityType.PolylineAlt)
-                CallByName(ActiveDoc1, gP(), CallType.Let, CType(781, EntityType))
+                CallByName(ActiveDoc1, gP(), CallType.Let, EntityType.planlama_kofre_iletken_sembol)
                 CallByName(ActiveMainform1, gp(), CallType.Method)
 
             Case Else
                 BlockInsertForm.mBlkScale = New Vector(SembolOlcek, SembolOlcek, 1)
                 CallByName(ActiveDoc1, gO(), CallType.Let, False)
                 CallByName(ActiveDoc1, gQ(), CallType.Method)
-                CallByName(ActiveDoc1, gP(), CallType.Let, CType(761, EntityType))
+                CallByName(ActiveDoc1, gP(), CallType.Let, EntityType.planlama_direk)
                 CallByName(ActiveMainform1, gp(), CallType.Method)
 
         End Select
@@ -215,7 +215,7 @@ Partial Public Class classplanlama
         End Select
         CallByName(ActiveDoc1, gO(), CallType.Let, False)
         CallByName(ActiveDoc1, gQ(), CallType.Method)
-        CallByName(ActiveDoc1, gP(), CallType.Let, CType(761, EntityType))
+        CallByName(ActiveDoc1, gP(), CallType.Let, EntityType.planlama_direk)
         CallByName(ActiveMainform1, gp(), CallType.Method)
     End Sub
 
