@@ -288,7 +288,7 @@ Partial Public Class PlanlamaTab
         ' drawing mode 769.
         ActiveDoc1.SetOrthoMode = False
         ActiveDoc1.InsertPoint()
-        ActiveDoc1.DrawingMode = CType(769, EntityType)
+        ActiveDoc1.DrawingMode = EntityType.planlama_text_etiket
         ActiveMainform1.PlanSatirView()
     End Sub
 
@@ -330,7 +330,7 @@ Partial Public Class PlanlamaTab
         classplanlama.isletmeToprTesis = CType(4, HesaplaTipi)
         ActiveDoc1.SetOrthoMode = False
         ActiveDoc1.InsertPoint()
-        ActiveDoc1.DrawingMode = CType(769, EntityType)
+        ActiveDoc1.DrawingMode = EntityType.planlama_text_etiket
         ActiveMainform1.PlanSatirView()
     End Sub
 
@@ -340,7 +340,7 @@ Partial Public Class PlanlamaTab
         classplanlama.KorumaToprTesis = CType(4, HesaplaTipi)
         ActiveDoc1.SetOrthoMode = False
         ActiveDoc1.InsertPoint()
-        ActiveDoc1.DrawingMode = CType(769, EntityType)
+        ActiveDoc1.DrawingMode = EntityType.planlama_text_etiket
         ActiveMainform1.PlanSatirView()
     End Sub
 #End Region
@@ -349,8 +349,8 @@ Partial Public Class PlanlamaTab
 
     Private Sub OnPlanMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles BuildingDropDownButton.DropDownItemClicked
         Dim BlkNAme As String = RM.GetString("Text")
-        ActiveDoc1.DrawingMode = CType(770, EntityType)
-        ActiveDoc1.ColorObject = CType(770, EntityType)
+        ActiveDoc1.DrawingMode = EntityType.planlama_yatay_delgi
+        ActiveDoc1.ColorObject = EntityType.planlama_yatay_delgi
         ActiveDoc1.Density(RM.GetString("BTW"))
         ' Block name is the resource prefix followed by the clicked item's text.
         BlkNAme = RM.GetString("KleMsString_") + e.ClickedItem.Text
