@@ -661,9 +661,9 @@ Module CableTools
             classplanlama.aktif_iletkenbilgi.ComboIletkenTertibi = menuText
             classplanlama.layerleriekle()
             ObjLib.DocumentHost.ActiveDoc1.SelectObject(Localization.UiStrings.SelectionFilter())
-            ObjLib.DocumentHost.ActiveDoc1.SelectEntityType = CType(756, EntityType)
+            ObjLib.DocumentHost.ActiveDoc1.SelectEntityType = EntityType.iletken
             ObjLib.DocumentHost.ActiveDoc1.SelectOnlyCurrentLayer = True
-            ObjLib.DocumentHost.ActiveDoc1.SelectOtherLayer = CType(756, EntityType)
+            ObjLib.DocumentHost.ActiveDoc1.SelectOtherLayer = EntityType.iletken
             classplanlama.aktif_iletkenbilgi.ComboSebekeTuru = Localization.UiStrings.NetworkTypeValue()
             classplanlama.aktif_iletkenbilgi.DosemeSekli = Localization.UiStrings.LayingMethodValue()
         End If
