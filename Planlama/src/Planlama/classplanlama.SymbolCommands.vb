@@ -56,10 +56,10 @@ Partial Public Class classplanlama
                 End If
             Next
             If PahaMevcut = True Then
-                tesisdurumu = CType(4, HesaplaTipi)
+                tesisdurumu = HesaplaTipi.Mevcut
                 ' This writes through the shared secilenSembolProp, which must already be set
                 ' whenever this branch can run.
-                secilenSembolProp.TesisDurumu = CType(4, HesaplaTipi)
+                secilenSembolProp.TesisDurumu = HesaplaTipi.Mevcut
             End If
         End If
 
