@@ -327,7 +327,7 @@ Partial Public Class PlanlamaTab
     Private Sub OnIsletmeBlockClick(sender As Object, e As EventArgs) Handles OperationsMenuItem.Click
         classplanlama.layerleriekle()
         BlockInsertForm.BlockName = RM.GetString("IsletmeBlok")
-        classplanlama.isletmeToprTesis = CType(4, HesaplaTipi)
+        classplanlama.isletmeToprTesis = HesaplaTipi.Mevcut
         ActiveDoc1.SetOrthoMode = False
         ActiveDoc1.InsertPoint()
         ActiveDoc1.DrawingMode = EntityType.planlama_text_etiket
@@ -337,7 +337,7 @@ Partial Public Class PlanlamaTab
     Private Sub OnKorumaBlockClick(sender As Object, e As EventArgs) Handles ProtectionMenuItem.Click
         classplanlama.layerleriekle()
         BlockInsertForm.BlockName = RM.GetString("Fgf")
-        classplanlama.KorumaToprTesis = CType(4, HesaplaTipi)
+        classplanlama.KorumaToprTesis = HesaplaTipi.Mevcut
         ActiveDoc1.SetOrthoMode = False
         ActiveDoc1.InsertPoint()
         ActiveDoc1.DrawingMode = EntityType.planlama_text_etiket
@@ -361,7 +361,7 @@ Partial Public Class PlanlamaTab
         ' prefix and suffix texts.
         ActiveMainform1.BlokPanel.BlokList.Clear()
         ActiveMainform1.BlokPanel.BlokList.Add(RM.GetString("BlokOnEk") & BlkNAme & RM.GetString("BlokSonEk"))
-        ActiveMainform1.BlokPanel.HesapTipi = CType(0, HesaplaTipi)
+        ActiveMainform1.BlokPanel.HesapTipi = HesaplaTipi.MalzemeMontaj
     End Sub
 #End Region
 
