@@ -318,7 +318,7 @@ Namespace Planlama
                     End If
                 Next
                 If edshatvarmi = True Then
-                    tesistipi = CType(4, ObjLib.HesaplaTipi)
+                    tesistipi = ObjLib.HesaplaTipi.Mevcut
                 End If
             End If
 
