@@ -157,7 +157,7 @@ Partial Module EntityExporter
                                                     row &= UiStrings.FixedField3
                                                     row &= UiStrings.FixedField4
                                                     Dim connCalcText As String = UiStrings.CalcTypeDefaultText
-                                                    Dim connCalcType As HesaplaTipi = CType(0, HesaplaTipi)
+                                                    Dim connCalcType As HesaplaTipi = HesaplaTipi.MalzemeMontaj
                                                     ' The first connection entry containing
                                                     ' ConnectionMarker decides the type, and the loop
                                                     ' exits there. That entry needs at least five ';'
@@ -344,12 +344,12 @@ Partial Module EntityExporter
                                                     ' value is set. Each test below writes one True or
                                                     ' False column.
                                                     Dim poleFlags As DirekOzellikFlag = CType(insertelmasExist.Attributes(UiStrings.PoleFlagsKey).DefaultValue, DirekOzellikFlag)
-                                                    If poleFlags.HasFlag(CType(64, DirekOzellikFlag)) Then
+                                                    If poleFlags.HasFlag(DirekOzellikFlag.Uclunokta) Then
                                                         row &= UiStrings.TrueField
                                                     Else
                                                         row &= UiStrings.FalseField
                                                     End If
-                                                    If poleFlags.HasFlag(CType(32, DirekOzellikFlag)) Then
+                                                    If poleFlags.HasFlag(DirekOzellikFlag.rack) Then
                                                         row &= UiStrings.TrueField
                                                     Else
                                                         row &= UiStrings.FalseField
@@ -372,17 +372,17 @@ Partial Module EntityExporter
                                                     ' every other code is checked against bit 8. Both
                                                     ' paths fill the same single column.
                                                     If PARCAKODU = UiStrings.PoleCodeB Or PARCAKODU = UiStrings.PoleCodeC Then
-                                                        If poleFlags.HasFlag(CType(4, DirekOzellikFlag)) Then
+                                                        If poleFlags.HasFlag(DirekOzellikFlag.Kilitli) Then
                                                             row &= UiStrings.TrueField
                                                         Else
                                                             row &= UiStrings.FalseField
                                                         End If
-                                                    ElseIf poleFlags.HasFlag(CType(8, DirekOzellikFlag)) Then
+                                                    ElseIf poleFlags.HasFlag(DirekOzellikFlag.iç_çoklu_direk) Then
                                                         row &= UiStrings.TrueField
                                                     Else
                                                         row &= UiStrings.FalseField
                                                     End If
-                                                    If poleFlags.HasFlag(CType(1, DirekOzellikFlag)) Then
+                                                    If poleFlags.HasFlag(DirekOzellikFlag.Kilit) Then
                                                         row &= UiStrings.TrueField
                                                     Else
                                                         row &= UiStrings.FalseField
@@ -390,7 +390,7 @@ Partial Module EntityExporter
                                                     ' Bit 1 also decides whether PoleFlagValueKey is
                                                     ' read at all. Without that bit, the attribute may
                                                     ' be absent and an empty field is written instead.
-                                                    If poleFlags.HasFlag(CType(1, DirekOzellikFlag)) Then
+                                                    If poleFlags.HasFlag(DirekOzellikFlag.Kilit) Then
                                                         Dim poleValue As DirekOzellikFlag = CType(insertelmasExist.Attributes(UiStrings.PoleFlagValueKey).DefaultValue, DirekOzellikFlag)
                                                         row = row & UiStrings.FieldOpen & poleValue & UiStrings.FieldClose
                                                     Else
