@@ -12,7 +12,7 @@ Partial Module SymbolDrawer
     Private Sub DrawLabeledBlock(ByVal symbolName As String, ByVal origin As Vector, ByVal width As Double, ByVal layer As Layers, ByVal lineType As CizgiTipi, _
     ByVal connectorLineType As CizgiTipi, ByVal textStyle As TextStylesInfo)
         If CallByName(CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.FA(), CallType.Get), Localization.UiStrings.Di(), CallType.Get, symbolName) = False Then
-            CableTools.GetCellDimensions(CType(80902, HucreType))
+            CableTools.GetCellDimensions(HucreType.Salt_YukAyrSigortali)
             Dim TkBoru As New Block
             TkBoru.Name = symbolName
             TkBoru.Fixscale = False
@@ -109,7 +109,7 @@ Partial Module SymbolDrawer
     Private Sub DrawLabeledBlockAlt(ByVal symbolName As String, ByVal origin As Vector, ByVal width As Double, ByVal layer As Layers, ByVal lineType As CizgiTipi, _
     ByVal connectorLineType As CizgiTipi, ByVal textStyle As TextStylesInfo)
         If CallByName(CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.FA(), CallType.Get), Localization.UiStrings.Di(), CallType.Get, symbolName) = False Then
-            CableTools.GetCellDimensions(CType(80902, HucreType))
+            CableTools.GetCellDimensions(HucreType.Salt_YukAyrSigortali)
             Dim TkBoru As New Block
             TkBoru.Name = symbolName
             TkBoru.Fixscale = False
