@@ -333,7 +333,7 @@ Partial Public Class DirekProperty
                     ' The eR type ignores the stored transport type and always takes the list for
                     ' value 6.
                     If DirekTipCombo.Text = UiStrings.eR Then
-                        direktipi = 6
+                        direktipi = ObjLib.direktasimatip.Trafo
                     End If
                     Select Case direktipi
                         Case ObjLib.direktasimatip.IDirek, ObjLib.direktasimatip.Dubara
