@@ -23,33 +23,33 @@ Partial Public Class DirekProperty
         classplanlama.islemyapma = True
         ' ir, aLL and aLl are read without a ContainsKey check, so every symbol passed in must
         ' carry them.
-        DirekTipCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.ir).DefaultValue
-        DirekNoTextBox.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aLL).DefaultValue
-        TextBoxId.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aLl).DefaultValue
+        DirekTipCombo.Text = direksembol.Attributes(UiStrings.ir).DefaultValue
+        DirekNoTextBox.Text = direksembol.Attributes(UiStrings.aLL).DefaultValue
+        TextBoxId.Text = direksembol.Attributes(UiStrings.aLl).DefaultValue
 
         ' The eu type fills only the kind, the group height and the power field, then returns. No
         ' defaults are added for it.
         If DirekTipCombo.Text = UiStrings.eu Then
-            If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.Ne) = True Then
-                Dim direkTrafoturu As String = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.Ne).DefaultValue
+            If direksembol.Attributes.ContainsKey(UiStrings.Ne) = True Then
+                Dim direkTrafoturu As String = direksembol.Attributes(UiStrings.Ne).DefaultValue
                 DirekKindCombo.Text = direkTrafoturu
             End If
             DirekTypeGroup.Height = 70
-            KofreTextGuc.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aLM).DefaultValue
+            KofreTextGuc.Text = direksembol.Attributes(UiStrings.aLM).DefaultValue
             classplanlama.islemyapma = False
             Return
         End If
 
-        ComboBoxBuzYukuBolge.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aLm).DefaultValue
+        ComboBoxBuzYukuBolge.Text = direksembol.Attributes(UiStrings.aLm).DefaultValue
 
-        If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.Ne) = True Then
+        If direksembol.Attributes.ContainsKey(UiStrings.Ne) = True Then
             Dim KabinTrafoTuru As String = UiStrings.Bx
 
-            If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.aLN) Then
-                KabinTrafoTuru = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aLN).DefaultValue
+            If direksembol.Attributes.ContainsKey(UiStrings.aLN) Then
+                KabinTrafoTuru = direksembol.Attributes(UiStrings.aLN).DefaultValue
             End If
-            Dim mntHucre As String = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.ir).DefaultValue
-            Dim direkTrafoturu As String = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.Ne).DefaultValue
+            Dim mntHucre As String = direksembol.Attributes(UiStrings.ir).DefaultValue
+            Dim direkTrafoturu As String = direksembol.Attributes(UiStrings.Ne).DefaultValue
             Select Case direkTrafoturu
                 Case UiStrings.gk : direkTrafoturu = UiStrings.gk
                 Case UiStrings.JJ : direkTrafoturu = UiStrings.JJ
@@ -140,8 +140,8 @@ Partial Public Class DirekProperty
             ' A missing NE attribute leaves no flags set, so every flag-driven checkbox below ends
             ' up unchecked.
             Dim direk_ozellik As ObjLib.DirekOzellikFlag = 0
-            If (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.NE) = True) Then
-                direk_ozellik = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.NE).DefaultValue
+            If (direksembol.Attributes.ContainsKey(UiStrings.NE) = True) Then
+                direk_ozellik = direksembol.Attributes(UiStrings.NE).DefaultValue
             End If
 
             If direk_ozellik.HasFlag(DirekOzellikFlag.MTrafo) = True Then
@@ -181,24 +181,24 @@ Partial Public Class DirekProperty
             ' Val yields 0 for text with no leading number, so such a value selects the first
             ' entry. A number at or beyond the item count makes the SelectedIndex assignment
             ' throw.
-            FacilityCombo.SelectedIndex = Val(CType(direksembol, Entity).Attributes(UiStrings.Hd).DefaultValue)
+            FacilityCombo.SelectedIndex = Val(direksembol.Attributes(UiStrings.Hd).DefaultValue)
 
-            StatusCodeCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.alp).DefaultValue
+            StatusCodeCombo.Text = direksembol.Attributes(UiStrings.alp).DefaultValue
             ' This takes the same index, so ComboMalzTesisDurumu needs at least as many items as
             ' FacilityCombo.
             ComboMalzTesisDurumu.SelectedIndex = FacilityCombo.SelectedIndex
 
-            OwnershipCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.alQ).DefaultValue
+            OwnershipCombo.Text = direksembol.Attributes(UiStrings.alQ).DefaultValue
 
-            Dim ozellikler As String() = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.alq).DefaultValue.Split(UiStrings.GK)
+            Dim ozellikler As String() = direksembol.Attributes(UiStrings.alq).DefaultValue.Split(UiStrings.GK)
 
             ' Adds alR with the alr default when the symbol lacks it, ahead of the read below. The
             ' later AddAttributeToEntity calls follow the same pattern.
-            If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.alR) = False Then
+            If direksembol.Attributes.ContainsKey(UiStrings.alR) = False Then
                 EntityExporter.AddAttributeToEntity(UiStrings.alR, UiStrings.alr, direksembol)
             End If
-            ComboSeksiyonerBoyu.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.alR).DefaultValue
-            TextKabloPayi.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.alS).DefaultValue
+            ComboSeksiyonerBoyu.Text = direksembol.Attributes(UiStrings.alR).DefaultValue
+            TextKabloPayi.Text = direksembol.Attributes(UiStrings.alS).DefaultValue
             ' All optional konsol and potans controls are hidden first. The flag branches below
             ' show only those that apply, so nothing stays visible from an earlier symbol.
             CheckKonsol.Visible = False
@@ -218,7 +218,7 @@ Partial Public Class DirekProperty
                     ComboPotansBoyu.Visible = True
                     ComboPotansBoyu.Enabled = True
                     ComboPotansBoyu.Items.Clear()
-                    If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.als) = False Then
+                    If direksembol.Attributes.ContainsKey(UiStrings.als) = False Then
                         EntityExporter.AddAttributeToEntity(UiStrings.als, UiStrings.qC, direksembol)
                     End If
                     ' 0 means no transport type: either no selected symbol or no alT attribute.
@@ -227,8 +227,8 @@ Partial Public Class DirekProperty
                     Dim direktipi As ObjLib.direktasimatip = 0
                     If SecilenSembol IsNot Nothing Then
 
-                        If CType(SecilenSembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.alT) Then
-                            direktipi = CType(CType(SecilenSembol, ObjLib.Entity).Attributes(UiStrings.alT).DefaultValue, ObjLib.direktasimatip)
+                        If SecilenSembol.Attributes.ContainsKey(UiStrings.alT) Then
+                            direktipi = CType(SecilenSembol.Attributes(UiStrings.alT).DefaultValue, ObjLib.direktasimatip)
                         End If
                     End If
                     If direktipi = 0 OrElse direktipi = ObjLib.direktasimatip.IDirek Then
@@ -242,7 +242,7 @@ Partial Public Class DirekProperty
                     ComboPotansBoyu.SelectedIndex = 0
                     ' A stored value not in the list leaves SelectedIndex at -1. The next line
                     ' then falls back to the first entry.
-                    ComboPotansBoyu.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.als).DefaultValue
+                    ComboPotansBoyu.Text = direksembol.Attributes(UiStrings.als).DefaultValue
                     If ComboPotansBoyu.SelectedIndex = -1 Then ComboPotansBoyu.SelectedIndex = 0
                 End If
             Else
@@ -258,11 +258,11 @@ Partial Public Class DirekProperty
 
                 ' These defaults differ from the SiyiriciDirek branch: als gets ng and alt gets
                 ' fB.
-                If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.als) = False Then
+                If direksembol.Attributes.ContainsKey(UiStrings.als) = False Then
                     EntityExporter.AddAttributeToEntity(UiStrings.als, UiStrings.ng, direksembol)
                 End If
 
-                If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.alt) = False Then
+                If direksembol.Attributes.ContainsKey(UiStrings.alt) = False Then
                     EntityExporter.AddAttributeToEntity(UiStrings.alt, UiStrings.fB, direksembol)
                 End If
 
@@ -277,10 +277,10 @@ Partial Public Class DirekProperty
                 ' form matches, for example "100".
                 ComboPotansBoyu.Items.AddRange({50, 100, 150, 200})
                 ComboPotansBoyu.SelectedIndex = 0
-                ComboPotansBoyu.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.als).DefaultValue
+                ComboPotansBoyu.Text = direksembol.Attributes(UiStrings.als).DefaultValue
                 If ComboPotansBoyu.SelectedIndex = -1 Then ComboPotansBoyu.SelectedIndex = 0
 
-                ComboPotansIlaveYuk.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.alt).DefaultValue
+                ComboPotansIlaveYuk.Text = direksembol.Attributes(UiStrings.alt).DefaultValue
 
                 ' Runs only after both potans combos hold the stored values.
                 PotansTipiYaz()
@@ -327,8 +327,8 @@ Partial Public Class DirekProperty
 
                 Dim malzTipi As String
                 ' Without alT the insulator list is not cleared and keeps its earlier items.
-                If (CType(SecilenSembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.alT)) Then
-                    Dim direktipi As ObjLib.direktasimatip = CType(CType(SecilenSembol, ObjLib.Entity).Attributes(UiStrings.alT).DefaultValue, ObjLib.direktasimatip)
+                If (SecilenSembol.Attributes.ContainsKey(UiStrings.alT)) Then
+                    Dim direktipi As ObjLib.direktasimatip = CType(SecilenSembol.Attributes(UiStrings.alT).DefaultValue, ObjLib.direktasimatip)
                     ComboIzolatorTertipSol.Items.Clear()
                     ' The eR type ignores the stored transport type and always takes the list for
                     ' value 6.
@@ -387,7 +387,7 @@ Partial Public Class DirekProperty
                 ' ComboizolatMalzSol, a text for ComboIzolatorTertipSol, and an index for
                 ' ComboSisTipi. A stored Bx is replaced by the default built from classplanlama.
                 ' That default must also give three fields, or the indexing below fails.
-                malzTipi = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.NF).DefaultValue
+                malzTipi = direksembol.Attributes(UiStrings.NF).DefaultValue
                 If malzTipi = UiStrings.Bx Then malzTipi = classplanlama.IzolatorMalzCesidi & UiStrings.aMD & classplanlama.IzolatorSistipi
                 Dim malzTipiMekVals As String() = malzTipi.Split(";")
                 ComboIzolatorTertipSol.Text = malzTipiMekVals(1)
@@ -408,13 +408,13 @@ Partial Public Class DirekProperty
             If DirekTipCombo.Text = UiStrings.gj Then
                 ' This is a late-bound call, by the name aMd, on the aLN value with bq and Bx as
                 ' arguments. aLN is read without a check, so it must exist for this type.
-                LengthCombo.Text = CallByName(CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aLN).DefaultValue, UiStrings.aMd, CallType.Get, UiStrings.bq, UiStrings.Bx)
+                LengthCombo.Text = CallByName(direksembol.Attributes(UiStrings.aLN).DefaultValue, UiStrings.aMd, CallType.Get, UiStrings.bq, UiStrings.Bx)
             End If
 
             If DirekTipCombo.Text = UiStrings.er Then
                 Dim trstr As String = UiStrings.Bx
-                If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.Hb) Then
-                    trstr = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.Hb).DefaultValue
+                If direksembol.Attributes.ContainsKey(UiStrings.Hb) Then
+                    trstr = direksembol.Attributes(UiStrings.Hb).DefaultValue
                 End If
 
                 ComboCikisSayisi.Text = UiStrings.Bx
@@ -457,41 +457,41 @@ Partial Public Class DirekProperty
                     TextPanoTopluGuc.Text = UiStrings.Rd
                     TextPanoDiversite.Text = UiStrings.Rb
                 End If
-                If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.aME) = True Then
-                    Dim toplamuzunluk As Double = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aME).DefaultValue
+                If direksembol.Attributes.ContainsKey(UiStrings.aME) = True Then
+                    Dim toplamuzunluk As Double = direksembol.Attributes(UiStrings.aME).DefaultValue
                     TextPanoTopluGuc.Text = toplamuzunluk.ToString(UiStrings.aMe)
                 End If
 
-                If (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.aMF) = True) Then
-                    Dim toplamuzunluk As Double = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aMF).DefaultValue
+                If (direksembol.Attributes.ContainsKey(UiStrings.aMF) = True) Then
+                    Dim toplamuzunluk As Double = direksembol.Attributes(UiStrings.aMF).DefaultValue
                     TextPanoDiversite.Text = toplamuzunluk.ToString(UiStrings.aMe)
                 End If
             End If
 
             If DirekTipCombo.Text = UiStrings.gJ Then
                 ' Missing aMf and aMG are added with 15 before both combos read them.
-                If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.aMf)) Then
+                If Not (direksembol.Attributes.ContainsKey(UiStrings.aMf)) Then
                     Dim attr As ObjLib.AttributeStructureShort
                     attr = New ObjLib.AttributeStructureShort
                     attr.Name = UiStrings.aMf
                     attr.DefaultValue = 15
                     direksembol.AddAttribute(attr)
                 End If
-                If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.aMG)) Then
+                If Not (direksembol.Attributes.ContainsKey(UiStrings.aMG)) Then
                     Dim attr As ObjLib.AttributeStructureShort
                     attr = New ObjLib.AttributeStructureShort
                     attr.Name = UiStrings.aMG
                     attr.DefaultValue = 15
                     direksembol.AddAttribute(attr)
                 End If
-                ComboKonsolAci.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aMf).DefaultValue
-                ComboArmaturAci.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aMG).DefaultValue
+                ComboKonsolAci.Text = direksembol.Attributes(UiStrings.aMf).DefaultValue
+                ComboArmaturAci.Text = direksembol.Attributes(UiStrings.aMG).DefaultValue
 
             End If
 
             If DirekTipCombo.Text = UiStrings.aD Then
                 ' gz and HA are read after the defaults below are added.
-                If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.gU)) Then
+                If Not (direksembol.Attributes.ContainsKey(UiStrings.gU)) Then
                     Dim attr As ObjLib.AttributeStructureShort
                     attr = New ObjLib.AttributeStructureShort
                     attr.Name = UiStrings.gU
@@ -499,7 +499,7 @@ Partial Public Class DirekProperty
                     direksembol.AddAttribute(attr)
                 End If
 
-                If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.gz)) Then
+                If Not (direksembol.Attributes.ContainsKey(UiStrings.gz)) Then
                     Dim deger As ObjLib.AttributeStructureShort
                     deger = New ObjLib.AttributeStructureShort
                     deger.Name = UiStrings.gz
@@ -507,43 +507,43 @@ Partial Public Class DirekProperty
                     direksembol.AddAttribute(deger)
                 End If
 
-                If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.HA)) Then
+                If Not (direksembol.Attributes.ContainsKey(UiStrings.HA)) Then
                     Dim deger As ObjLib.AttributeStructureShort
                     deger = New ObjLib.AttributeStructureShort
                     deger.Name = UiStrings.HA
                     deger.DefaultValue = UiStrings.Nj
                     direksembol.AddAttribute(deger)
                 End If
-                classplanlama.secilenSembolProp.TrafoGerilim1 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gz).DefaultValue
-                classplanlama.secilenSembolProp.TrafoGerilim2 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue
+                classplanlama.secilenSembolProp.TrafoGerilim1 = direksembol.Attributes(UiStrings.gz).DefaultValue
+                classplanlama.secilenSembolProp.TrafoGerilim2 = direksembol.Attributes(UiStrings.HA).DefaultValue
                 trdoldurIM()
-                ComboTrafoGerilim.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gz).DefaultValue
-                ComboTrafoGerilim2.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue
+                ComboTrafoGerilim.Text = direksembol.Attributes(UiStrings.gz).DefaultValue
+                ComboTrafoGerilim2.Text = direksembol.Attributes(UiStrings.HA).DefaultValue
 
                 ' TextTeias and TextBoxSk are filled only for the aLf and rO voltages, the same
                 ' two that show these fields further down.
                 If ComboTrafoGerilim.Text = UiStrings.aLf Or ComboTrafoGerilim.Text = UiStrings.rO Then
-                    TextTeias.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aMg).DefaultValue
-                    TextBoxSk.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aMH).DefaultValue
+                    TextTeias.Text = direksembol.Attributes(UiStrings.aMg).DefaultValue
+                    TextBoxSk.Text = direksembol.Attributes(UiStrings.aMH).DefaultValue
                 End If
-                TrafoPowerCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gU).DefaultValue
-                ComboTrafoCinsi.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gu).DefaultValue
-                ConnectionGroupCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gV).DefaultValue
-                TrafoWindingTypeCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gv).DefaultValue
-                TextTrafoUk.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gW).DefaultValue
-                TextTrafoUr.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gw).DefaultValue
-                ComboBoxTrafoPk.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gX).DefaultValue
-                ConnectedLoadTextBox.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gx).DefaultValue
-                PotentialLoadTextBox.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gY).DefaultValue
-                PowerFactorTextBox.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gy).DefaultValue
-                TextTrafoDiversite.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gZ).DefaultValue
+                TrafoPowerCombo.Text = direksembol.Attributes(UiStrings.gU).DefaultValue
+                ComboTrafoCinsi.Text = direksembol.Attributes(UiStrings.gu).DefaultValue
+                ConnectionGroupCombo.Text = direksembol.Attributes(UiStrings.gV).DefaultValue
+                TrafoWindingTypeCombo.Text = direksembol.Attributes(UiStrings.gv).DefaultValue
+                TextTrafoUk.Text = direksembol.Attributes(UiStrings.gW).DefaultValue
+                TextTrafoUr.Text = direksembol.Attributes(UiStrings.gw).DefaultValue
+                ComboBoxTrafoPk.Text = direksembol.Attributes(UiStrings.gX).DefaultValue
+                ConnectedLoadTextBox.Text = direksembol.Attributes(UiStrings.gx).DefaultValue
+                PotentialLoadTextBox.Text = direksembol.Attributes(UiStrings.gY).DefaultValue
+                PowerFactorTextBox.Text = direksembol.Attributes(UiStrings.gy).DefaultValue
+                TextTrafoDiversite.Text = direksembol.Attributes(UiStrings.gZ).DefaultValue
                 ' An FE value is replaced by nI both on screen and in the stored attribute, so
                 ' loading the dialog updates the symbol.
                 If (TextTrafoDiversite.Text = UiStrings.FE) Then
                     TextTrafoDiversite.Text = UiStrings.nI
                     EntityExporter.UpdateAttributeValue(UiStrings.gZ, UiStrings.nI, direksembol)
                 End If
-                Comboimalyili.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.Ha).DefaultValue
+                Comboimalyili.Text = direksembol.Attributes(UiStrings.Ha).DefaultValue
 
                 ' By default the technical group and the power combo are shown. The aLf and rO
                 ' voltages swap them for the Sk and Teias fields.
@@ -581,20 +581,20 @@ Partial Public Class DirekProperty
                 ' Cleared first, so a symbol without aMh shows it unchecked. CType accepts "True",
                 ' "False" or numeric text, and other text throws InvalidCastException.
                 CheckSokakCikisi.Checked = False
-                If (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.aMh) = True) Then
-                    CheckSokakCikisi.Checked = CType(CType(direksembol, ObjLib.Entity).Attributes(UiStrings.aMh).DefaultValue, Boolean)
+                If (direksembol.Attributes.ContainsKey(UiStrings.aMh) = True) Then
+                    CheckSokakCikisi.Checked = CType(direksembol.Attributes(UiStrings.aMh).DefaultValue, Boolean)
                 End If
 
-                classplanlama.secilenSembolProp.TrafoGerilim1 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gz).DefaultValue
+                classplanlama.secilenSembolProp.TrafoGerilim1 = direksembol.Attributes(UiStrings.gz).DefaultValue
                 ' Val reads the leading number, so "34.5" exceeds 33 and is replaced by aLg. "33",
                 ' or text with no leading number (Val gives 0), is kept. The change is written
                 ' back into the symbol's attributes.
-                If Val(CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue) > 33 Then
-                    Dim gerilimAttr As ObjLib.AttributeStructureShort = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA)
+                If Val(direksembol.Attributes(UiStrings.HA).DefaultValue) > 33 Then
+                    Dim gerilimAttr As ObjLib.AttributeStructureShort = direksembol.Attributes(UiStrings.HA)
                     gerilimAttr.DefaultValue = UiStrings.aLg
-                    CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA) = gerilimAttr
+                    direksembol.Attributes(UiStrings.HA) = gerilimAttr
                 End If
-                classplanlama.secilenSembolProp.TrafoGerilim2 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue
+                classplanlama.secilenSembolProp.TrafoGerilim2 = direksembol.Attributes(UiStrings.HA).DefaultValue
 
                 ' mntHucre is the stored ir value, not the combo text. eR uses trDoldurDirek; et,
                 ' BP and o use trdoldurkabin and also show both voltage combos.
@@ -610,14 +610,14 @@ Partial Public Class DirekProperty
                 End Select
 
                 ' These values are set after the trdoldur calls.
-                TrafoPowerCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gU).DefaultValue
-                ComboTrafoCinsi.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gu).DefaultValue
-                ConnectionGroupCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gV).DefaultValue
-                TrafoWindingTypeCombo.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gv).DefaultValue
-                TextTrafoUk.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gW).DefaultValue
+                TrafoPowerCombo.Text = direksembol.Attributes(UiStrings.gU).DefaultValue
+                ComboTrafoCinsi.Text = direksembol.Attributes(UiStrings.gu).DefaultValue
+                ConnectionGroupCombo.Text = direksembol.Attributes(UiStrings.gV).DefaultValue
+                TrafoWindingTypeCombo.Text = direksembol.Attributes(UiStrings.gv).DefaultValue
+                TextTrafoUk.Text = direksembol.Attributes(UiStrings.gW).DefaultValue
                 ' gw and gX are added with fB when absent, before they are read. gW, gx, gY, gy,
                 ' gZ and Ha are read without a check.
-                If (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.gw) = False) Then
+                If (direksembol.Attributes.ContainsKey(UiStrings.gw) = False) Then
                     Dim deger As ObjLib.AttributeStructureShort
                     deger = New ObjLib.AttributeStructureShort
                     deger.Name = UiStrings.gw
@@ -625,8 +625,8 @@ Partial Public Class DirekProperty
                     deger.DefaultValue = d
                     direksembol.AddAttribute(deger)
                 End If
-                TextTrafoUr.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gw).DefaultValue
-                If (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.gX) = False) Then
+                TextTrafoUr.Text = direksembol.Attributes(UiStrings.gw).DefaultValue
+                If (direksembol.Attributes.ContainsKey(UiStrings.gX) = False) Then
                     Dim deger As ObjLib.AttributeStructureShort
                     deger = New ObjLib.AttributeStructureShort
                     deger.Name = UiStrings.gX
@@ -635,25 +635,25 @@ Partial Public Class DirekProperty
                     direksembol.AddAttribute(deger)
                 End If
 
-                ComboBoxTrafoPk.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gX).DefaultValue
-                ConnectedLoadTextBox.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gx).DefaultValue
-                PotentialLoadTextBox.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gY).DefaultValue
-                PowerFactorTextBox.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gy).DefaultValue
-                TextTrafoDiversite.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gZ).DefaultValue
+                ComboBoxTrafoPk.Text = direksembol.Attributes(UiStrings.gX).DefaultValue
+                ConnectedLoadTextBox.Text = direksembol.Attributes(UiStrings.gx).DefaultValue
+                PotentialLoadTextBox.Text = direksembol.Attributes(UiStrings.gY).DefaultValue
+                PowerFactorTextBox.Text = direksembol.Attributes(UiStrings.gy).DefaultValue
+                TextTrafoDiversite.Text = direksembol.Attributes(UiStrings.gZ).DefaultValue
                 If (TextTrafoDiversite.Text = UiStrings.FE) Then
                     TextTrafoDiversite.Text = UiStrings.nI
                     EntityExporter.UpdateAttributeValue(UiStrings.gZ, UiStrings.nI, direksembol)
                 End If
-                Comboimalyili.Text = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.Ha).DefaultValue
+                Comboimalyili.Text = direksembol.Attributes(UiStrings.Ha).DefaultValue
 
-                Dim akulcap As String = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.gz).DefaultValue
-                Dim yuksgerilim As String = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HA).DefaultValue
+                Dim akulcap As String = direksembol.Attributes(UiStrings.gz).DefaultValue
+                Dim yuksgerilim As String = direksembol.Attributes(UiStrings.HA).DefaultValue
                 ' The shown secondary voltage follows the same limit: fB or anything above 33
                 ' shows as aMI. Both values are held until the end of this block.
                 If yuksgerilim = UiStrings.fB Or Val(yuksgerilim) > 33 Then yuksgerilim = UiStrings.aMI
                 Dim secenek As Boolean = False
                 If secenek Then
-                    If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.HB)) Then
+                    If Not (direksembol.Attributes.ContainsKey(UiStrings.HB)) Then
                         Dim deger As ObjLib.AttributeStructureShort
                         deger = New ObjLib.AttributeStructureShort
                         deger.Name = UiStrings.HB
@@ -689,8 +689,8 @@ Partial Public Class DirekProperty
                     End If
                 End If
                 Dim gerilim2 As String = UiStrings.Bx
-                If (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.HB) = True) Then
-                    gerilim2 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.HB).DefaultValue
+                If (direksembol.Attributes.ContainsKey(UiStrings.HB) = True) Then
+                    gerilim2 = direksembol.Attributes(UiStrings.HB).DefaultValue
                     If gerilim2 <> UiStrings.Bx Then
                         If gerilim2.Contains(UiStrings.GK) Then
                             ' Only the first row of HB, the text before the first "|", is read.
@@ -731,7 +731,7 @@ Partial Public Class DirekProperty
                 End If
 
                 If secenek Then
-                    If Not (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.Hb)) Then
+                    If Not (direksembol.Attributes.ContainsKey(UiStrings.Hb)) Then
                         Dim deger As ObjLib.AttributeStructureShort
                         deger = New ObjLib.AttributeStructureShort
                         deger.Name = UiStrings.Hb
@@ -767,8 +767,8 @@ Partial Public Class DirekProperty
                     End If
                 End If
                 Dim gerilim3 As String = UiStrings.Bx
-                If (CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.Hb) = True) Then
-                    gerilim3 = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.Hb).DefaultValue
+                If (direksembol.Attributes.ContainsKey(UiStrings.Hb) = True) Then
+                    gerilim3 = direksembol.Attributes(UiStrings.Hb).DefaultValue
                 End If
 
                 ComboCikisSayisi.Text = UiStrings.fB
@@ -821,10 +821,10 @@ Partial Public Class DirekProperty
                 ' Forces a repaint of the tab after its fields change.
                 TrafoTab.Invalidate()
             End If
-            If CType(direksembol, ObjLib.Entity).Attributes.ContainsKey(UiStrings.jn) Then
+            If direksembol.Attributes.ContainsKey(UiStrings.jn) Then
                 ' Entries are separated by GK and the last piece is dropped. Each entry needs at
                 ' least five ';' fields, for example "a;b;c;d;e", or the indexing fails.
-                Dim ozellikdeger As String() = CType(direksembol, ObjLib.Entity).Attributes(UiStrings.jn).DefaultValue.Split(UiStrings.GK)
+                Dim ozellikdeger As String() = direksembol.Attributes(UiStrings.jn).DefaultValue.Split(UiStrings.GK)
                 TraversListView.Items.Clear()
                 For i = 0 To ozellikdeger.Count - 2
                     Dim trafo As String() = ozellikdeger(i).Split(";")
