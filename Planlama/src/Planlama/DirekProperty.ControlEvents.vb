@@ -122,11 +122,11 @@ Partial Public Class DirekProperty
                     Try
                         ' Creates missing attributes first so that the ContainsKey checks below
                         ' always find them and receive the new table text.
-                        If Not DirectCast(SecilenSembol, Entity).Attributes.ContainsKey(UiStrings.ENH_TrafoGirisTablosu()) Then
+                        If Not SecilenSembol.Attributes.ContainsKey(UiStrings.ENH_TrafoGirisTablosu()) Then
 
                             EntityExporter.AddAttributeToEntity(UiStrings.ENH_TrafoGirisTablosu(), UiStrings.Bos(), SecilenSembol)
                         End If
-                        If Not DirectCast(SecilenSembol, Entity).Attributes.ContainsKey(UiStrings.ENH_TrafoKabloCikis()) Then
+                        If Not SecilenSembol.Attributes.ContainsKey(UiStrings.ENH_TrafoKabloCikis()) Then
 
                             EntityExporter.AddAttributeToEntity(UiStrings.ENH_TrafoKabloCikis(), UiStrings.Bos(), SecilenSembol)
                         End If
@@ -135,18 +135,18 @@ Partial Public Class DirekProperty
                             ' the symbol uniformly scaled.
                             SecilenSembol.Scale.X = SecilenSembol.Scale.Y
                         End If
-                        If DirectCast(SecilenSembol, Entity).Attributes.ContainsKey(UiStrings.ENH_TrafoGirisTablosu()) Then
-                            Dim bir_sah As AttributeStructureShort = DirectCast(SecilenSembol, Entity).Attributes(UiStrings.ENH_TrafoGirisTablosu())
+                        If SecilenSembol.Attributes.ContainsKey(UiStrings.ENH_TrafoGirisTablosu()) Then
+                            Dim bir_sah As AttributeStructureShort = SecilenSembol.Attributes(UiStrings.ENH_TrafoGirisTablosu())
                             bir_sah.DefaultValue = classplanlama.trafo_salt_str_ana
                             ' Stores the edited entry back under the same key, so the dictionary
                             ' holds the new DefaultValue.
-                            DirectCast(SecilenSembol, Entity).Attributes(UiStrings.ENH_TrafoGirisTablosu()) = bir_sah
+                            SecilenSembol.Attributes(UiStrings.ENH_TrafoGirisTablosu()) = bir_sah
                         End If
 
-                        If DirectCast(SecilenSembol, Entity).Attributes.ContainsKey(UiStrings.ENH_TrafoKabloCikis()) Then
-                            Dim iki_sah As AttributeStructureShort = DirectCast(SecilenSembol, Entity).Attributes(UiStrings.ENH_TrafoKabloCikis())
+                        If SecilenSembol.Attributes.ContainsKey(UiStrings.ENH_TrafoKabloCikis()) Then
+                            Dim iki_sah As AttributeStructureShort = SecilenSembol.Attributes(UiStrings.ENH_TrafoKabloCikis())
                             iki_sah.DefaultValue = classplanlama.trafo_salt_str
-                            DirectCast(SecilenSembol, Entity).Attributes(UiStrings.ENH_TrafoKabloCikis()) = iki_sah
+                            SecilenSembol.Attributes(UiStrings.ENH_TrafoKabloCikis()) = iki_sah
                         End If
 
                     Catch ex As Exception
