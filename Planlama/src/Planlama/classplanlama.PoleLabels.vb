@@ -76,7 +76,7 @@ Partial Public Class classplanlama
                                     ' separately.
                                     If Abs(poline1.Points(0).Location.X - direkÖnemliKoordinat1.X) < 0.01 AndAlso
                                 Abs(poline1.Points(0).Location.Y - direkÖnemliKoordinat1.Y) < 0.01 AndAlso
-                                (CType(poline1, Entity).TypeAlt = EntityType.iletken) AndAlso
+                                (poline1.TypeAlt = EntityType.iletken) AndAlso
                                 Not (DocumentHost.ActiveMainform1.BaglantiBulucu Is Nothing) Then
                                         ' Far end minus pole end is the direction from the pole
                                         ' along the line. Each connected line adds one unit
@@ -87,7 +87,7 @@ Partial Public Class classplanlama
                                     End If
                                     If Abs(poline1.Points(poline1.Points.Count - 1).Location.X - direkÖnemliKoordinat1.X) < 0.01 AndAlso
                                 Abs(poline1.Points(poline1.Points.Count - 1).Location.Y - direkÖnemliKoordinat1.Y) < 0.01 AndAlso
-                                (CType(poline1, Entity).TypeAlt = EntityType.iletken) AndAlso
+                                (poline1.TypeAlt = EntityType.iletken) AndAlso
                                 Not (DocumentHost.ActiveMainform1.BaglantiBulucu Is Nothing) Then
                                         Dim cizgi1 As Vector = poline1.Points(poline1.Points.Count - 1).Location - poline1.Points(0).Location
                                         Dim cizgi11 As Vector = cizgi1.norm
