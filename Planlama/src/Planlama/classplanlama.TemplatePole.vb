@@ -45,7 +45,7 @@ Partial Public Class classplanlama
 
             ' The pole's bounding-box width is the snap distance. With width 2.0, an endpoint 1.9
             ' from the origin matches, but 2.0 does not.
-            Dim dirwidth As Double = CType(TemplateTaslakdirek, Entity).BOundingBox.Width
+            Dim dirwidth As Double = TemplateTaslakdirek.BOundingBox.Width
 
 
             For Each layer As ObjLib.Layers In CallByName(CallByName(CallByName(DocumentHost.ActiveDoc1, Localization.UiStrings.MemberPath1(), CallType.Get), Localization.UiStrings.MemberPath2(), CallType.Get), Localization.UiStrings.MemberPath3(), CallType.Get)
