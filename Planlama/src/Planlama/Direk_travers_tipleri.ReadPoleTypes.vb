@@ -400,7 +400,7 @@ Partial Public Class Direk_travers_tipleri
         For Each item As String In AltSectionRows
             ' FB is replaced by Fe before the split. The five numeric fields are then converted to
             ' Double using the current culture.
-            Dim element() As String = CStr(item).Replace(Localization.UiStrings.FB, Localization.UiStrings.Fe).Split(";")
+            Dim element() As String = item.Replace(Localization.UiStrings.FB, Localization.UiStrings.Fe).Split(";")
             ' Dictionary.Add throws on a repeated key, and nothing here catches it. Because
             ' ComponentValues is filled first, a failure here leaves col holding its earlier
             ' contents.
@@ -408,7 +408,7 @@ Partial Public Class Direk_travers_tipleri
         Next
         col = New Dictionary(Of String, Double())
         For Each item As String In SectionRows
-            Dim element() As String = CStr(item).Replace(Localization.UiStrings.FB, Localization.UiStrings.Fe).Split(";")
+            Dim element() As String = item.Replace(Localization.UiStrings.FB, Localization.UiStrings.Fe).Split(";")
             col.Add(element(0), {element(1), element(2), element(3), element(4), element(5)})
         Next
     End Sub
