@@ -128,8 +128,7 @@ Partial Public Class classplanlama
                     Dim malzemeadi_kisa As String = pozsnc.Malzemeadi.ToLower.Replace("ı", "").Split(".")(0)
                     Dim arananmalz_kisa As String = TextKesit.ToLower.Replace("ı", "").Split(".")(0)
                     If malzemeadi_kisa.Contains(arananmalz_kisa) Then
-                        Dim pozno As String = pozsnc.pozno & ";" & pozsnc.Malzemeadi & ";" & 1 & ";"
-                        Return pozno
+                        Return pozsnc.pozno & ";" & pozsnc.Malzemeadi & ";" & 1 & ";"
                     End If
                 End If
 
