@@ -141,7 +141,7 @@ Public Class FormKilometrik
 
             aktif_iletkenbilgi.ComboIletkenTertibi = TreeView1.SelectedNode.Text
             If KTTRSI = 14 Then aktif_iletkenbilgi.ComboIletkenTertibi = TreeView1.SelectedNode.Text.Split("(")(0) & PlnlmGl_Erit
-            If KTTRSI = 16 OrElse KTTRSI = 23 OrElse KTTRSI = 24 Then aktif_iletkenbilgi.ComboIletkenTertibi = TreeView1.SelectedNode.Parent.Text.ToString.Split("-")(1) & TabKarakterCmbSpltr & TreeView1.SelectedNode.Text
+            If KTTRSI = 16 OrElse KTTRSI = 23 OrElse KTTRSI = 24 Then aktif_iletkenbilgi.ComboIletkenTertibi = TreeView1.SelectedNode.Parent.Text.Split("-")(1) & TabKarakterCmbSpltr & TreeView1.SelectedNode.Text
             aktif_iletkenbilgi.DosemeSekli = HavaHT
             aktif_iletkenbilgi.ComboSebekeTuru = KilometrikSebekeTuru
             Dim OGdepth As Double
