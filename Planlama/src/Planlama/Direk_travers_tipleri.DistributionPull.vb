@@ -152,27 +152,27 @@ Partial Public Class Direk_travers_tipleri
             Dim sobunn = ff(kk)(jj).Y
 
 
-            Dim asasssa = veriler(sosbunn)(1)
-            Dim asadasd = veriler(sosbunn)(2)
+            Dim hatX = veriler(sosbunn)(1)
+            Dim hatY = veriler(sosbunn)(2)
 
-            Dim aaa As New ObjLib.Vector(asasssa, asadasd, 0)
+            Dim hatVektoru As New ObjLib.Vector(hatX, hatY, 0)
 
-            asasssa = (veriler(sosbunn)(1)) * sobunn
+            hatX = (veriler(sosbunn)(1)) * sobunn
 
-            asadasd = (veriler(sosbunn)(2)) * sobunn
+            hatY = (veriler(sosbunn)(2)) * sobunn
             Dim oran = sobunn
 
 
-            aaa.Z = 0
+            hatVektoru.Z = 0
             ' The angle is measured from the X axis on the unscaled vector. Only the reduced line
             ' also carries its scaled length in Y and Z.
             If oran = 1 Then
-                Dim ang = DocumentHost.GetAngle(New ObjLib.Vector(1, 0, 0), aaa)
-                classplanlama.vectorList.Add(New ObjLib.Vector(ang, aaa.Lenght, 0))
+                Dim ang = DocumentHost.GetAngle(New ObjLib.Vector(1, 0, 0), hatVektoru)
+                classplanlama.vectorList.Add(New ObjLib.Vector(ang, hatVektoru.Lenght, 0))
             Else
-                Dim ang = DocumentHost.GetAngle(New ObjLib.Vector(1, 0, 0), aaa)
+                Dim ang = DocumentHost.GetAngle(New ObjLib.Vector(1, 0, 0), hatVektoru)
 
-                classplanlama.vectorList.Add(New ObjLib.Vector(ang, aaa.Lenght * oran, aaa.Lenght * oran))
+                classplanlama.vectorList.Add(New ObjLib.Vector(ang, hatVektoru.Lenght * oran, hatVektoru.Lenght * oran))
             End If
 
         Next
