@@ -62,14 +62,14 @@ Partial Public Class Direk_travers_tipleri
 
             Dim l As New List(Of ObjLib.Vector)
             For i2 = 0 To veriler.Count - 1
-                Dim hhh As Integer = veriler(i2)(4)
+                Dim hatNoAlani As Integer = veriler(i2)(4)
                 Dim k As Double = 1
 
                 ' Scenario i1 keeps every other line at full weight and scales only line i1. For
                 ' example, a hat_no of 4 gives 0.4, and under 3 drops the line.
                 If i2 = i1 Then 'burada vektorun azalmasi veya artmasi yapilir.
 
-                    Select Case hhh
+                    Select Case hatNoAlani
                         Case Is < 3
                             k = 0.00
                         Case 3
