@@ -303,12 +303,12 @@ Namespace App.Symbols
                                         writer1.WriteLine(UiStrings.Gm())
                                         writer1.WriteLine(UiStrings.GN())
 
-                                        Dim sdfgsdg As System.Drawing.Bitmap = Nothing
+                                        Dim blokResmi As System.Drawing.Bitmap = Nothing
                                         Dim spSekil_ As String = UiStrings.Bx()
                                         ' LookupBlockImage fills in both the image and its file
                                         ' name, spSekil_. The name appears in the reference and in
                                         ' the saved file, so both must use it.
-                                        LookupBlockImage(tr.blok1.Name, att5, sdfgsdg, spSekil_)
+                                        LookupBlockImage(tr.blok1.Name, att5, blokResmi, spSekil_)
 
                                         writer1.WriteLine(UiStrings.Gn() + RenderdirCode + UiStrings.On() + spSekil_ & UiStrings.GO())
                                         ' Each distinct image name is saved only once per export.
@@ -319,7 +319,7 @@ Namespace App.Symbols
                                             If System.IO.Directory.Exists(Renderdir) = False Then
                                                 System.IO.Directory.CreateDirectory(Renderdir)
                                             End If
-                                            sdfgsdg.Save(Renderdir + UiStrings.On() + spSekil_ & UiStrings.bex(), System.Drawing.Imaging.ImageFormat.Png)
+                                            blokResmi.Save(Renderdir + UiStrings.On() + spSekil_ & UiStrings.bex(), System.Drawing.Imaging.ImageFormat.Png)
                                         End If
                                         writer1.WriteLine(UiStrings.Go())
                                         writer1.WriteLine(UiStrings.GP())
