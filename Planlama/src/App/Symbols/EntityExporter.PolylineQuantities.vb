@@ -163,11 +163,11 @@ Partial Module EntityExporter
                         Kodu = Kodu.ToUpper.Replace(xBUDATA.VektorelVeri.Diyez, xBUDATA.VektorelVeri.SIFIR).Replace(xBUDATA.VektorelVeri.DiyezSifir, xBUDATA.VektorelVeri.SIFIR).Replace(xBUDATA.VektorelVeri.Nokta, xBUDATA.VektorelVeri.SIFIR).Replace(xBUDATA.VektorelVeri.NestedAyir, xBUDATA.VektorelVeri.SIFIR).Trim.Replace(xBUDATA.VektorelVeri.Bosluk, xBUDATA.VektorelVeri.SIFIR)
                         Dim bulundu As Boolean = False
                         For Each malz As malzeme In classplanlama.SecilenBirimFiyatKitabi.Malzemeler
-                            Dim ysds() As String = malz.pozno.Split(".")
+                            Dim poznoParcalari() As String = malz.pozno.Split(".")
                             ' Same hundred grouping as for the unit-price classes: a pozno third
                             ' part of 1250 compares as 1200.
-                            Dim s As Integer = (Math.Round(Math.Floor(ysds(2) / 100), 0)) * 100
-                            If (ysds(0) & xBUDATA.VektorelVeri.NestedAyir & ysds(1) & xBUDATA.VektorelVeri.NestedAyir & s) = AttributeName Then
+                            Dim s As Integer = (Math.Round(Math.Floor(poznoParcalari(2) / 100), 0)) * 100
+                            If (poznoParcalari(0) & xBUDATA.VektorelVeri.NestedAyir & poznoParcalari(1) & xBUDATA.VektorelVeri.NestedAyir & s) = AttributeName Then
 
                                 ' Both sides are normalised the same way (upper case, listed
                                 ' characters removed), so the match ignores case and punctuation.
