@@ -144,8 +144,8 @@ Partial Module EntityExporter
                                     ' Takes the first double-quoted value in the element's markup,
                                     ' usually its first attribute. An element with no quoted value
                                     ' throws.
-                                    Dim ls78 As String() = p1.OuterXml.Split("""")
-                                    oz.Add(ls78(1), p1.InnerText)
+                                    Dim outerXmlParcalari As String() = p1.OuterXml.Split("""")
+                                    oz.Add(outerXmlParcalari(1), p1.InnerText)
                                 Next
                             Next
                         Case Localization.UiStrings.bCX()
@@ -160,9 +160,9 @@ Partial Module EntityExporter
 
                                 ReDim record.Vertices(txt.Count - 1)
                                 For i1 As Integer = 0 To txt.Count - 1
-                                    Dim kk5 As String() = txt(i1).Split(",")
+                                    Dim koordinatParcalari As String() = txt(i1).Split(",")
 
-                                    record.Vertices(i1) = New Vector(Val(kk5(0)), Val(kk5(1)), 0)
+                                    record.Vertices(i1) = New Vector(Val(koordinatParcalari(0)), Val(koordinatParcalari(1)), 0)
                                 Next
                                 ' RegisteredHandlers must already exist before this runs.
                                 RegisteredHandlers.Add(record)
