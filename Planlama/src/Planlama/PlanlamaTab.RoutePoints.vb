@@ -123,17 +123,17 @@ Partial Public Class PlanlamaTab
                 ' nearest point farther than the previous pick (ene). Points at exactly the start,
                 ' or at the same distance as an earlier pick, are never added.
                 For i As Integer = 0 To lst.Count - 1
-                    Dim dous As Double = 10000000
+                    Dim enYakinMesafe As Double = 10000000
                     Dim indexsir As MapNokta = Nothing
                     For i2 As Integer = 0 To lst.Count - 1
                         Dim ds = Math.Sqrt((lst.Item(i2).utmCoord.X - pt1.utmCoord.X) ^ 2 + (lst.Item(i2).utmCoord.Y - pt1.utmCoord.Y) ^ 2)
-                        If ds <= dous And ds > ene Then
-                            dous = ds
+                        If ds <= enYakinMesafe And ds > ene Then
+                            enYakinMesafe = ds
                             indexsir = lst.Item(i2)
                         End If
                     Next
                     If Not indexsir Is Nothing Then
-                        ene = dous
+                        ene = enYakinMesafe
                         alllistindex.Add(indexsir.NoktaEnt.ID)
                     End If
                 Next
