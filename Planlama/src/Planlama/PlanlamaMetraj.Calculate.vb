@@ -37,11 +37,11 @@ Partial Public Class PlanlamaMetraj
 
                 ' The list shows the first dot part of the code. "12.3" shows "12", and a
                 ' one-character part such as "7" gets UiStrings.ListPrefix() in front.
-                Dim tmp_sss As String = b.MalzemePozu.ToString.Split(".")(0)
-                If tmp_sss.Length = 1 Then
-                    tmp_sss = UiStrings.ListPrefix() & tmp_sss
+                Dim pozIlkParca As String = b.MalzemePozu.ToString.Split(".")(0)
+                If pozIlkParca.Length = 1 Then
+                    pozIlkParca = UiStrings.ListPrefix() & pozIlkParca
                 End If
-                .SubItems.Add(tmp_sss)
+                .SubItems.Add(pozIlkParca)
 
             End With
 
