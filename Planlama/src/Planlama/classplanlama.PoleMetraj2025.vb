@@ -320,9 +320,9 @@ Partial Public Class classplanlama
         ' Entries whose type is listed below are dropped because they are regenerated from
         ' MetrajPozItems; all other entries are kept as they were. The same types are re-emitted
         ' below.
-        For Each aaaa As String In donangokunacak_metin
-            Dim bbbb = aaaa.Split(";"c)(0)
-            Select Case bbbb
+        For Each metinSatiri As String In donangokunacak_metin
+            Dim kayitTipi = metinSatiri.Split(";"c)(0)
+            Select Case kayitTipi
 
                 Case Localization.UiStrings.jO()
                 Case Localization.UiStrings.jo()
@@ -340,8 +340,8 @@ Partial Public Class classplanlama
                 Case Localization.UiStrings.ju()
                 Case Localization.UiStrings.jV()
                 Case Else
-                    If aaaa = Localization.UiStrings.Bx() = False Then
-                        metrajstring = metrajstring & aaaa & Localization.UiStrings.GK()
+                    If metinSatiri = Localization.UiStrings.Bx() = False Then
+                        metrajstring = metrajstring & metinSatiri & Localization.UiStrings.GK()
                     End If
             End Select
         Next
