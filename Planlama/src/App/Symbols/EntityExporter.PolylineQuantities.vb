@@ -49,37 +49,37 @@ Partial Module EntityExporter
 
         For Each AttributeKey As String In polyline.Attributes.Keys
             If AttributeKey.Contains(xBUDATA.VektorelVeri.Cift) Then
-                Dim dsds As String() = AttributeKey.Split("|")
-                Dim AttributeName As String = dsds(0)
+                Dim anahtarParcalari As String() = AttributeKey.Split("|")
+                Dim AttributeName As String = anahtarParcalari(0)
                 If AttributeName.Contains(xBUDATA.VektorelVeri.AyriI) Or AttributeName.Contains(xBUDATA.VektorelVeri.AyriIEKo) Or AttributeName.Contains(xBUDATA.VektorelVeri.QGirintiIleri) Then
-                    ' dsds(2) is converted implicitly to Integer, so non-numeric text throws
+                    ' anahtarParcalari(2) is converted implicitly to Integer, so non-numeric text throws
                     ' InvalidCastException. A SIFIR count is swapped for SifirEKle before the
                     ' conversion.
-                    If dsds(2) = xBUDATA.VektorelVeri.SIFIR Then dsds(2) = xBUDATA.VektorelVeri.SifirEKle
-                    Dim BirimSayi As Integer = dsds(2)
+                    If anahtarParcalari(2) = xBUDATA.VektorelVeri.SIFIR Then anahtarParcalari(2) = xBUDATA.VektorelVeri.SifirEKle
+                    Dim BirimSayi As Integer = anahtarParcalari(2)
                     Dim Carpan As Integer = 0
-                    If dsds.Count > 6 Then
-                        If dsds(6).Contains(xBUDATA.VektorelVeri.Otomatik) Then
+                    If anahtarParcalari.Count > 6 Then
+                        If anahtarParcalari(6).Contains(xBUDATA.VektorelVeri.Otomatik) Then
                             Carpan = 0
                         Else
-                            Carpan = dsds(6)
+                            Carpan = anahtarParcalari(6)
                         End If
                     End If
 
                     Dim adsds As String()
-                    adsds = dsds(1).Split("(")
+                    adsds = anahtarParcalari(1).Split("(")
                     Dim indexpoz As Integer = 0
                     ' The code text is split on "(". The lower-edge marker takes the third piece,
                     ' the upper-edge marker the second, and otherwise the first is used. Fewer
                     ' pieces than the chosen index throws.
-                    If dsds(1).Contains(xBUDATA.VektorelVeri.QAltiKenar) Then
+                    If anahtarParcalari(1).Contains(xBUDATA.VektorelVeri.QAltiKenar) Then
                         indexpoz = 2
-                    ElseIf dsds(1).Contains(xBUDATA.VektorelVeri.QUstKenar) Then
+                    ElseIf anahtarParcalari(1).Contains(xBUDATA.VektorelVeri.QUstKenar) Then
                         indexpoz = 1
                     End If
-                    dsds(1) = adsds(indexpoz).Replace(xBUDATA.VektorelVeri.QUstKenar, xBUDATA.VektorelVeri.SIFIR).Trim
+                    anahtarParcalari(1) = adsds(indexpoz).Replace(xBUDATA.VektorelVeri.QUstKenar, xBUDATA.VektorelVeri.SIFIR).Trim
 
-                    Dim Kodu As String = dsds(1)
+                    Dim Kodu As String = anahtarParcalari(1)
                     If BirimSayi = 0 Then BirimSayi = 1
                     ' A missing, "Otomatik" or zero multiplier and a zero count all end up as 1.
                     ' For example, a count of 3 with an automatic multiplier gives 3 × 1 = 3.
@@ -99,8 +99,8 @@ Partial Module EntityExporter
                         ' Tree clearing is added only for VG_ENT lines whose field 7 mentions
                         ' Agac. The second ";" part picks the entry, and an unknown value adds
                         ' nothing.
-                        If (Malzemetipi = xBUDATA.VektorelVeri.VG_ENT Or Malzemetipi = xBUDATA.VektorelVeri.VG_ENT_Cift) AndAlso dsds.Count > 7 AndAlso dsds(7).Contains(xBUDATA.VektorelVeri.Agac) Then
-                            Dim agacpoz() As String = dsds(7).Split(";")
+                        If (Malzemetipi = xBUDATA.VektorelVeri.VG_ENT Or Malzemetipi = xBUDATA.VektorelVeri.VG_ENT_Cift) AndAlso anahtarParcalari.Count > 7 AndAlso anahtarParcalari(7).Contains(xBUDATA.VektorelVeri.Agac) Then
+                            Dim agacpoz() As String = anahtarParcalari(7).Split(";")
                             ' The part after ":" in the first ";" field is converted implicitly to
                             ' Boolean. Text that is neither a boolean nor a number throws here.
                             If agacpoz(0).Split(":")(1) Then
@@ -126,7 +126,7 @@ Partial Module EntityExporter
                             ' so 1234 and 1299 both become 1200 and any item in that hundred group
                             ' can match AttributeName.
                             Dim yuvarlanan As Integer = Math.Round(Math.Floor(sinifParca(2) / 100), 0) * 100
-                            If sinifParca(0) & xBUDATA.VektorelVeri.NestedAyir & sinifParca(1) & xBUDATA.VektorelVeri.NestedAyir & yuvarlanan = AttributeName AndAlso bf.BirimFiyat.Kodu = dsds(1) Then
+                            If sinifParca(0) & xBUDATA.VektorelVeri.NestedAyir & sinifParca(1) & xBUDATA.VektorelVeri.NestedAyir & yuvarlanan = AttributeName AndAlso bf.BirimFiyat.Kodu = anahtarParcalari(1) Then
                                 AttributeName = bf.BirimFiyatKodu
                                 bulundu = True
                                 Exit For
@@ -135,15 +135,15 @@ Partial Module EntityExporter
                         ' An item that is not found is reported and skipped, so nothing is added
                         ' for it.
                         If bulundu = False Then
-                            MsgBox(dsds(0) & xBUDATA.VektorelVeri.Bosluk & dsds(1) & " poz bulunamadı, eklenmeyecek")
+                            MsgBox(anahtarParcalari(0) & xBUDATA.VektorelVeri.Bosluk & anahtarParcalari(1) & " poz bulunamadı, eklenmeyecek")
                         Else
-                            Kodu = dsds(1).Split(" ")(0)
+                            Kodu = anahtarParcalari(1).Split(" ")(0)
                             ' Here the quantity is BirimSayi alone. Carpan only scales the
                             ' tree-clearing entries below.
                             ProcessPosition(AttributeName, xBUDATA.VektorelVeri.SIFIR, BirimSayi, Kalinlik, HesaplamaTipi, Malzemetipi, 0)
 
-                            If (Malzemetipi = xBUDATA.VektorelVeri.VG_ENT Or Malzemetipi = xBUDATA.VektorelVeri.VG_ENT_Cift) AndAlso dsds.Count > 7 AndAlso dsds(7).Contains(xBUDATA.VektorelVeri.Agac) Then
-                                Dim agacpoz() As String = dsds(7).Split(";")
+                            If (Malzemetipi = xBUDATA.VektorelVeri.VG_ENT Or Malzemetipi = xBUDATA.VektorelVeri.VG_ENT_Cift) AndAlso anahtarParcalari.Count > 7 AndAlso anahtarParcalari(7).Contains(xBUDATA.VektorelVeri.Agac) Then
+                                Dim agacpoz() As String = anahtarParcalari(7).Split(";")
                                 If agacpoz(0).Split(":")(1) Then
                                     Dim AgacsizirlaNereye As String = agacpoz(1)
                                     Select Case AgacsizirlaNereye
@@ -183,10 +183,10 @@ Partial Module EntityExporter
                         Next
 
                         If Not bulundu Then
-                            MsgBox(AttributeName & vbTab & dsds(1) & " malzeme listesinde bulunamadı, eklenmeyecek")
+                            MsgBox(AttributeName & vbTab & anahtarParcalari(1) & " malzeme listesinde bulunamadı, eklenmeyecek")
                         Else
-                            If (Malzemetipi = xBUDATA.VektorelVeri.VG_ENT Or Malzemetipi = xBUDATA.VektorelVeri.VG_ENT_Cift) AndAlso dsds.Count > 7 AndAlso dsds(7).Contains(xBUDATA.VektorelVeri.Agac) Then
-                                Dim agacpoz() As String = dsds(7).Split(";")
+                            If (Malzemetipi = xBUDATA.VektorelVeri.VG_ENT Or Malzemetipi = xBUDATA.VektorelVeri.VG_ENT_Cift) AndAlso anahtarParcalari.Count > 7 AndAlso anahtarParcalari(7).Contains(xBUDATA.VektorelVeri.Agac) Then
+                                Dim agacpoz() As String = anahtarParcalari(7).Split(";")
                                 If agacpoz(0).Split(":")(1) Then
                                     Dim AgacsizirlaNereye As String = agacpoz(1)
                                     Select Case AgacsizirlaNereye
@@ -208,7 +208,7 @@ Partial Module EntityExporter
 
                     ' The category is the integer before the first "-" in field 1. Non-numeric
                     ' text throws.
-                    Dim kategoriAgacKenar As Integer = dsds(1).Split("-")(0)
+                    Dim kategoriAgacKenar As Integer = anahtarParcalari(1).Split("-")(0)
                     Malzemetipi = xBUDATA.VektorelVeri.Gri
                     ' The key is lower-cased before the check, so ToplamaEkle only matches if it
                     ' is itself lower case.
@@ -229,25 +229,25 @@ Partial Module EntityExporter
                     Select Case kategoriAgacKenar
                         Case 0
                             ' Category 0 rounds the length up, so 12.3 is billed as 13.
-                            ProcessPosition(dsds(2), dsds(3), 1, Math.Ceiling(Kalinlik), HesaplamaTipi, Malzemetipi, 0)
+                            ProcessPosition(anahtarParcalari(2), anahtarParcalari(3), 1, Math.Ceiling(Kalinlik), HesaplamaTipi, Malzemetipi, 0)
 
                         Case 23
                             Dim varmRmOdkr As String = xBUDATA.VektorelVeri.SIFIR
-                            If dsds(0).Contains(xBUDATA.VektorelVeri.VO_VE_VMRM_BAS) Then
+                            If anahtarParcalari(0).Contains(xBUDATA.VektorelVeri.VO_VE_VMRM_BAS) Then
                                 varmRmOdkr = xBUDATA.VektorelVeri.VMRM
                             Else
                                 varmRmOdkr = xBUDATA.VektorelVeri.VMRMu
                             End If
                             ' The quantity here is a fixed 1 × 1, independent of the line length.
-                            ProcessPosition(varmRmOdkr, dsds(2), 1, 1, HesaplamaTipi, Malzemetipi, 0)
+                            ProcessPosition(varmRmOdkr, anahtarParcalari(2), 1, 1, HesaplamaTipi, Malzemetipi, 0)
                         Case 24
-                            ProcessPosition(xBUDATA.VektorelVeri.EntermIGV, dsds(2), 1, 1, HesaplamaTipi, Malzemetipi, 0)
+                            ProcessPosition(xBUDATA.VektorelVeri.EntermIGV, anahtarParcalari(2), 1, 1, HesaplamaTipi, Malzemetipi, 0)
 
                         Case 10
                             Dim birseyler As String = xBUDATA.VektorelVeri.SIFIR
                             ' An unlisted type leaves the code at SIFIR, and the entry is still
                             ' added.
-                            Select Case dsds(2)
+                            Select Case anahtarParcalari(2)
                                 Case xBUDATA.VektorelVeri.boru
                                     birseyler = xBUDATA.VektorelVeri.borut31
                                 Case xBUDATA.VektorelVeri.kaberen
@@ -258,15 +258,15 @@ Partial Module EntityExporter
                                     birseyler = xBUDATA.VektorelVeri.elektirikt10
                             End Select
 
-                            PlanningState.AddMeasurementItems(xBUDATA.VektorelVeri.çDizaynTümleşik & dsds(2), birseyler, Math.Ceiling(Kalinlik), False, False, HesaplamaTipi, xBUDATA.VektorelVeri.SIFIR, xBUDATA.VektorelVeri.SIFIR, Malzemetipi)
+                            PlanningState.AddMeasurementItems(xBUDATA.VektorelVeri.çDizaynTümleşik & anahtarParcalari(2), birseyler, Math.Ceiling(Kalinlik), False, False, HesaplamaTipi, xBUDATA.VektorelVeri.SIFIR, xBUDATA.VektorelVeri.SIFIR, Malzemetipi)
 
                         Case Else
                             ' Every category not listed above is handled as estimate rows.
-                            ProcessEstimateRows(dsds, HesaplamaTipi, Kalinlik, AttributeName, Malzemetipi)
+                            ProcessEstimateRows(anahtarParcalari, HesaplamaTipi, Kalinlik, AttributeName, Malzemetipi)
                     End Select
 
                 ElseIf Not AttributeName.Contains(xBUDATA.VektorelVeri.SIFIRLayrac) Then
-                    Dim Kodu As String = dsds(1)
+                    Dim Kodu As String = anahtarParcalari(1)
                     Select Case AttributeName
                         Case "SB_DUV"
                             Kodu = xBUDATA.VektorelVeri.Duv_Boya
@@ -293,16 +293,16 @@ Partial Module EntityExporter
                             Exit For
                         End If
                     Next
-                    ProcessPosition(AttributeName, xBUDATA.VektorelVeri.SIFIR, dsds(2), Kalinlik, HesaplamaTipi, Malzemetipi, 0)
+                    ProcessPosition(AttributeName, xBUDATA.VektorelVeri.SIFIR, anahtarParcalari(2), Kalinlik, HesaplamaTipi, Malzemetipi, 0)
                 Else
-                    Dim Kodu As String = dsds(1).Split(" ")(0)
-                    Dim adet As Integer = dsds(2)
+                    Dim Kodu As String = anahtarParcalari(1).Split(" ")(0)
+                    Dim adet As Integer = anahtarParcalari(2)
                     If classplanlama.SecilenBirimFiyatKitabi.Adi <> xBUDATA.VektorelVeri.Ck Then
                         ' FindNameByCode returns SIFIR when no class matches. In that case the
                         ' code only warns and adds nothing.
-                        AttributeName = FindNameByCode(dsds(0))
+                        AttributeName = FindNameByCode(anahtarParcalari(0))
                         If AttributeName = xBUDATA.VektorelVeri.SIFIR Then
-                            MsgBox(dsds(0) & xBUDATA.VektorelVeri.Bosluk & dsds(1) & " poz bulunamadı, eklenmeyecek")
+                            MsgBox(anahtarParcalari(0) & xBUDATA.VektorelVeri.Bosluk & anahtarParcalari(1) & " poz bulunamadı, eklenmeyecek")
                         Else
                             ' Only the part before the first "-" is kept as the position name.
                             If AttributeName.Contains(xBUDATA.VektorelVeri.Tire) Then AttributeName = AttributeName.Split("-")(0)
@@ -316,7 +316,7 @@ Partial Module EntityExporter
                                 Kodu = xBUDATA.VektorelVeri.NEV_YSDA_New
                             End If
 
-                            ProcessPosition(AttributeName, Kodu & xBUDATA.VektorelVeri.Cift & dsds(0), adet, Kalinlik, HesaplamaTipi, Malzemetipi, 0)
+                            ProcessPosition(AttributeName, Kodu & xBUDATA.VektorelVeri.Cift & anahtarParcalari(0), adet, Kalinlik, HesaplamaTipi, Malzemetipi, 0)
 
                         End If
                     Else
@@ -334,7 +334,7 @@ Partial Module EntityExporter
                         Next
 
                         If Not bulundu Then
-                            MsgBox(AttributeName & vbTab & dsds(1) & " malzeme listesinde bulunamadı, eklenmeyecek")
+                            MsgBox(AttributeName & vbTab & anahtarParcalari(1) & " malzeme listesinde bulunamadı, eklenmeyecek")
                         End If
 
                     End If
