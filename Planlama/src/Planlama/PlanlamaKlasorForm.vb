@@ -843,15 +843,15 @@ Public Class PlanlamaKlasorForm
                             str2 = knumarayicsu2.ReadLine()
                             If str2.Contains(Localization.UiStrings.BZY) Then
                                 ' Only the text between the first and second '=' is written. A
-                                ' matched line with no '=' has no srtt(1) and throws out of the
+                                ' matched line with no '=' has no esitlikParcalari(1) and throws out of the
                                 ' export.
-                                Dim srtt As String() = str2.Split("="c)
+                                Dim esitlikParcalari As String() = str2.Split("="c)
 
                                 ' A key that matches no case leaves degistir at its previous
                                 ' value, which carries over between lines and between files. The
                                 ' value then overwrites the column used last. Before any match,
                                 ' degistir is 1, the row-number column.
-                                Select Case srtt(0)
+                                Select Case esitlikParcalari(0)
                                     Case Localization.UiStrings.BZy
                                         degistir = 2
                                     Case Localization.UiStrings.BZZ
@@ -974,14 +974,14 @@ Public Class PlanlamaKlasorForm
 
                                 ' Values are compared in lower case, so these two special values
                                 ' are replaced whatever their case in the file.
-                                If srtt(1).ToLower() = Localization.UiStrings.bRb Then
-                                    srtt(1) = Localization.UiStrings.bRC
+                                If esitlikParcalari(1).ToLower() = Localization.UiStrings.bRb Then
+                                    esitlikParcalari(1) = Localization.UiStrings.bRC
                                 End If
-                                If srtt(1).ToLower() = Localization.UiStrings.bRc Then
-                                    srtt(1) = Localization.UiStrings.bRD
+                                If esitlikParcalari(1).ToLower() = Localization.UiStrings.bRc Then
+                                    esitlikParcalari(1) = Localization.UiStrings.bRD
                                 End If
 
-                                CallByName(objSheet, Localization.UiStrings.bRB, CallType.Let, basla + sayi_satir, degistir, srtt(1))
+                                CallByName(objSheet, Localization.UiStrings.bRB, CallType.Let, basla + sayi_satir, degistir, esitlikParcalari(1))
                             End If
                         End While
                     End Using
