@@ -47,7 +47,7 @@ Partial Public Class Direk_travers_tipleri
             Exit Sub
         End If
         Dim baslik As String = Localization.UiStrings.Bx
-        Dim ccc As String = Localization.UiStrings.Bx
+        Dim dosyaTamYolu As String = Localization.UiStrings.Bx
         Dim direkTipi As String = Localization.UiStrings.Bx
         Dim cift_tarafta As Boolean = False
         Dim Mevcutgerilim As Boolean = False
@@ -60,20 +60,20 @@ Partial Public Class Direk_travers_tipleri
         For direkTipiindex = 1 To 4
             Select Case direkTipiindex
                 Case 1
-                    ccc = dosyaYolu & Localization.UiStrings.BIf
+                    dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIf
                     direkTipi = Localization.UiStrings.JJ
                 Case 2
-                    ccc = dosyaYolu & Localization.UiStrings.BIG
+                    dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIG
                     direkTipi = Localization.UiStrings.jK
                 Case 3
-                    ccc = dosyaYolu & Localization.UiStrings.BIg
+                    dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIg
                     direkTipi = Localization.UiStrings.JJ
                 Case 4
-                    ccc = dosyaYolu & Localization.UiStrings.BIH
+                    dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIH
                     direkTipi = Localization.UiStrings.jK
             End Select
-            If System.IO.File.Exists(ccc) = True Then
-                Dim objReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(ccc, System.Text.Encoding.UTF8)
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
+                Dim objReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(dosyaTamYolu, System.Text.Encoding.UTF8)
                 Do While objReader.Peek() >= 0
                     Dim sLine As String = Trim(objReader.ReadLine()).Trim
                     If sLine <> Localization.UiStrings.Bx Then
@@ -208,7 +208,7 @@ Partial Public Class Direk_travers_tipleri
             Else
                 ' A missing file is reported and skipped. The remaining files are still read, and
                 ' the append step still runs.
-                MsgBox(ccc & Localization.UiStrings.aqi)
+                MsgBox(dosyaTamYolu & Localization.UiStrings.aqi)
             End If
         Next
 
@@ -218,11 +218,11 @@ Partial Public Class Direk_travers_tipleri
         ' are read on the next load. They stop being appended again only if, on that load, they
         ' yield an entry whose name contains the marker.
         If cift_tarafta = False Then
-            ccc = dosyaYolu & Localization.UiStrings.BIH
-            If System.IO.File.Exists(ccc) = True Then
+            dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIH
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
                 ' The True argument opens the file in append mode. Each block below writes only if
                 ' its target file already exists; none of them creates a file.
-                Dim sWriter As New IO.StreamWriter(ccc, True)
+                Dim sWriter As New IO.StreamWriter(dosyaTamYolu, True)
                 sWriter.WriteLine(Localization.UiStrings.BIQ)
                 sWriter.WriteLine(Localization.UiStrings.BIq)
                 sWriter.WriteLine(Localization.UiStrings.BIR)
@@ -233,27 +233,27 @@ Partial Public Class Direk_travers_tipleri
             End If
         End If
         If Mevcutcattip = False Then
-            ccc = dosyaYolu & Localization.UiStrings.BIg
-            If System.IO.File.Exists(ccc) = True Then
-                Dim sWriter As New IO.StreamWriter(ccc, True)
+            dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIg
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
+                Dim sWriter As New IO.StreamWriter(dosyaTamYolu, True)
                 sWriter.WriteLine(Localization.UiStrings.BIT)
                 sWriter.WriteLine(Localization.UiStrings.BIt)
                 sWriter.Close()
             End If
         End If
         If tirapat = False Then
-            ccc = dosyaYolu & Localization.UiStrings.BIH
-            If System.IO.File.Exists(ccc) = True Then
-                Dim sWriter As New IO.StreamWriter(ccc, True)
+            dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIH
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
+                Dim sWriter As New IO.StreamWriter(dosyaTamYolu, True)
                 sWriter.WriteLine(Localization.UiStrings.BIQ)
                 sWriter.WriteLine(Localization.UiStrings.BIU)
                 sWriter.Close()
             End If
         End If
         If Mevcutgerilim = False Then
-            ccc = dosyaYolu & Localization.UiStrings.BIH
-            If System.IO.File.Exists(ccc) = True Then
-                Dim sWriter As New IO.StreamWriter(ccc, True)
+            dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIH
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
+                Dim sWriter As New IO.StreamWriter(dosyaTamYolu, True)
                 sWriter.WriteLine(Localization.UiStrings.BIQ)
                 sWriter.WriteLine(Localization.UiStrings.BIu)
                 sWriter.WriteLine(Localization.UiStrings.BIV)
@@ -263,9 +263,9 @@ Partial Public Class Direk_travers_tipleri
             End If
         End If
         If enine_cat = False Then
-            ccc = dosyaYolu & Localization.UiStrings.BIH
-            If System.IO.File.Exists(ccc) = True Then
-                Dim sWriter As New IO.StreamWriter(ccc, True)
+            dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIH
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
+                Dim sWriter As New IO.StreamWriter(dosyaTamYolu, True)
                 sWriter.WriteLine(Localization.UiStrings.BIw)
                 sWriter.WriteLine(Localization.UiStrings.BIX)
                 sWriter.WriteLine(Localization.UiStrings.BIx)
@@ -281,9 +281,9 @@ Partial Public Class Direk_travers_tipleri
         ' This block appends to two files, BIg first and then BIH. Each write is skipped on its
         ' own if its file is missing.
         If Mevcutcat = False Then
-            ccc = dosyaYolu & Localization.UiStrings.BIg
-            If System.IO.File.Exists(ccc) = True Then
-                Dim sWriter As New IO.StreamWriter(ccc, True)
+            dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIg
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
+                Dim sWriter As New IO.StreamWriter(dosyaTamYolu, True)
                 sWriter.WriteLine(Localization.UiStrings.BiB)
                 sWriter.WriteLine(Localization.UiStrings.Bib)
                 sWriter.WriteLine(Localization.UiStrings.BiC)
@@ -334,9 +334,9 @@ Partial Public Class Direk_travers_tipleri
                 sWriter.WriteLine(Localization.UiStrings.Biy)
                 sWriter.Close()
             End If
-            ccc = dosyaYolu & Localization.UiStrings.BIH
-            If System.IO.File.Exists(ccc) = True Then
-                Dim sWriter As New IO.StreamWriter(ccc, True)
+            dosyaTamYolu = dosyaYolu & Localization.UiStrings.BIH
+            If System.IO.File.Exists(dosyaTamYolu) = True Then
+                Dim sWriter As New IO.StreamWriter(dosyaTamYolu, True)
                 sWriter.WriteLine(Localization.UiStrings.BiZ)
                 sWriter.WriteLine(Localization.UiStrings.Biz)
                 sWriter.WriteLine(Localization.UiStrings.BJA)
