@@ -468,7 +468,7 @@ Partial Public Class Direk_travers_tipleri
                     If Math.Abs(aci1 - aci2) < 120 Then
                         If gerilimsec = UiStrings.GerilimTipi1() OrElse gerilimsec = UiStrings.GerilimTipi2() Then
                             If direk_gerilim = UiStrings.BaglantiTipi1() Then
-                                Dim Aciagacsplit() As String = direktrafobilgi.ToString.Split("/"c)
+                                Dim Aciagacsplit() As String = direktrafobilgi.Split("/"c)
                                 If CDbl(Aciagacsplit(0)) < 12 Then
                                     direktrafobilgi = UiStrings.DirekTipiOnEki1() & Aciagacsplit(1)
                                 End If
@@ -512,7 +512,7 @@ Partial Public Class Direk_travers_tipleri
                     If Math.Abs(aci1 - aci2) < 120 Then
                         If gerilimsec = UiStrings.GerilimTipi1() OrElse gerilimsec = UiStrings.GerilimTipi2() Then
                             If direk_gerilim = UiStrings.BaglantiTipi1() Then
-                                Dim Aciagacsplit() As String = direktrafobilgi.ToString.Split("/"c)
+                                Dim Aciagacsplit() As String = direktrafobilgi.Split("/"c)
                                 If CDbl(Aciagacsplit(0)) < 12 Then
                                     direktrafobilgi = UiStrings.DirekTipiOnEki1() & Aciagacsplit(1)
                                 End If
@@ -575,7 +575,7 @@ Partial Public Class Direk_travers_tipleri
                     direk_cer_toplam_yok_sayilan_uzunluk = derinlik_tevzi_Bransman
                     If gerilimsec = UiStrings.GerilimTipi1() OrElse gerilimsec = UiStrings.GerilimTipi2() Then
                         If direk_gerilim = UiStrings.BaglantiTipi1() Then
-                            Dim Aciagacsplit() As String = direktrafobilgi.ToString.Split("/"c)
+                            Dim Aciagacsplit() As String = direktrafobilgi.Split("/"c)
                             If CDbl(Aciagacsplit(0)) < 12 Then
                                 direktrafobilgi = UiStrings.DirekTipiOnEki1() & Aciagacsplit(1)
                             End If
@@ -610,7 +610,7 @@ Partial Public Class Direk_travers_tipleri
                     direk_cer_toplam_yok_sayilan_uzunluk = derinlik_tevzi_Bransman
                     If gerilimsec = UiStrings.GerilimTipi1() OrElse gerilimsec = UiStrings.GerilimTipi2() Then
                         If direk_gerilim = UiStrings.BaglantiTipi1() Then
-                            Dim Aciagacsplit() As String = direktrafobilgi.ToString.Split("/"c)
+                            Dim Aciagacsplit() As String = direktrafobilgi.Split("/"c)
                             If CDbl(Aciagacsplit(0)) < 12 Then
                                 direktrafobilgi = UiStrings.DirekTipiOnEki1() & Aciagacsplit(1)
                             End If
@@ -656,7 +656,7 @@ Partial Public Class Direk_travers_tipleri
                     ' 30. Example: 1800 * 1.1 / 100 = 19.8 gives 20. 2100 * 1.1 / 100 = 23.1 gives
                     ' 24, which snaps to 25.
                     Dim siniflanmacap As Integer = Math.Ceiling(direk_cer_toplam_yok_sayilan_uzunluk * save_amac / 100)
-                    Dim Aciagacsplit() As String = direktrafobilgi.ToString.Split("/"c)
+                    Dim Aciagacsplit() As String = direktrafobilgi.Split("/"c)
                     Dim siniflandirilmismm As Double = 14
                     If siniflanmacap > siniflandirilmismm Then siniflandirilmismm = siniflanmacap
                     If siniflandirilmismm Mod 2 <> 0 Then siniflandirilmismm = siniflandirilmismm + 1
@@ -689,10 +689,10 @@ Partial Public Class Direk_travers_tipleri
                 ElseIf direk_gerilim = UiStrings.BaglantiTipi3() OrElse direk_gerilim = UiStrings.BaglantiTipi4() Then
                     If direktrafobilgi IsNot Nothing Then
                         Dim agac_ekstra_select As String = ""
-                        Dim agac_ic_strng As String = direktrafobilgi.ToString.Split("-"c)(0)
+                        Dim agac_ic_strng As String = direktrafobilgi.Split("-"c)(0)
                         If direktrafobilgi.Contains(UiStrings.DirekTipiOnEki3()) Then
                             agac_ekstra_select = UiStrings.DirekTipiOnEki3()
-                            agac_ic_strng = direktrafobilgi.ToString.Split("-"c)(1)
+                            agac_ic_strng = direktrafobilgi.Split("-"c)(1)
                         End If
 
                         Dim trafogucu As Double = CDbl(direkVarlik.Attributes("Trafo Gucu").DefaultValue)
@@ -1077,8 +1077,8 @@ Partial Public Class Direk_travers_tipleri
             ElseIf direk_gerilim = UiStrings.BaglantiTipi1() Then
                 ' Concrete selection needs a "length/class" name. Without the separator this path
                 ' selects nothing and "" is returned.
-                If direktrafobilgi.ToString.Contains(UiStrings.BoyAyirici()) Then
-                    Dim Aciagacsplit() As String = direktrafobilgi.ToString.Split("/"c)
+                If direktrafobilgi.Contains(UiStrings.BoyAyirici()) Then
+                    Dim Aciagacsplit() As String = direktrafobilgi.Split("/"c)
                     ' The top force starts at 2 and is raised to the minimum for the voltage. For
                     ' non-type-4 voltages the length is also raised to DirekOgMinDirekBoyu.
                     Dim tepeKuvveti As Double = 2
