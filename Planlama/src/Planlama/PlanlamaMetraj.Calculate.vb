@@ -37,7 +37,7 @@ Partial Public Class PlanlamaMetraj
 
                 ' The list shows the first dot part of the code. "12.3" shows "12", and a
                 ' one-character part such as "7" gets UiStrings.ListPrefix() in front.
-                Dim pozIlkParca As String = b.MalzemePozu.ToString.Split(".")(0)
+                Dim pozIlkParca As String = b.MalzemePozu.Split(".")(0)
                 If pozIlkParca.Length = 1 Then
                     pozIlkParca = UiStrings.ListPrefix() & pozIlkParca
                 End If

@@ -38,7 +38,7 @@ Partial Public Class PlanlamaMetraj
                 ' The list shows each item's own original quantity, not the merged one.
                 .SubItems.Add(MetrajPozu.metrajMiktari_orjinal)
 
-                Dim strPozNo As String = MetrajPozu.MalzemePozu.ToString.Split(".")(0)
+                Dim strPozNo As String = MetrajPozu.MalzemePozu.Split(".")(0)
                 ' Only a one-character first segment gets the UiStrings.fB prefix.
                 If strPozNo.Length = 1 Then strPozNo = UiStrings.fB & strPozNo
                 .SubItems.Add(strPozNo)
