@@ -68,28 +68,28 @@ Partial Public Class classplanlama
         ' Values outside 0 to 7 leave both suffixes at Bx(). Cases 3 to 7 share the same block
         ' suffix fb() and differ only in the layer suffix.
         Select Case tesisdurumu
-            Case 0
+            Case HesaplaTipi.MalzemeMontaj
                 blockdurum = fC()
                 blockTesisdurumu = fC()
-            Case 1
+            Case HesaplaTipi.Montaj
                 blockdurum = fC()
                 blockTesisdurumu = fC()
-            Case 2
+            Case HesaplaTipi.DemontajdanMontaj
                 blockdurum = fc()
                 blockTesisdurumu = fc()
-            Case 3
+            Case HesaplaTipi.Demontaj
                 blockdurum = gg()
                 blockTesisdurumu = fb()
-            Case 4
+            Case HesaplaTipi.Mevcut
                 blockdurum = fb()
                 blockTesisdurumu = fb()
-            Case 5
+            Case HesaplaTipi.Yakinda
                 blockdurum = gH()
                 blockTesisdurumu = fb()
-            Case 6
+            Case HesaplaTipi.Ilerde
                 blockdurum = fk()
                 blockTesisdurumu = fb()
-            Case 7
+            Case HesaplaTipi.Diger
                 blockdurum = gh()
                 blockTesisdurumu = fb()
         End Select
