@@ -136,11 +136,11 @@ Partial Module EntityExporter
                                                     ' CalcTypeDefaultText, so 1 also yields the default
                                                     ' text.
                                                     Select Case calcType
-                                                        Case 4
+                                                        Case HesaplaTipi.Mevcut
                                                             calcText = UiStrings.CalcTypeDefaultText
-                                                        Case 0
+                                                        Case HesaplaTipi.MalzemeMontaj
                                                             calcText = UiStrings.CalcTypeZeroText
-                                                        Case 2
+                                                        Case HesaplaTipi.DemontajdanMontaj
                                                             calcText = UiStrings.CalcTypeTwoText
                                                         Case Else
                                                             calcText = UiStrings.CalcTypeDefaultText
@@ -176,11 +176,11 @@ Partial Module EntityExporter
                                                     End If
                                                     ' Same mapping as calcType above.
                                                     Select Case connCalcType
-                                                        Case 4
+                                                        Case HesaplaTipi.Mevcut
                                                             connCalcText = UiStrings.CalcTypeDefaultText
-                                                        Case 0
+                                                        Case HesaplaTipi.MalzemeMontaj
                                                             connCalcText = UiStrings.CalcTypeZeroText
-                                                        Case 2
+                                                        Case HesaplaTipi.DemontajdanMontaj
                                                             connCalcText = UiStrings.CalcTypeTwoText
                                                         Case Else
                                                             connCalcText = UiStrings.CalcTypeDefaultText
@@ -329,11 +329,11 @@ Partial Module EntityExporter
                                                     Dim calcType As HesaplaTipi = CType(insertelmasExist.Attributes(UiStrings.CalcTypeKey).DefaultValue, HesaplaTipi)
                                                     Dim calcText As String = UiStrings.CalcTypeDefaultText
                                                     Select Case calcType
-                                                        Case 4
+                                                        Case HesaplaTipi.Mevcut
                                                             calcText = UiStrings.CalcTypeDefaultText
-                                                        Case 0
+                                                        Case HesaplaTipi.MalzemeMontaj
                                                             calcText = UiStrings.CalcTypeZeroText
-                                                        Case 2
+                                                        Case HesaplaTipi.DemontajdanMontaj
                                                             calcText = UiStrings.CalcTypeTwoText
                                                         Case Else
                                                             calcText = UiStrings.CalcTypeDefaultText
@@ -645,11 +645,11 @@ Partial Module EntityExporter
                                             If lineType = UiStrings.PoleCodeB Or lineType = UiStrings.PoleCodeC Then
                                                 secondCalcText = UiStrings.CalcTypeDefaultText
                                                 Select Case calcType
-                                                    Case 4
+                                                    Case HesaplaTipi.Mevcut
                                                         firstCalcText = UiStrings.CalcTypeDefaultText
-                                                    Case 0
+                                                    Case HesaplaTipi.MalzemeMontaj
                                                         firstCalcText = UiStrings.CalcTypeZeroText
-                                                    Case 2
+                                                    Case HesaplaTipi.DemontajdanMontaj
                                                         firstCalcText = UiStrings.CalcTypeTwoText
                                                     Case Else
                                                         firstCalcText = UiStrings.CalcTypeDefaultText
@@ -657,11 +657,11 @@ Partial Module EntityExporter
                                             Else
                                                 firstCalcText = UiStrings.CalcTypeDefaultText
                                                 Select Case calcType
-                                                    Case 4
+                                                    Case HesaplaTipi.Mevcut
                                                         secondCalcText = UiStrings.CalcTypeDefaultText
-                                                    Case 0
+                                                    Case HesaplaTipi.MalzemeMontaj
                                                         secondCalcText = UiStrings.CalcTypeZeroText
-                                                    Case 2
+                                                    Case HesaplaTipi.DemontajdanMontaj
                                                         secondCalcText = UiStrings.CalcTypeTwoText
                                                     Case Else
                                                         secondCalcText = UiStrings.CalcTypeDefaultText
