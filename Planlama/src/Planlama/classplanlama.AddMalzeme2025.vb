@@ -529,7 +529,7 @@ Partial Public Class classplanlama
                 Case 9
                     ' A direkTipi of 0 forces the quantity of the first item to 15. metrajmiktari
                     ' is ByVal, so the caller's value is untouched.
-                    If direkTipi = 0 Then
+                    If direkTipi = ObjLib.DirekCesitType.Yok Then
                         metrajmiktari = 15
                     End If
                     Dim trtopraklamapoz_id_2 As String = Localization.UiStrings.kv
