@@ -223,7 +223,7 @@ Public Class BlocksManager
             ActiveDoc1.BlockEditEnabled = True
             ' The document's DefaultBlock origin is saved before it is zeroed for the block
             ' editor.
-            ActiveDoc1.BlockEditorOriginalDefaultBlockName = ActiveDoc1.Options.DefaultBlock.Origin
+            ActiveDoc1.BlockEditorOriginalDefaultBlockOrigin = ActiveDoc1.Options.DefaultBlock.Origin
             ActiveDoc1.Options.DefaultBlock.Origin = New Vector(0, 0, 0)
             ActiveDoc1.GenerateBlockEditor(False)
             ActiveDoc1.AddBlockEditSymbol()

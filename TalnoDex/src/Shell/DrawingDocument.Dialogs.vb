@@ -490,7 +490,7 @@ Partial Public Class DrawingDocument
     ' block's base point marked), the Block tab's close button ends it (BlockEditTabForm).
     Public BlockEditorBlockName As String = ""
     Public BlockEditEnabled As Boolean
-    Public BlockEditorOriginalDefaultBlockName As Vector
+    Public BlockEditorOriginalDefaultBlockOrigin As Vector
     Private blokOncekiSayfa As SayfaStructure
     Public Const BlokEditorSayfasi As String = "*BlockEditor"
 
@@ -543,7 +543,7 @@ Partial Public Class DrawingDocument
             BlockEditEnabled = False
             Sayfalar.Remove(BlokEditorSayfasi)
             SeciliSayfa = blokOncekiSayfa
-            DefaultBlock.Origin = BlockEditorOriginalDefaultBlockName
+            DefaultBlock.Origin = BlockEditorOriginalDefaultBlockOrigin
             Dim ana = CType(Class1.ActiveMainform1, MainForm)
             For Each pg As TabPage In ana.MainTab.TabPages
                 If pg.Name = "TabBlockEdit" Then
