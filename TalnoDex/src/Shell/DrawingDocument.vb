@@ -246,7 +246,7 @@ Public Class DrawingDocument
             Return elemankalinligi
         End Get
     End Property
-    ''' <summary>The current text height index the header keeps (not used by the reader).</summary>
+    ''' <summary>The hatch area colour the header keeps (not used by the reader).</summary>
     Public Getdmhatchareacolor As Integer
     Public ReadOnly Property dmDimStyleName As String
         Get
