@@ -44,9 +44,9 @@ Partial Public Class DxfMain
                     ' matches after it. Any geometry group placed after 1001 would be ignored.
                     Do While _groupCode <> 0
                         Select Case _groupCode
-                            ' These codes advance two records instead of one.
+                            ' Each readRecord takes a whole code/value pair, so these codes
+                            ' advance one record like the others.
                             Case 1040, 1070
-                                readRecord()
                                 readRecord()
 
                             Case Else
@@ -123,7 +123,6 @@ Partial Public Class DxfMain
                         Select Case _groupCode
                             Case 1040, 1070
                                 readRecord()
-                                readRecord()
 
                             Case Else
                                 readRecord()
@@ -157,7 +156,6 @@ Partial Public Class DxfMain
                     Do While _groupCode <> 0
                         Select Case _groupCode
                             Case 1040, 1070
-                                readRecord()
                                 readRecord()
 
                             Case Else
@@ -210,7 +208,6 @@ Partial Public Class DxfMain
                     Do While _groupCode <> 0
                         Select Case _groupCode
                             Case 1040, 1070
-                                readRecord()
                                 readRecord()
 
                             Case Else
@@ -271,7 +268,6 @@ Partial Public Class DxfMain
                         Select Case _groupCode
                             Case 1040, 1070
                                 readRecord()
-                                readRecord()
 
                             Case Else
                                 readRecord()
@@ -315,7 +311,6 @@ Partial Public Class DxfMain
                     Do While _groupCode <> 0
                         Select Case _groupCode
                             Case 1040, 1070
-                                readRecord()
                                 readRecord()
 
                             Case Else
