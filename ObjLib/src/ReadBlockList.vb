@@ -2804,10 +2804,9 @@ Public Module ReadBlockList
                     Dim TmpDimType As DimensionStyle = dimtArguView(DimTaslak.MyDimStyle, DimTaslak)
                     Do Until i_code = 0
                         Select Case i_code
-                            ' Codes 1040 and 1070 step over two records: the tagged value and the
-                            ' one after it.
+                            ' readRecord takes a whole code/value pair, so codes 1040 and 1070
+                            ' step over one record like the others.
                             Case 1040, 1070
-                                Call readRecord()
                                 Call readRecord()
                             Case Else
                                 Call readRecord()
@@ -2850,7 +2849,6 @@ Public Module ReadBlockList
                     Do Until i_code = 0
                         Select Case i_code
                             Case 1040, 1070
-                                Call readRecord()
                                 Call readRecord()
                             Case Else
                                 Call readRecord()
@@ -2920,7 +2918,6 @@ Public Module ReadBlockList
                         Select Case i_code
                             Case 1040, 1070
                                 Call readRecord()
-                                Call readRecord()
                             Case Else
                                 Call readRecord()
                         End Select
@@ -2952,7 +2949,6 @@ Public Module ReadBlockList
                     Do Until i_code = 0
                         Select Case i_code
                             Case 1040, 1070
-                                Call readRecord()
                                 Call readRecord()
                             Case Else
                                 Call readRecord()
@@ -3002,7 +2998,6 @@ Public Module ReadBlockList
                     Do Until i_code = 0
                         Select Case i_code
                             Case 1040, 1070
-                                Call readRecord()
                                 Call readRecord()
                             Case Else
                                 Call readRecord()
@@ -3061,7 +3056,6 @@ Public Module ReadBlockList
                         Select Case i_code
                             Case 1040, 1070
                                 Call readRecord()
-                                Call readRecord()
                             Case Else
                                 Call readRecord()
                         End Select
@@ -3100,7 +3094,6 @@ Public Module ReadBlockList
                     Do Until i_code = 0
                         Select Case i_code
                             Case 1040, 1070
-                                Call readRecord()
                                 Call readRecord()
                             Case Else
                                 Call readRecord()
