@@ -111,6 +111,22 @@ Public Class DxfJoinTests
     End Sub
 
     ''' <summary>
+    ''' The classes section is two opening pairs, fixed sixteen-line entries and two closing lines;
+    ''' its last entry closes as the earlier entry of the same shape (the same first line) does.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportDxf_LastClassEntryClosesLikeTheOtherOfItsShape()
+        Dim dosya = Path.Combine(Path.GetTempPath(), "talnodex_classes_out.dxf")
+        Using w As New StreamWriter(dosya)
+            Call New DxfLib.DxfSave2007().dxfsaveClasses(w)
+        End Using
+        Dim satirlar = File.ReadAllLines(dosya)
+        Dim son = satirlar.Length - 18
+        Dim ayni = Enumerable.Range(0, (son - 4) \ 16).Select(Function(i) 4 + i * 16).Single(Function(i) satirlar(i) = satirlar(son))
+        Assert.Equal(satirlar.Skip(ayni + 12).Take(4), satirlar.Skip(son + 12).Take(4))
+    End Sub
+
+    ''' <summary>
     ''' Code page 1254 unless the file names ANSI_1252 as its code page: then it is UTF-8 text. The
     ''' same name reads back from both.
     ''' </summary>

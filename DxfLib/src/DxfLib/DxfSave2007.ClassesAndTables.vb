@@ -293,7 +293,7 @@ Partial Public Class DxfSave2007
         file.WriteLine(GetString431())
         file.WriteLine(GetString20())
         file.WriteLine(GetString503())
-        file.WriteLine(GetString520())
+        file.WriteLine(GetString20())
 
         ' Closes the section, so it must stay after the last entry.
         file.WriteLine(GetString207())
