@@ -22,6 +22,25 @@ Public Class HelperFunctionsTests
         Assert.False(MathHelper.intersection_line_line(New Vector(0, 0, 0), New Vector(2, 0, 0), New Vector(0, 1, 0), New Vector(2, 1, 0), out))
     End Sub
 
+    ''' <summary>
+    ''' A dashed line takes its pattern (dash, gap, dot, gap) from the line type at the given index
+    ''' in the document's line types and walks it, wrapping round, to the end of the line.
+    ''' </summary>
+    <Fact>
+    Public Sub DashedLine_WalksThePatternOfTheGivenLineType()
+        Dim onceki = Class1.CizgiTipleri
+        Dim kesik As New CizgiTipi With {.name = "KESIK"}
+        For Each boy In {5.0, -2.5, 0.0, -2.5}
+            kesik.segments.Add(New CizgiTipiSegType With {.type = 1, .length = boy})
+        Next
+        Class1.CizgiTipleri = {New CizgiTipi With {.name = "CONTINUOUS"}, kesik}
+        Try
+            MathHelper.KesikliCizgiCiz(New Vector(0, 0, 0), New Vector(33, 0, 0), 1)
+        Finally
+            Class1.CizgiTipleri = onceki
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CircleThroughThreePoints_FailsForCollinearPoints()
         Dim center As Vector

@@ -1491,7 +1491,8 @@ Public Class MathHelper
     ''' and a negative one skips a gap of its absolute length. A zero entry does nothing, and a
     ''' Point entry draws a single point without moving. A dash that crosses the end is cut at
     ''' EndPt. Only nonzero entries advance deltamesafe, so the loop ends only if the pattern holds
-    ''' at least one.
+    ''' at least one. The pattern is that of line type CizgiTipi in Class1.CizgiTipleri (the active
+    ''' document's): its segment lengths from index 1, a zero-length dash as a Point entry.
     ''' </summary>
     Public Shared Sub KesikliCizgiCiz(ByVal StartPt As Vector, ByVal EndPt As Vector, ByVal CizgiTipi As Integer)
 
@@ -1507,7 +1508,7 @@ Public Class MathHelper
         Dim myLIneType As CizgiTipi
         Dim index As Integer
         index = 0
-        Dim TempCizgiTipi() As Object
+        Dim TempCizgiTipi() As Object = (New Object() {Nothing}).Concat(Class1.CizgiTipleri(CizgiTipi).segments.Cast(Of CizgiTipiSegType)().Select(Function(s) If(s.type = 1 AndAlso s.length = 0, myLIneType.Point, Str(s.length)))).ToArray()
         Dim myStartPt, myEndPt As Vector
         Dim deltamesafe As Double
 
