@@ -1603,7 +1603,7 @@ Namespace App.Drawing
                             If Not edsClass.KesitDirencBilgileri.ContainsKey(hatKesiti) Then hatKesiti = AttributeKeys.mC()
                             Dim kablokesitbigileri = edsClass.KesitDirencBilgileri(hatKesiti)
                             kabloR1 = kablokesitbigileri.Direnc
-                            kablox1 = kablokesitbigileri.Direnc
+                            kablox1 = kablokesitbigileri.Reactance
                     End Select
 
                     ' Scaling to the measured length: R = 0.2 for 1000 with uzunluk = 700 gives
