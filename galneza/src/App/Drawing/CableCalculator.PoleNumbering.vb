@@ -457,8 +457,8 @@ Partial Module CableCalculator
 
                             If Not blk.Attributes Is Nothing AndAlso blk.Attributes.ContainsKey(s.bB) Then
 
-                                ' A block that lacks s.Bw2 is given it here but is not added to
-                                ' Blocks until the next load.
+                                ' A block that lacks s.Bw2 is given it here and added to Blocks
+                                ' in the same load.
                                 If blk.Attributes.ContainsKey(s.Bw2) Then
                                     Blocks.Add(blk)
                                 End If
@@ -468,6 +468,7 @@ Partial Module CableCalculator
                                     ttyp.Name = s.Bw2
                                     ttyp.DefaultValue = s.ai
                                     blk.Attributes(s.Bw2) = ttyp
+                                    Blocks.Add(blk)
                                 End If
                             End If
 
