@@ -453,6 +453,7 @@ Namespace App2
         Public Shared ReadOnly Property info82 As String = "info82"
         Public Shared ReadOnly Property info83 As String = "info83"
         Public Shared ReadOnly Property info84 As String = "info84"
+        Public Shared ReadOnly Property info85 As String = "info85"
         Public Shared ReadOnly Property info86 As String = "info86"
         Public Shared ReadOnly Property info87 As String = "info87"
         Public Shared ReadOnly Property info88 As String = "info88"

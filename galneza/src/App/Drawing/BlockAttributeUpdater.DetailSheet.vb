@@ -563,7 +563,7 @@ Partial Module BlockAttributeUpdater
             CreateCircle(katman, cizgi_tipi__, resim, ring_noktasi, 2.15)
 
             yazi_noktasi = ring_noktasi + New Vector(-9.8, 2)
-            CreateText(_kat_adedi & info84, yazi_noktasi.X, yazi_noktasi.Y, 1.3, 0, katman, resim, cizgi_tipi__, yazi_stili_)
+            CreateText(_kat_adedi & info85, yazi_noktasi.X, yazi_noktasi.Y, 1.3, 0, katman, resim, cizgi_tipi__, yazi_stili_)
             yazi_noktasi = ring_noktasi + New Vector(-9.8, 0)
             CreateText(info86, yazi_noktasi.X, yazi_noktasi.Y, 1.3, 0, katman, resim, cizgi_tipi__, yazi_stili_)
             yazi_noktasi = ring_noktasi + New Vector(-9.8, -2)
