@@ -272,7 +272,7 @@ Namespace Drafting
                         End If
                         If (yenitril.Direkler(dn).izolatorTipi_sol = ProjectText.TextResources.Gj) Or (yenitril.Direkler(dn).izolatorTipi_sag = ProjectText.TextResources.Gj) Or (yenitril.Direkler(dn).izolatorTipi_orta = ProjectText.TextResources.Gj) Or
                            (yenitril.Direkler(dn).izolatorTipi_sol = ProjectText.TextResources.Gj) Or (yenitril.Direkler(dn).izolatorTipi_sag = ProjectText.TextResources.Gj) Or (yenitril.Direkler(dn).izolatorTipi_orta = ProjectText.TextResources.Gj) Or
-                           (yenitril.Direkler(dn).izolatorTipi_sol = ProjectText.TextResources.Gi) Or (yenitril.Direkler(dn).izolatorTipi_sag = ProjectText.TextResources.Gj) Or (yenitril.Direkler(dn).izolatorTipi_orta = ProjectText.TextResources.Gj) Then
+                           (yenitril.Direkler(dn).izolatorTipi_sol = ProjectText.TextResources.Gj) Or (yenitril.Direkler(dn).izolatorTipi_sag = ProjectText.TextResources.Gj) Or (yenitril.Direkler(dn).izolatorTipi_orta = ProjectText.TextResources.Gj) Then
                             izo4 = ProjectText.TextResources.GK
                         End If
 
