@@ -36,6 +36,40 @@ Public Class EdsJoinTests
     End Sub
 
     ''' <summary>
+    ''' Load flow of a 10 kV chain slack - 2 - 3 (1 + 2j Ω per line) carrying 4 MW + 2 Mvar at each
+    ''' load bus, close to the feeder's limit: the Newton-Raphson iteration still solves it within
+    ''' its ten passes, to voltages that satisfy V2 = V1 - Z·(I2 + I3) and V3 = V2 - Z·I3.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadFlow_AHeavilyLoadedChainSolvesWithinThePassLimit()
+        Baslat()
+        Try
+            IkiBaraliHatCiz(1, 2, 3)
+            PowerAnaliz.Nodeler = New List(Of PlanlamaNodes) From {New PlanlamaNodes, New PlanlamaNodes With {.Bagli_tr_cbs_Kodlari = New List(Of String) From {"TR2"}}, New PlanlamaNodes With {.Bagli_tr_cbs_Kodlari = New List(Of String) From {"TR3"}}}
+            Dim profil = Function() New YukProfili With {.p = {4000.0}, .q = {2000.0}, .p_uretim = {0.0}, .q_uretim = {0.0}}
+            PowerAnaliz.TrafoYukProfili = New Dictionary(Of String, YukProfili) From {{"TR2", profil()}, {"TR3", profil()}}
+            PowerAnaliz.LossReport = New LossReport With {.MinMaxV = New Vector(0) {}, .LineLoss = New Vector(0) {}, .TrLoss = New Vector(0) {}}
+            Dim pa As New PowerAnaliz With {.Trafolistesi = New List(Of BlockInsert)}
+
+            pa.PrepareData()
+            pa.newtonRaphson(0, 10, 1)
+
+            Assert.Empty(mesajlar)
+            Dim v2 = Numerics.Complex.FromPolarCoordinates(pa.Buss(2).V, pa.Buss(2).Theta)
+            Dim v3 = Numerics.Complex.FromPolarCoordinates(pa.Buss(3).V, pa.Buss(3).Theta)
+            Dim s As New Numerics.Complex(4, 2)
+            Dim z As New Numerics.Complex(1, 2)
+            Dim i2 = Numerics.Complex.Conjugate(s / v2)
+            Dim i3 = Numerics.Complex.Conjugate(s / v3)
+            Assert.True((10 - z * (i2 + i3) - v2).Magnitude < 0.000001)
+            Assert.True((v2 - z * i3 - v3).Magnitude < 0.000001)
+            Assert.InRange(pa.solvedIterationNo, 3, 10)
+        Finally
+            Bitir()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Transformer loss of one hour: a 160 kVA unit (no-load 0.52 kW, copper 2.55 kW) carrying
     ''' 100 kW, rated 160·0.65·0.95 = 98.8, loses 0.52 kW in the core and 2.55·(100 / 98.8)² kW in
     ''' the copper.
@@ -132,9 +166,10 @@ Public Class EdsJoinTests
     ''' <summary>
     ''' Draws the two-bus feeder of the load-flow tests as load-flow elements: the slack bus numbered
     ''' slack (named -1) and the load bus numbered yuk (named -2), 100 apart, and a line of R 1, X 2
-    ''' between them.
+    ''' between them; with ucuncu, a second load bus of that number (named -3) 100 further on, on a
+    ''' like line from yuk.
     ''' </summary>
-    Private Sub IkiBaraliHatCiz(slack As Integer, yuk As Integer)
+    Private Sub IkiBaraliHatCiz(slack As Integer, yuk As Integer, Optional ucuncu As Integer = 0)
         Dim doc = anaForm.Document
         doc.TextStyles.Add("Sc", doc.TextStyles("Standard"))
         Dim katman = hatlar(0)._Layer
@@ -150,6 +185,10 @@ Public Class EdsJoinTests
         eleman(10, New Vector(100, 100), New Vector(100, 104), bara(yuk, 2, BusType.LoadBus))
         eleman(EntityType.ACLINE, New Vector(0, 102), New Vector(100, 102), New Dictionary(Of String, String) From {
             {"bus1", CStr(slack)}, {"bus2", CStr(yuk)}, {"Status", "True"}, {"R", "1"}, {"X", "2"}, {"B", "0"}, {"Ratio", "0"}})
+        If ucuncu = 0 Then Return
+        eleman(10, New Vector(200, 100), New Vector(200, 104), bara(ucuncu, 3, BusType.LoadBus))
+        eleman(EntityType.ACLINE, New Vector(100, 102), New Vector(200, 102), New Dictionary(Of String, String) From {
+            {"bus1", CStr(yuk)}, {"bus2", CStr(ucuncu)}, {"Status", "True"}, {"R", "1"}, {"X", "2"}, {"B", "0"}, {"Ratio", "0"}})
     End Sub
 
     Private Sub Bitir()

@@ -179,7 +179,9 @@ Partial Public Class PowerAnaliz
                             Dim b0 As Object = Buss(B1).ConnectedBuses.Item(l)
                             If b1 = b2 Or b2 = b0 Then
                                 If b1 <> b0 Then
-                                    toplam += Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Cos(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
+                                    ' dP/dV of a neighbour's voltage takes this bus's own
+                                    ' voltage; the diagonal entry sums the neighbours'.
+                                    toplam += Buss(If(b1 = b2, b0, b1)).V * Ybus(i_get(b1, b0)).Magnitude * Cos(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
                                 Else
                                     toplam += 2 * Buss(b1).V * Ybus(i_get(b1, b1)).Magnitude * Cos(Ybus(i_get(b1, b1)).Phase)
                                 End If
@@ -218,7 +220,9 @@ Partial Public Class PowerAnaliz
                             Dim b0 As Object = Buss(b1).ConnectedBuses.Item(l)
                             If b1 = b2 Or b2 = b0 Then
                                 If b1 <> b0 Then
-                                    toplam += -Buss(b0).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
+                                    ' dQ/dV of a neighbour's voltage takes this bus's own
+                                    ' voltage; the diagonal entry sums the neighbours'.
+                                    toplam += -Buss(If(b1 = b2, b0, b1)).V * Ybus(i_get(b1, b0)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase - Buss(b1).Theta + Buss(b0).Theta)
                                 Else
                                     toplam += -2 * Buss(b1).V * Ybus(i_get(b1, b1)).Magnitude * Sin(Ybus(i_get(b1, b0)).Phase)
                                 End If
