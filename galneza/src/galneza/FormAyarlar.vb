@@ -440,7 +440,7 @@ Public Class FormAyarlar
                                         If deddegistir = True Then
                                             newa.DefaultValue = GetUniqID()
                                             kbbn.Attributes(My.Resources.mdlScriptstr02486) = newa
-                                            num = newa.DefaultValue
+                                            If kbbn Is Entiss Then num = newa.DefaultValue
                                         End If
                                     Next
 
