@@ -75,7 +75,7 @@ Partial Public Class tabedasform
         zoomtextbox.ScrollBars = ScrollBars.Vertical
         zoomtextbox.Dock = DockStyle.Top
         zoomtextbox.Height = 200
-        Dim Vnom As Double = 31.904
+        Dim Vnom As Double = OSysModel.nominalvoltage
         Dim sayi As Object
         zoomtextbox.Text = edsClass.AppStrMng.GetString(22427)
         zoomtextbox.Text = zoomtextbox.Text + edsClass.AppStrMng.GetString(22323) & OSysModel.TrStandartName & Chr(13) & edsClass.AppStrMng.GetString(22325)
@@ -90,8 +90,9 @@ Partial Public Class tabedasform
 
             minVoltageSeries.Points.AddXY(sayi, BusData(sayi).Minv)
             voltageSeries.Points.AddXY(sayi, BusData(sayi).V)
-            ' Deviation is taken against the fixed Vnom: V = 31.5 gives (31.5 - 31.904) * 100 /
-            ' 31.904 = -1.27. Theta is converted from radians to degrees, so 0.01 becomes 0.57.
+            ' Deviation is taken against the nominal voltage the Y axis is built on: V = 31.5 with
+            ' a nominal of 31.904 gives (31.5 - 31.904) * 100 / 31.904 = -1.27. Theta is converted
+            ' from radians to degrees, so 0.01 becomes 0.57.
             zoomtextbox.Text = zoomtextbox.Text + edsClass.AppStrMng.GetString(22359) + CStr(BusData(sayi).Number) + edsClass.AppStrMng.GetString(22362) + CStr(Math.Round(BusData(sayi).V, 2)) + edsClass.AppStrMng.GetString(21912) + CStr(Math.Round(((BusData(sayi).V) - Vnom) * 100 / Vnom, 2)) + edsClass.AppStrMng.GetString(21912) + CStr(Math.Round(BusData(sayi).Theta * 180 / Math.PI, 2))
         Next
         myChart.Series.Add(voltageSeries)
