@@ -321,6 +321,41 @@ Public Class EdsJoinTests
     End Sub
 
     ''' <summary>
+    ''' Settings, copy to the new installation: the two numbered polylines of a layer of the existing
+    ''' installation are copied to the new installation's layer of the same name, the two copies of
+    ''' a shared number 5 under two numbers.
+    ''' </summary>
+    <Fact>
+    Public Sub Settings_CopyToNewCopiesTheLayerAndGivesASharedNumberTwo()
+        Baslat()
+        Try
+            Dim doc = anaForm.Document
+            Dim katman = Function(ad As String)
+                             Dim k As New Layers(ad, New AciColor(7), False, False, True, doc.LineTypes(1), LineWeight.Default1)
+                             doc.Layers.Add(ad, k)
+                             Return k
+                         End Function
+            Dim mevcut = katman("mdlScriptstr02485")
+            Dim yeni = katman("mdlScriptstr01116")
+            For i = 0 To 1
+                Dim p As New PolyLineObj(0, Class1.GetGlID(), {New PolylineVertex With {.Location = New Vector(0, i * 10)}, New PolylineVertex With {.Location = New Vector(50, i * 10)}}, False, mevcut, New AciColor(256), False, doc.LineTypes(1))
+                p.TypeAlt = EntityType.PolyLine
+                p.Attributes = New Dictionary(Of String, AttributeStructureShort) From {{"mdlScriptstr02486", Oznitelik("mdlScriptstr02486", 5)}}
+            Next
+            formaIs = Sub(f) Denetim(Of Button)(f, "ButtonCopyToNew").PerformClick()
+
+            Oge("btnSetProjection").PerformClick()
+
+            Dim numaralar = yeni.CollectionEntities.Select(Function(h) CInt(CType(Runtime.InteropServices.GCHandle.FromIntPtr(h).Target, Entity).Attributes("mdlScriptstr02486").DefaultValue)).ToList()
+            Assert.Equal(2, numaralar.Count)
+            Assert.NotEqual(numaralar(0), numaralar(1))
+            Assert.True(mevcut.IsLocked)
+        Finally
+            Bitir()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Demo gate: without a licence the pole list (BuildAndCopyReport) shows the demo message and
     ''' copies nothing.
     ''' </summary>

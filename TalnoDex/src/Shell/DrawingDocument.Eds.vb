@@ -64,6 +64,12 @@ Partial Public Class DrawingDocument
             Return Me
         End Get
     End Property
+    ''' <summary>The document under the name the unique-id and group-id counters scan its layers by.</summary>
+    Public ReadOnly Property Database As DrawingDocument
+        Get
+            Return Me
+        End Get
+    End Property
 
     ''' <summary>
     ''' The load-flow network of the current page: its TransmissionObj elements (buses, branches,

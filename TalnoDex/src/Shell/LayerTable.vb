@@ -48,6 +48,12 @@ Public Class LayerTable
         End Get
     End Property
 
+    ''' <summary>The layer of that name, for callers that have checked or made it first (the settings
+    ''' dialog's copy buttons, the angle dimension's layers).</summary>
+    Public Overloads Function Add(ByVal key As String) As Layers
+        Return Me(key)
+    End Function
+
     ''' <summary>The layers as a list (the hatch-block pass of the box single-line diagram).</summary>
     Public Function GetList() As List(Of Layers)
         Return Values.ToList()
