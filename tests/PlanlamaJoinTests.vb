@@ -318,4 +318,24 @@ Public Class PlanlamaJoinTests
         Assert.Equal({"4x16"}, tertipler.ToArray())
         anaForm.Dispose()
     End Sub
+
+    ''' <summary>
+    ''' Ctrl+V in the pole's material list pastes copied rows with their own status (the last field
+    ''' of a row), not the status combo's current choice.
+    ''' </summary>
+    <Fact>
+    Public Sub PoleMaterialList_PasteKeepsTheCopiedStatus()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Using form As New DirekProperty(), evet As New Timer With {.Interval = 100}
+            AddHandler evet.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.DialogResult = DialogResult.Yes)
+            evet.Start()
+            Clipboard.SetText("SecilenMalzemeKopyala|A;Demir;10;2;1|")
+            GetType(DirekProperty).GetMethod("PasteItems", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing)
+            Dim satir = CType(Uye(form, "TraversListView"), ListView).Items.Cast(Of ListViewItem)().Single()
+            Assert.Equal("2", satir.SubItems(3).Text)
+            Assert.Equal("1", satir.SubItems(4).Text)
+        End Using
+        anaForm.Dispose()
+    End Sub
+
 End Class

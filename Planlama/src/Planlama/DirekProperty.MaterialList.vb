@@ -250,7 +250,7 @@ Namespace Planlama
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeHesapcincisi)
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeFiyati)
                                 yenilistviitemm.SubItems.Add(yapacakmalzemeMiktari)
-                                yenilistviitemm.SubItems.Add(ComboMalzTesisDurumu.SelectedIndex)
+                                yenilistviitemm.SubItems.Add(newSdf1)
 
 
                                 Dim malzememiktariHali As Double = yapacakmalzemeMiktari
