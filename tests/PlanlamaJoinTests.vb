@@ -338,4 +338,35 @@ Public Class PlanlamaJoinTests
         anaForm.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' A file node of the project folder window unchecked and checked again: the unload takes the
+    ''' file's entities out, its layer stays, and the second check loads the file again.
+    ''' </summary>
+    <Fact>
+    Public Sub ProjectFolders_FileCheckedAgainAfterItsUnloadIsLoadedAgain()
+        Dim anaForm = TalnoDex.Program.Baslat()
+        Dim doc = anaForm.Document
+        Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "talnodex_hat.tdx")
+        Dim ad = "hat" & Localization.UiStrings.GK & dosya
+        Dim kaynak = New AttributeStructureShort With {.Name = Localization.UiStrings.brl, .DefaultValue = dosya}
+        doc.Layers.Add(ad, New Layers(ad, New AciColor(1), False, False, True, doc.LineTypes(1)))
+        Dim pl As New PolyLineObj(EntityType.PolyLine, Class1.GetGlID(), {New PolylineVertex With {.Location = New Vector(0, 0)}, New PolylineVertex With {.Location = New Vector(5, 5)}}, False, doc.Layers(ad), New AciColor(256), False, doc.LineTypes(1))
+        pl.AddAttribute(kaynak)
+        Call New SaveFileClass1().SaveFile(dosya, doc, ad, False)
+        doc.Layers.Remove(ad)
+        Dim dugum As New TreeNode("hat") With {.Tag = dosya, .Checked = True}
+        Dim yuklenen = Function() doc.Layers(ad).CollectionEntities.Select(Function(h) CType(Runtime.InteropServices.GCHandle.FromIntPtr(h).Target, PolyLineObj)).ToList()
+        Using surucu As New PencereSurucu()
+            classplanlama.PlanFolderForm.nodealtcheck(dugum)
+            ' The reader here leaves the entities' attributes out; the loaded line gets its file's.
+            yuklenen().Single().AddAttribute(kaynak)
+            dugum.Checked = False
+            classplanlama.PlanFolderForm.nodealtcheck(dugum)
+            Assert.Empty(yuklenen())
+            dugum.Checked = True
+            classplanlama.PlanFolderForm.nodealtcheck(dugum)
+        End Using
+        Assert.Single(yuklenen())
+        anaForm.Dispose()
+    End Sub
 End Class

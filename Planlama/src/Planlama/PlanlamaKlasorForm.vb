@@ -34,6 +34,11 @@ Public Class PlanlamaKlasorForm
     ''' unchecked.
     ''' </summary>
     Dim checklist As New List(Of String)
+    ''' <summary>
+    ''' Paths this form unloaded. Their layers stay in the table, so checking one again loads it
+    ''' although a layer has its name.
+    ''' </summary>
+    Dim unloadlist As New List(Of String)
     Sub New()
 
         ' This call is required by the designer.
@@ -1398,14 +1403,15 @@ Public Class PlanlamaKlasorForm
                 Dim layer_name As String = nodeee.Text & Localization.UiStrings.GK & nodeee.Tag
                 Try
                     If nodeee.Checked Then
-                        If Not layerlartablosu.ContainsKey(layer_name) Then
+                        If Not layerlartablosu.ContainsKey(layer_name) OrElse unloadlist.Contains(nodeee.Tag) Then
                             If Not checklist.Contains(nodeee.Tag) Then
-                                ' A file is loaded only when no layer has this name and this form
-                                ' has not already loaded the path. Checking it again therefore
-                                ' does not load it twice.
+                                ' A file is loaded only when no layer has this name, or this form
+                                ' unloaded it, and this form has not already loaded the path.
+                                ' Checking it again therefore does not load it twice.
                                 Dim katman1 As New SaveFileClass1
                                 katman1.OpenFile_into_doc(nodeee.Tag, DocumentHost.ActiveDoc1, layer_name)
                                 checklist.Add(nodeee.Tag)
+                                unloadlist.Remove(nodeee.Tag)
                             End If
                         End If
 
@@ -1416,6 +1422,7 @@ Public Class PlanlamaKlasorForm
                         ' stays in the document.
                         If checklist.Contains(nodeee.Tag) Then
                             checklist.Remove(nodeee.Tag)
+                            unloadlist.Add(nodeee.Tag)
                             ' Entities are matched by a brl attribute equal to the file path, in
                             ' every layer, not only the one named after the file. The layers
                             ' themselves stay in the table.
