@@ -303,7 +303,7 @@ Partial Public Class PlanlamaTab
     Private Sub ApplyProfileSix(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click
         classplanlama.layerleriekle()
         ActiveMainform1.MapForm.mapviewtype(dil.getString(1814))
-        SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1800))
+        SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1801), dil.getString(1814))
         SaveSetting(dil.getString(1797), dil.getString(1798), dil.getString(1802), dil.getString(1803))
     End Sub
 
