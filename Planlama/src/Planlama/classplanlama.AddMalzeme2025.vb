@@ -428,8 +428,8 @@ Partial Public Class classplanlama
                     Dim topraklamapozno As String = Localization.UiStrings.Bx
                     Dim topraklamapozadı As String = Localization.UiStrings.Bx
                     Select Case MalzemeAdi
-                        ' Each earthing name maps to one fixed ID. Unlisted names keep Bx and end
-                        ' in the message below.
+                        ' Each earthing name maps to one fixed ID, kn and kO to one chosen by the
+                        ' pole type. Unlisted names keep Bx and end in the message below.
                         Case Localization.UiStrings.Lm, Localization.UiStrings.Kc
                             topraklamapozno = Localization.UiStrings.LR
                         Case Localization.UiStrings.kn, Localization.UiStrings.kO
@@ -438,7 +438,6 @@ Partial Public Class classplanlama
                             Else
                                 topraklamapozno = Localization.UiStrings.LS
                             End If
-                            topraklamapozno = Localization.UiStrings.LR
                         Case Localization.UiStrings.LN
                             topraklamapozno = Localization.UiStrings.Ls
                         Case Localization.UiStrings.Ln
