@@ -345,19 +345,20 @@ Namespace Planlama
                         kabloicerik = UiStrings.KabloIcerikVar()
                     End If
 
-                    ' devreadedi is multiplied by carpan once per entry and keeps the product, so
-                    ' counts compound across entries: with devreadedi 2, carpan 3 and sayi 4, the
-                    ' first line gets 6*4 = 24 and the second 18*4 = 72. carpan is the value left
-                    ' from the last '+' part of the first loop.
+                    ' Each entry's circuit count is devreadedi times carpan, taken afresh for
+                    ' every entry: with devreadedi 2 and carpan 3, a line with sayi 4 gets
+                    ' 6*4 = 24 whatever came before it. carpan is the value left from the last
+                    ' '+' part of the first loop.
+                    Dim devre As Integer = devreadedi
                     If carpan <> 0 Then
                         If devreadedi = 0 Then
-                            devreadedi = carpan
+                            devre = carpan
                         Else
-                            devreadedi = carpan * devreadedi
+                            devre = carpan * devreadedi
                         End If
                     End If
 
-                    liste.Add(devreadedi * sayi & UiStrings.Ayrac() & mm & UiStrings.Ayrac() & kabloicerik)
+                    liste.Add(devre * sayi & UiStrings.Ayrac() & mm & UiStrings.Ayrac() & kabloicerik)
                 Next
                 s = UiStrings.BosBirakString()
                 For ss As Integer = 0 To liste.Count - 1
