@@ -831,4 +831,19 @@ Public Class DialogsJoinTests
         End Function
     End Class
 
+    ''' <summary>A new definition's dialog given the tag of an existing one, then cancelled: the existing definition keeps its prompt.</summary>
+    <Fact>
+    Public Sub AttributeDefinition_ExistingTagTypedThenCancelledStaysAsItWas()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.UpdateAttributeDefinition("NO", New AttributeStructure With {.Name = "NO", .Promt = "Numara"}, "NO")
+        DugmeyeBas(ana, "OznitelikButton")
+        Dim af = Class1.AttributeForm
+        CType(Kontrol(af, "AttributePrompt"), TextBox).Text = "Başka"
+        CType(Kontrol(af, "ComboAttributeName"), TextBox).Text = "NO"
+        Tikla(af, "ButtonCancel")
+        Assert.Equal("Numara", doc.GetAttributeDefinition("NO").Promt)
+        ana.Dispose()
+    End Sub
+
 End Class

@@ -252,14 +252,15 @@ Public Class AttributeForm
     End Sub
     ' Defines a procedure to update the attributes
     Sub updateattribute()
-        ' Every edit to a bound control writes the whole form into the document definition at
-        ' once, so those changes are kept even if the dialog is then cancelled.
+        ' While an insert's attributes are edited, every edit to a bound control writes the whole
+        ' form into the document definition at once, so those changes are kept even if the dialog
+        ' is then cancelled.
         If _Att = False Then
             ButtonNew.Enabled = True
 
             ' Only a definition that already exists is changed; a tag with no definition updates
-            ' nothing.
-            If ActiveDoc1.AttributeDefinitionExists(ComboAttributeName.Text) Then
+            ' nothing, nor does a new definition's tag that names an existing one.
+            If BlockInsertSelected IsNot Nothing AndAlso ActiveDoc1.AttributeDefinitionExists(ComboAttributeName.Text) Then
 
                 Dim attribute As AttributeStructure = ActiveDoc1.GetAttributeDefinition(ComboAttributeName.Text)
 
