@@ -283,4 +283,27 @@ Public Class MapJoinTests
         Assert.Null(setcadmapclass.decodePolyline(""))
     End Sub
 
+    ''' <summary>An OG hat file's record, its fields split on the importer's separator.</summary>
+    Private Shared Function OgKayit(ParamArray alanlar As String()) As String
+        Return String.Join(Global.Resources.StringTable.CachedText111(), alanlar)
+    End Function
+
+    ''' <summary>OG hat: a "VERPOLY" record's vertex numbers in the culture's form keep their fraction.</summary>
+    <Fact>
+    Public Sub OgLines_VertexNumbersInCultureForm()
+        Dim anaForm = Baslat()
+        Try
+            Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "oghat_kesir.txt")
+            Dim ara = Enumerable.Range(2, 39).Select(Function(i) "-")
+            IO.File.WriteAllLines(dosya, {OgKayit({"VERPOLY", "2"}.Concat(ara).Concat({"3066960000", "3688590000", "3066960100,5", "3688590000"}).ToArray())})
+
+            KulturIle("tr-TR", Sub() anaForm.HaritaIceAktar(Arac(anaForm, "OghatMenu"), dosya))
+
+            Dim pl = Nesneler(anaForm.Document.Layers("oghat_kesir")).OfType(Of PolyLineObj).Single()
+            Assert.Equal(100.5 * setcadmapclass.yatayscale, pl.Points(1).Location.X - pl.Points(0).Location.X, 6)
+        Finally
+            anaForm.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -415,24 +415,24 @@ Partial Public Class setcadmapclass
             readdata = Split(rd.ReadLine, StringTable.CachedText111())
             topsay += 1
             Select Case readdata(0)
-                ' Fields 1-4 are x1, y1, x2, y2. Val reads a leading number with '.' as the
-                ' decimal sign and gives 0 for text that is not a number.
+                ' Fields 1-4 are x1, y1, x2, y2. Their separator is replaced and they are read
+                ' with the current culture's decimal sign.
                 Case "%%C"
                     DrawingSession.ActiveDoc1.aciF = 1
-                    readdata(1).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-                    readdata(2).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-                    readdata(3).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-                    readdata(4).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-                    Dim ax As Double = Val(readdata(1))
-                    Dim ay As Double = Val(readdata(2))
+                    readdata(1) = readdata(1).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+                    readdata(2) = readdata(2).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+                    readdata(3) = readdata(3).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+                    readdata(4) = readdata(4).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+                    Dim ax As Double = CDbl(readdata(1))
+                    Dim ay As Double = CDbl(readdata(2))
                     ' Each point is shifted by kaydirvec, then scaled per axis. For example,
                     ' (1000,2000) minus (900,1900) with both scales 2 gives (200,200).
                     Dim x1 As New Vector(ax, ay)
                     x1 -= kaydirvec
                     x1.X *= yatayscale
                     x1.Y *= dikeyscale
-                    Dim bx As Double = Val(readdata(3)) * NO1Sayisi
-                    ay = Val(readdata(4)) * NO1Sayisi
+                    Dim bx As Double = CDbl(readdata(3)) * NO1Sayisi
+                    ay = CDbl(readdata(4)) * NO1Sayisi
                     Dim x2 As New Vector(bx, ay)
                     x2 -= kaydirvec
                     x2.X *= yatayscale
@@ -453,10 +453,10 @@ Partial Public Class setcadmapclass
                     If vertex_sayi < 0 OrElse vertex_sayi > (readdata.Length - 41) \ 2 Then Exit Select
                     Dim pt(vertex_sayi - 1) As PolylineVertex
                     For i = 41 To 41 + vertex_sayi * 2 - 1 Step 2
-                        readdata(i).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-                        readdata(i + 1).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-                        Dim ax As Double = Val(readdata(i)) * NO1Sayisi
-                        Dim ay As Double = Val(readdata(i + 1)) * NO1Sayisi
+                        readdata(i) = readdata(i).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+                        readdata(i + 1) = readdata(i + 1).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+                        Dim ax As Double = CDbl(readdata(i)) * NO1Sayisi
+                        Dim ay As Double = CDbl(readdata(i + 1)) * NO1Sayisi
                         Dim x1 As New Vector(ax, ay)
                         x1 -= kaydirvec
                         x1.X *= yatayscale

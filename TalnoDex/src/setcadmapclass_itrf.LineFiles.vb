@@ -82,11 +82,11 @@ Partial Public Class setcadmapclass_itrf
             Select Case field(0)
                 Case "LINE"
                     DrawingSession.ActiveDoc1.currentcoordinatetype = 1
-                    field(1).Replace(".", ",")
-                    field(2).Replace(".", ",")
-                    field(3).Replace(".", ",")
-                    field(4).Replace(".", ",")
-                    Dim p1 As New Vector(Val(field(1)), Val(field(2)), 0)
+                    field(1) = field(1).Replace(".", ",")
+                    field(2) = field(2).Replace(".", ",")
+                    field(3) = field(3).Replace(".", ",")
+                    field(4) = field(4).Replace(".", ",")
+                    Dim p1 As New Vector(CDbl(field(1)), CDbl(field(2)), 0)
                     ' kaydirvec, yatayscale and dikeyscale are shared and must be set before
                     ' import. The offset is subtracted first, then each axis is scaled
                     ' separately.
@@ -94,7 +94,7 @@ Partial Public Class setcadmapclass_itrf
                     ptemp1.X *= yatayscale
                     ptemp1.Y *= dikeyscale
                     ' SKALA is 1 in this import, so both endpoints get the same treatment.
-                    Dim p2 As New Vector(Val(field(3)) * SKALA, Val(field(4)) * SKALA, 0)
+                    Dim p2 As New Vector(CDbl(field(3)) * SKALA, CDbl(field(4)) * SKALA, 0)
                     Dim ptemp2 As Vector = p2 - kaydirvec
                     ptemp2.X *= yatayscale
                     ptemp2.Y *= dikeyscale
@@ -114,9 +114,9 @@ Partial Public Class setcadmapclass_itrf
                     ' Vertex pairs start at field 41. With VNO = 3, i takes 41, 43 and 45 and
                     ' reads fields 41 to 46. A line with fewer fields throws here.
                     For i = 41 To 41 + (VNO * 2) - 1 Step 2
-                        field(i).Replace(".", ",")
-                        field(i + 1).Replace(".", ",")
-                        Dim p2 As New Vector(Val(field(i)) * SKALA, Val(field(i + 1)) * SKALA, 0)
+                        field(i) = field(i).Replace(".", ",")
+                        field(i + 1) = field(i + 1).Replace(".", ",")
+                        Dim p2 As New Vector(CDbl(field(i)) * SKALA, CDbl(field(i + 1)) * SKALA, 0)
                         Dim p1a As Vector = p2 - kaydirvec
                         p1a.X *= yatayscale
                         p1a.Y *= dikeyscale
