@@ -306,4 +306,22 @@ Public Class MapJoinTests
         End Try
     End Sub
 
+    ''' <summary>The same OG hat file imported twice: the second run draws on the layer the first made.</summary>
+    <Fact>
+    Public Sub OgLines_SecondImportAddsToTheFilesLayer()
+        Dim anaForm = Baslat()
+        Try
+            Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "oghat_iki.txt")
+            Dim ara = Enumerable.Range(2, 39).Select(Function(i) "-")
+            IO.File.WriteAllLines(dosya, {OgKayit({"VERPOLY", "2"}.Concat(ara).Concat({"3066960000", "3688590000", "3066960100", "3688590000"}).ToArray())})
+
+            anaForm.HaritaIceAktar(Arac(anaForm, "OghatMenu"), dosya)
+            anaForm.HaritaIceAktar(Arac(anaForm, "OghatMenu"), dosya)
+
+            Assert.Equal(2, Nesneler(anaForm.Document.Layers("oghat_iki")).OfType(Of PolyLineObj).Count())
+        Finally
+            anaForm.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -403,6 +403,8 @@ Partial Public Class setcadmapclass
             DrawingSession.ActiveDoc1.LayerCount += 1
             lay.GlID = DrawingSession.ActiveDoc1.LayerCount
             DrawingSession.ActiveDoc1.AddLayer(lay)
+        Else
+            lay = DrawingSession.ActiveDoc1.layers.PickMapStringProvider(laystring)
         End If
         Dim istr As New List(Of String)
         Dim readdata As String()
