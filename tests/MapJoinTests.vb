@@ -324,4 +324,23 @@ Public Class MapJoinTests
         End Try
     End Sub
 
+    ''' <summary>A coordinate file (latitude, longitude a line) in the culture's number form becomes a polyline at those degrees.</summary>
+    <Fact>
+    Public Sub CoordinateFile_ReadsCultureNumbersIntoPolyline()
+        Dim anaForm = Baslat()
+        Try
+            Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "koordinat_deneme.txt")
+            Dim ayrac = Global.Resources.StringTable.CachedText119()
+            IO.File.WriteAllLines(dosya, {"36,886" & ayrac & "30,67", "36,887" & ayrac & "30,671"})
+
+            KulturIle("tr-TR", Sub() setcadmapclass.ConvertMapCoordtoPolyline(dosya))
+
+            Dim pl = Nesneler(anaForm.Document.Layers("0")).OfType(Of PolyLineObj).Single()
+            Assert.Equal(100000 * setcadmapclass.yatayscale, pl.Points(1).Location.X - pl.Points(0).Location.X, 6)
+            Assert.Equal(100000 * setcadmapclass.dikeyscale, pl.Points(1).Location.Y - pl.Points(0).Location.Y, 6)
+        Finally
+            anaForm.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -311,19 +311,19 @@ Partial Public Class setcadmapclass
                 ReDim Preserve points(sayac)
             End If
 
-            oku(0).Replace(Resources.StringTable.CachedText19(), Resources.StringTable.CachedText18())
-            oku(1).Replace(Resources.StringTable.CachedText19(), Resources.StringTable.CachedText18())
+            oku(0) = oku(0).Replace(Resources.StringTable.CachedText19(), Resources.StringTable.CachedText18())
+            oku(1) = oku(1).Replace(Resources.StringTable.CachedText19(), Resources.StringTable.CachedText18())
 
 
-            ' Val returns 0 for text it cannot read as a number, so a bad field gives 0 for that
-            ' coordinate instead of failing.
-            enlen = Val(oku(0))
-            boylam = Val(oku(1))
+            ' The fields are read with the current culture's decimal sign once their separator
+            ' is replaced.
+            enlen = CDbl(oku(0))
+            boylam = CDbl(oku(1))
             ' irtifa is declared outside the loop, so a line without a third field reuses the
             ' previous line's height, or 0 on the first line.
             If oku.Count > 2 Then
-                oku(2).Replace(Resources.StringTable.CachedText19(), Resources.StringTable.CachedText18())
-                irtifa = Val(oku(2))
+                oku(2) = oku(2).Replace(Resources.StringTable.CachedText19(), Resources.StringTable.CachedText18())
+                irtifa = CDbl(oku(2))
             End If
 
 

@@ -233,15 +233,15 @@ Partial Public Class setcadmapclass_itrf
             strArr = Split(sr1.ReadLine, StringTable.CachedText119())
             nn12 = nn12 + 1
             If nn12 > 0 Then ReDim Preserve polyvertices1(nn12)
-            strArr(0).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-            strArr(1).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-            ' Val reads digits up to the first character it cannot parse and always expects a dot
-            ' as the decimal mark, whatever the current culture.
-            y1 = Val(strArr(0))
-            Dim x As Double = Val(strArr(1))
+            strArr(0) = strArr(0).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+            strArr(1) = strArr(1).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+            ' CDbl reads the number with the current culture's decimal mark, which the replaced
+            ' separator now is.
+            y1 = CDbl(strArr(0))
+            Dim x As Double = CDbl(strArr(1))
             If strArr.Count > 2 Then
-                strArr(2).Replace(StringTable.CachedText19(), StringTable.CachedText18())
-                z1 = Val(strArr(2))
+                strArr(2) = strArr(2).Replace(StringTable.CachedText19(), StringTable.CachedText18())
+                z1 = CDbl(strArr(2))
             End If
             ' This inverts the export formula: drawing value = (map value * 100000000 - offset) *
             ' scale. The first field of each line becomes the vector's Y and the second its X.
