@@ -96,8 +96,9 @@ Partial Public Class setcadmapclass_itrf
             giydur_.Routes.Add(CallByName(giydur_.Routes, StringTable.CachedText158(), CallType.Get))
             CallByName(DrawingSession.ActiveMainform1, StringTable.CachedText87(), CallType.Get).ActiveMdiChild1.Engine2d = giydur_
 
-            ' For example, eastingOK 12345 gives 12.35 and northingOK 930 gives 15.5.
-            routeInfo = (Math.Round(eastingOK / 1000.0, 2)) & StringTable.CachedText111() & (Math.Round(northingOK / 60, 2))
+            ' Kilometres, then minutes: for example, northingOK 12345 gives 12.35 and eastingOK 930
+            ' gives 15.5.
+            routeInfo = (Math.Round(northingOK / 1000.0, 2)) & StringTable.CachedText111() & (Math.Round(eastingOK / 60, 2))
             xmlurl = Nothing
             ' write the polyline on drawing
             Dim startPos_ As New Vector(yatayKaydir, dikeyKaydir, 0)
