@@ -288,9 +288,10 @@ Public Class MapJoinTests
         Return String.Join(Global.Resources.StringTable.CachedText111(), alanlar)
     End Function
 
-    ''' <summary>OG hat: a "VERPOLY" record's vertex numbers in the culture's form keep their fraction.</summary>
+    ''' <summary>OG hat: a "VERPOLY" record's vertex numbers in the culture's form keep their fraction, and
+    ''' the same file imported again draws on the layer the first run made.</summary>
     <Fact>
-    Public Sub OgLines_VertexNumbersInCultureForm()
+    Public Sub OgLines_CultureNumbersAndASecondImportOnTheFilesLayer()
         Dim anaForm = Baslat()
         Try
             Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "oghat_kesir.txt")
@@ -298,27 +299,11 @@ Public Class MapJoinTests
             IO.File.WriteAllLines(dosya, {OgKayit({"VERPOLY", "2"}.Concat(ara).Concat({"3066960000", "3688590000", "3066960100,5", "3688590000"}).ToArray())})
 
             KulturIle("tr-TR", Sub() anaForm.HaritaIceAktar(Arac(anaForm, "OghatMenu"), dosya))
+            KulturIle("tr-TR", Sub() anaForm.HaritaIceAktar(Arac(anaForm, "OghatMenu"), dosya))
 
-            Dim pl = Nesneler(anaForm.Document.Layers("oghat_kesir")).OfType(Of PolyLineObj).Single()
-            Assert.Equal(100.5 * setcadmapclass.yatayscale, pl.Points(1).Location.X - pl.Points(0).Location.X, 6)
-        Finally
-            anaForm.Dispose()
-        End Try
-    End Sub
-
-    ''' <summary>The same OG hat file imported twice: the second run draws on the layer the first made.</summary>
-    <Fact>
-    Public Sub OgLines_SecondImportAddsToTheFilesLayer()
-        Dim anaForm = Baslat()
-        Try
-            Dim dosya = IO.Path.Combine(IO.Path.GetTempPath(), "oghat_iki.txt")
-            Dim ara = Enumerable.Range(2, 39).Select(Function(i) "-")
-            IO.File.WriteAllLines(dosya, {OgKayit({"VERPOLY", "2"}.Concat(ara).Concat({"3066960000", "3688590000", "3066960100", "3688590000"}).ToArray())})
-
-            anaForm.HaritaIceAktar(Arac(anaForm, "OghatMenu"), dosya)
-            anaForm.HaritaIceAktar(Arac(anaForm, "OghatMenu"), dosya)
-
-            Assert.Equal(2, Nesneler(anaForm.Document.Layers("oghat_iki")).OfType(Of PolyLineObj).Count())
+            Dim pl = Nesneler(anaForm.Document.Layers("oghat_kesir")).OfType(Of PolyLineObj).ToList()
+            Assert.Equal(2, pl.Count)
+            Assert.Equal(100.5 * setcadmapclass.yatayscale, pl(0).Points(1).Location.X - pl(0).Points(0).Location.X, 6)
         Finally
             anaForm.Dispose()
         End Try
