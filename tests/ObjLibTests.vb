@@ -155,4 +155,17 @@ Public Class ObjLibTests
         Assert.Equal(New Vector(12, 15), ld.vertexler(1))
         ana.Dispose()
     End Sub
+
+    ''' <summary>The circle touching the three sides of the triangle (0,0), (8,0), (0,6) from inside has centre (2,2) and radius 2 (not its square root).</summary>
+    <Fact>
+    Public Sub Circle_TangentToThreeLines_HasTheSolvedRadius()
+        Dim ana = TalnoDex.Program.Baslat()
+        Dim kenar = Function(a As Vector, b As Vector) New Line(a, b, 0, 0, Nothing, New AciColor(1), New CizgiTipi)
+        Dim c As New Circle
+        c.circle_ttt_ciz_lll(kenar(New Vector(0, 0), New Vector(8, 0)), kenar(New Vector(8, 0), New Vector(0, 6)), kenar(New Vector(0, 6), New Vector(0, 0)), -1, -1, -1)
+        Dim daire = ana.Document.Layers("0").CollectionEntities.Select(Function(h) Runtime.InteropServices.GCHandle.FromIntPtr(h).Target).OfType(Of Circle)().Single()
+        Assert.Equal(2.0, daire._radius, 9)
+        Assert.Equal(2.0, daire.Center.X, 9) : Assert.Equal(2.0, daire.Center.Y, 9)
+        ana.Dispose()
+    End Sub
 End Class

@@ -1079,16 +1079,15 @@ Public Class Circle
         Dim a As Object = (coef(0)(1) * coef(1)(2) * coef(2)(3)) + (coef(0)(2) * coef(1)(3) * coef(2)(1)) + (coef(0)(3) * coef(1)(1) * coef(2)(2)) - (coef(2)(1) * coef(1)(2) * coef(0)(3)) - (coef(2)(2) * coef(1)(3) * coef(0)(1)) - (coef(2)(3) * coef(1)(1) * coef(0)(2))
         If a <> 0 Then
             ' c, d and e replace the x, y and r columns with RHS, so f = c/a and g = d/a are the
-            ' centre by Cramer's rule.
+            ' centre and r = e/a the radius by Cramer's rule.
             Dim c As Object = (coef(0)(0) * coef(1)(2) * coef(2)(3)) + (coef(0)(2) * coef(1)(3) * coef(2)(0)) + (coef(0)(3) * coef(1)(0) * coef(2)(2)) - (coef(2)(0) * coef(1)(2) * coef(0)(3)) - (coef(2)(2) * coef(1)(3) * coef(0)(0)) - (coef(2)(3) * coef(1)(0) * coef(0)(2))
             Dim d As Object = (coef(0)(1) * coef(1)(0) * coef(2)(3)) + (coef(0)(0) * coef(1)(3) * coef(2)(1)) + (coef(0)(3) * coef(1)(1) * coef(2)(0)) - (coef(2)(1) * coef(1)(0) * coef(0)(3)) - (coef(2)(0) * coef(1)(3) * coef(0)(1)) - (coef(2)(3) * coef(1)(1) * coef(0)(0))
             Dim e As Object = (coef(0)(1) * coef(1)(2) * coef(2)(0)) + (coef(0)(2) * coef(1)(0) * coef(2)(1)) + (coef(0)(0) * coef(1)(1) * coef(2)(2)) - (coef(2)(1) * coef(1)(2) * coef(0)(0)) - (coef(2)(2) * coef(1)(0) * coef(0)(1)) - (coef(2)(0) * coef(1)(1) * coef(0)(2))
             Dim f As Object = c / a
             Dim g As Object = d / a
             Dim r As Object = e / a
-            ' A negative e/a makes Math.Sqrt return NaN, which fails the r > 0 test, so no circle
-            ' is drawn.
-            r = Math.Sqrt(r)
+            ' r enters the rows linearly, so e/a is the radius itself. A negative e/a fails the
+            ' r > 0 test, so no circle is drawn for these sides.
             If r > 0 Then
                 ActiveDoc1.CiziliyorModunaGec(New Vector(f, g, 0), r)
             End If
