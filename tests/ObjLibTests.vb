@@ -168,4 +168,16 @@ Public Class ObjLibTests
         Assert.Equal(2.0, daire.Center.X, 9) : Assert.Equal(2.0, daire.Center.Y, 9)
         ana.Dispose()
     End Sub
+
+    ''' <summary>Setting the major radius of an ellipse away from the origin keeps its axis direction: centre (10,10), axis (10,0) set to 8 gives axis (16,0).</summary>
+    <Fact>
+    Public Sub Ellipse_MajorRadiusKeepsTheAxisDirection()
+        Dim ana = TalnoDex.Program.Baslat()
+        Dim doc = ana.Document
+        Dim el As New Ellipse(New Vector(10, 10), 0, 2 * Math.PI, New Vector(10, 0), 0.3, 0, 0, doc.Layers("0"), New AciColor(256), doc.LineTypes(1), LineWeight.ByLayer)
+        el.MajorRadius = 8
+        Assert.Equal(16.0, el.m_MajorAxisPt.X, 9) : Assert.Equal(0.0, el.m_MajorAxisPt.Y, 9)
+        Assert.Equal(3.0, el.MinorRadius, 9)
+        ana.Dispose()
+    End Sub
 End Class

@@ -765,7 +765,7 @@ Public Class Ellipse
             ' length 16 and Ratio 5/16.
             If value > 0 Then
                 Dim minRad As Double = m_MajorAxisPt.norm2 / 2 * Me.Ratio * 2
-                Dim dir As Vector = (m_MajorAxisPt - m_center).norm
+                Dim dir As Vector = m_MajorAxisPt.norm
                 Dim newmajor As Vector = 2 * value * dir
                 Ratio = minRad / newmajor.norm2
 
