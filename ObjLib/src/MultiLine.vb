@@ -304,7 +304,7 @@ Public Class MultiLine
     Public Sub regenVertex()
 
         ReDim cizgiler(mlStyle.Elements.Count - 1)
-        Dim OffsetStart As Integer = 0
+        Dim OffsetStart As Double = 0
         ' Justification shifts all offsets so a chosen element runs on the points. 0 keeps offsets
         ' as stored. 1 zeroes the last element and -1 zeroes the first. With offsets 1 and -1 in
         ' that order, Justification 1 gives 2 and 0.

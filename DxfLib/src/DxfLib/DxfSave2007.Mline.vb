@@ -35,7 +35,7 @@ Partial Public Class DxfSave2007
         Next
         ' Offsets as regenVertex measures them: Justification 1 puts the last element on the
         ' points, -1 the first, 0 keeps the stored offsets (DXF bottom, top and zero).
-        Dim offsetStart As Integer = 0
+        Dim offsetStart As Double = 0
         If st.Justification = 1 Then offsetStart = st.Elements(st.Elements.Count - 1).offset
         If st.Justification = -1 Then offsetStart = st.Elements(0).offset
 
