@@ -195,7 +195,7 @@ Imports Tao.OpenGl
             gl.glNormal3f(0, 0, -1)
             gl.glBegin(gl.GL_TRIANGLES)
             Dim pt1, pt2, pt3 As Vector
-            For i = 1 To triangles.Count - 1
+            For i = 0 To triangles.Count - 1
                 pt1 = Contours(triangles(i).P1_Obj).SegmentPtler(triangles(i).P1)
                 pt2 = Contours(triangles(i).P2_Obj).SegmentPtler(triangles(i).P2)
                 pt3 = Contours(triangles(i).P3_Obj).SegmentPtler(triangles(i).P3)
