@@ -275,6 +275,7 @@ ProcNext:
                     x1 = Split(Mid(S, i1 + 2, ii2 - 4), "|")
                     FontName = x1(0)
                     S = Left(S, i1 - 1) & Mid(S, ii2 + 1)
+                    ii = InStr(1, S, ss, CompareMethod.Text)
                 End If
                 GoTo NextConst2
 NextConst1:
