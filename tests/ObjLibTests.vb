@@ -180,4 +180,13 @@ Public Class ObjLibTests
         Assert.Equal(3.0, el.MinorRadius, 9)
         ana.Dispose()
     End Sub
+
+    ''' <summary>A multi-selection whose colours differ (colour slot "*VARIES*") still gets its common line type scale; the colour stays.</summary>
+    <Fact>
+    Public Sub Line_SetPropertiesWithVariedColourAppliesTheOthers()
+        Dim ln As New Line(New Vector(0, 0), New Vector(1, 0), 0, 0, Nothing, New AciColor(1), New CizgiTipi)
+        ln.SetProperties(New ArrayList From {"*VARIES*", "*VARIES*", "*VARIES*", 2.0, "*VARIES*"})
+        Assert.Equal(2.0, ln.LinetypeScale)
+        Assert.Equal(1S, ln._Color.Index)
+    End Sub
 End Class

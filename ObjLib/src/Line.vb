@@ -458,9 +458,8 @@ Public Class Line
         Prop = ListProp
     End Sub
     Public Overrides Sub SetProperties(ByVal Prop As ArrayList)
-        Dim value As Integer = CInt((Int(Prop(0))))
         ' An entry equal to Multiple leaves that property unchanged.
-        If Prop(0).ToString <> Multiple Then _Color = New AciColor(CType(value, Short))
+        If Prop(0).ToString <> Multiple Then _Color = New AciColor(CType(CInt(Int(Prop(0))), Short))
         If Prop(1).ToString <> Multiple Then Layer = Prop(1)
         If Prop(2).ToString <> Multiple Then MyLineType = Prop(2)
         If Prop(3).ToString <> Multiple Then LinetypeScale = Prop(3)
