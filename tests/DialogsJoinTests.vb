@@ -846,4 +846,15 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>The line weight dialog opened with a current weight of 0.30 mm and applied unchanged keeps that weight.</summary>
+    <Fact>
+    Public Sub LineWeightDialog_AppliedUnchangedKeepsTheCurrentWeight()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        doc.CurrentLineWeight = LineWeight.W30
+        DugmeyeBas(ana, "CizgiKalinligiButton", Sub(lw) Tikla(lw, "ButtonApply"))
+        Assert.Equal(LineWeight.W30, doc.CurrentLineWeight)
+        ana.Dispose()
+    End Sub
+
 End Class

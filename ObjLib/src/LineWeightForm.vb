@@ -43,8 +43,9 @@ Public Class LineWeightForm
             i += 1
         End While
         ListView1.Invalidate()
-        ' Starts on row 0 (ByLayer). This raises SelectedIndexChanged, which fills Label2.
-        ListView1.Items(0).Selected = True
+        ' Starts on the row of the document's current weight, which Apply writes back. This raises
+        ' SelectedIndexChanged, which fills Label2.
+        ListView1.Items(CInt(getindexfromType(ActiveDoc1.CurrentLineWeightStyle.LineWeight))).Selected = True
 
         'comboboxi doldur
         Dim i2 As Integer = 0
