@@ -857,4 +857,52 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Purge keeps every dimension, text, line and multiline style that a block's entities use, not only
+    ''' the first one it meets in the block; the unused ones go.
+    ''' </summary>
+    <Fact>
+    Public Sub Purge_KeepsEveryStyleABlockUses()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim standart = doc.TextStyles(DrawingDocument.StandardName)
+        Dim blok As New Block With {.Name = "STILLER", .Scale = New Vector(1, 1, 1)}
+        For Each ad In {"1", "2", "BOS"}
+            doc.DimensionStyles.Add("D" & ad, New DimensionStyle With {.name = "D" & ad, .TextStyle = standart})
+            doc.TextStyles.Add("T" & ad, New TextStylesInfo With {.Name = "T" & ad, .FontName = standart.FontName, .SetCadFont = standart.SetCadFont, .widthFactor = 1})
+            doc.LineTypes.Add(New CizgiTipi With {.name = "L" & ad, .segments = New Collection}, "L" & ad)
+            doc.MultilineStyle.Add(New MultilineStructure With {.Name = "M" & ad, .Scale = 1}, "M" & ad)
+            If ad = "BOS" Then Exit For
+            blok.AddEntity(New DimentionAligned(New Vector(0, 0), New Vector(10, 0), 1, New Vector(5, 2), 0, 0, doc.Layers("0"), New AciColor(256), doc.LineTypes(1), 0) With {.MyDimStyle = doc.DimensionStyles("D" & ad)}, New Vector(0, 0))
+            blok.AddEntity(New TextObj(New Vector(0, 0), 7, 0, doc.Layers("0"), New AciColor(256), doc.LineTypes(1), LineWeight.ByLayer, doc.TextStyles("T" & ad), 1, "A", New Vector(0, 0, 0), False), New Vector(0, 0))
+            blok.AddEntity(New Line(New Vector(0, 0), New Vector(1, 0), 0, 0, doc.Layers("0"), New AciColor(256), doc.LineTypes("L" & ad)), New Vector(0, 0))
+            Dim ml As New MultiLine With {.Type = EntityType.MultiLine, .mlStyle = doc.MultilineStyle("M" & ad), .MyLineType = doc.LineTypes(1)}
+            ml.Handle = GCHandle.ToIntPtr(GCHandle.Alloc(ml))
+            blok.AddEntity(ml, New Vector(0, 0))
+        Next
+        doc.Blocks.Add(blok, blok.Name)
+        DugmeyeBas(ana, "TemizleButton", Sub(pf)
+                                              CType(Kontrol(pf, "CheckBoxAsk"), CheckBox).Checked = False
+                                              For Each kutu In {"CheckPurgeLayer", "CheckPurgeBlock", "CheckZeroLenght"}
+                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = False
+                                              Next
+                                              For Each kutu In {"CheckPurgeDimension", "CheckPurgeLinetype", "CheckPurgeMlinestyle", "CheckPurgeTextstyle"}
+                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = True
+                                              Next
+                                              Dim mesaj As New Timer With {.Interval = 100}
+                                              AddHandler mesaj.Tick, Sub()
+                                                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x IsNot pf).ToArray()
+                                                                             f.Close()
+                                                                         Next
+                                                                     End Sub
+                                              mesaj.Start()
+                                              Tikla(pf, "ButtonPurge")
+                                              mesaj.Dispose()
+                                          End Sub)
+        Assert.Equal({"Standard", "D1", "D2"}, doc.DimensionStyles.Keys.ToArray())
+        Assert.Equal({"Standard", "T1", "T2"}, doc.TextStyles.Keys.ToArray())
+        Assert.Equal({"CONTINUOUS", "L1", "L2"}, doc.LineTypes.Keys.ToArray())
+        Assert.Equal({"M1", "M2", DrawingDocument.VarsayilanCokluCizgi}, doc.MultilineStyle.Keys.ToArray())
+        ana.Dispose()
+    End Sub
 End Class

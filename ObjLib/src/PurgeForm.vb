@@ -179,7 +179,7 @@ Public Class PurgeForm
                             Case EntityType.DimentionAligned, EntityType.DimentionAngular, EntityType.DimentionDiameter, EntityType.DimentionLinear, EntityType.DimentionRadius
                                 ' Exit For ends only the scan of this layer's entities. Other
                                 ' layers are still scanned, but ok stays False.
-                                If e.DimensionStyle.name = ds.name Then ok = False : Exit For
+                                If e.MyDimStyle.name = ds.name Then ok = False : Exit For
                         End Select
                     Next
                 Next
@@ -200,18 +200,17 @@ Public Class PurgeForm
                 If ok Then lst.Add(ds.name)
             End If
         Next
-        ' Styles used inside block definitions are kept even after approval. GoTo devam1 moves on
-        ' to the next block once a name has been taken back.
+        ' Styles used inside block definitions are kept even after approval. Every entity of each
+        ' block is looked at, so a block using several approved styles takes back all of them.
         For Each blok1 As Block In Class1.ActiveDoc1.Blocks
             For Each ent1 As IntPtr In blok1.Objects
                 Dim en = GCHandle.FromIntPtr(ent1)
                 Dim e = en.Target
                 Select Case e.Type
                     Case EntityType.DimentionAligned, EntityType.DimentionAngular, EntityType.DimentionDiameter, EntityType.DimentionLinear, EntityType.DimentionRadius
-                        If lst.Contains(e.DimensionStyle.name) Then lst.Remove(e.DimensionStyle.name) : GoTo devam1
+                        If lst.Contains(e.MyDimStyle.name) Then lst.Remove(e.MyDimStyle.name)
                 End Select
             Next
-devam1:
         Next
         sonuc &= CStr(lst.Count) & " deleted dimensionstyle" & Environment.NewLine
         For Each nm In lst
@@ -256,9 +255,8 @@ devam1:
             For Each ent1 As IntPtr In blok1.Objects
                 Dim en = GCHandle.FromIntPtr(ent1)
                 Dim e = en.Target
-                If lst.Contains(e.MyLineType.name) Then lst.Remove(e.MyLineType.name) : GoTo devam1
+                If lst.Contains(e.MyLineType.name) Then lst.Remove(e.MyLineType.name)
             Next
-devam1:
         Next
         sonuc &= CStr(lst.Count) & " deleted linetype" & Environment.NewLine
         For Each nm In lst
@@ -278,7 +276,7 @@ devam1:
                         Dim en = GCHandle.FromIntPtr(en1)
                         Dim e = en.Target
                         If e.Type = EntityType.MultiLine Then
-                            If e.mlineStyle.name = ds.Name Then ok = False : Exit For
+                            If e.mlStyle.name = ds.Name Then ok = False : Exit For
                         End If
                     Next
                 Next
@@ -303,9 +301,8 @@ devam1:
             For Each ent1 As IntPtr In blok1.Objects
                 Dim en = GCHandle.FromIntPtr(ent1)
                 Dim e = en.Target
-                If e.Type = EntityType.MultiLine AndAlso lst.Contains(e.mlineStyle.name) Then lst.Remove(e.mlineStyle.name) : GoTo devam1
+                If e.Type = EntityType.MultiLine AndAlso lst.Contains(e.mlStyle.name) Then lst.Remove(e.mlStyle.name)
             Next
-devam1:
         Next
         sonuc &= CStr(lst.Count) & " deleted multilinestyle" & Environment.NewLine
         For Each nm In lst
@@ -330,7 +327,7 @@ devam1:
                             Case EntityType.MText
                                 If CType(e, Mtext).TextStyle.Name = ds.Name Then ok = False : Exit For
                             Case EntityType.DimentionAligned, EntityType.DimentionAngular, EntityType.DimentionDiameter, EntityType.DimentionLinear, EntityType.DimentionRadius, EntityType.Leader
-                                If e.DimensionStyle.TextStyle.Name = ds.Name Then ok = False : Exit For
+                                If e.MyDimStyle.TextStyle.Name = ds.Name Then ok = False : Exit For
                         End Select
                     Next
                 Next
@@ -365,15 +362,14 @@ devam:          If silinsin And ok Then
                 Select Case e.Type
                     Case EntityType.Text
                         Dim x1 = CType(e, TextObj)
-                        If lst.Contains(x1.TextStyle.Name) Then lst.Remove(x1.TextStyle.Name) : GoTo devam1
+                        If lst.Contains(x1.TextStyle.Name) Then lst.Remove(x1.TextStyle.Name)
                     Case EntityType.MText
                         Dim x1 = CType(e, Mtext)
-                        If lst.Contains(x1.TextStyle.Name) Then lst.Remove(x1.TextStyle.Name) : GoTo devam1
+                        If lst.Contains(x1.TextStyle.Name) Then lst.Remove(x1.TextStyle.Name)
                     Case EntityType.DimentionAligned, EntityType.DimentionAngular, EntityType.DimentionDiameter, EntityType.DimentionLinear, EntityType.DimentionRadius, EntityType.Leader
-                        If lst.Contains(e.DimensionStyle.TextStyle.Name) Then lst.Remove(e.DimensionStyle.TextStyle.Name) : GoTo devam1
+                        If lst.Contains(e.MyDimStyle.TextStyle.Name) Then lst.Remove(e.MyDimStyle.TextStyle.Name)
                 End Select
             Next
-devam1:
         Next
         sonuc &= CStr(lst.Count) & " deleted linetype" & Environment.NewLine
         For Each nm In lst
