@@ -189,4 +189,37 @@ Public Class ObjLibTests
         Assert.Equal(2.0, ln.LinetypeScale)
         Assert.Equal(1S, ln._Color.Index)
     End Sub
+
+    ''' <summary>
+    ''' A copied dimension (Clone, as the copy command takes it) has a colour of its own, and an aligned
+    ''' one a text of its own: recolouring the copy leaves the original's colour, moving and updating it
+    ''' leaves the original's text where it was. (The copy command's regen cannot run here: the shell
+    ''' lacks the document members a dimension's drawing and a new text's default layer look up.)
+    ''' </summary>
+    <Fact>
+    Public Sub DimensionClone_TheCopyHasItsOwnTextAndColour()
+        Dim ana = TalnoDex.Program.Baslat()
+        Dim doc = ana.Document
+        Dim atla As New Dictionary(Of Type, String) From {{GetType(DimentionAligned), ChrW(74)}, {GetType(DimentionLinear), "*VARIES*"}, {GetType(DimentionAngular), "*VARIES*"},
+                                                          {GetType(DimentionDiameter), acadstrings.dimVaries}, {GetType(DimentionTaslak), Translations.CurrentLanguage.MultiValue}}
+        For Each tip In atla.Keys
+            Dim o As Object = Activator.CreateInstance(tip, New Vector(0, 0), New Vector(10, 0), 1, New Vector(5, 2), 0.0, Class1.GetGlID(), doc.Layers("0"), New AciColor(256), doc.LineTypes(1), 0)
+            Dim kopya As Object = Nothing
+            o.Clone(kopya)
+            kopya.SetProperties(New ArrayList From {1, atla(tip), atla(tip), atla(tip), atla(tip)})
+            Assert.Equal(256S, CShort(o._Color.Index))
+        Next
+        Dim hizali As New DimentionAligned(New Vector(0, 0), New Vector(10, 0), 1, New Vector(5, 2), 0.0, Class1.GetGlID(), doc.Layers("0"), New AciColor(256), doc.LineTypes(1), 0) With {
+            .MyDimStyle = doc.DimensionStyles(TalnoDex.DrawingDocument.StandardName), .userText = "A"}
+        hizali.TextObj.MyLineType = doc.LineTypes(1)
+        hizali.DimDataUpdate()
+        Dim yazi = hizali.TextObj.Origin
+        Dim hkopya As Entity = Nothing
+        hizali.Clone(hkopya)
+        CType(hkopya, DimentionAligned).TextObj.MyLineType = doc.LineTypes(1)
+        hkopya.MoveEnd(0.0, 20.0, 0.0)
+        CType(hkopya, DimentionAligned).DimDataUpdate()
+        Assert.Equal(yazi, hizali.TextObj.Origin)
+        ana.Dispose()
+    End Sub
 End Class

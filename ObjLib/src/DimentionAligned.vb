@@ -589,13 +589,15 @@ Public Class DimentionAligned : Inherits Entity
     End Sub
 
     Public Overrides Sub Clone(ByRef Obj As Entity)
-        ' MemberwiseClone copies references, so reference-type fields such as _Color are shared
-        ' with the original. DimTextsize is reset on the copy.
+        ' MemberwiseClone copies references; the copy gets a text object and a colour of its own
+        ' (SetProperties changes the colour's index in place), the style stays shared. DimTextsize
+        ' is reset on the copy.
         Obj = DirectCast(Me.MemberwiseClone(), DimentionAligned)
         Dim shape1 As New Size
         Dim TextObjenew As New TextObj
         DirectCast(Obj, DimentionAligned).DimTextsize = shape1
         DirectCast(Obj, DimentionAligned).TextObj = TextObjenew
+        CopyEntStructure(Me, Obj)
     End Sub
 
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)

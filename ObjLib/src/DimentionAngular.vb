@@ -569,13 +569,14 @@ Public Class DimentionAngular
     End Sub
 
     Public Overrides Sub Clone(ByRef Obj As Entity)
-        ' MemberwiseClone is shallow, so the copy shares TextObj, MyDimStyle and the other
-        ' reference fields with this instance.
+        ' MemberwiseClone is shallow, so the copy shares MyDimStyle and the other reference
+        ' fields with this instance; it gets a TextObj and a colour of its own.
         Obj = Me.MemberwiseClone
         Dim ds1 As New Size
         Dim ts1 As New TextObj
         CType(Obj, DimentionAngular).DimTextsize = ds1
         CType(Obj, DimentionAngular).TextObj = ts1
+        CopyEntStructure(Me, Obj)
     End Sub
     Public Overrides Sub EkrandaCizim(PolyPoints() As PolylineVertex, newMousePt As Vector)
 

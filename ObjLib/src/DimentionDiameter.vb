@@ -447,13 +447,15 @@ Public Class DimentionDiameter
         regen()
     End Sub
     Public Overrides Sub Clone(ByRef Obj As Entity)
-        ' MemberwiseClone shares reference-type fields with the original rather than copying them.
+        ' MemberwiseClone shares reference-type fields with the original rather than copying them;
+        ' the copy gets a TextObj and a colour of its own.
         ' The text size is cleared and is measured again on the next update.
         Obj = Me.MemberwiseClone
         Dim es As New System.Drawing.Size
         Dim t As New TextObj
         CType(Obj, DimentionDiameter).DimTextsize = es
         CType(Obj, DimentionDiameter).TextObj = t
+        CopyEntStructure(Me, Obj)
     End Sub
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
     End Sub

@@ -722,6 +722,7 @@ Public Class DimentionLinear
         Dim txt As New TextObj
         CType(Obj, DimentionLinear).DimTextsize = dim1
         CType(Obj, DimentionLinear).TextObj = txt
+        CopyEntStructure(Me, Obj)
     End Sub
 
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)

@@ -451,6 +451,7 @@ Public Class DimentionTaslak
         'taşınmayacak olanları default döndür.
         CType(Obj, DimentionTaslak).DimTextsize = d
         CType(Obj, DimentionTaslak).TextObj = t
+        CopyEntStructure(Me, Obj)
     End Sub
 
     Public Overrides Sub EkrandaCizim(ByVal PolyPoints() As PolylineVertex, ByVal newMousePt As Vector)
