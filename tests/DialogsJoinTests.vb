@@ -905,4 +905,38 @@ Public Class DialogsJoinTests
         Assert.Equal({"M1", "M2", DrawingDocument.VarsayilanCokluCizgi}, doc.MultilineStyle.Keys.ToArray())
         ana.Dispose()
     End Sub
+
+    ''' <summary>Purge keeps a block that is inserted only inside another block's definition; the nested insert still uses it.</summary>
+    <Fact>
+    Public Sub Purge_KeepsABlockInsertedInsideAnother()
+        Dim ana = Program.Baslat()
+        Dim doc = ana.Document
+        Dim ic As New Block With {.Name = "IC", .Scale = New Vector(1, 1, 1)}
+        ic.AddEntity(New Line(New Vector(0, 0), New Vector(1, 0), 0, 0, doc.Layers("0"), New AciColor(256), doc.LineTypes(1)), New Vector(0, 0))
+        doc.Blocks.Add(ic, "IC")
+        Dim dis As New Block With {.Name = "DIS", .Scale = New Vector(1, 1, 1)}
+        dis.AddEntity(New BlockInsert(New Vector(2, 2), New Vector(1, 1, 1), New Vector(0, 0, 0), "IC", 0, doc.Layers("0"), New AciColor(256), doc.LineTypes(1), LineWeight.ByLayer), New Vector(0, 0))
+        doc.Blocks.Add(dis, "DIS")
+        Dim bi As New BlockInsert(New Vector(5, 5), New Vector(1, 1, 1), New Vector(0, 0, 0), "DIS", Class1.GetGlID(), doc.Layers("0"), New AciColor(256), doc.LineTypes(1), LineWeight.ByLayer)
+        bi.regen()
+        DugmeyeBas(ana, "TemizleButton", Sub(pf)
+                                              CType(Kontrol(pf, "CheckBoxAsk"), CheckBox).Checked = False
+                                              For Each kutu In {"CheckPurgeLayer", "CheckPurgeDimension", "CheckPurgeLinetype", "CheckPurgeMlinestyle", "CheckPurgeTextstyle", "CheckZeroLenght"}
+                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = False
+                                              Next
+                                              CType(Kontrol(pf, "CheckPurgeBlock"), CheckBox).Checked = True
+                                              Dim mesaj As New Timer With {.Interval = 100}
+                                              AddHandler mesaj.Tick, Sub()
+                                                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x IsNot pf).ToArray()
+                                                                             f.Close()
+                                                                         Next
+                                                                     End Sub
+                                              mesaj.Start()
+                                              Tikla(pf, "ButtonPurge")
+                                              mesaj.Dispose()
+                                          End Sub)
+        Assert.Equal({"IC", "DIS"}, doc.Blocks.Keys.ToArray())
+        ana.Dispose()
+    End Sub
+
 End Class

@@ -386,11 +386,18 @@ devam:          If silinsin And ok Then
                 For Each en1 As IntPtr In ly1.CollectionEntities
                     Dim en = GCHandle.FromIntPtr(en1)
                     Dim e = CType(en.Target, Entity)
-                    ' Only Insert entities in layer collections count as uses of a block.
+                    ' Insert entities in layer collections count as uses of a block, and so do
+                    ' inserts inside block definitions (the loop after this one).
                     If e.Type = EntityType.Insert Then
                         Dim e1 = CType(e, BlockInsert)
                         If e1.blok1.Name = blk1.Name Then ok = False : Exit For
                     End If
+                Next
+            Next
+            For Each blk2 As Block In ActiveDoc1.Blocks
+                For Each en1 As IntPtr In blk2.Objects
+                    Dim e = CType(GCHandle.FromIntPtr(en1).Target, Entity)
+                    If e.Type = EntityType.Insert AndAlso CType(e, BlockInsert).blok1.Name = blk1.Name Then ok = False : Exit For
                 Next
             Next
             If silinsin And ok Then
