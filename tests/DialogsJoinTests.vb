@@ -524,21 +524,7 @@ Public Class DialogsJoinTests
         Dim bi As New BlockInsert(New Vector(5, 5), New Vector(1, 1, 1), New Vector(0, 0, 0), "KARE", Class1.GetGlID(), doc.Layers("Dolu"), New AciColor(5), doc.LineTypes(1), LineWeight.ByLayer)
         bi.regen()
         doc.CurrentLayer = doc.Layers("Bos")
-        DugmeyeBas(ana, "TemizleButton", Sub(pf)
-                                              CType(Kontrol(pf, "CheckBoxAsk"), CheckBox).Checked = False
-                                              For Each kutu In {"CheckPurgeLayer", "CheckPurgeLinetype", "CheckPurgeBlock"}
-                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = True
-                                              Next
-                                              Dim mesaj As New Timer With {.Interval = 100}
-                                              AddHandler mesaj.Tick, Sub()
-                                                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x IsNot pf).ToArray()
-                                                                             f.Close()
-                                                                         Next
-                                                                     End Sub
-                                              mesaj.Start()
-                                              Tikla(pf, "ButtonPurge")
-                                              mesaj.Dispose()
-                                          End Sub)
+        Temizle(ana, "CheckPurgeLayer", "CheckPurgeLinetype", "CheckPurgeBlock")
         Assert.Equal({"0", "Dolu"}, doc.Layers.Keys.ToArray())
         Assert.Equal({"CONTINUOUS", "KULLANILAN"}, doc.LineTypes.Keys.ToArray())
         Assert.Equal({"KARE"}, doc.Blocks.Keys.ToArray())
@@ -857,6 +843,25 @@ Public Class DialogsJoinTests
         ana.Dispose()
     End Sub
 
+    ''' <summary>Runs the purge dialog with only the given kinds checked and no questions; the result box is closed.</summary>
+    Private Shared Sub Temizle(ByVal ana As MainForm, ByVal ParamArray kutular() As String)
+        DugmeyeBas(ana, "TemizleButton", Sub(pf)
+                                              CType(Kontrol(pf, "CheckBoxAsk"), CheckBox).Checked = False
+                                              For Each kutu In {"CheckPurgeLayer", "CheckPurgeDimension", "CheckPurgeLinetype", "CheckPurgeMlinestyle", "CheckPurgeTextstyle", "CheckPurgeBlock", "CheckZeroLenght"}
+                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = kutular.Contains(kutu)
+                                              Next
+                                              Dim mesaj As New Timer With {.Interval = 100}
+                                              AddHandler mesaj.Tick, Sub()
+                                                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x IsNot pf).ToArray()
+                                                                             f.Close()
+                                                                         Next
+                                                                     End Sub
+                                              mesaj.Start()
+                                              Tikla(pf, "ButtonPurge")
+                                              mesaj.Dispose()
+                                          End Sub)
+    End Sub
+
     ''' <summary>
     ''' Purge keeps every dimension, text, line and multiline style that a block's entities use, not only
     ''' the first one it meets in the block; the unused ones go.
@@ -881,24 +886,7 @@ Public Class DialogsJoinTests
             blok.AddEntity(ml, New Vector(0, 0))
         Next
         doc.Blocks.Add(blok, blok.Name)
-        DugmeyeBas(ana, "TemizleButton", Sub(pf)
-                                              CType(Kontrol(pf, "CheckBoxAsk"), CheckBox).Checked = False
-                                              For Each kutu In {"CheckPurgeLayer", "CheckPurgeBlock", "CheckZeroLenght"}
-                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = False
-                                              Next
-                                              For Each kutu In {"CheckPurgeDimension", "CheckPurgeLinetype", "CheckPurgeMlinestyle", "CheckPurgeTextstyle"}
-                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = True
-                                              Next
-                                              Dim mesaj As New Timer With {.Interval = 100}
-                                              AddHandler mesaj.Tick, Sub()
-                                                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x IsNot pf).ToArray()
-                                                                             f.Close()
-                                                                         Next
-                                                                     End Sub
-                                              mesaj.Start()
-                                              Tikla(pf, "ButtonPurge")
-                                              mesaj.Dispose()
-                                          End Sub)
+        Temizle(ana, "CheckPurgeDimension", "CheckPurgeLinetype", "CheckPurgeMlinestyle", "CheckPurgeTextstyle")
         Assert.Equal({"Standard", "D1", "D2"}, doc.DimensionStyles.Keys.ToArray())
         Assert.Equal({"Standard", "T1", "T2"}, doc.TextStyles.Keys.ToArray())
         Assert.Equal({"CONTINUOUS", "L1", "L2"}, doc.LineTypes.Keys.ToArray())
@@ -919,22 +907,7 @@ Public Class DialogsJoinTests
         doc.Blocks.Add(dis, "DIS")
         Dim bi As New BlockInsert(New Vector(5, 5), New Vector(1, 1, 1), New Vector(0, 0, 0), "DIS", Class1.GetGlID(), doc.Layers("0"), New AciColor(256), doc.LineTypes(1), LineWeight.ByLayer)
         bi.regen()
-        DugmeyeBas(ana, "TemizleButton", Sub(pf)
-                                              CType(Kontrol(pf, "CheckBoxAsk"), CheckBox).Checked = False
-                                              For Each kutu In {"CheckPurgeLayer", "CheckPurgeDimension", "CheckPurgeLinetype", "CheckPurgeMlinestyle", "CheckPurgeTextstyle", "CheckZeroLenght"}
-                                                  CType(Kontrol(pf, kutu), CheckBox).Checked = False
-                                              Next
-                                              CType(Kontrol(pf, "CheckPurgeBlock"), CheckBox).Checked = True
-                                              Dim mesaj As New Timer With {.Interval = 100}
-                                              AddHandler mesaj.Tick, Sub()
-                                                                         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x IsNot pf).ToArray()
-                                                                             f.Close()
-                                                                         Next
-                                                                     End Sub
-                                              mesaj.Start()
-                                              Tikla(pf, "ButtonPurge")
-                                              mesaj.Dispose()
-                                          End Sub)
+        Temizle(ana, "CheckPurgeBlock")
         Assert.Equal({"IC", "DIS"}, doc.Blocks.Keys.ToArray())
         ana.Dispose()
     End Sub
